@@ -1,0 +1,6 @@
+Imports MapWinGIS
+
+Partial Public Class frmAdminImpact
+    Inherits System.Windows.Forms.Form
+
+End Class

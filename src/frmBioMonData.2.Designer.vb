@@ -1,0 +1,57 @@
+Partial Class frmBioMonData
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripButton20 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents ToolStripContainer8 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip9 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton21 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SearchFiltersGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripButton22 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton27 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowser2 As System.Windows.Forms.WebBrowser
+    Friend WithEvents NavLinksGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripComboBox6 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents ImportSplitGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabControl4 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents TreeView2 As System.Windows.Forms.TreeView
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents YearFilterGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents CheckedListBox1 As System.Windows.Forms.CheckedListBox
+    Friend WithEvents TabPage13 As System.Windows.Forms.TabPage
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents SimpleSearchFiltersGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents CheckedListBox2 As System.Windows.Forms.CheckedListBox
+    Friend WithEvents ToolStripContainer9 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip10 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton23 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton24 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ImportProcessGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripButton9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NewFEASTProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFEASTProjectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveFEASTProjectAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RecentFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,347 @@
+Imports System.IO
+
+Partial Public Class frmBioMonData
+    Inherits System.Windows.Forms.Form
+
+    '   Search page reporting on Biomonitoring data
+    Public Sub biomon_search_results_report(ByVal page As Integer)
+        '
+        'Write a temporary file biomon_search.htm in the LAD folder
+        '
+        Cursor.Current = Cursors.WaitCursor
+
+        ' The same file name is overwritten on each call.
+        Dim fname As String = LAD_path & "\biomon_search.htm"
+        Dim writer As New StreamWriter(fname)
+
+        Dim i As Object
+        Dim startrow As Object
+        Dim endrow As Object
+
+        Using writer
+            '
+            'First the header for the report file
+            '
+            General_header(writer, "report")
+            writer.WriteLine("<div class=nonPrintable><div id=main>")
+            writer.WriteLine("</div></div>")
+            writer.WriteLine("<div id=""maincontent"" style=""top: 0px; background: #FFFFFF; margin-left: 2%; margin-right: 2%; width: 94%;"">")
+
+            i = BMDB_DataGrid.Rows.Count
+
+            ' Above 1000 rows the report shows a single page, with navigation links at the top and
+            ' bottom. Otherwise every row goes out in one page.
+            If i > 1000 Then
+
+                html_grid_page_nav(writer, NavLinksGrid)
+                startrow = get_rows_for_page(page, 1)
+                endrow = get_rows_for_page(page, 2)
+            Else
+                startrow = 0
+                endrow = i
+            End If
+
+            writer.WriteLine("<p>")
+            If BMDB_DataGrid.Rows.Count > 0 Then
+                html_grid_specific_rows(writer, BMDB_DataGrid, startrow, endrow)
+            Else
+                writer.WriteLine("No results")
+            End If
+            writer.WriteLine("</p>")
+
+            '   List navigation at bottom of page
+            If i > 1000 Then
+                html_grid_page_nav(writer, NavLinksGrid)
+            End If
+
+            writer.WriteLine("</div>")
+            '
+            '   The footer for the page
+            '
+            Endrep(writer)
+        End Using
+        Cursor.Current = Cursors.Default
+        ' This runs after the Using block closes the writer, so the browser loads the finished
+        ' file.
+        WebBrowser1.Navigate(fname)
+    End Sub
+
+    Private Function OpenBMDBFile_Dialog()
+        '
+        'Request from user to input browse for BMD file 
+        '
+        OpenBMDBFile_Dialog = ""
+        Dim dlgOpen As New OpenFileDialog With {.Filter =
+            "FEAST Biodiversity Monitoring Database (*.bmd)|*.bmd",
+                .Title = "Open FEAST BMD File"}
+        ' With no remembered folder, the dialog opens on the desktop.
+        If lastpath_bmd = "" Then
+            dlgOpen.InitialDirectory = System.Environment.GetFolderPath(
+                                Environment.SpecialFolder.Desktop)
+        Else
+            dlgOpen.InitialDirectory = lastpath_bmd
+        End If
+
+        dlgOpen.ShowDialog()
+        ' A cancelled dialog leaves FileName empty, so the function returns "" and the saved
+        ' folder is unchanged.
+        If Not dlgOpen.FileName = "" Then
+            Dim xpath = dlgOpen.FileName
+            lastpath_bmd = Path.GetDirectoryName(xpath)
+            ' The folder is stored in the registry under the product name, so it persists between
+            ' sessions.
+            SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
+            OpenBMDBFile_Dialog = xpath
+        End If
+
+    End Function
+
+    Private Function OpenExcelFile_Dialog()
+        '
+        'Request from user to input browse for Excel file 
+        '
+        OpenExcelFile_Dialog = ""
+        Dim dlgOpen As New OpenFileDialog With {.Filter =
+            "Excel workbook (*.xlsx)|*.xlsx",
+                .Title = "Import Biomonitoring Data File"}
+        If lastpath_xlsx = "" Then
+            dlgOpen.InitialDirectory = System.Environment.GetFolderPath(
+                                Environment.SpecialFolder.Desktop)
+        Else
+            dlgOpen.InitialDirectory = lastpath_xlsx
+        End If
+
+        dlgOpen.ShowDialog()
+        If Not dlgOpen.FileName = "" Then
+            Dim xpath = dlgOpen.FileName
+            lastpath_xlsx = Path.GetDirectoryName(xpath)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_xlsx", lastpath_xlsx)
+            OpenExcelFile_Dialog = xpath
+        End If
+
+    End Function
+    '
+    'Import file into matrix for gridview
+    '
+    Private Function OpenCSVFile_Dialog()
+        '
+        'Request from user to input browse for CSV file 
+        '
+        OpenCSVFile_Dialog = ""
+        Dim dlgOpen As New OpenFileDialog With {.Filter =
+            "Data File (*.csv)|*.csv|Data File (*.txt)|*.txt|Data File (*.tsv)|*.tsv",
+                                                .Title = "Import Biomonitoring Data File"}
+        If lastpath_csv = "" Then
+            dlgOpen.InitialDirectory = System.Environment.GetFolderPath(
+                                Environment.SpecialFolder.Desktop)
+        Else
+            dlgOpen.InitialDirectory = lastpath_csv
+        End If
+
+        dlgOpen.ShowDialog()
+        If Not dlgOpen.FileName = "" Then
+            Dim xpath = dlgOpen.FileName
+            lastpath_csv = Path.GetDirectoryName(xpath)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_csv", lastpath_csv)
+            OpenCSVFile_Dialog = xpath
+        End If
+
+    End Function
+    '
+    'sfile is the source file for the GBIF data
+    '
+    Private Sub setup_import_split(ByVal sfile)
+        Dim startrow As Object
+        Dim pagen As Object
+        Dim newrow As Object
+        Dim pg As Object
+        Dim tcycle As Object
+        Dim filesize As Object
+        Dim ct As Object
+        '
+        'Step 1 - divide the CSV file into pages of 50,000 lines
+        '
+        filesize = File.ReadAllLines(sfile).Length
+        ImportSplitGrid.Rows.Clear()
+        ImportSplitGrid.Columns.Clear()
+        ImportSplitGrid.Columns.Add("Page", "Page")
+        ImportSplitGrid.Columns.Add("Rowstart", "Rowstart")
+        ImportSplitGrid.Columns.Add("Rowend", "Rowend")
+
+        pagen = 0
+        startrow = -1
+
+        Do
+            ImportSplitGrid.Rows.Add()
+            newrow = ImportSplitGrid.Rows.Count - 1
+            pagen += 1
+            ImportSplitGrid.Rows(newrow).Cells("Page").Value = pagen
+            ImportSplitGrid.Rows(newrow).Cells("Rowstart").Value = startrow + 1
+            ' Worked example: a 120,000-line file gives pages 0-50000, 50001-100000 and
+            ' 100001-120000. Line counts include the header line.
+            If filesize < 50000 Then
+                ImportSplitGrid.Rows(newrow).Cells("Rowend").Value = ((pagen - 1) * 50000) + filesize
+                Exit Do
+            End If
+            ImportSplitGrid.Rows(newrow).Cells("Rowend").Value = pagen * 50000
+            filesize = filesize - 50000
+            startrow = pagen * 50000
+        Loop
+
+        ToolStripComboBox6.Items.Clear()
+        ct = -1
+
+        Do
+            ct += 1
+            pg = ImportSplitGrid.Rows(ct).Cells("Page").Value
+            tcycle = ImportSplitGrid.Rows(ct).Cells("Rowstart").Value
+            filesize = ImportSplitGrid.Rows(ct).Cells("Rowend").Value
+            ' The text shows the line range, and ItemData holds the page number, which the change
+            ' handler turns back into row pg - 1 of ImportSplitGrid.
+            ToolStripComboBox6.Items.Add(New clsItemData(tcycle & " - " & filesize, pg))
+            If ct = ImportSplitGrid.Rows.Count - 1 Then Exit Do
+        Loop
+        ' The flag stops the change handler from loading page 1 when the index is set here. The
+        ' GBIF menu handler loads page 1 itself right after this call.
+        skipflag = 1
+        ToolStripComboBox6.SelectedIndex = 0
+        skipflag = 0
+    End Sub
+    Private Sub ToolStripComboBox6_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ToolStripComboBox6.SelectedIndexChanged
+        If skipflag = 1 Then Exit Sub
+        Dim pg As Object
+        pg = CInt(DirectCast(ToolStripComboBox6.Items(ToolStripComboBox6.SelectedIndex), clsItemData).ItemData)
+        import_GBIF_data_from_CSV(current_csv_file, pg)
+    End Sub
+    '
+    'pg is the row in the ImportSplit.rows grid containing the Rowstart and Rowend values to import from the CSV file
+    '
+    Private Sub import_GBIF_data_from_CSV(ByVal sfile, ByVal pg)
+        Dim a() As String
+        Dim separator As Char
+        Dim z As Integer
+        Dim filesize As Integer
+        Dim rowindex As Object
+        Dim ix As Object
+        Dim rowstart As Object
+        Dim rowend As Object
+        Dim rowpercent As Object
+        'clear the grid using the row no for the grid index
+        'Import the CSV using just the section indicated by the rows identified by the ix_rowstart and ix_rowend indexes 
+        '
+        rowstart = ImportSplitGrid.Rows(pg - 1).Cells("Rowstart").Value
+        rowend = ImportSplitGrid.Rows(pg - 1).Cells("Rowend").Value
+        filesize = File.ReadAllLines(sfile).Length
+        ImportGrid.Visible = False
+        ToolStripStatusLabel5.Text = "Loading data from file..."
+        ToolStripStatusLabel5.Visible = True
+        ToolStripProgressBar1.Visible = True
+        ' The maximum is one more than the in-range line count, so rowpercent never goes past it.
+        ToolStripProgressBar1.Maximum = rowend - rowstart + 1
+        ' This lets the status label and progress bar repaint before the long read starts.
+        Application.DoEvents()
+        Cursor.Current = Cursors.WaitCursor
+        ImportGrid.Rows.Clear()
+        ImportGrid.Columns.Clear()
+        rowindex = 0 ' keeps track of the position of the current line within the csv file/grid
+        ix = 0
+        rowpercent = 0
+        separator = vbTab
+
+        For Each line As String In File.ReadAllLines(sfile)
+            rowindex = rowindex + 1
+            If rowindex > 1 Then
+                If rowindex >= rowstart And rowindex <= rowend Then
+                    ImportGrid.Rows.Add()
+                    ix = ImportGrid.Rows.Count - 1
+                End If
+            End If
+            '
+            'Parse the values from the current csv line and add to grid columns. Cells row coordinate ix is defined above
+            '
+            a = line.Split(separator)
+            ' The loop stops one short of the upper bound, so the last tab-separated field of
+            ' every line, header included, never reaches the grid. Headers and values stay matched
+            ' by index z.
+            For z = 0 To (a.GetUpperBound(0) - 1)
+                If rowindex = 1 Then
+                    '
+                    'Add the column in the grid
+                    '
+                    ImportGrid.Columns.Add(a(z), a(z))
+                Else
+                    ' Lines outside the page are still split but not stored. Every line is read,
+                    ' whatever page is chosen.
+                    If rowindex >= rowstart And rowindex <= rowend Then
+                        ImportGrid.Rows(ix).Cells(z).Value = a(z)
+                    End If
+                End If
+            Next
+            If rowindex >= rowstart And rowindex <= rowend Then
+                rowpercent = rowpercent + 1
+            End If
+            ToolStripProgressBar1.Value = rowpercent
+            Application.DoEvents()
+        Next
+
+        ImportGrid.Visible = True
+        ToolStripProgressBar1.Visible = False
+        ToolStripStatusLabel5.Visible = False
+        ' rowindex ends as the total line count of the file, header included, not the number of
+        ' rows on this page.
+        ToolStripStatusLabel4.Text = "No. of records: " & rowindex
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
+        '
+        'User can close the input file
+        '
+        Me.Close()
+    End Sub
+    '
+    'Enable import and decode
+    '
+    Private Sub GBIFDataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GBIFDataToolStripMenuItem.Click
+        '
+        ' Check for file location
+        '
+        Dim response As Object
+        response = OpenCSVFile_Dialog()
+        If response = "" Then
+            Exit Sub
+        End If
+        ' This is set before the combo box is filled, so a later page choice can reload the same
+        ' file.
+        current_csv_file = response
+        import_source = "GBIF"
+        setup_ImportProcessGrid()
+        ToolStripStatusLabel3.Text = IO.Path.GetFileName(response)
+        ' The split grid must be built before the import, because import_GBIF_data_from_CSV reads
+        ' its Rowstart and Rowend values.
+        setup_import_split(response)
+        import_GBIF_data_from_CSV(response, 1)
+        setup_ImportProcessGrid()
+        enable_gbif_google_buttons()
+    End Sub
+    '
+    'User has doubleclicked in a DataGridView import grid.
+    'Code to provide buttons with multiple actions
+    '
+    Private Sub ImportGrid_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportGrid.DoubleClick
+        '
+        'hack to have more stuff happen on double-click
+        '
+        Dim currentMouseOverColumn As Object
+
+        currentMouseOverColumn = ImportGrid.CurrentCell.ColumnIndex
+        '
+        'Hack for GBIF
+        '
+        If ImportGrid.Columns.Item(currentMouseOverColumn).Name = "decimalLatitude" Or ImportGrid.Columns.Item(currentMouseOverColumn).Name = "decimalLongitude" Then
+            ToolStripButton2_Click(sender, New System.EventArgs)
+        Else
+            ToolStripButton1_Click(sender, New System.EventArgs)
+        End If
+    End Sub
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmGIS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RemoveLayerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveUpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MoveDownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VisibleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenDataAllocationToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton21 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GeoDataMajGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents GeoDataSumGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents IndirectList As System.Windows.Forms.ListBox
+    Friend WithEvents SelectShapesRecursiveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlternativeIndirectPathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveMapAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton20 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton35 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DrawLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripContainer6 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip5 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton60 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripContainer11 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip7 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton50 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LayerPanelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MetricsPanelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStripContainer13 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip10 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton53 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel3 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel5 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabControl4 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents MapLegendToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebBrowser3 As System.Windows.Forms.WebBrowser
+    Friend WithEvents CatSettingsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents Dev2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreateHolesInSelectedShapeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmGIS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripContainer16 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip14 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton23 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonAFSA As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonAFSP As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonArable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonWetlands As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonGrass As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonHedge As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonIsolatedTrees As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonLandStrips As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonSRC As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonDitch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonPond As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonRiver As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonWood As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonStonewalls As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonTerraces As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonTreesLine As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip15 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel6 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripButton32 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel7 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel8 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents LinkNewShapesToLandscapeFeatureDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutomaticallyGetAreaForNewShapesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LandscapeFeaturePaletteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton33 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents WebBrowser4 As System.Windows.Forms.WebBrowser
+    Friend WithEvents TabControl8 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage19 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage20 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage21 As System.Windows.Forms.TabPage
+    Friend WithEvents WebBrowser5 As System.Windows.Forms.WebBrowser
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents ImpactLIDGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents DisplayFeatureImpactsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BiblioList As System.Windows.Forms.ListBox
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OnlineHelpCentreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButtonCaves As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonRoadRail As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmGIS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripButtonBuilding As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonOrchards As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonScrub As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonVines As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ChartData As System.Windows.Forms.DataGridView
+    Friend WithEvents RecentFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File6ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File7ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File8ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File9ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File10ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DissolveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AggergateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MyMergeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MergeSelectedBufferToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IntersectionOfMergedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TargetGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents SaveLayerAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripContainer17 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip16 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton34 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel9 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButton44 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton45 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DeleteShapePartsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BufferShapeByShapeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControl9 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage22 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage23 As System.Windows.Forms.TabPage
+    Friend WithEvents WebBrowser6 As System.Windows.Forms.WebBrowser
+    Friend WithEvents ToolStripButtonUrban As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LIDList As System.Windows.Forms.ListBox
+    Friend WithEvents AutomaticallyCategoriseSpatialHSIResultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents MapFieldGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripContainer18 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip18 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripButton49 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip17 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripLabel10 As System.Windows.Forms.ToolStripLabel
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmGIS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SelectShapesInAllLayersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LandscapeFeaturesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BiodiversityMonitoringToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip11 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton52 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton54 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton55 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BMCatsInvisList As System.Windows.Forms.ListBox
+    Friend WithEvents CreateMemoryLayerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CatTempGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ProcessOtherGISDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetSpatialDataForSelectedFeatureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripContainer10 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip12 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripComboBox15 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DisplayDiagnosticInfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DirectPathsBetweenShapesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabPage24 As System.Windows.Forms.TabPage
+    Friend WithEvents WebBrowser2 As System.Windows.Forms.WebBrowser
+    Friend WithEvents ListBox4 As System.Windows.Forms.ListBox
+    Friend WithEvents ListBox5 As System.Windows.Forms.ListBox
+    Friend WithEvents DeleteList As System.Windows.Forms.ListBox
+    Friend WithEvents ShapeGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents EditFieldNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SimpleSearchFiltersGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents BioMonResults As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripContainer12 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents StatusStrip2 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel7 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripTextBox7 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripButton51 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AdminToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportNUTS3SpatialDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProcessAllNUTSToNUTS3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TempToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents MapDataHidden As System.Windows.Forms.DataGridView
+    Friend WithEvents ChangeDbfFieldSizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripContainer4 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripComboBox3 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ContextMenuStrip3 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OpenLayerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,445 @@
+Imports System.Math
+Imports MapWinGIS
+
+Partial Public Class frmGISBioMon
+    Inherits System.Windows.Forms.Form
+
+    Private Sub add_filter()
+
+        'Add one filter chosen by the user at a time.
+
+        Dim counter
+        Dim Filter_column_to_add = "" 'This is the column to add
+        Dim rows_to_set, end_year, rowcounter, start_year As Object
+        Dim IUCN_statuses, sources As Object
+
+
+        'Find out which filter does the user want to search by, depending on which filter tab is active.
+        If TabControl4.SelectedIndex = 0 Then
+            Filter_column_to_add = "Scientific or common name"
+        ElseIf TabControl4.SelectedIndex = 1 Then
+            Filter_column_to_add = "Species group"
+
+        ElseIf TabControl4.SelectedIndex = 2 Then
+            ' Commit any pending cell edit so the year typed last is the value read below.
+            YearFilterGrid.EndEdit()
+
+            'set the initial desired column
+            Filter_column_to_add = "Year"
+        ElseIf TabControl4.SelectedIndex = 3 Then
+            Filter_column_to_add = "IUCN status"
+        ElseIf TabControl4.SelectedIndex = 4 Then
+            Filter_column_to_add = "Source"
+
+        ElseIf TabControl4.SelectedIndex = 5 Then
+            Filter_column_to_add = ComboBox2.SelectedItem.ToString
+
+
+        End If
+
+        ' The first filter also creates the grid's columns. The year filter always takes two
+        ' columns, start and end.
+        If SearchFiltersGrid.Columns.Count = 0 Then
+            If Filter_column_to_add = "Year" Then
+                SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
+                SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
+            Else
+                SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
+            End If
+
+        Else
+            'If the column is already present in the columns collection...
+            counter = -1
+            ' Each column is checked once, and the new column is added only after the last one has
+            ' been checked without a match. This keeps each filter to one column, or two for Year.
+            Do
+                counter = counter + 1
+                'If the column is already present in the columns collection...
+                If Filter_column_to_add = "Year" Then
+                    If SearchFiltersGrid.Columns.Item(counter).name = "Year (start)" OrElse SearchFiltersGrid.Columns.Item(counter).name = "Year (end)" Then
+                        Exit Do
+                    End If
+
+                ElseIf SearchFiltersGrid.Columns.Item(counter).name = Filter_column_to_add Then
+                    Exit Do
+
+                End If
+
+                If counter = SearchFiltersGrid.Columns.Count - 1 Then
+                    If Filter_column_to_add = "Year" Then
+                        SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
+                        SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
+                    Else
+                        SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
+                    End If
+                    Exit Do
+                End If
+            Loop
+        End If
+
+        ' All filters live in row 0, so adding a filter again overwrites its cell rather than
+        ' adding a row.
+        If SearchFiltersGrid.Rows.Count = 0 Then
+            SearchFiltersGrid.Rows.Add()
+        End If
+
+        ' On the custom tab, ComboBox2 names the column and ComboBox3 supplies its value.
+        If TabControl4.SelectedIndex = 5 Then
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = ComboBox3.SelectedItem.ToString
+        End If
+
+
+        If Filter_column_to_add = "Scientific or common name" Then
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = TextBox1.Text
+        End If
+
+        If Filter_column_to_add = "Species group" Then
+            sources = get_details_from_node(TreeView2.SelectedNode, 2) 'getting Codes Count Level 3 and 4 (species groups; e.g. birds); Code (001...999) are incremented for each new group, no matter what levels are above them
+            rows_to_set = CInt(sources)
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = rows_to_set
+        End If
+
+        If Filter_column_to_add = "Year" Then
+            start_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (start)").Value 'This was the starting year
+            end_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (end)").Value 'This was the ending year
+
+            ' An inverted range is not rejected; start is clamped to end. For example 2015 to 2010
+            ' is stored as 2010 to 2010.
+            If start_year > end_year Then
+                MsgBox("Year (start) cannot be greater than Year (end)", MsgBoxStyle.Critical, "Invalid filter")
+                start_year = end_year
+            End If
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (start)").Value = start_year
+            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (end)").Value = end_year
+        End If
+
+        If Filter_column_to_add = "IUCN status" Then
+            IUCN_statuses = ""
+            rowcounter = -1
+            Do
+                rowcounter = rowcounter + 1
+                ' Check state 1 is Checked, so indeterminate items are left out. Checked names are
+                ' joined with "; ", for example "EN; VU".
+                If CheckedListBox2.GetItemCheckState(rowcounter) = 1 Then
+                    If IUCN_statuses <> "" Then
+                        IUCN_statuses = IUCN_statuses & "; "
+                    End If
+                    IUCN_statuses = IUCN_statuses & CheckedListBox2.Items.Item(rowcounter).ToString
+                End If
+
+                If rowcounter = CheckedListBox2.Items.Count - 1 Then
+                    Exit Do
+                End If
+            Loop
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = IUCN_statuses
+        End If
+
+        If Filter_column_to_add = "Source" Then
+            sources = ""
+            rowcounter = -1
+            Do
+                rowcounter = rowcounter + 1
+                ' Same joining rule as the IUCN list; no checked sources gives an empty value.
+                If CheckedListBox1.GetItemCheckState(rowcounter) = 1 Then
+                    If sources <> "" Then
+                        sources = sources & "; "
+                    End If
+                    sources = sources & CheckedListBox1.Items.Item(rowcounter).ToString
+                End If
+
+                If rowcounter = CheckedListBox1.Items.Count - 1 Then
+                    Exit Do
+                End If
+            Loop
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = sources
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+        ' The report is rebuilt from the whole filter grid after every change.
+        display_search_filters_report(SearchFiltersGrid, WebBrowser2)
+        Cursor.Current = Cursors.Default
+
+    End Sub
+
+    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Call Me.Close()
+    End Sub
+
+    Private Function OpenBMDBFile_Dialog()
+        Dim filename = ""
+        Dim openfdlg As New OpenFileDialog
+        openfdlg.Filter = "FEAST Biodiversity Monitoring Database (*.bmd)|*.bmd"
+        openfdlg.Title = "Open FEAST BMD File"
+
+        If lastpath_bmd = "" Then
+            openfdlg.InitialDirectory = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop)
+        Else
+            openfdlg.InitialDirectory = lastpath_bmd
+        End If
+
+        openfdlg.ShowDialog()
+        ' A cancelled dialog leaves FileName empty. That empty result is returned and the saved
+        ' folder is left unchanged.
+        If openfdlg.FileName <> "" Then
+            filename = openfdlg.FileName
+        Else : Return filename
+        End If
+
+        ' The folder is stored so the next dialog opens where the user last picked a file.
+        lastpath_bmd = System.IO.Path.GetDirectoryName(filename)
+        Call SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
+
+        Return filename
+    End Function
+
+    Private Function biomon_create_memory_shapefile()
+        Dim new_layer_handle
+
+        Dim MemoryShapefile As New MapWinGIS.Shapefile 'the memory shapefile for holding the bioipmp data while the editing session is occuring
+
+        ' Exit Function returns Nothing here, so callers get no layer handle when creation fails.
+        If MemoryShapefile.CreateNewWithShapeID("", MapWinGIS.ShpfileType.SHP_POLYGON) = False Then
+            MsgBox("Failed to create new shapefile.")
+            Exit Function
+        Else
+            'Create a New Layer and add the newly created shapefiles to it
+            AxMap1.AddLayer(MemoryShapefile, True)
+            ' The layer just added is taken to be the last one, and its handle is read from that
+            ' index.
+            new_layer_handle = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+            AxMap1.LayerName(new_layer_handle) = "3587 Biomon Temp"
+        End If
+        Return new_layer_handle
+    End Function
+
+    Private Sub biomon_import_data_to_memory_shapefile()
+        Dim x, lat, [long], Total_Fields As Object
+        Dim record_number As Object
+        Dim existing_row As Object
+        Dim common_name_substring As Object
+        Dim field_to_edit As Object
+        Dim ShpMemoryShpfile As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+
+        'Begin the editing session with the new shapefile
+        If EditMode = False Then
+            ShpMemoryShpfile.StartEditingShapes(True)
+            ShpMemoryShpfile.Snappable = False
+            ShpMemoryShpfile.InteractiveEditing = True
+            EditMode = True
+        End If
+
+        If EditMode = False Then
+            MsgBox("Map needs to be in edit mode", MsgBoxStyle.Critical, "Cannot proceed")
+            Exit Sub
+        End If
+
+        If BioMonResults.Rows.Count = 0 Then
+            MsgBox("There are no records to import. Please adjust your search parameters.", MsgBoxStyle.Critical, "No data to import")
+            Exit Sub
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+
+        ToolStripStatusLabel2.Visible = True
+        ToolStripStatusLabel2.Text = "Adding data to map..."
+
+        ToolStripProgressBar1.Visible = True
+        ToolStripProgressBar1.Maximum = BioMonResults.Rows.Count
+        Application.DoEvents()
+
+        ' SIDs continue from the current row count. With 3 rows already in the grid this starts at
+        ' 2 and the next new row gets SID 3. On an empty grid the first SID is 0, so each SID
+        ' equals its row index.
+        Total_Fields = BioMonMapDataGrid.Rows.Count - 1
+        record_number = -1
+        Do
+            record_number = record_number + 1
+            If BioMonMapDataGrid.Rows.Count > 0 Then
+                'Do this if the data has already been added to the new data gridview
+                existing_row = -1
+                Do
+                    existing_row = existing_row + 1
+                    ' A record whose BID is already in the map grid was imported before, so it is
+                    ' skipped entirely: no new row, no circle and no year.
+                    If BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("BID").Value = BioMonResults.Rows.Item(record_number).Cells.Item("BID").Value Then
+                        GoTo skip
+
+                    ElseIf BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Latitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value Then
+                        If BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Longitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value Then
+                            If BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Species").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Species").Value Then
+                                field_to_edit = existing_row
+                                GoTo add_year
+                            End If
+                        End If
+
+                    End If
+
+                    'Once we have reached the last field of BioMonMapDataGrid with actual data and if the current record does not belong to the same species
+                    'or is the same species but has a different location, then add a new row to
+                    'BioMonMapDataGrid and jump out of the loop below
+                    If existing_row = BioMonMapDataGrid.Rows.Count - 1 Then
+
+                        Exit Do
+                    End If
+                Loop
+            End If
+
+            'Add a new row for this record
+            BioMonMapDataGrid.Rows.Add()
+            field_to_edit = BioMonMapDataGrid.Rows.Count - 1
+
+            lat = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value
+            [long] = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value
+
+            'Plot the record on the map
+            create_circle_hub([long], lat, AxMap1, 50)
+
+            'Assign SID to BioMonMapDataGrid
+            Total_Fields = Total_Fields + 1
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("SID").Value = Total_Fields
+
+            'Assign the Species (scientific as well as common name, BID to the new BioMonMapDataGrid
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("BID").Value = BioMonResults.Rows.Item(record_number).Cells.Item("BID").Value
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Species").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Species").Value
+
+            x = InStr(BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value, ";") 'find out if there are multiple names
+            If x = 0 Then
+                BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Common name").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value 'only 1 name
+            Else
+                common_name_substring = BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value 'more than one name so discard everyting except the first name
+                ' InStr is 1-based and Substring is 0-based, so x - 1 is the length before the
+                ' first semicolon. For example "Robin; European robin" gives x = 6 and keeps
+                ' "Robin".
+                common_name_substring = common_name_substring.substring(0, x - 1)
+                BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Common name").Value = common_name_substring
+            End If
+
+
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("IUCN Status").Value = BioMonResults.Rows.Item(record_number).Cells.Item("IUCN Status").Value
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Latitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Longitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value
+            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("nubkey").Value = BioMonResults.Rows.Item(record_number).Cells.Item("nubkey").Value
+
+add_year:
+            ' Records with no year still get a row and a circle; only the year merge is skipped.
+            If Not IsDBNull(BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value) Then
+                'both new and old rows can be in edit mode, so edit value accordingly
+                If Not IsNothing(BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value) Then
+                    'check for duplicates
+                    x = InStr(BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value, BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value)
+                    If x = 0 Then
+                        BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value & "; "
+                        BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value & BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
+                    Else
+                        GoTo skip
+                    End If
+                Else
+                    BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
+                End If
+
+            End If
+
+skip:
+            ' record_number runs from 0 to Rows.Count - 1, so the bar stops one step short of
+            ' Maximum before it is hidden.
+            ToolStripProgressBar1.Value = record_number
+
+            If record_number = BioMonResults.Rows.Count - 1 Then
+                Exit Do
+            End If
+        Loop
+
+        ToolStripProgressBar1.Visible = False
+        ToolStripStatusLabel2.Visible = False
+        ToolStripStatusLabel2.Text = "Status"
+
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Public Sub setup_BioMonMapDataGrid()
+        BioMonMapDataGrid.Rows.Clear()
+        BioMonMapDataGrid.Columns.Clear()
+
+        ' These column names must match those read and written by
+        ' biomon_import_data_to_memory_shapefile. Rows are cleared before columns.
+        BioMonMapDataGrid.Columns.Add("SID", "SID")
+        BioMonMapDataGrid.Columns.Add("BID", "BID")
+        BioMonMapDataGrid.Columns.Add("Species", "Species")
+        BioMonMapDataGrid.Columns.Add("Common name", "Common name")
+        BioMonMapDataGrid.Columns.Add("IUCN Status", "IUCN Status")
+        BioMonMapDataGrid.Columns.Add("Latitude", "Latitude")
+        BioMonMapDataGrid.Columns.Add("Longitude", "Longitude")
+        BioMonMapDataGrid.Columns.Add("Year", "Year")
+        BioMonMapDataGrid.Columns.Add("nubkey", "nubkey")
+
+    End Sub
+
+    Public Sub setup_MapDataSelectedGrid()
+        MapDataSelectedGrid.Rows.Clear()
+        MapDataSelectedGrid.Columns.Clear()
+
+        ' Same columns and names as BioMonMapDataGrid.
+        MapDataSelectedGrid.Columns.Add("SID", "SID")
+        MapDataSelectedGrid.Columns.Add("BID", "BID")
+        MapDataSelectedGrid.Columns.Add("Species", "Species")
+        MapDataSelectedGrid.Columns.Add("Common name", "Common name")
+        MapDataSelectedGrid.Columns.Add("IUCN Status", "IUCN Status")
+        MapDataSelectedGrid.Columns.Add("Latitude", "Latitude")
+        MapDataSelectedGrid.Columns.Add("Longitude", "Longitude")
+        MapDataSelectedGrid.Columns.Add("Year", "Year")
+        MapDataSelectedGrid.Columns.Add("nubkey", "nubkey")
+
+    End Sub
+
+    Private Sub EndEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim Shp As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+
+        ' The first true applies the edits made in the session; Save then writes the shapefile.
+        Shp.StopEditingShapes(True, True) 'add true to save the new
+        Shp.InteractiveEditing = False
+        Shp.Save()
+    End Sub
+
+    Private Sub AxMap1_MouseDownEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseDownEvent)
+        If e.button = 2 Then
+            Dim cursor_mode
+
+            'turn cursor mode off so it won't collide with the add points tool
+            cursor_mode = AxMap1.CursorMode
+            AxMap1.CursorMode = tkCursorMode.cmNone
+
+            'display menu if you click the right key
+            ContextMenuStrip1.Show()
+            ContextMenuStrip1.Left = System.Windows.Forms.Cursor.Position.X
+            ContextMenuStrip1.Top = System.Windows.Forms.Cursor.Position.Y
+
+            'return to current cursor mode
+            AxMap1.CursorMode = cursor_mode
+        End If
+    End Sub
+
+    Private Sub AxMap1_MouseUpEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseUpEvent)
+    End Sub
+
+    Private Sub StartEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim ShpMemoryShpfile As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+
+        'Begin the editing session with the new shapefile
+        ShpMemoryShpfile.StartEditingShapes(True)
+        ' Snapping is off during interactive editing, and EditMode records that a session is open
+        ' so the import does not start another.
+        ShpMemoryShpfile.Snappable = False
+        ShpMemoryShpfile.InteractiveEditing = True
+
+        EditMode = True
+
+    End Sub
+
+    Private Sub AxMap1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    End Sub
+
+End Class

@@ -1,0 +1,512 @@
+Imports System.Runtime.InteropServices
+Imports System.ComponentModel
+Imports System.Security
+Imports System.Security.Permissions
+Imports System.Threading
+Imports System.IO
+Imports System.Diagnostics
+Imports System.Drawing.Text
+Imports System.Data
+Imports System.Web
+Imports System.Security.Policy
+Imports System.Windows.Forms
+Imports System.Math
+Imports System.EventArgs
+Imports MapWinGIS
+Imports Ionic
+Imports Ionic.Zip
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Private Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        Dim error_n As Object = 0
+        Dim error_details As Object = ""
+        Dim errorInt As Integer
+        Dim errorProp As System.Reflection.FieldInfo
+        ' The Exception.HResult getter is not public on .NET Framework 4.0, so the private
+        ' _HResult field is read by reflection. If that field cannot be found, the reported error
+        ' number is 0.
+        errorProp = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        errorInt = If(errorProp IsNot Nothing, errorProp.GetValue(e.Exception), 0)
+        error_n = errorInt
+        Dim error_description As Object = "Form level: Exception: " & e.Exception.Message
+        Dim trace As New StackTrace(e.Exception, True)
+        Dim traceInfo As Object = trace.ToString()
+
+        error_details = "Exception:" & vbCrLf & traceInfo
+
+        unhandled_error_reporting(error_description, "Home screen", error_n, error_details, True)
+    End Sub
+
+    Private Sub CurrentDomain_UnhandledException(ByVal sender As Object, ByVal e As System.UnhandledExceptionEventArgs)
+        Dim excep As Exception = DirectCast(e.ExceptionObject, Exception)
+
+        Dim errorInt As Integer
+        Dim errorProp As System.Reflection.FieldInfo
+        errorProp = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        errorInt = If(errorProp IsNot Nothing, errorProp.GetValue(excep), 0)
+
+        Dim trace0 As Object = excep.StackTrace.ToString()
+        ' If there is no inner exception, both its trace and its message are reported as empty
+        ' text.
+        Dim trace1 As Object = If(excep.InnerException IsNot Nothing, excep.InnerException.StackTrace, "")
+        Dim error_details As Object = "Exception:" & vbCrLf & trace0 & vbCrLf & vbCrLf & "Inner exception:" & vbCrLf & trace1
+        Dim error_n As Object = errorInt
+        Dim error_description As Object = "Form level: Exception: " & excep.Message & "; Inner exception: " & If(excep.InnerException IsNot Nothing, excep.InnerException.Message, "")
+        unhandled_error_reporting(error_description, "Home screen", error_n, error_details, True)
+    End Sub
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim currentScreen As Screen = System.Windows.Forms.Screen.FromControl(Me)
+        SaveSetting(Application.ProductName, "Settings", "screen_name", currentScreen.DeviceName)
+        ' Stored as "X,Y" of the top-left corner, e.g. "100,50"; a window on a monitor left of the
+        ' primary gives a negative X such as "-1280,0".
+        Dim last_location As String = Me.Location.X.ToString & "," & Me.Location.Y.ToString
+        SaveSetting(Application.ProductName, "Settings", "screen_LastLocation", last_location)
+    End Sub
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' set error handling event
+        If modMain.HQ_flag = 0 Then
+            AddHandler Application.ThreadException, AddressOf Application_ThreadException
+            AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+        End If
+
+        Me.Text = My.Application.Info.Title & " - " & dev_version & " Version: " & My.Application.Info.Version.ToString
+
+        If modMain.HQ_flag = 1 Then
+            DevelopmentToolStripMenuItem.Visible = True
+        Else
+            DevelopmentToolStripMenuItem.Visible = False
+        End If
+
+        WebBrowser1.WebBrowserShortcutsEnabled = False
+
+
+        ' Precedence is project, then FMDB, then BMDB, and only one is opened. The welcome page is
+        ' written before the file is opened.
+        If current_project <> "" Then
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+            open_file(current_project)
+
+        ElseIf current_fmdb <> "" Then
+
+            ' The FMDB and BMDB paths clear this flag first so open_file loads the file again; the
+            ' project path leaves it as it is.
+            modMain.file_already_opened_flag = False
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+            open_file(current_fmdb)
+
+        ElseIf current_BMDB <> "" Then
+            modMain.file_already_opened_flag = False
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+            open_file(current_BMDB)
+        Else
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+        End If
+
+100:
+        recent_files_menu()
+
+        If modMain.HQ_flag = 0 Then
+            'welcome page works in development mode only for the time being
+            ToolStripButton5.Visible = False
+            ToolStripSeparator3.Visible = False
+        End If
+
+        If modMain.HQ_flag = 0 Then
+            If US_ShowSplash = True Then
+                ' The flag is cleared before the splash is shown, so it is not shown again even if
+                ' the splash fails; its errors are ignored.
+                Try
+                    US_ShowSplash = False
+                    Dim SplashForm As New frmSplash()
+                    SplashForm.Location = Me.Location
+                    SplashForm.Timer1.Enabled = True
+                    SplashForm.ShowDialog()
+                Catch ex As Exception
+
+                End Try
+            End If
+        End If
+
+    End Sub
+    ''' <summary>
+    ''' Setting ReturnValue to False stops the browser's own right-click menu from appearing.
+    ''' </summary>
+    Private Sub WebContextMenuShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.HtmlElementEventArgs)
+        e.ReturnValue = False
+
+    End Sub
+    Public Sub unzip_project()
+        Dim FolderBrowser1 As System.Windows.Forms.FolderBrowserDialog
+        Dim curr_project As Object = Nothing
+        Dim extracted_project As Object = Nothing
+        Dim odloc As New OpenFileDialog
+        odloc.Filter = "Zip file (*.zip)|*.zip"
+        odloc.Title = "Open Zip file"
+        Dim open_project_q As Object
+        Dim nPath As String
+        If lastpath_zip_open = "" Then
+            odloc.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Else
+            odloc.InitialDirectory = modMain.lastpath_zip_open
+        End If
+
+        ' The dialog result is not checked; a cancel leaves FileName empty, and the next test ends
+        ' the routine.
+        odloc.ShowDialog()
+
+        If odloc.FileName <> "" Then
+            curr_project = odloc.FileName
+            lastpath_zip_open = System.IO.Path.GetDirectoryName(curr_project)
+            Dim proj_guid As Object = curr_project
+            SaveSetting(Application.ProductName, "Settings", "lastpath_zip_open", lastpath_zip_open)
+
+            ' A False result ends the routine before the folder dialog is shown.
+            Dim IsProject_file As Object = find_project_file_in_zip(proj_guid)
+
+            If IsProject_file = False Then
+                Exit Sub
+            End If
+
+            FolderBrowser1 = New System.Windows.Forms.FolderBrowserDialog
+            With FolderBrowser1
+                .Description = "Extract project files to folder:"
+                ' An empty saved path leaves the dialog at its default root folder.
+                .SelectedPath = lastpath_zip_folder
+
+                If Windows.Forms.DialogResult.OK = .ShowDialog() Then
+                    nPath = .SelectedPath
+                    lastpath_zip_folder = nPath
+                    SaveSetting(Application.ProductName, "Settings", "lastpath_zip_folder", lastpath_zip_folder)
+                Else
+                    Exit Sub
+                End If
+            End With
+
+            extracted_project = project_unzip(proj_guid, nPath)
+
+            ' Nothing means no project was extracted, so there is nothing to offer to open.
+            If Not IsNothing(extracted_project) Then
+                open_project_q = MsgBox("Open project file?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Open extracted project")
+
+                ' 6 is the Yes reply.
+                If open_project_q = 6 Then
+                    current_project = extracted_project
+                    lastpath_project = System.IO.Path.GetDirectoryName(extracted_project)
+                    SaveSetting(Application.ProductName, "Settings", "lastpath_project", lastpath_project)
+
+                    open_file(current_project)
+
+                End If
+            End If
+        End If
+    End Sub
+    Public Sub zip_project()
+        If current_project = "" Then
+            MsgBox("No project file is open.", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Cannot zip files")
+        Else
+            Dim save_project As Object = Nothing
+            Dim odloc As New SaveFileDialog
+            odloc.Filter = "Zip file (*.zip)|*.zip"
+            odloc.Title = "Save Zip file"
+            If lastpath_zip_open = "" Then
+                odloc.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+            Else
+                odloc.InitialDirectory = modMain.lastpath_zip_open
+            End If
+
+            ' Cancel exits here; an empty name exits below, so project_zip only runs with a target
+            ' path.
+            If odloc.ShowDialog = DialogResult.Cancel Then
+                Exit Sub
+            End If
+
+            If odloc.FileName <> "" Then
+                save_project = odloc.FileName
+
+
+                lastpath_project = System.IO.Path.GetDirectoryName(save_project)
+                SaveSetting(Application.ProductName, "Settings", "lastpath_zip_open", modMain.lastpath_zip_open)
+                project_zip(save_project)
+
+
+            Else
+                Exit Sub
+            End If
+
+        End If
+    End Sub
+
+
+    Public Sub zipppy()
+
+        Dim save_file As Object = "C:\Users\Jane Doe\Desktop\jdziptest.zip"
+
+        Using zip As ZipFile = New ZipFile
+            zip.AddDirectory("C:\Users\Jane Doe\Desktop\FEAST GIS Files\Ranscombe, England, UK")
+            zip.Save(save_file)
+        End Using
+    End Sub
+    Public Sub welcome_report()
+        Cursor.Current = Cursors.WaitCursor
+        Dim location As String = LAD_path & "\welcome.htm"
+        Using sw As StreamWriter = New StreamWriter(location)
+            General_header(sw, "core")
+            welcome_html(sw)
+            Endrep(sw)
+        End Using
+        Cursor.Current = Cursors.Default
+        ' Navigate runs after the Using block has closed the writer, so the page is complete on
+        ' disk. Each call overwrites the same file in LAD_path.
+        WebBrowser1.Navigate(location)
+    End Sub
+
+    Public Sub getting_started_report()
+        Cursor.Current = Cursors.WaitCursor
+        Dim location As String = LAD_path & "\getting_started.htm"
+        Using sw As StreamWriter = New StreamWriter(location)
+            General_header(sw, "core")
+            getting_started_hub(sw)
+            Endrep(sw)
+        End Using
+        Cursor.Current = Cursors.Default
+        WebBrowser1.Navigate(location)
+    End Sub
+    Public Sub recent_files_report()
+        Cursor.Current = Cursors.WaitCursor
+        Dim location As String = LAD_path & "\rep.htm"
+        Using sw As StreamWriter = New StreamWriter(location)
+            General_header(sw, "core")
+            recent_files_html(sw)
+            Endrep(sw)
+        End Using
+        Cursor.Current = Cursors.Default
+        WebBrowser1.Navigate(location)
+    End Sub
+
+    Private Sub AboutEFACalculatorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutEFACalculatorToolStripMenuItem.Click
+        Try
+            Dim SplashForm As New frmSplash()
+            SplashForm.Location = Me.Location
+            SplashForm.Timer1.Enabled = False
+            SplashForm.Label3.Visible = False
+            ' The width is the screen width minus 560, raised to 720 when under 700: 1024 gives
+            ' 464, so 720; 1920 gives 1360.
+            Dim width_splash As Object = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width - 560
+            If width_splash < 700 Then
+                width_splash = 720
+            End If
+            SplashForm.Width = width_splash
+            Dim pos_h As Object = (System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width - width_splash) / 2
+
+            ' The height is the screen height minus 300, set to 440 when under 400 and capped at
+            ' 468: 600 gives 300, so 440; 768 gives 468.
+            Dim height_splash As Object = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height - 300
+            If height_splash < 400 Then
+                height_splash = 440
+            End If
+            If height_splash > 468 Then
+                height_splash = 468
+            End If
+            Dim pos_v As Object = (System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height - height_splash) / 2
+            SplashForm.Height = height_splash
+            SplashForm.ShowDialog()
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' End stops the process at once, so frmMain_FormClosing does not run and the window position
+    ''' is not saved on this path.
+    ''' </summary>
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        End
+    End Sub
+
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        SettingsAndOptionsToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' tp = 1 is Save; any other value is Save As. The result is the chosen path, or "" when no
+    ''' file was chosen.
+    ''' </summary>
+    Private Function project_dialog(ByVal tp As Object) As Object
+        Dim ret_func As Object = ""
+        Dim save_project As Object = Nothing
+        Dim odloc As New SaveFileDialog
+
+        odloc.Filter = "FEAST Project file (*.feast)|*.feast"
+        If tp = 1 Then
+            odloc.Title = "Save FEAST Project file"
+        Else
+            odloc.Title = "Save FEAST Project file as..."
+        End If
+        If lastpath_project = "" Then
+            odloc.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Else
+            odloc.InitialDirectory = lastpath_project
+        End If
+        ' SaveFileDialog asks before overwriting by default, so an existing file is deleted only
+        ' after the user agrees.
+        odloc.ShowDialog()
+
+        If False Then
+        ElseIf odloc.FileName <> "" Then
+
+            save_project = odloc.FileName
+            If tp = 1 Then
+                If System.IO.File.Exists(save_project) Then
+                    ' For Save, the old file is removed so the caller writes the project from
+                    ' scratch.
+                    System.IO.File.Delete(save_project)
+                End If
+            Else
+                ' For Save As, the open project is copied to the new path, unless the path is the
+                ' same, in which case it is left as it is. This needs current_project to exist on
+                ' disk.
+                If save_project <> modMain.current_project Then
+                    If System.IO.File.Exists(save_project) Then
+                        System.IO.File.Delete(save_project)
+                    End If
+                    System.IO.File.Copy(modMain.current_project, save_project)
+                End If
+            End If
+
+            lastpath_project = System.IO.Path.GetDirectoryName(save_project)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_project", lastpath_project)
+            ret_func = save_project
+
+
+        Else
+            GoTo outahere
+        End If
+outahere:
+        Return ret_func
+    End Function
+
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
+
+        NewFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
+        OpenFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
+        ' In HQ mode, errors from the land manager reach the error handlers. Otherwise they are
+        ' swallowed and the window is still restored.
+        If modMain.HQ_flag = 1 Then
+            Dim frmLand_manager As New frmLandManager()
+            frmLand_manager.Location = Me.Location
+            ' The main window is hidden while the land manager is open. AfterOtherScreens must run
+            ' to show it again, which is why the catch also calls it.
+            Me.Hide()
+            frmLand_manager.ShowDialog()
+            AfterOtherScreens()
+        Else
+            Try
+                Dim frmLand_manager As New frmLandManager()
+                frmLand_manager.Location = Me.Location
+                Me.Hide()
+                frmLand_manager.ShowDialog()
+                AfterOtherScreens()
+
+            Catch ex As Exception
+                AfterOtherScreens()
+            End Try
+        End If
+
+    End Sub
+    Private Sub CheckForUpdatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdatesToolStripMenuItem.Click
+        SaveSetting(Application.ProductName, "Settings", "LastSettingsTab", CStr(6))
+        SettingsAndOptionsToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub SettingsAndOptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsAndOptionsToolStripMenuItem.Click
+        ' This is cleared before the settings screen opens and tested in AfterSettings, so only an
+        ' update requested during this visit starts the installer.
+        InstallerDownloadTrigger = False
+        ' In HQ mode, errors from the settings screen reach the error handlers. Otherwise they are
+        ' swallowed and AfterSettings still refreshes the page.
+        If modMain.HQ_flag = 1 Then
+            Dim frmSettings As New frmSettings()
+            frmSettings.Location = Me.Location
+            frmSettings.ShowDialog()
+            AfterSettings()
+        Else
+            Try
+                Dim frmSettings As New frmSettings()
+                frmSettings.Location = Me.Location
+                frmSettings.ShowDialog()
+                AfterSettings()
+            Catch ex As Exception
+                AfterSettings()
+                Exit Sub
+            End Try
+        End If
+
+    End Sub
+
+    Private Sub AfterSettings()
+        Me.TopMost = False
+        ' The project report is shown only when an FMDB is also open. A project without an FMDB
+        ' falls back to the welcome page.
+        If current_fmdb <> "" Then
+            If current_project <> "" Then
+                project_file_report(WebBrowser1, True, True, True)
+            Else
+                efafile_report(WebBrowser1, True, True, True)
+            End If
+
+        Else
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+        End If
+
+        If InstallerDownloadTrigger = True Then
+            software_update()
+        End If
+    End Sub
+    Private Sub software_update()
+        ' AbortRetryIgnore (2) Or OkCancel (1) gives style 3, which is Yes/No/Cancel. The reply is
+        ' 6 for Yes, 7 for No and 2 for Cancel, so only Yes starts the download.
+        Dim m_q As Object = MsgBox("The software will now download the update, close the FEAST software, and then run the installer. Do you want to proceed?", MsgBoxStyle.Question Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel, "Install update")
+        If m_q = 2 Or m_q = 7 Then
+
+        Else
+            installer_download()
+        End If
+    End Sub
+    Private Sub AfterOtherScreens()
+        Me.Show()
+        ' Clearing the flag makes the open file load again after the other screen may have changed
+        ' it. A project is reopened through open_project_file_local, and other files through
+        ' open_file.
+        If current_fmdb <> "" Or current_project <> "" Or current_BMDB <> "" Then
+            file_already_opened_flag = False
+            If current_project <> "" Then
+                open_project_file_local(current_project)
+            ElseIf current_fmdb <> "" Then
+                open_file(current_fmdb)
+            ElseIf current_BMDB <> "" Then
+                open_file(current_BMDB)
+            End If
+        Else
+            welcome_report_new(WebBrowser1, modMain.current_welcome_page)
+        End If
+        ' The recent-files menu is rebuilt because the other screen may have opened files.
+        recent_files_menu()
+
+    End Sub
+
+    Private Sub ToolStripButton17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton17.Click
+        TransformCoordinatesToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton20.Click
+        ExportEFADatatoExcelToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+End Class

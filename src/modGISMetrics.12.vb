@@ -1,0 +1,267 @@
+Option Strict Off
+Option Explicit On
+
+Imports MapWinGIS
+
+Partial Module modGISMetrics
+
+    ''' <summary>
+    ''' Returns the centroid-to-centroid distance along a path inside the first shape of sfmerged,
+    ''' or 0 if no path is found. Con3035 is used as scratch geometry for test lines.
+    ''' </summary>
+    Public Function conn_XX_alternative_indirect_distance(ByVal sfmerged As MapWinGIS.Shapefile, ByVal Con3035 As MapWinGIS.Shapefile, ByVal sf3035features As MapWinGIS.Shapefile, ByVal AxMap1 As AxMapWinGIS.AxMap, ByVal s_start As Integer, ByVal s_end As Integer, ByVal tp As Integer)
+        Dim o, xs, it, ip
+        Dim L, LX, LXTOT, LYTOT
+        Dim iX1, iY1
+        Dim cX1, cY1, cX2, cY2
+        Dim iX1P, iY1P, iX2P, iY2P
+        Dim LCXMIN, LCXMAX
+        Dim lcyy
+
+        conn_XX_alternative_indirect_distance = 0
+
+        lcyy = sf3035features.Shape(s_start)
+        cX1 = lcyy.Centroid.x
+        cY1 = lcyy.Centroid.y
+
+        lcyy = sf3035features.Shape(s_end)
+        cX2 = lcyy.Centroid.x
+        cY2 = lcyy.Centroid.y
+
+        LCXMAX = AxMap1.GeodesicDistance(cX1, cY1, cX2, cY2)
+
+        o = sfmerged.Shape(0)
+
+        DrawLine(cX1, cY1, cX2, cY2, Con3035, AxMap1)
+        Dim ic As Shape
+        ic = Con3035.Shape(0)
+        If ic.Intersects(o) = True Then
+            Dim IC1 As MapWinGIS.Shape
+            IC1 = ic.Clip(o, tkClipOperation.clIntersection)
+            If Not IsNothing(IC1) Then
+                LCXMIN = IC1.Length
+                ' A clipped length equal to the full length means no part of the straight line
+                ' leaves the area.
+                If LCXMAX = LCXMIN Then
+                    MsgBox("Direct connection")
+                    conn_XX_alternative_indirect_distance = LCXMAX
+                    Exit Function
+                End If
+            End If
+        End If
+
+        ' Removes the newest line, so later reads of Con3035.Shape(NumShapes - 1) see only the
+        ' next line drawn.
+        Con3035.EditDeleteShape(Con3035.NumShapes - 1)
+
+        Dim ip1 As Object = Nothing
+        Dim ipP As Object = Nothing
+        Dim ip1X As Object = Nothing
+        Dim ip1Y As Object = Nothing
+
+        ' With tp = 1, every boundary vertex is checked to find the one nearest the start
+        ' centroid. ip1 holds that distance and ipP holds its index.
+        If tp = 1 Then
+
+            ip = -1
+
+            Do
+
+                ip = ip + 1
+
+                iX1 = o.Point(ip).x
+                iY1 = o.Point(ip).y
+
+
+                LX = AxMap1.GeodesicDistance(cX1, cY1, iX1, iY1)
+
+                ' Nothing marks the first vertex, which always seeds the minimum.
+                If IsNothing(ip1) Then
+                    ip1 = LX
+                    ipP = ip
+                    ip1X = iX1 : ip1Y = iY1
+                Else
+                    If LX < ip1 Then
+                        ip1 = LX
+                        ipP = ip
+                        ip1X = iX1 : ip1Y = iY1
+                    End If
+                End If
+
+
+                If ip = o.numPoints - 1 Then Exit Do
+
+            Loop
+
+        Else
+            ipP = conn_alt_ind_perim_point
+            ip1X = conn_alt_ind_distance_perim_X
+            ip1Y = conn_alt_ind_distance_perim_Y
+        End If
+
+        DrawLine(cX1, cY1, ip1X, ip1Y, Con3035, AxMap1)
+        L = AxMap1.GeodesicDistance(ip1X, ip1Y, cX2, cY2)
+        DrawLine(ip1X, ip1Y, cX2, cY2, Con3035, AxMap1)
+
+        Dim b2 As Shape
+        b2 = Con3035.Shape(Con3035.NumShapes - 1)
+        If b2.Intersects(o) = True Then
+            Dim IC1 As MapWinGIS.Shape
+            IC1 = b2.Clip(o, tkClipOperation.clIntersection)
+
+            If Not IsNothing(IC1) Then
+                LXTOT = IC1.Length
+                ' The part inside the area is at least as long as the whole leg, so the leg from
+                ' the boundary point to the end stays inside.
+                If L <= LXTOT Then
+                    conn_XX_alternative_indirect_distance = ip1 + L
+
+                    conn_alt_ind_perim_point = ipP
+                    conn_alt_ind_distance_perim_X = ip1X
+                    conn_alt_ind_distance_perim_Y = ip1Y
+                    Exit Function
+                End If
+            End If
+        End If
+
+        Con3035.EditDeleteShape(Con3035.NumShapes - 1)
+
+        Dim ipm As Object = Nothing
+        Dim ipmX As Object = Nothing
+        Dim ipmY As Object = Nothing
+        Dim ipm2 As Object = Nothing
+        Dim ipm2X As Object = Nothing
+        Dim ipm2Y As Object = Nothing
+        Dim ip3X, ip3Y
+
+        ' -1 marks a walk direction that found no vertex with a clear line to the end.
+        xs = -1
+        it = -1
+
+        ' The forward walk adds up edge lengths and tests a line from each vertex to the end.
+        ' Example: ip1 = 120, edges 50 and 30, last leg 40 gives xs = 240.
+        LXTOT = 0
+        iX2P = 0
+        ip = ipP - 1
+        Do
+
+            ip = ip + 1
+            iX2P = iX2P + 1
+
+            iX1P = o.Point(ip).x
+            iY1P = o.Point(ip).y
+
+            ' After the last vertex, the edge closes back to vertex 0.
+            If ip = o.numPoints - 1 Then
+                ip3X = o.Point(0).x
+                ip3Y = o.Point(0).y
+            Else
+                ip3X = o.Point(ip + 1).x
+                ip3Y = o.Point(ip + 1).y
+            End If
+
+
+            DrawLine(iX1P, iY1P, ip3X, ip3Y, Con3035, AxMap1)
+
+
+            LX = AxMap1.GeodesicDistance(iX1P, iY1P, ip3X, ip3Y)
+            LXTOT = LXTOT + LX
+
+            L = AxMap1.GeodesicDistance(iX1P, iY1P, cX2, cY2)
+            DrawLine(iX1P, iY1P, cX2, cY2, Con3035, AxMap1)
+
+            Dim bt As Shape
+            bt = Con3035.Shape(Con3035.NumShapes - 1)
+            If bt.Intersects(o) = True Then
+                Dim IC2 As MapWinGIS.Shape
+                IC2 = bt.Clip(o, tkClipOperation.clIntersection)
+
+                If Not IsNothing(IC2) Then
+                    LYTOT = IC2.Length
+
+                    If L <= LYTOT Then
+                        xs = ip1 + LXTOT + L
+                        ipm = ip : ipmX = iX1P : ipmY = iY1P
+                        Exit Do
+                    End If
+                End If
+            End If
+
+            Con3035.EditDeleteShape(Con3035.NumShapes - 1)
+
+            ' Wraps the index so the next step reads vertex 0. iX2P counts steps, which limits the
+            ' walk to numPoints - 1 edges.
+            If ip = o.numPoints - 1 Then ip = -1
+            If iX2P = o.numPoints - 1 Then Exit Do
+
+        Loop
+        ' The backward walk runs from ipP toward vertex 0. It does not wrap, and it stops once
+        ' vertex 0 has been used.
+        LXTOT = 0
+
+        ip = ipP + 1
+        Do
+            ip = ip - 1
+
+            iX1P = o.Point(ip).x
+            iY1P = o.Point(ip).y
+
+            iX2P = o.Point(ip - 1).x
+            iY2P = o.Point(ip - 1).y
+
+            DrawLine(iX2P, iY2P, iX1P, iY1P, Con3035, AxMap1)
+
+            LX = AxMap1.GeodesicDistance(iX2P, iY2P, iX1P, iY1P)
+            LXTOT = LXTOT + LX
+            L = AxMap1.GeodesicDistance(iX2P, iY2P, cX2, cY2)
+            DrawLine(iX2P, iY2P, cX2, cY2, Con3035, AxMap1)
+
+            Dim bt As Shape
+            bt = Con3035.Shape(Con3035.NumShapes - 1)
+            If bt.Intersects(o) = True Then
+                Dim IC2 As MapWinGIS.Shape
+                IC2 = bt.Clip(o, tkClipOperation.clIntersection)
+
+                If Not IsNothing(IC2) Then
+                    LYTOT = IC2.Length
+
+                    If L <= LYTOT Then
+                        it = ip1 + LXTOT + L
+                        ipm2 = ip : ipm2X = iX2P : ipm2Y = iY2P
+                        Exit Do
+                    End If
+                End If
+            End If
+
+            Con3035.EditDeleteShape(Con3035.NumShapes - 1)
+
+            If ip = 1 Then Exit Do
+
+        Loop
+
+        ' If both are -1, the return value stays 0 and the stored point is unchanged.
+        If xs = -1 And it = -1 Then
+            Exit Function
+        ElseIf xs = -1 Or it = -1 Then
+            If xs = -1 Then
+                conn_XX_alternative_indirect_distance = it
+                conn_alt_ind_perim_point = ipm2 : conn_alt_ind_distance_perim_X = ipm2X : conn_alt_ind_distance_perim_Y = ipm2Y
+            End If
+            If it = -1 Then
+                conn_XX_alternative_indirect_distance = xs
+                conn_alt_ind_perim_point = ipm : conn_alt_ind_distance_perim_X = ipmX : conn_alt_ind_distance_perim_Y = ipmY
+            End If
+        Else
+            ' On a tie, the backward result is used.
+            If xs < it Then
+                conn_XX_alternative_indirect_distance = xs
+                conn_alt_ind_perim_point = ipm : conn_alt_ind_distance_perim_X = ipmX : conn_alt_ind_distance_perim_Y = ipmY
+            Else
+                conn_XX_alternative_indirect_distance = it
+                conn_alt_ind_perim_point = ipm2 : conn_alt_ind_distance_perim_X = ipm2X : conn_alt_ind_distance_perim_Y = ipm2Y
+            End If
+        End If
+
+    End Function
+
+End Module
