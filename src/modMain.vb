@@ -114,7 +114,7 @@ Public Module modMain
     Public Enum PageItems
         select_target_sites_on_biodiversity_map = 1 'location of a monitoring record
         biodiversity_map_assessment = 3 'map values for the land manager and the whole farm parameters
-        download_map_area_xy = 6
+        download_map_area_xy = 6 'no screen opens the viewer in these two modes
         agri_register_map_user_land = 7
     End Enum
 
