@@ -8,6 +8,7 @@ Partial Class frmLandManager
     Friend WithEvents AutomaticToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImpactGridSum As System.Windows.Forms.DataGridView
     Friend WithEvents ImpactGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents TeltaFen_Impact As System.Windows.Forms.DataGridView
     Friend WithEvents SingleGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage

@@ -471,7 +471,7 @@ error_handler:
         ' Stored in the registry as "True" or "False" under the product's Settings section.
         SaveSetting(Application.ProductName, "Settings", "US_AutoSave", CStr(US_AutoSave))
     End Sub
-    Private Sub ShowMeHelpCentreToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ShowMeHelpCentreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowMeHelpCentreToolStripMenuItem.Click
         ' opens the online help pages
         Dim p As New System.Diagnostics.Process()
         Dim psi As System.Diagnostics.ProcessStartInfo
@@ -482,16 +482,16 @@ error_handler:
         p.StartInfo = psi
         p.Start()
     End Sub
-    Private Sub ArableAreaText_Click(sender As Object, e As EventArgs)
+    Private Sub ArableAreaText_Click(sender As Object, e As EventArgs) Handles ArableAreaText.Click
         enter_arable_area()
     End Sub
-    Private Sub FarmAreaText_Click(sender As Object, e As EventArgs)
+    Private Sub FarmAreaText_Click(sender As Object, e As EventArgs) Handles FarmAreaText.Click
         enter_farm_area()
     End Sub
-    Private Sub ToolStripStatusLabel3_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripStatusLabel3_Click(sender As Object, e As EventArgs) Handles ToolStripStatusLabel3.Click
         enter_farm_area()
     End Sub
-    Private Sub ToolStripStatusLabel5_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripStatusLabel5_Click(sender As Object, e As EventArgs) Handles ToolStripStatusLabel5.Click
         enter_arable_area()
     End Sub
 End Class

@@ -4,7 +4,7 @@ Imports MapWinGIS
 Partial Public Class frmLandManager
     Inherits System.Windows.Forms.Form
 
-    Private Sub ToolStripComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox4.SelectedIndexChanged
 
         If skipflag = 1 Then Exit Sub
 
@@ -34,7 +34,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton11.Click
 
         geobutton()
 
@@ -129,7 +129,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub WebBrowser4_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Private Sub WebBrowser4_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser4.DocumentCompleted
 
         ' The document is replaced on every navigation, so the context menu handler is attached
         ' again after each load.
@@ -137,7 +137,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub WebBrowser4_Navigating(sender As Object, e As WebBrowserNavigatingEventArgs)
+    Private Sub WebBrowser4_Navigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles WebBrowser4.Navigating
 
         Dim a As String = e.Url.ToString
         Dim slash_pos As Object = a.LastIndexOf("/")
@@ -214,7 +214,7 @@ Partial Public Class frmLandManager
 
     End Function
 
-    Private Sub DisplayImpactsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DisplayImpactsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplayImpactsToolStripMenuItem.Click
 
         ' The check mark is toggled by hand, and the new state is kept in the registry for the
         ' next session.
@@ -227,7 +227,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub NewFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NewFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFEASTProjectToolStripMenuItem.Click
 
         create_new_FEAST_project(SaveFileDialog1)
 
@@ -237,7 +237,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub OpenFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFEASTProjectToolStripMenuItem.Click
 
         open_FEAST_project(OpenFileDialog1)
 
@@ -245,7 +245,7 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub SaveFEASTProjectAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveFEASTProjectAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFEASTProjectAsToolStripMenuItem.Click
 
         Dim user_selection As Object = save_User_file_dialog(SaveFileDialog1, 2, True, True)
         current_project = user_selection
@@ -253,19 +253,19 @@ Partial Public Class frmLandManager
 
     End Sub
 
-    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
 
         NewFEASTProjectToolStripMenuItem_Click(sender, New EventArgs())
 
     End Sub
 
-    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton12.Click
 
         OpenFEASTProjectToolStripMenuItem_Click(sender, New EventArgs())
 
     End Sub
 
-    Private Sub ClearRecalculateFlagsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearRecalculateFlagsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearRecalculateFlagsToolStripMenuItem.Click
 
         Dim response As Object = MsgBox("This will clear all the flags for features that need to be recalculated (it cannot be undone)" & vbCrLf & vbCrLf & "Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Critical, "Clear recalculate flags")
         If response = 2 Or response = 7 Then Exit Sub

@@ -72,6 +72,7 @@ Partial Class frmLandManager
         Me.ImpactLIDGrid = New System.Windows.Forms.DataGridView()
         Me.ListBox1 = New System.Windows.Forms.ListBox()
         Me.QuESSA_Impact = New System.Windows.Forms.DataGridView()
+        Me.TeltaFen_Impact = New System.Windows.Forms.DataGridView()
         Me.ImportGrid = New System.Windows.Forms.DataGridView()
         Me.IHGrid = New System.Windows.Forms.DataGridView()
         Me.TopGrid = New System.Windows.Forms.DataGridView()
@@ -173,6 +174,7 @@ Partial Class frmLandManager
         CType(Me.FW_Impact, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ImpactLIDGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.QuESSA_Impact, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TeltaFen_Impact, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ImportGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.IHGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TopGrid, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -705,6 +707,7 @@ Partial Class frmLandManager
         Me.Panel1.Controls.Add(Me.ImpactLIDGrid)
         Me.Panel1.Controls.Add(Me.ListBox1)
         Me.Panel1.Controls.Add(Me.QuESSA_Impact)
+        Me.Panel1.Controls.Add(Me.TeltaFen_Impact)
         Me.Panel1.Controls.Add(Me.ImportGrid)
         Me.Panel1.Controls.Add(Me.IHGrid)
         Me.Panel1.Controls.Add(Me.TopGrid)
@@ -775,6 +778,17 @@ Partial Class frmLandManager
         Me.QuESSA_Impact.RowHeadersVisible = False
         Me.QuESSA_Impact.Size = New System.Drawing.Size(75, 49)
         Me.QuESSA_Impact.TabIndex = 24
+        '
+        'TeltaFen_Impact
+        '
+        Me.TeltaFen_Impact.AllowUserToAddRows = False
+        Me.TeltaFen_Impact.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.TeltaFen_Impact.Location = New System.Drawing.Point(494, 191)
+        Me.TeltaFen_Impact.Margin = New System.Windows.Forms.Padding(5)
+        Me.TeltaFen_Impact.Name = "TeltaFen_Impact"
+        Me.TeltaFen_Impact.RowHeadersVisible = False
+        Me.TeltaFen_Impact.Size = New System.Drawing.Size(75, 49)
+        Me.TeltaFen_Impact.TabIndex = 29
         '
         'ImportGrid
         '
@@ -1571,6 +1585,7 @@ Partial Class frmLandManager
         CType(Me.FW_Impact, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ImpactLIDGrid, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.QuESSA_Impact, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TeltaFen_Impact, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ImportGrid, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.IHGrid, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TopGrid, System.ComponentModel.ISupportInitialize).EndInit()

@@ -242,7 +242,7 @@ Module modCreateFile
         Dim found_proj_file = False
 
         Try
-            Using zip As Zip.ZipFile = Zip.ZipFile.Read(ZipFileToExtract)
+            Using zip As Zip.ZipFile = Ionic.Zip.ZipFile.Read(ZipFileToExtract)
                 Dim e As Zip.ZipEntry
                 For Each e In zip
                     iname = e.FileName
@@ -283,7 +283,7 @@ Module modCreateFile
         Dim project_file = ""
 
         Try
-            Using zip As Zip.ZipFile = Zip.ZipFile.Read(ZipFileToExtract)
+            Using zip As Zip.ZipFile = Ionic.Zip.ZipFile.Read(ZipFileToExtract)
                 Dim e As Zip.ZipEntry
                 For Each e In zip
                     stemp = e.FileName
@@ -293,7 +293,7 @@ Module modCreateFile
                     If Not is_entry_inside_folder(CStr(TargetDir), stemp) Then
                         Continue For
                     End If
-                    e.Extract(TargetDir, Zip.ExtractExistingFileAction.OverwriteSilently)
+                    e.Extract(TargetDir, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
 
                     ' stemp already uses backslashes, so project_file is a normal Windows path. If
                     ' several .feast entries exist, the last one extracted wins.
@@ -2588,6 +2588,19 @@ finish:
         Else
             current_BMDB = ""
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Compacts the open data file: the engine writes a compacted copy of it, which then takes the
+    ''' file's place.
+    ''' </summary>
+    Public Sub compact_database()
+        Dim compacted_file As String = current_fmdb & ".compact"
+        If System.IO.File.Exists(compacted_file) Then System.IO.File.Delete(compacted_file)
+        Dim DBEngine As New DAO.DBEngine
+        DBEngine.CompactDatabase(current_fmdb, compacted_file)
+        System.IO.File.Delete(current_fmdb)
+        System.IO.File.Move(compacted_file, current_fmdb)
     End Sub
 
     Public Sub load_EFA_file_central(ByVal sfile)

@@ -283,4 +283,38 @@ skip_feature:
     End Sub
 
 
+    ''' <summary>
+    ''' Writes a negative bar and a positive bar side by side in the colours of the icons, the
+    ''' negative one growing leftwards and the positive one rightwards from the middle. Each is as
+    ''' long as its value against MVal, e.g. -3 with MVal 6 fills half of its side.
+    ''' </summary>
+    Public Sub html_impact_horizontal_bars(ByVal writer As IO.StreamWriter, ByVal Vneg As Double, ByVal Vpos As Double, ByVal MVal As Double)
+
+        Dim NegColour As Object = GetSetting(Application.ProductName, "Settings", "US_NegColour", "#FF0000")
+        Dim PosColour As Object = GetSetting(Application.ProductName, "Settings", "US_PosColour", "#228B22")
+
+        ' each side is as wide as an icon
+        Dim negwidth As Integer
+        Dim poswidth As Integer
+        If MVal > 0 Then
+            negwidth = Math.Abs(Vneg) / MVal * US_IconSize
+            poswidth = Math.Abs(Vpos) / MVal * US_IconSize
+        Else
+            negwidth = 0
+            poswidth = 0
+        End If
+
+        writer.WriteLine("<table style=" & """" & "text-align: left; width: " & US_IconSize * 2 & "px;" & """" & " border=" & """" & "0" & """" & " cellpadding=" & """" & "0" & """" & " cellspacing=" & """" & "0" & """" & ">")
+        writer.WriteLine("<tbody>")
+        writer.WriteLine("<tr>")
+        writer.WriteLine("<td style=" & """" & "width: " & US_IconSize - negwidth & "px; height: 10px;" & """" & "></td>")
+        writer.WriteLine("<td style=" & """" & "width: " & negwidth & "px; background-color: " & NegColour & "; height: 10px;" & """" & "></td>")
+        writer.WriteLine("<td style=" & """" & "width: " & poswidth & "px; background-color: " & PosColour & "; height: 10px;" & """" & "></td>")
+        writer.WriteLine("<td style=" & """" & "width: " & US_IconSize - poswidth & "px; height: 10px;" & """" & "></td>")
+        writer.WriteLine("</tr>")
+        writer.WriteLine("</tbody>")
+        writer.WriteLine("</table>")
+
+    End Sub
+
 End Module

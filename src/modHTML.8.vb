@@ -87,7 +87,7 @@ Partial Module modHTML
 
                     itype = rs.Fields("IType").Value 'get the impact category
                     'display the icon in ES or BD for each
-                    Call html_icon_with_bars_NEW(writer, imptotal, itype, g, lt, size, True, hyperlink)
+                    Call html_icon_with_bars(writer, itype, imptotal, g, lt, size, 1, True, hyperlink)
 
 
                 End If

@@ -968,4 +968,12 @@ SKIP_INDI:
 
     End Sub
 
+    ''' <summary>
+    ''' The keys whose value is the one given, in the dictionary's order, e.g. the IIDs of the
+    ''' indicators marked "X" in the user's selection.
+    ''' </summary>
+    Public Function GetKeysByValue(Of TKey, TValue)(ByVal dict As Dictionary(Of TKey, TValue), ByVal val As TValue) As List(Of TKey)
+        Return (From pair In dict Where EqualityComparer(Of TValue).Default.Equals(pair.Value, val) Select pair.Key).ToList()
+    End Function
+
 End Module
