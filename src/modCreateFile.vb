@@ -3114,4 +3114,40 @@ finish:
         DB = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Makes each central database (efadb, FEAST_species_data_db and FEAST_contacts_db) that does
+    ''' not exist yet, running the statements of its schema file, shipped in the dbases folder next to
+    ''' the program. A database that exists is left as it is.
+    ''' </summary>
+    Public Sub create_central_databases()
+        Dim db_files() As String = {efadb, FEAST_species_data_db, FEAST_contacts_db}
+        Dim sql_files() As String = {"FEAST.sql", "FEAST_species_data.sql", "FEAST_contacts.sql"}
+        Dim DBE
+        Dim DB As DAO.Database
+        Dim i As Integer
+        Dim sql_text, statement As String
+
+        For i = 0 To db_files.Length - 1
+            If System.IO.File.Exists(db_files(i)) = False Then
+                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(db_files(i)))
+
+                ' Create an empty MDB file.
+                DBE = CreateObject("DAO.DBEngine.36")
+                DB = DBE.CreateDatabase(db_files(i), _
+                 ";LANGID=0x0409;CP=1252;COUNTRY=0", dbVersion40)
+
+                ' The schema file holds one statement per ";", with comment lines starting "--".
+                sql_text = System.IO.File.ReadAllText(Application.StartupPath & "\dbases\" & sql_files(i))
+                sql_text = System.Text.RegularExpressions.Regex.Replace(sql_text, "^\s*--.*$", "", System.Text.RegularExpressions.RegexOptions.Multiline)
+                For Each statement In sql_text.Split(";"c)
+                    If statement.Trim() <> "" Then DB.Execute(statement)
+                Next
+
+                DB.Close()
+                DB = Nothing
+            End If
+        Next
+
+    End Sub
+
 End Module

@@ -1,0 +1,633 @@
+-- The central FEAST database (efadb): the tables and columns the program reads and writes, in
+-- SQLite with the Access type names the DAO stand-in reads back. The administration screens fill
+-- it; the rows below are only those the program needs before any administrator has done so.
+
+CREATE TABLE [A01 Indicator List] (
+    [IID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [Indicator name] TEXT(255),
+    [Type] TEXT(255),
+    [Group] LONG DEFAULT 0,
+    [Category 01] TEXT(255),
+    [ESID] LONG,
+    [SGID] LONG,
+    [DBF name] TEXT(255),
+    [Unit] TEXT(255),
+    [Description] MEMO,
+    [Origins] MEMO,
+    [Output type] TEXT(255),
+    [Impact direction] TEXT(255),
+    [Scaling] TEXT(255),
+    [Area importance] TEXT(255),
+    [Active] TEXT(255),
+    [Original ID] LONG,
+    [Selected] TEXT(255)
+);
+
+CREATE TABLE [A02 Indicator-Parameters] (
+    [IID] LONG,
+    [FID] LONG,
+    [PID] LONG,
+    [Mgt Coeff] LONG
+);
+
+CREATE TABLE [A03 Indicator Groups] (
+    [IGID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [Indicator group name] TEXT(255)
+);
+
+CREATE TABLE [A04 Indicator Groups IGID-IID Links] (
+    [IGID] LONG,
+    [IID] LONG
+);
+
+CREATE TABLE [A05 Indicator-Biblio] (
+    [IID] LONG,
+    [RID] LONG
+);
+
+CREATE TABLE [A06 Indicator Groups IGID-GBIF nubkey Links] (
+    [IGID] LONG,
+    [nubkey] LONG,
+    [SciName] TEXT(255)
+);
+
+CREATE TABLE [A07 Indicator Groups IGID-Specific searches] (
+    [IGID] LONG,
+    [Field name] TEXT(255),
+    [Search text] TEXT(255)
+);
+
+CREATE TABLE [A10_BioMon_Data_Items] (
+    [DID] LONG,
+    [Data Item Name] TEXT(255),
+    [Data type] TEXT(255),
+    [Description] MEMO,
+    [Hidden] TEXT(255),
+    [Tools] TEXT(255),
+    [Order] LONG
+);
+
+CREATE TABLE [A11 Colours] (
+    [ColourID] LONG,
+    [Code] TEXT(255)
+);
+
+CREATE TABLE [A12 Member States] (
+    [Member State ID] LONG,
+    [Member State Name] TEXT(255),
+    [Member State Code] TEXT(255)
+);
+
+CREATE TABLE [B01 Biblio] (
+    [RID] LONG,
+    [Main author] TEXT(255),
+    [Other authors] MEMO,
+    [Publication date] TEXT(255),
+    [Unique ID] TEXT(255),
+    [Title] MEMO,
+    [Document type] TEXT(255),
+    [Journal] TEXT(255),
+    [Volume] TEXT(255),
+    [Issue] TEXT(255),
+    [Page start] TEXT(255),
+    [Page end] TEXT(255),
+    [Other identifiers] TEXT(255),
+    [Publisher] TEXT(255),
+    [Place published] TEXT(255),
+    [URL] MEMO,
+    [Date last accessed] DATETIME,
+    [DOI] TEXT(255)
+);
+
+CREATE TABLE [B02_Biblio_Terms_Links] (
+    [RID] LONG,
+    [Term] TEXT(255),
+    [Embed in text] TEXT(255)
+);
+
+CREATE TABLE [D01 Definitions] (
+    [DID] LONG,
+    [Term] TEXT(255),
+    [Definition] MEMO,
+    [Image] TEXT(255)
+);
+
+CREATE TABLE [E01 ES CICES] (
+    [ESID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [ES parent ID] LONG DEFAULT 0,
+    [SE parent ID] LONG,
+    [ES name] TEXT(255),
+    [ES name plain english] TEXT(255),
+    [ES Level] LONG,
+    [Icon ID] LONG
+);
+
+CREATE TABLE [F01 Features] (
+    [FID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [Feature name] TEXT(255),
+    [Not in production] TEXT(255),
+    [Can create new] TEXT(255) DEFAULT 'Y',
+    [Desc] MEMO,
+    [Guidance] MEMO,
+    [QuESSA only] TEXT(255),
+    [Cropland] TEXT(255),
+    [Include HabCon] YESNO DEFAULT 0,
+    [Hidden] TEXT(255) DEFAULT 'N'
+);
+
+CREATE TABLE [F02 Feature-Parameters] (
+    [FID] LONG,
+    [PID] LONG
+);
+
+CREATE TABLE [F03 Feature-Data Items] (
+    [FID] LONG,
+    [DID] LONG
+);
+
+CREATE TABLE [F04 Feature-Biblio] (
+    [FID] LONG,
+    [RID] LONG
+);
+
+CREATE TABLE [F06 Feature Import Schema] (
+    [FID] LONG,
+    [Import data] MEMO
+);
+
+CREATE TABLE [F07 Feature Parameter Import Schema] (
+    [PID] LONG,
+    [CID] LONG,
+    [Import data] MEMO
+);
+
+CREATE TABLE [Feature-Impact-Parameter-Class-Scores] (
+    [TID] LONG,
+    [IID] LONG,
+    [FID] LONG,
+    [PID] LONG,
+    [CID] LONG,
+    [Score] DOUBLE
+);
+
+CREATE TABLE [Feature-Impact-Parameter-Guidance] (
+    [TID] LONG,
+    [FID] LONG,
+    [IID] LONG,
+    [PID] LONG,
+    [Guidance] MEMO
+);
+
+CREATE TABLE [G01 GeoData Maps] (
+    [MapID] LONG
+);
+
+CREATE TABLE [G02 GeoData list] (
+    [GeoDataID] LONG,
+    [GD name] TEXT(255),
+    [GD desc] MEMO,
+    [GD table] TEXT(255),
+    [GD field] TEXT(255),
+    [Ref ID] LONG,
+    [MapID] LONG,
+    [DBFName] TEXT(255),
+    [GD conversion type] LONG,
+    [No data alt GeoDataID] LONG
+);
+
+CREATE TABLE [G03 PID-GeoDataID] (
+    [PID] LONG,
+    [GeoDataID] LONG,
+    [Parameter name] TEXT(255)
+);
+
+CREATE TABLE [G05_GeoData conversion] (
+    [GeoDataID] LONG,
+    [PID] LONG,
+    [Parameter name] TEXT(255),
+    [GeoData lower] DOUBLE,
+    [GeoData upper] DOUBLE,
+    [GeoData value] DOUBLE,
+    [CID] LONG,
+    [Class name] TEXT(255),
+    [Colour] TEXT(255),
+    [Do not delete] TEXT(255)
+);
+
+CREATE TABLE [I01 Feature-Impact] (
+    [FID] LONG,
+    [IID] LONG,
+    [Min value] DOUBLE,
+    [Max value] DOUBLE,
+    [Min value (baseline)] DOUBLE,
+    [Max value (baseline)] DOUBLE,
+    [Min value (mgt coeff)] DOUBLE,
+    [Max value (mgt coeff)] DOUBLE,
+    [Max Guidance] MEMO,
+    [Top impact ID] LONG,
+    [Type] LONG
+);
+
+CREATE TABLE [I02 Impact Equation Factors List] (
+    [FactorID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [Factor name] TEXT(255),
+    [Best case direction] LONG,
+    [Best or worst only] LONG
+);
+
+CREATE TABLE [I03 Impact Equations] (
+    [FID] LONG,
+    [IID] LONG,
+    [Equation] MEMO,
+    [Notes] MEMO
+);
+
+CREATE TABLE [I04 Impact Equation Factors Allocated] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor type] LONG,
+    [Factor name] TEXT(255),
+    [Factor ID] LONG,
+    [Factor handle] TEXT(255),
+    [Source] LONG,
+    [MultiMinMaxAv] LONG
+);
+
+CREATE TABLE [I05 Impact Feature-Lookup-Factor-Parameters] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor ID] LONG,
+    [PID] LONG
+);
+
+CREATE TABLE [I06 Impact Feature-Lookup-Factor-Values] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor ID] LONG,
+    [RID] LONG,
+    [Value] DOUBLE,
+    [ClassCode] TEXT(255)
+);
+
+CREATE TABLE [I07 Impact Feature-RF-Factor-Parameter-Weights] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor ID] LONG,
+    [PID] LONG,
+    [Weight] DOUBLE
+);
+
+CREATE TABLE [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor ID] LONG,
+    [PID] LONG,
+    [CID] LONG,
+    [vPID] LONG,
+    [vCID] LONG,
+    [Score] DOUBLE
+);
+
+CREATE TABLE [I10 Feature-Impact-Factor] (
+    [FID] LONG,
+    [IID] LONG,
+    [Factor ID] LONG
+);
+
+CREATE TABLE [M01 Methods] (
+    [MethID] LONG,
+    [Method name] TEXT(255),
+    [Method description] MEMO,
+    [Effort] LONG,
+    [Ease1] LONG,
+    [Ease2] LONG,
+    [Accuracy] LONG,
+    [Cost1] LONG,
+    [Cost2] LONG,
+    [Scale1] LONG,
+    [Scale2] LONG,
+    [Scale3] LONG,
+    [Environment1] LONG,
+    [Environment2] LONG
+);
+
+CREATE TABLE [M03 MethID-IGID] (
+    [MethID] LONG,
+    [IGID] LONG
+);
+
+CREATE TABLE [M04 MethID-RID] (
+    [MethID] LONG,
+    [RID] LONG
+);
+
+CREATE TABLE [O1 Options and settings] (
+    [OPID] LONG,
+    [Option title] TEXT(255),
+    [Description] MEMO,
+    [Category] TEXT(255),
+    [Active] TEXT(255),
+    [Data type] TEXT(255),
+    [Software variable name] TEXT(255),
+    [Stored in user file] TEXT(255)
+);
+
+CREATE TABLE [O2 Option items] (
+    [OPID] LONG,
+    [Item name] TEXT(255),
+    [Conversion value] DOUBLE
+);
+
+CREATE TABLE [P01 Parameters] (
+    [PID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [Parameter name] TEXT(255),
+    [Description] MEMO,
+    [URL] TEXT(255),
+    [Parameter FV] LONG,
+    [Sorted] YESNO DEFAULT 0,
+    [Whole farm] YESNO DEFAULT 0,
+    [Parameter SEI] LONG DEFAULT 1,
+    [Multi-select] LONG,
+    [Class group] TEXT(255),
+    [Class source] TEXT(255),
+    [User class table] TEXT(255),
+    [User class ID field] TEXT(255),
+    [User class name field] TEXT(255),
+    [PID grouped] LONG,
+    [Order] LONG,
+    [Synch] LONG,
+    [Clone] LONG
+);
+
+CREATE TABLE [P02 Parameter classes] (
+    [CID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [PID] LONG,
+    [Class name] TEXT(255),
+    [Extended data 1] TEXT(255),
+    [Extended data 2] TEXT(255)
+);
+
+CREATE TABLE [P03 Data Items] (
+    [DID] LONG,
+    [Data Item Name] TEXT(255),
+    [Guidance] MEMO,
+    [Data Handle] TEXT(255),
+    [Order] LONG,
+    [Whole farm] YESNO DEFAULT 0
+);
+
+CREATE TABLE [P04 Crops] (
+    [CropID] LONG,
+    [Scientific name] TEXT(255),
+    [Common name] TEXT(255),
+    [Production] TEXT(255),
+    [Cover] TEXT(255),
+    [N Fix] DOUBLE,
+    [N uptake] DOUBLE,
+    [C factor] DOUBLE
+);
+
+CREATE TABLE [P05 CropID-PID-CID links] (
+    [CropID] LONG,
+    [PID] LONG,
+    [CID] LONG,
+    [Parameter] TEXT(255),
+    [Crop] TEXT(255)
+);
+
+CREATE TABLE [P06 Crop groups] (
+    [PID] LONG,
+    [GCID] LONG,
+    [PID grouped] LONG,
+    [CID] LONG
+);
+
+CREATE TABLE [P07 Crop flowering] (
+    [CID] LONG,
+    [Jan] LONG,
+    [Feb] LONG,
+    [Mar] LONG,
+    [Apr] LONG,
+    [May] LONG,
+    [Jun] LONG,
+    [Jul] LONG,
+    [Aug] LONG,
+    [Sep] LONG,
+    [Oct] LONG,
+    [Nov] LONG,
+    [Dec] LONG
+);
+
+CREATE TABLE [P10 PPDB Data Full] (
+    [ID] LONG,
+    [Name] TEXT(255),
+    [URL] TEXT(255),
+    [PUS Type] TEXT(255),
+    [Exclude] TEXT(255),
+    [Metabolite parent] TEXT(255),
+    [Max formation fraction] DOUBLE,
+    [Soil DT50 select persist] DOUBLE,
+    [BCF] DOUBLE,
+    [Mobility (SW Drain flow)] DOUBLE,
+    [Mobility (GW GUS)] DOUBLE,
+    [Birds LD50 (short term) mg/kg BW] DOUBLE,
+    [Birds (long term)] DOUBLE,
+    [Mammals LD50 (short term) mg/kg BW] DOUBLE,
+    [Mammals NOAEL (long term)] DOUBLE,
+    [Mammals 21d NOAEL (long term) mg/kg bw/d] DOUBLE,
+    [Fish LC50 (short term) mg/L] DOUBLE,
+    [Fish NOEC (long term) mg/L] DOUBLE,
+    [Daphnia EC50 (short term) mg/L] DOUBLE,
+    [Daphnia NOEC (long term) mg/L] DOUBLE,
+    [Algae - acute (growth rate, fresh) mg/L] DOUBLE,
+    [Aquatic plants EC50 mg/L] DOUBLE,
+    [Earthworms LC50 (short term) mg/kg soil] DOUBLE,
+    [Earthworms NOEC Reproduction (long term) mg/kg] DOUBLE,
+    [Honey bees oral LD50 μg/bee] DOUBLE,
+    [Honey bees Contact LD50 μg/bee] DOUBLE,
+    [Beneficial insects (Parasitic wasp)] DOUBLE,
+    [Beneficial insects (Predatory mite)] DOUBLE,
+    [On Plant Matrix RL50] DOUBLE,
+    [On/In Plant Matrix RL50] DOUBLE,
+    [RTL AQ Invert] DOUBLE,
+    [RTL AQ Plants] DOUBLE,
+    [RTL Fish] DOUBLE,
+    [RTL Birds] DOUBLE,
+    [RTL Mammals] DOUBLE,
+    [RTL Arth] DOUBLE,
+    [RTL Poll] DOUBLE,
+    [RTL Soil] DOUBLE,
+    [RTL Terr Plants] DOUBLE,
+    [Persistence] TEXT(255),
+    [BCF Score] TEXT(255),
+    [SW Mobility] TEXT(255),
+    [GW Mobility] TEXT(255),
+    [Birds Acute] TEXT(255),
+    [Birds Chronic] TEXT(255),
+    [Mammals Acute] TEXT(255),
+    [Mammals Chronic] TEXT(255),
+    [Fish Acute] TEXT(255),
+    [Fish Chronic] TEXT(255),
+    [Daphnia Acute] TEXT(255),
+    [Daphnia Chronic] TEXT(255),
+    [Algae] TEXT(255),
+    [Aquatic plants] TEXT(255),
+    [Earthworms Acute] TEXT(255),
+    [Earthworms Chronic] TEXT(255),
+    [Honey bees Oral] TEXT(255),
+    [Honey bees Contact] TEXT(255),
+    [Parasitic wasps] TEXT(255),
+    [Predatory mites] TEXT(255)
+);
+
+CREATE TABLE [P10 PPDB Data Gaps] (
+    [ID] LONG,
+    [Name] TEXT(255),
+    [URL] TEXT(255),
+    [PUS Type] TEXT(255),
+    [Exclude] TEXT(255),
+    [Metabolite parent] TEXT(255),
+    [Max formation fraction] DOUBLE,
+    [Soil DT50 select persist] DOUBLE,
+    [BCF] DOUBLE,
+    [Mobility (SW Drain flow)] DOUBLE,
+    [Mobility (GW GUS)] DOUBLE,
+    [Birds LD50 (short term) mg/kg BW] DOUBLE,
+    [Birds (long term)] DOUBLE,
+    [Mammals LD50 (short term) mg/kg BW] DOUBLE,
+    [Mammals NOAEL (long term)] DOUBLE,
+    [Mammals 21d NOAEL (long term) mg/kg bw/d] DOUBLE,
+    [Fish LC50 (short term) mg/L] DOUBLE,
+    [Fish NOEC (long term) mg/L] DOUBLE,
+    [Daphnia EC50 (short term) mg/L] DOUBLE,
+    [Daphnia NOEC (long term) mg/L] DOUBLE,
+    [Algae - acute (growth rate, fresh) mg/L] DOUBLE,
+    [Aquatic plants EC50 mg/L] DOUBLE,
+    [Earthworms LC50 (short term) mg/kg soil] DOUBLE,
+    [Earthworms NOEC Reproduction (long term) mg/kg] DOUBLE,
+    [Honey bees oral LD50 μg/bee] DOUBLE,
+    [Honey bees Contact LD50 μg/bee] DOUBLE,
+    [Beneficial insects (Parasitic wasp)] DOUBLE,
+    [Beneficial insects (Predatory mite)] DOUBLE,
+    [On Plant Matrix RL50] DOUBLE,
+    [On/In Plant Matrix RL50] DOUBLE,
+    [RTL AQ Invert] DOUBLE,
+    [RTL AQ Plants] DOUBLE,
+    [RTL Fish] DOUBLE,
+    [RTL Birds] DOUBLE,
+    [RTL Mammals] DOUBLE,
+    [RTL Arth] DOUBLE,
+    [RTL Poll] DOUBLE,
+    [RTL Soil] DOUBLE,
+    [RTL Terr Plants] DOUBLE,
+    [Persistence] TEXT(255),
+    [BCF Score] TEXT(255),
+    [SW Mobility] TEXT(255),
+    [GW Mobility] TEXT(255),
+    [Birds Acute] TEXT(255),
+    [Birds Chronic] TEXT(255),
+    [Mammals Acute] TEXT(255),
+    [Mammals Chronic] TEXT(255),
+    [Fish Acute] TEXT(255),
+    [Fish Chronic] TEXT(255),
+    [Daphnia Acute] TEXT(255),
+    [Daphnia Chronic] TEXT(255),
+    [Algae] TEXT(255),
+    [Aquatic plants] TEXT(255),
+    [Earthworms Acute] TEXT(255),
+    [Earthworms Chronic] TEXT(255),
+    [Honey bees Oral] TEXT(255),
+    [Honey bees Contact] TEXT(255),
+    [Parasitic wasps] TEXT(255),
+    [Predatory mites] TEXT(255)
+);
+
+CREATE TABLE [P11 PLI Ref Subs] (
+    [PLI Metric] TEXT(255),
+    [PPDB ID] LONG
+);
+
+CREATE TABLE [R01 Reports] (
+    [RID] LONG,
+    [Report name] TEXT(255),
+    [Order] LONG
+);
+
+CREATE TABLE [R02 Reports content] (
+    [RID] LONG,
+    [Content ID] LONG,
+    [Order] LONG,
+    [Selected] LONG
+);
+
+CREATE TABLE [R03 Reports contents list] (
+    [Content ID] LONG,
+    [Content Desc] TEXT(255),
+    [EFA only] TEXT(255),
+    [QuESSA only] TEXT(255)
+);
+
+CREATE TABLE [S02 Spatial Metrics Settings] (
+    [IID] LONG,
+    [Direct distance] DOUBLE,
+    [Indirect distance] DOUBLE,
+    [HSI exclusion threshold] DOUBLE,
+    [Features Directly Connected] TEXT(255),
+    [Account for indirect connections] TEXT(255),
+    [Indirect connections coefficient] DOUBLE,
+    [Calculate Indirect Distances] TEXT(255),
+    [Calculate HSI transects] TEXT(255),
+    [Use proportion coeff] TEXT(255),
+    [Notes] MEMO
+);
+
+CREATE TABLE [S03 Spatial Metrics IID Links] (
+    [IID] LONG,
+    [Linked IID] LONG,
+    [Setting] TEXT(255),
+    [Min Area] DOUBLE,
+    [Target proportion] DOUBLE,
+    [Direct distance] DOUBLE,
+    [Indirect distance] DOUBLE,
+    [Number habs required] LONG
+);
+
+CREATE TABLE [Soil erosion baselines] (
+    [SEB ID] LONG,
+    [Land cover factor] DOUBLE
+);
+
+CREATE TABLE [Sp01 Species Groups] (
+    [SGID] INTEGER PRIMARY KEY AUTOINCREMENT,
+    [SG parent ID] LONG,
+    [Species group name] TEXT(255),
+    [SG Level] LONG,
+    [Icon ID] LONG,
+    [BM Field] TEXT(255),
+    [BM Value] TEXT(255),
+    [Child_SGID_Catch_all] LONG,
+    [Child_SGID_Catch_all_name] TEXT(255)
+);
+
+CREATE TABLE [Version] (
+    [Version type] TEXT(255),
+    [EFA Year] LONG,
+    [Version] TEXT(255)
+);
+
+-- The options that load_file_settings and store_file_settings keep in each data file, under the
+-- names store_file_settings saves them as.
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (1, 'Integer', 'US_default_MSID', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (10, 'Integer', 'US_UseMgCoeff', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (14, 'Integer', 'US_WorstBestCase', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (17, 'Double', 'US_ForageRangePoll', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (18, 'Double', 'US_ForageRangePCAerial', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (19, 'Double', 'US_ForageRangePCGround', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (20, 'Integer', 'US_CAPPestControl', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (21, 'Integer', 'US_CroplandInHabDiv', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (23, 'Integer', 'US_IndiValuetoDisplay', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (24, 'Integer', 'US_IndiNormType', 'Y');
+INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (32, 'Integer', 'US_SHSI_Index_Calc_Type', 'Y');
+
+-- The version get_database_version reads for the impact database.
+INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Impact', 0, '2026-12-15');
