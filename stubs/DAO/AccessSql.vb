@@ -367,7 +367,7 @@ Namespace DAO
             For k = 0 To names.Count - 1
                 Dim decl As String
                 Select Case kinds(k)
-                    Case "N"c, "F"c : decl = If(decs(k) = 0 AndAlso lens(k) < 10, "LONG", "DOUBLE")
+                    Case "N"c, "F"c : decl = "DOUBLE"
                     Case "D"c : decl = "DATETIME"
                     Case "L"c : decl = "YESNO"
                     Case Else : decl = "TEXT(" & lens(k) & ")"

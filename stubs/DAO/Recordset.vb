@@ -33,7 +33,9 @@ Namespace DAO
 
         Friend Sub New(ByVal db As Database, ByVal source As String, ByVal params As Parameters)
             Me.db = db
+            ' The parameter names a caller has set; translate keeps those the SQL uses.
             Dim names As New List(Of String)
+            If params IsNot Nothing Then names.AddRange(params.list.Select(Function(x) x.Name))
             Dim sql As String
             If AccessSql.is_table_name(source) Then
                 table_type = True
