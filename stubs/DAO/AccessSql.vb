@@ -167,7 +167,7 @@ Namespace DAO
         ''' <summary>
         ''' The DataTypeEnum (and text size) of an Access type name used as a declared type:
         ''' TEXT(n), MEMO, LONG, INTEGER, COUNTER, DOUBLE, REAL, FLOAT, SINGLE, DATETIME, YESNO, BIT,
-        ''' BYTE, INTEGER2, SHORT, CURRENCY. COUNTER is an AutoNumber.
+        ''' BYTE, INTEGER2, SHORT, CURRENCY (and LONGTEXT for Memo). COUNTER is an AutoNumber.
         ''' </summary>
         Friend Sub set_type(ByVal f As Field, ByVal decl As String)
             Dim d As String = If(decl, "").Trim().ToUpperInvariant()
@@ -212,13 +212,17 @@ Namespace DAO
             End Select
         End Sub
 
-        ''' <summary>The SQLite column definition of a new field, with its Access type name.</summary>
+        ''' <summary>
+        ''' The SQLite column definition of a new field, with its Access type name. A Memo field
+        ''' is declared LONGTEXT (Access's other name for Memo): SQLite gives a column declared
+        ''' MEMO numeric affinity, which would store text such as "007" or "1.50" as a number.
+        ''' </summary>
         Friend Function column_definition(ByVal f As Field) As String
             If (f.Attributes And FieldAttributeEnum.dbAutoIncrField) <> 0 Then Return quote(f.Name) & " INTEGER PRIMARY KEY AUTOINCREMENT"
             Dim decl As String
             Select Case f.Type
                 Case DataTypeEnum.dbText : decl = "TEXT(" & If(f.Size > 0, f.Size, 255) & ")"
-                Case DataTypeEnum.dbMemo : decl = "MEMO"
+                Case DataTypeEnum.dbMemo : decl = "LONGTEXT"
                 Case DataTypeEnum.dbLong : decl = "LONG"
                 Case DataTypeEnum.dbDouble : decl = "DOUBLE"
                 Case DataTypeEnum.dbSingle : decl = "SINGLE"
