@@ -47,7 +47,7 @@ Partial Public Class frmAdminCentral
         dbenGuid = New Guid("00000100-0000-0010-8000-00AA006D2EA4")
         ' Creates the DAO engine through COM from its class ID, so the program does not need a
         ' direct reference to create it.
-        dbe = Activator.CreateInstance(Type.GetTypeFromCLSID(dbenGuid))
+        dbe = New DAO.DBEngine
         db = dbe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=<password>")
 
         SQL = "SELECT * from [" & Dbtable & "]"

@@ -104,7 +104,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
 
         'check the Factorname does not already exist - it should be unique.
         sSQL = "SELECT * from [I02 Impact Equation Factors List] where [Factor name] = '" & Replace(ToolStripTextBox1.Text, "'", "''") & "'"
@@ -170,7 +170,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
 
         'check the Factorname does not already exist - it should be unique.
         sSQL = "SELECT * from [I02 Impact Equation Factors List] where [Factor name] = '" & Replace(TextBox3.Text, "'", "''") & "'"
@@ -277,7 +277,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         sSQL = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID
         'Open a table-type/dynaset-type recordset.
         Dim rs As DAO.Recordset
@@ -329,7 +329,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
 
         sSQL = "SELECT * from [I03 Impact Equations] where [FID] = " & FID & " and [IID] = " & IID
         'Open a table-type/dynaset-type recordset.
@@ -448,7 +448,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         sSQL = "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = " & FID
         'Open a table-type/dynaset-type recordset.
         Dim rs As DAO.Recordset
@@ -495,7 +495,7 @@ Partial Public Class frmAdminImpact
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
-        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         sSQL = "SELECT * from [I03 Impact Equations] where [FID] = " & FID & " and [IID] = " & IID
         'Open a table-type/dynaset-type recordset.
         Dim rs As DAO.Recordset

@@ -35,7 +35,7 @@ Partial Public Class frmBioMonData
 
             'CREATE DAO OBJECT
             Dim clsid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
-            Dim dbEngine As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(clsid))
+            Dim dbEngine As DAO.DBEngine = New DAO.DBEngine
             Dim daoDB As DAO.Database
 
             ' Identification reads FEAST_species_data_db, not the monitoring database in
@@ -262,7 +262,7 @@ Partial Public Class frmBioMonData
 
         'CREATE DAO OBJECT
         Dim clsid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
-        Dim dbEngine As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(clsid))
+        Dim dbEngine As DAO.DBEngine = New DAO.DBEngine
         Dim daoDB As DAO.Database
         daoDB = dbEngine.OpenDatabase(current_BMDB)
         Dim SQL As String = "SELECT * from [BioMonData]"

@@ -40,9 +40,8 @@ Partial Public Class frmLandManager
         'changed table name from sols to [Impact (aggregated)]
         Dim ID_Guid_DAO As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
 
-        ' DBEngine is created from its COM class ID through Activator rather than with New.
         Dim type_DAO As System.Type = System.Type.GetTypeFromCLSID(ID_Guid_DAO)
-        Dim dbEngine_DAO As DAO.DBEngine = System.Activator.CreateInstance(type_DAO)
+        Dim dbEngine_DAO As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database
         db = dbEngine_DAO.OpenDatabase(current_fmdb)

@@ -26,7 +26,7 @@ Partial Public Class frmLandManager
         Dim myDBEngine As DAO.DBEngine
         ' The DAO engine is created from its COM class ID instead of with New.
         Dim guid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
-        myDBEngine = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(guid)), DAO.DBEngine)
+        myDBEngine = New DAO.DBEngine
         myDB = myDBEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Land]"
         RS = myDB.OpenRecordset(sSQL)
@@ -157,7 +157,7 @@ noflag:
         Dim total_rows, PriKey, answer
         Dim myDBEngine As DAO.DBEngine
         Dim guid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
-        myDBEngine = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(guid)), DAO.DBEngine)
+        myDBEngine = New DAO.DBEngine
         myDB = myDBEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Groups]"
         RS = myDB.OpenRecordset(sSQL)

@@ -34,7 +34,7 @@ Partial Module modGISMetrics
         Dim dbengine As DAO.DBEngine  'use this to workaround MS Jet engine limitations
         ' The DAO engine is created late-bound from its class ID instead of with New. The database
         ' opened below comes from this instance.
-        dbengine = CreateInstance(GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4")))
+        dbengine = New DAO.DBEngine
 
         Dim strings_multiple As Object
         strings_multiple = 0

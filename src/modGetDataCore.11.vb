@@ -14,7 +14,7 @@ Partial Module modGetDataCore
         Dim RS As DAO.Recordset
         ' The instance must support DAO.DBEngine, or the assignment on the next line fails.
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' CLng keeps the query numeric. A CropID that is not a number throws before the query
         ' runs.
@@ -55,7 +55,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' A tp of 1 matches the scientific name; any other value matches the common name. If names
         ' repeat, the first row wins.
@@ -86,7 +86,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         cname = Replace(class_name, "'", "''")
         ' A cloned parameter keeps its classes under the source parameter's ID, so lookups use
@@ -123,7 +123,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' An efa_year of 0 drops the year filter, and the first row of that version type is used.
         If efa_year = 0 Then
@@ -151,7 +151,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         ' This database is opened without a password, unlike the lookup database used elsewhere.
         DB = eng.OpenDatabase(FEAST_species_data_db, False, False)
         strsql = "SELECT * from [Version] where [Version type] = '" & Replace(vtp, "'", "''") & "'"
@@ -175,7 +175,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         strsql = "SELECT * from [Sp01 Species Groups] where [Species group name] = '" & Replace(sgname, "'", "''") & "'"
         RS = DB.OpenRecordset(strsql)
@@ -199,7 +199,7 @@ Partial Module modGetDataCore
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
         DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
-        eng = Activator.CreateInstance(DBE)
+        eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' Type 4 returns the full path of names from the top ancestor down to this group, for
         ' example "Animals > Birds"; it reuses this open connection, so the database is closed

@@ -20,7 +20,7 @@ Partial Module modGetDataUser
         ' A new DAO engine is created from its class ID on each call, and the database is closed
         ' before returning.
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_project, False, False)
         Dim rs As DAO.Recordset
@@ -112,7 +112,7 @@ Partial Module modGetDataUser
         tablename = tablename & ".dbf"
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         ' The shapefile's folder is opened as a dBASE IV database, so its attribute .dbf file can
         ' be queried as a table. Any matching row means the LID is present.
@@ -140,7 +140,7 @@ Partial Module modGetDataUser
         If current_fmdb = "" Then Return is_IID_selected_in_user_file_result
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -189,7 +189,7 @@ Partial Module modGetDataUser
 
         Dim sqlstr
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -266,7 +266,7 @@ Partial Module modGetDataUser
         Dim NI, NA, DIndex
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -360,7 +360,7 @@ Partial Module modGetDataUser
         has_database_been_updated_result = False
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset, rs2 As DAO.Recordset
@@ -533,7 +533,7 @@ Line100:
         Dim get_min_value_for_impact_across_all_features_result = Nothing
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -564,7 +564,7 @@ Line100:
         Dim get_max_value_for_impact_across_all_features_result = Nothing
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -594,7 +594,7 @@ Line100:
         Dim is_impact_in_current_file_result As Boolean = False
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -623,7 +623,7 @@ Line100:
         Dim is_FW_impact_in_current_file_result As Boolean = False
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -667,7 +667,7 @@ Line100:
 
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -728,7 +728,7 @@ Line100:
         Dim NA, count, total_no As Object
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset
@@ -807,7 +807,7 @@ Line100:
         get_version = -1
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         ' Only the read is guarded. A missing Version table or field gives -1, but a file that
         ' cannot be opened still raises from OpenDatabase.
@@ -843,7 +843,7 @@ Line100:
         get_current_MSID = 0
 
         Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
-        Dim wrkNew As DAO.DBEngine = Activator.CreateInstance(System.Type.GetTypeFromCLSID(WorkspaceID))
+        Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
         Dim rs As DAO.Recordset

@@ -21,7 +21,7 @@ Partial Module modGetDataUser
         ' connection.
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         ' The two False arguments open the file shared, not exclusive, and writable.
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
@@ -48,7 +48,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         ' Doubling quotes lets names with apostrophes match.
@@ -83,7 +83,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Land] where [LID] = " & LID
@@ -113,7 +113,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         ' Takes the GID-free Land row with this exact name; quotes are doubled so apostrophes
@@ -166,7 +166,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Land] where [Land name] = '" & newname_sql & "'"
@@ -238,7 +238,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_project, False, False)
         sSQL = "SELECT * from [A01 Project files] where [Type] = 'Layer'"
@@ -306,7 +306,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
         db = dbEngine.OpenDatabase(pat, False, False, "dBASE IV;") 'can use this database to add or delete fields
         sSQL = "Select * From [" & fn & "] " & "where [LID] = " & LID
         rs = db.OpenRecordset(sSQL)
@@ -339,7 +339,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Groups] where [Group name] = '" & newname_sql & "'"
@@ -401,7 +401,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Groups] where [GID] = " & GID
         rs = db.OpenRecordset(sSQL)
@@ -428,7 +428,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Land] where [LID] = " & LID
@@ -459,7 +459,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
         'open Data table and delete equivalent record
@@ -529,7 +529,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
 
@@ -564,7 +564,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
 
         Dim i As Integer
@@ -598,7 +598,7 @@ Partial Module modGetDataUser
 
         Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
-        System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(tmp))
+        New DAO.DBEngine
 
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
 
