@@ -290,7 +290,7 @@ Namespace MapWinGIS
         ' reads the files back.
         Public Function StopEditingShapes(Optional ApplyChanges As Boolean = True, Optional StopEditTable As Boolean = True, Optional cBack As Object = Nothing) As Boolean
             Dim ok As Boolean = True
-            If file_name <> "" Then
+            If editing_shapes AndAlso file_name <> "" Then
                 If ApplyChanges Then
                     ok = Save()
                 ElseIf IO.File.Exists(disk_path(file_name)) Then
@@ -310,7 +310,7 @@ Namespace MapWinGIS
 
         Public Function StopEditingTable(Optional ApplyChanges As Boolean = True, Optional cBack As Object = Nothing) As Boolean
             Dim ok As Boolean = True
-            If ApplyChanges AndAlso file_name <> "" AndAlso Not editing_shapes Then ok = Save()
+            If editing_table AndAlso ApplyChanges AndAlso file_name <> "" AndAlso Not editing_shapes Then ok = Save()
             editing_table = False
             Return ok
         End Function
