@@ -111,21 +111,44 @@ Namespace MapWinGIS
             Return True
         End Function
 
-        ' Runs a query of the form the program writes, [Field] = 'text' or [Field] = number
-        ' (also <>, <, >, <=, >=), and hands back the indices of the rows that meet it. True when at
-        ' least one row does.
+        ' Runs a query of the forms the program writes, [Field] = 'text' or [Field] = number (also
+        ' <>, <, >, <=, >=), or several of them joined by AND, and hands back the indices of the rows
+        ' that meet it. True when at least one row does.
         Public Function Query(Expression As String, ByRef result As Object, ByRef ErrorString As String) As Boolean
             result = Nothing
             ErrorString = ""
-            Dim m = System.Text.RegularExpressions.Regex.Match(Expression, "^\s*\[([^\]]+)\]\s*(<>|<=|>=|=|<|>)\s*(.+?)\s*$")
+            Dim found = rows_matching(Expression, ErrorString)
+            If found Is Nothing OrElse found.Count = 0 Then Return False
+            result = found.ToArray()
+            Return True
+        End Function
+
+        Friend Function rows_matching(Expression As String, ByRef ErrorString As String) As List(Of Integer)
+            Dim conditions As New List(Of Func(Of List(Of Object), Boolean))
+            For Each part In System.Text.RegularExpressions.Regex.Split(If(Expression, ""), "\s+AND\s+(?=(?:[^']*'[^']*')*[^']*$)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                Dim c = condition(part, ErrorString)
+                If c Is Nothing Then Return Nothing
+                conditions.Add(c)
+            Next
+            Dim found As New List(Of Integer)
+            For r As Integer = 0 To rows.Count - 1
+                Dim row = rows(r)
+                If conditions.All(Function(c) c(row)) Then found.Add(r)
+            Next
+            Return found
+        End Function
+
+        ' One comparison as a test on a row.
+        Private Function condition(text As String, ByRef ErrorString As String) As Func(Of List(Of Object), Boolean)
+            Dim m = System.Text.RegularExpressions.Regex.Match(text, "^\s*\[([^\]]+)\]\s*(<>|<=|>=|=|<|>)\s*(.+?)\s*$")
             If Not m.Success Then
-                ErrorString = "Invalid expression: " & Expression
-                Return False
+                ErrorString = "Invalid expression: " & text
+                Return Nothing
             End If
             Dim fi As Integer = FieldIndexByName(m.Groups(1).Value)
             If fi < 0 Then
                 ErrorString = "Field not found: " & m.Groups(1).Value
-                Return False
+                Return Nothing
             End If
             Dim op As String = m.Groups(2).Value
             Dim literal As String = m.Groups(3).Value
@@ -133,36 +156,32 @@ Namespace MapWinGIS
             Dim number_value As Double
             If literal.Length >= 2 AndAlso literal.StartsWith("'") AndAlso literal.EndsWith("'") Then
                 text_value = literal.Substring(1, literal.Length - 2).Replace("''", "'")
-            ElseIf Not Double.TryParse(literal, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number_value) Then
+            ElseIf Not Double.TryParse(literal, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, number_value) Then
                 ErrorString = "Invalid value: " & literal
-                Return False
+                Return Nothing
             End If
-            Dim found As New List(Of Integer)
-            For r As Integer = 0 To rows.Count - 1
-                Dim v = rows(r)(fi)
-                If v Is Nothing Then Continue For
-                Dim c As Integer
-                If text_value IsNot Nothing Then
-                    c = String.Compare(CStr(v), text_value, StringComparison.Ordinal)
-                Else
-                    Dim d As Double
-                    If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, d) Then Continue For
-                    c = d.CompareTo(number_value)
-                End If
-                Dim ok As Boolean
-                Select Case op
-                    Case "=" : ok = (c = 0)
-                    Case "<>" : ok = (c <> 0)
-                    Case "<" : ok = (c < 0)
-                    Case ">" : ok = (c > 0)
-                    Case "<=" : ok = (c <= 0)
-                    Case ">=" : ok = (c >= 0)
-                End Select
-                If ok Then found.Add(r)
-            Next
-            If found.Count = 0 Then Return False
-            result = found.ToArray()
-            Return True
+            Return Function(row As List(Of Object)) As Boolean
+                       Dim v = row(fi)
+                       If v Is Nothing Then Return False
+                       Dim c As Integer
+                       If text_value IsNot Nothing Then
+                           c = String.Compare(CStr(v), text_value, StringComparison.Ordinal)
+                       ElseIf TypeOf v Is String Then
+                           Dim d As Double
+                           If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, d) Then Return False
+                           c = d.CompareTo(number_value)
+                       Else
+                           c = Convert.ToDouble(v).CompareTo(number_value)
+                       End If
+                       Select Case op
+                           Case "=" : Return c = 0
+                           Case "<>" : Return c <> 0
+                           Case "<" : Return c < 0
+                           Case ">" : Return c > 0
+                           Case "<=" : Return c <= 0
+                           Case Else : Return c >= 0
+                       End Select
+                   End Function
         End Function
 
     End Class
