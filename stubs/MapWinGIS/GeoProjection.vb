@@ -101,7 +101,7 @@ Namespace MapWinGIS
             End Try
         End Function
 
-        Public ReadOnly Property IsEmpty As Boolean
+        Friend ReadOnly Property IsEmpty As Boolean
             Get
                 Return cs Is Nothing
             End Get
@@ -114,13 +114,13 @@ Namespace MapWinGIS
             End Get
         End Property
 
-        Public Function ExportToWKT() As String
+        Friend Function ExportToWKT() As String
             If cs Is Nothing Then Return ""
             If source_wkt <> "" Then Return source_wkt
             Return cs.WKT
         End Function
 
-        Public Function IsSame(proj As GeoProjection) As Boolean
+        Friend Function IsSame(proj As GeoProjection) As Boolean
             If proj Is Nothing OrElse proj.cs Is Nothing OrElse cs Is Nothing Then Return False
             If epsg <> 0 AndAlso proj.epsg <> 0 Then Return epsg = proj.epsg
             Return cs.EqualParams(proj.cs)

@@ -12,7 +12,7 @@ Namespace MapWinGIS
     End Class
 
     Public Class ShapefileCategory
-        Public Property Name As String = ""
+        Friend Property Name As String = ""
         Public Property ValueType As tkCategoryValue
         Public Property Expression As String = ""
         Public ReadOnly Property DrawingOptions As New ShapeDrawingOptions()

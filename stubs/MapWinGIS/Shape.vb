@@ -21,7 +21,7 @@ Namespace MapWinGIS
             Get
                 Return shp_type
             End Get
-            Set(value As ShpfileType)
+            Friend Set(value As ShpfileType)
                 shp_type = value
             End Set
         End Property
@@ -64,17 +64,11 @@ Namespace MapWinGIS
             Return True
         End Function
 
-        Public Property Point(PointIndex As Integer) As Point
+        Public ReadOnly Property Point(PointIndex As Integer) As Point
             Get
                 If PointIndex < 0 OrElse PointIndex >= points.Count Then Return Nothing
                 Return points(PointIndex)
             End Get
-            Set(value As Point)
-                If PointIndex >= 0 AndAlso PointIndex < points.Count AndAlso value IsNot Nothing Then
-                    points(PointIndex) = New Point With {.x = value.x, .y = value.y}
-                    modified = True
-                End If
-            End Set
         End Property
 
         Public Function InsertPart(PointIndex As Integer, ByRef PartIndex As Integer) As Boolean
@@ -100,14 +94,11 @@ Namespace MapWinGIS
             Return True
         End Function
 
-        Public Property Part(PartIndex As Integer) As Integer
+        Public ReadOnly Property Part(PartIndex As Integer) As Integer
             Get
                 If PartIndex < 0 OrElse PartIndex >= parts.Count Then Return -1
                 Return parts(PartIndex)
             End Get
-            Set(value As Integer)
-                If PartIndex >= 0 AndAlso PartIndex < parts.Count Then parts(PartIndex) = value
-            End Set
         End Property
 
         Public Sub Move(xProjOffset As Double, yProjOffset As Double)

@@ -499,34 +499,20 @@ Namespace MapWinGIS
             Return union_all(indices(SelectedOnly).Select(Function(i) shapes(i).Geometry()))
         End Function
 
-        ' Each shape of this layer cut to / cut by the shapes of the overlay, keeping its attributes.
-        Private Function overlay(SelectedOnlySubject As Boolean, sfOverlay As Shapefile, SelectedOnlyOverlay As Boolean, difference As Boolean) As Shapefile
+        ' Each shape of this layer less the shapes of the overlay, keeping its attributes; shapes
+        ' wholly covered are left out.
+        Public Function Difference(SelectedOnlySubject As Boolean, sfOverlay As Shapefile, SelectedOnlyOverlay As Boolean) As Shapefile
             If sfOverlay Is Nothing Then Return Nothing
             Dim other = sfOverlay.union_of(SelectedOnlyOverlay)
             Dim result = Clone()
             For Each i In indices(SelectedOnlySubject)
                 Dim g = valid(shapes(i).Geometry())
-                Dim r As NG.Geometry
-                If other Is Nothing Then
-                    r = If(difference, g, Nothing)
-                ElseIf difference Then
-                    r = g.Difference(other)
-                Else
-                    r = g.Intersection(other)
-                End If
-                If r Is Nothing OrElse r.IsEmpty Then Continue For
+                Dim r = If(other Is Nothing, g, g.Difference(other))
+                If r.IsEmpty Then Continue For
                 Dim shp = from_geometry(r, shp_type)
                 If shp IsNot Nothing Then result.add_row_copy(shp, attributes.rows(i))
             Next
             Return result
-        End Function
-
-        Public Function Clip(SelectedOnlySubject As Boolean, sfOverlay As Shapefile, SelectedOnlyOverlay As Boolean) As Shapefile
-            Return overlay(SelectedOnlySubject, sfOverlay, SelectedOnlyOverlay, False)
-        End Function
-
-        Public Function Difference(SelectedOnlySubject As Boolean, sfOverlay As Shapefile, SelectedOnlyOverlay As Boolean) As Shapefile
-            Return overlay(SelectedOnlySubject, sfOverlay, SelectedOnlyOverlay, True)
         End Function
 
         ' A polygon layer of the shapes grown by the distance (in map units), nSegments to a

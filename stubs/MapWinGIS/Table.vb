@@ -6,7 +6,7 @@ Namespace MapWinGIS
         Public Property Name As String = ""
         Public Property Type As FieldType = FieldType.STRING_FIELD
         Public Property Width As Integer = 10
-        Public Property Precision As Integer = 0
+        Friend Property Precision As Integer = 0
 
         Friend Function Copy() As Field
             Return New Field With {.Name = Name, .Type = Type, .Width = Width, .Precision = Precision}
@@ -17,15 +17,9 @@ Namespace MapWinGIS
         Friend ReadOnly fields As New List(Of Field)
         Friend ReadOnly rows As New List(Of List(Of Object))
 
-        Public ReadOnly Property NumFields As Integer
+        Friend ReadOnly Property NumFields As Integer
             Get
                 Return fields.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property NumRows As Integer
-            Get
-                Return rows.Count
             End Get
         End Property
 
@@ -44,7 +38,7 @@ Namespace MapWinGIS
             Return -1
         End Function
 
-        Public ReadOnly Property CellValue(FieldIndex As Integer, RowIndex As Integer) As Object
+        Friend ReadOnly Property CellValue(FieldIndex As Integer, RowIndex As Integer) As Object
             Get
                 If FieldIndex < 0 OrElse FieldIndex >= fields.Count OrElse RowIndex < 0 OrElse RowIndex >= rows.Count Then Return Nothing
                 Return rows(RowIndex)(FieldIndex)
@@ -72,7 +66,7 @@ Namespace MapWinGIS
             End Try
         End Function
 
-        Public Function EditCellValue(FieldIndex As Integer, RowIndex As Integer, newVal As Object) As Boolean
+        Friend Function EditCellValue(FieldIndex As Integer, RowIndex As Integer, newVal As Object) As Boolean
             If FieldIndex < 0 OrElse FieldIndex >= fields.Count OrElse RowIndex < 0 OrElse RowIndex >= rows.Count Then Return False
             rows(RowIndex)(FieldIndex) = typed(fields(FieldIndex), newVal)
             Return True
