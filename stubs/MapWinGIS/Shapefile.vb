@@ -8,7 +8,6 @@ Namespace MapWinGIS
         ReadOnly Property ShapefileType As ShpfileType
         ReadOnly Property Table As Table
         ReadOnly Property NumFields As Integer
-        ReadOnly Property NumShapes As Integer
         Function CreateNewWithShapeID(ShapefileName As String, ShapefileType As ShpfileType) As Boolean
     End Interface
 
@@ -33,6 +32,7 @@ Namespace MapWinGIS
         Public Sub New()
             Categories.owner = Me
             Labels.owner = Me
+            attributes.owner = Me
         End Sub
 
         ' ---- files ----
@@ -267,7 +267,7 @@ Namespace MapWinGIS
             End Get
         End Property
 
-        Public ReadOnly Property NumShapes As Integer Implements IShapefile.NumShapes
+        Public ReadOnly Property NumShapes As Integer
             Get
                 Return shapes.Count
             End Get

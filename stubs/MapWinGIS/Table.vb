@@ -14,6 +14,7 @@ Namespace MapWinGIS
     End Class
 
     Public Class Table
+        Friend owner As Shapefile
         Friend ReadOnly fields As New List(Of Field)
         Friend ReadOnly rows As New List(Of List(Of Object))
 
@@ -99,8 +100,11 @@ Namespace MapWinGIS
             rows.Insert(RowIndex, r)
         End Sub
 
+        ' The table of a shapefile keeps one row for each shape (EditDeleteShape takes the row with
+        ' the shape), so a row goes only where the table has more rows than the layer has shapes.
         Public Function EditDeleteRow(RowIndex As Integer) As Boolean
             If RowIndex < 0 OrElse RowIndex >= rows.Count Then Return False
+            If owner IsNot Nothing AndAlso rows.Count <= owner.NumShapes Then Return False
             rows.RemoveAt(RowIndex)
             Return True
         End Function
