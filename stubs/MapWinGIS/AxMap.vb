@@ -744,7 +744,7 @@ Namespace AxMapWinGIS
                                 For Each pt In pts
                                     g.DrawEllipse(p, pt.X - 3, pt.Y - 3, 6, 6)
                                 Next
-                            ElseIf is_polygon_type(shp.ShapeType) Then
+                            ElseIf is_polygon_type(shp.ShapeType) AndAlso pts.Length > 2 Then
                                 g.DrawPolygon(p, pts)
                             Else
                                 g.DrawLines(p, pts)
