@@ -3,7 +3,9 @@
 ' layers (handles, names, visibility, order, their shapefiles and colours), the view (extents,
 ' scale, zoom), converts between pixels, map units and degrees, and raises the mouse,
 ' selection and identify events with map coordinates. Each visible shapefile is drawn as plain
-' outlines; tiles and WMS layers are held as settings and not fetched.
+' outlines; tiles and WMS layers are held as settings and not fetched. The control's own
+' measuring, erasing and splitting tools are not carried out: in those modes it only raises the
+' mouse events.
 Namespace AxMapWinGIS
 
     Public Class _DMapEvents_MouseDownEvent
@@ -848,6 +850,8 @@ Namespace AxMapWinGIS
                     Case tkCursorMode.cmSelection
                         select_box(Math.Min(start.X, e.X), Math.Max(start.X, e.X), Math.Max(start.Y, e.Y), Math.Min(start.Y, e.Y))
                     Case tkCursorMode.cmIdentify, tkCursorMode.cmMoveShapes
+                        ' picking a shape to look at or to move identifies it; the program
+                        ' moves shapes itself from the mouse events
                         identify(e.X, e.Y)
                 End Select
             End If
