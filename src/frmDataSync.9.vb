@@ -69,14 +69,14 @@ Partial Public Class frmDataSync
             ' Later writes use field indexes 0 and 1, so LID has to be inserted first and Land
             ' name second.
             If LIDfield = 0 Then
-                Dim column As New Field
+                Dim column As New MapWinGIS.Field
                 column.Name = "LID"
                 column.Type = FieldType.INTEGER_FIELD
                 x = .EditInsertField(column, 0)
             End If
 
             If LUfield = 0 Then
-                Dim column As New Field
+                Dim column As New MapWinGIS.Field
                 column.Name = "Land name"
                 column.Type = FieldType.STRING_FIELD
                 x = .EditInsertField(column, 1)

@@ -467,13 +467,13 @@ Partial Public Class frmGIS
         ' Create the field. 
         Dim fld1 As New MapWinGIS.Field
         fld1.Name = "Land name"
-        fld1.Type = FieldType.STRING_FIELD
+        fld1.Type = MapWinGIS.FieldType.STRING_FIELD
         sf.EditInsertField(fld1, 0)
 
         ' Create the field.  
         Dim fld2 As New MapWinGIS.Field
         fld2.Name = "LID"
-        fld2.Type = FieldType.INTEGER_FIELD
+        fld2.Type = MapWinGIS.FieldType.INTEGER_FIELD
         ' Both fields are inserted at index 0, so "LID" ends up first and "Land name" second.
         sf.EditInsertField(fld2, 0)
 

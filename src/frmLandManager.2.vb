@@ -170,7 +170,7 @@ Partial Public Class frmLandManager
         'Deny drop if not over a node....
         Dim myPoint As New System.Drawing.Point(e.X, e.Y)
         ' DragEventArgs coordinates are in screen space, while GetNodeAt needs client coordinates.
-        Dim targetPoint As Point = CType(sender, TreeView).PointToClient(myPoint)
+        Dim targetPoint As System.Drawing.Point = CType(sender, TreeView).PointToClient(myPoint)
 
         Dim target_node, current_node As TreeNode
         Dim icheck, find_type, ikey As Object

@@ -242,7 +242,7 @@ Module modCreateFile
         Dim found_proj_file = False
 
         Try
-            Using zip As Zip.ZipFile = Zip.ZipFile.Read(ZipFileToExtract)
+            Using zip As Zip.ZipFile = Ionic.Zip.ZipFile.Read(ZipFileToExtract)
                 Dim e As Zip.ZipEntry
                 For Each e In zip
                     iname = e.FileName
@@ -283,7 +283,7 @@ Module modCreateFile
         Dim project_file = ""
 
         Try
-            Using zip As Zip.ZipFile = Zip.ZipFile.Read(ZipFileToExtract)
+            Using zip As Zip.ZipFile = Ionic.Zip.ZipFile.Read(ZipFileToExtract)
                 Dim e As Zip.ZipEntry
                 For Each e In zip
                     stemp = e.FileName
@@ -293,7 +293,7 @@ Module modCreateFile
                     If Not is_entry_inside_folder(CStr(TargetDir), stemp) Then
                         Continue For
                     End If
-                    e.Extract(TargetDir, Zip.ExtractExistingFileAction.OverwriteSilently)
+                    e.Extract(TargetDir, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
 
                     ' stemp already uses backslashes, so project_file is a normal Windows path. If
                     ' several .feast entries exist, the last one extracted wins.
