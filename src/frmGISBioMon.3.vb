@@ -288,7 +288,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value")
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select Year = row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select cell_value = row.Cells("Year").Value.ToString()).Distinct().ToArray
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
             ' Blank years are skipped. Every other year string must convert with CInt.
@@ -346,7 +346,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value")
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select Year = row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select cell_value = row.Cells("Year").Value.ToString()).Distinct().ToArray
 
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
@@ -416,7 +416,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value") ' Number species
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select Year = row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select cell_value = row.Cells("Year").Value.ToString()).Distinct().ToArray
 
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
@@ -455,7 +455,7 @@ Partial Public Class frmGISBioMon
     Function chart_get_species_number_for_year(ByVal Y1) As Object
         chart_get_species_number_for_year = 0
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Species").Value.ToString() Is Nothing = False Select Species = row.Cells("Species").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Species").Value.ToString() Is Nothing = False Select cell_value = row.Cells("Species").Value.ToString()).Distinct().ToArray
         Dim index As Object
         Dim SpecCount As Object
         SpecCount = 0
