@@ -12,8 +12,8 @@ CREATE TABLE [A01 Indicator List] (
     [SGID] LONG,
     [DBF name] TEXT(255),
     [Unit] TEXT(255),
-    [Description] MEMO,
-    [Origins] MEMO,
+    [Description] LONGTEXT,
+    [Origins] LONGTEXT,
     [Output type] TEXT(255),
     [Impact direction] TEXT(255),
     [Scaling] TEXT(255),
@@ -61,7 +61,7 @@ CREATE TABLE [A10_BioMon_Data_Items] (
     [DID] LONG,
     [Data Item Name] TEXT(255),
     [Data type] TEXT(255),
-    [Description] MEMO,
+    [Description] LONGTEXT,
     [Hidden] TEXT(255),
     [Tools] TEXT(255),
     [Order] LONG
@@ -81,10 +81,10 @@ CREATE TABLE [A12 Member States] (
 CREATE TABLE [B01 Biblio] (
     [RID] LONG,
     [Main author] TEXT(255),
-    [Other authors] MEMO,
+    [Other authors] LONGTEXT,
     [Publication date] TEXT(255),
     [Unique ID] TEXT(255),
-    [Title] MEMO,
+    [Title] LONGTEXT,
     [Document type] TEXT(255),
     [Journal] TEXT(255),
     [Volume] TEXT(255),
@@ -94,7 +94,7 @@ CREATE TABLE [B01 Biblio] (
     [Other identifiers] TEXT(255),
     [Publisher] TEXT(255),
     [Place published] TEXT(255),
-    [URL] MEMO,
+    [URL] LONGTEXT,
     [Date last accessed] DATETIME,
     [DOI] TEXT(255)
 );
@@ -108,7 +108,7 @@ CREATE TABLE [B02_Biblio_Terms_Links] (
 CREATE TABLE [D01 Definitions] (
     [DID] LONG,
     [Term] TEXT(255),
-    [Definition] MEMO,
+    [Definition] LONGTEXT,
     [Image] TEXT(255)
 );
 
@@ -127,8 +127,8 @@ CREATE TABLE [F01 Features] (
     [Feature name] TEXT(255),
     [Not in production] TEXT(255),
     [Can create new] TEXT(255) DEFAULT 'Y',
-    [Desc] MEMO,
-    [Guidance] MEMO,
+    [Desc] LONGTEXT,
+    [Guidance] LONGTEXT,
     [QuESSA only] TEXT(255),
     [Cropland] TEXT(255),
     [Include HabCon] YESNO DEFAULT 0,
@@ -152,13 +152,13 @@ CREATE TABLE [F04 Feature-Biblio] (
 
 CREATE TABLE [F06 Feature Import Schema] (
     [FID] LONG,
-    [Import data] MEMO
+    [Import data] LONGTEXT
 );
 
 CREATE TABLE [F07 Feature Parameter Import Schema] (
     [PID] LONG,
     [CID] LONG,
-    [Import data] MEMO
+    [Import data] LONGTEXT
 );
 
 CREATE TABLE [Feature-Impact-Parameter-Class-Scores] (
@@ -175,7 +175,7 @@ CREATE TABLE [Feature-Impact-Parameter-Guidance] (
     [FID] LONG,
     [IID] LONG,
     [PID] LONG,
-    [Guidance] MEMO
+    [Guidance] LONGTEXT
 );
 
 CREATE TABLE [G01 GeoData Maps] (
@@ -185,7 +185,7 @@ CREATE TABLE [G01 GeoData Maps] (
 CREATE TABLE [G02 GeoData list] (
     [GeoDataID] LONG,
     [GD name] TEXT(255),
-    [GD desc] MEMO,
+    [GD desc] LONGTEXT,
     [GD table] TEXT(255),
     [GD field] TEXT(255),
     [Ref ID] LONG,
@@ -223,7 +223,7 @@ CREATE TABLE [I01 Feature-Impact] (
     [Max value (baseline)] DOUBLE,
     [Min value (mgt coeff)] DOUBLE,
     [Max value (mgt coeff)] DOUBLE,
-    [Max Guidance] MEMO,
+    [Max Guidance] LONGTEXT,
     [Top impact ID] LONG,
     [Type] LONG
 );
@@ -238,8 +238,8 @@ CREATE TABLE [I02 Impact Equation Factors List] (
 CREATE TABLE [I03 Impact Equations] (
     [FID] LONG,
     [IID] LONG,
-    [Equation] MEMO,
-    [Notes] MEMO
+    [Equation] LONGTEXT,
+    [Notes] LONGTEXT
 );
 
 CREATE TABLE [I04 Impact Equation Factors Allocated] (
@@ -297,7 +297,7 @@ CREATE TABLE [I10 Feature-Impact-Factor] (
 CREATE TABLE [M01 Methods] (
     [MethID] LONG,
     [Method name] TEXT(255),
-    [Method description] MEMO,
+    [Method description] LONGTEXT,
     [Effort] LONG,
     [Ease1] LONG,
     [Ease2] LONG,
@@ -324,7 +324,7 @@ CREATE TABLE [M04 MethID-RID] (
 CREATE TABLE [O1 Options and settings] (
     [OPID] LONG,
     [Option title] TEXT(255),
-    [Description] MEMO,
+    [Description] LONGTEXT,
     [Category] TEXT(255),
     [Active] TEXT(255),
     [Data type] TEXT(255),
@@ -341,7 +341,7 @@ CREATE TABLE [O2 Option items] (
 CREATE TABLE [P01 Parameters] (
     [PID] INTEGER PRIMARY KEY AUTOINCREMENT,
     [Parameter name] TEXT(255),
-    [Description] MEMO,
+    [Description] LONGTEXT,
     [URL] TEXT(255),
     [Parameter FV] LONG,
     [Sorted] YESNO DEFAULT 0,
@@ -370,7 +370,7 @@ CREATE TABLE [P02 Parameter classes] (
 CREATE TABLE [P03 Data Items] (
     [DID] LONG,
     [Data Item Name] TEXT(255),
-    [Guidance] MEMO,
+    [Guidance] LONGTEXT,
     [Data Handle] TEXT(255),
     [Order] LONG,
     [Whole farm] YESNO DEFAULT 0
@@ -578,7 +578,7 @@ CREATE TABLE [S02 Spatial Metrics Settings] (
     [Calculate Indirect Distances] TEXT(255),
     [Calculate HSI transects] TEXT(255),
     [Use proportion coeff] TEXT(255),
-    [Notes] MEMO
+    [Notes] LONGTEXT
 );
 
 CREATE TABLE [S03 Spatial Metrics IID Links] (
@@ -629,5 +629,24 @@ INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable n
 INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (24, 'Integer', 'US_IndiNormType', 'Y');
 INSERT INTO [O1 Options and settings] ([OPID], [Data type], [Software variable name], [Stored in user file]) VALUES (32, 'Integer', 'US_SHSI_Index_Calc_Type', 'Y');
 
--- The version get_database_version reads for the impact database.
-INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Impact', 0, '2026-12-15');
+-- The data items the land and feature grids list before the parameters, by the IDs and names
+-- the grids save them under (the name row, management, feature type, then -4 to -16).
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-1, 'Name', 1);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-2, 'Management', 2);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-3, 'Feature', 3);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-4, 'Area (m²)', 4);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-5, 'Width (m)', 5);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-6, 'Length (m)', 6);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-7, 'Number of trees', 7);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-8, 'Height (m)', 8);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-9, 'Distance to other SNH (m)', 9);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-10, 'Length of edge adjacent/parallel to arable land (no barriers) (m)', 10);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-11, 'Distance to arable land (no barriers) (m)', 11);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-12, 'Length of edge adjacent/parallel to arable land (with barriers) (m)', 12);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-13, 'Distance to arable land (with barriers) (m)', 13);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-14, 'Gradient', 14);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-15, 'Slope length', 15);
+INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-16, 'Rainfall erosivity', 16);
+
+-- The version the start reads with get_database_version.
+INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Indicator data', 0, '2026-12-15');

@@ -4,13 +4,13 @@
 CREATE TABLE [GBIF_cnames_en] (
     [speciesKey] LONG,
     [Scientific name] TEXT(255),
-    [Common name] MEMO
+    [Common name] LONGTEXT
 );
 
 CREATE TABLE [Other_cnames_en] (
     [speciesKey] LONG,
     [Scientific name] TEXT(255),
-    [Common name] MEMO,
+    [Common name] LONGTEXT,
     [Source] TEXT(255)
 );
 
@@ -38,5 +38,5 @@ CREATE TABLE [Version] (
     [Version] TEXT(255)
 );
 
--- The version get_FEAST_species_database_version reads.
-INSERT INTO [Version] ([Version type], [Version]) VALUES ('Species', '2026-12-15');
+-- The version the start reads with get_FEAST_species_database_version.
+INSERT INTO [Version] ([Version type], [Version]) VALUES ('Species data', '2026-12-15');
