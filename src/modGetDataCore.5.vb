@@ -188,64 +188,66 @@ Partial Module modGetDataCore
         Dim rst As DAO.Recordset
         Dim qrst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        ' MoveLast raises a DAO error when the recordset is empty. This loader and the ones below
-        ' therefore need at least one row from each query.
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            Dim minVal As Object
-            If Not IsDBNull(rst.Fields("Min value").Value) Then
-                minVal = rst.Fields("Min value").Value
-            Else
-                minVal = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "Min", minVal)
+        ' MoveLast raises a DAO error when the recordset is empty, so this loader and the ones below
+        ' skip an empty query.
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                Dim minVal As Object
+                If Not IsDBNull(rst.Fields("Min value").Value) Then
+                    minVal = rst.Fields("Min value").Value
+                Else
+                    minVal = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "Min", minVal)
 
-            Dim maxVal As Object
-            If Not IsDBNull(rst.Fields("Max value").Value) Then
-                maxVal = rst.Fields("Max value").Value
-            Else
-                maxVal = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "Max", maxVal)
+                Dim maxVal As Object
+                If Not IsDBNull(rst.Fields("Max value").Value) Then
+                    maxVal = rst.Fields("Max value").Value
+                Else
+                    maxVal = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "Max", maxVal)
 
-            Dim minValBase As Object
-            If Not IsDBNull(rst.Fields("Min value (baseline)").Value) Then
-                minValBase = rst.Fields("Min value (baseline)").Value
-            Else
-                minValBase = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MinBase", minValBase)
+                Dim minValBase As Object
+                If Not IsDBNull(rst.Fields("Min value (baseline)").Value) Then
+                    minValBase = rst.Fields("Min value (baseline)").Value
+                Else
+                    minValBase = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MinBase", minValBase)
 
-            Dim maxValBase As Object
-            If Not IsDBNull(rst.Fields("Max value (baseline)").Value) Then
-                maxValBase = rst.Fields("Max value (baseline)").Value
-            Else
-                maxValBase = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MaxBase", maxValBase)
+                Dim maxValBase As Object
+                If Not IsDBNull(rst.Fields("Max value (baseline)").Value) Then
+                    maxValBase = rst.Fields("Max value (baseline)").Value
+                Else
+                    maxValBase = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MaxBase", maxValBase)
 
-            Dim minMGT As Object
-            If Not IsDBNull(rst.Fields("Min value (mgt coeff)").Value) Then
-                minMGT = rst.Fields("Min value (mgt coeff)").Value
-            Else
-                minMGT = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MinMGT", minMGT)
+                Dim minMGT As Object
+                If Not IsDBNull(rst.Fields("Min value (mgt coeff)").Value) Then
+                    minMGT = rst.Fields("Min value (mgt coeff)").Value
+                Else
+                    minMGT = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MinMGT", minMGT)
 
-            Dim maxMGT As Object
-            If Not IsDBNull(rst.Fields("Max value (mgt coeff)").Value) Then
-                maxMGT = rst.Fields("Max value (mgt coeff)").Value
-            Else
-                maxMGT = Nothing
-            End If
-            Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MaxMGT", maxMGT)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+                Dim maxMGT As Object
+                If Not IsDBNull(rst.Fields("Max value (mgt coeff)").Value) Then
+                    maxMGT = rst.Fields("Max value (mgt coeff)").Value
+                Else
+                    maxMGT = Nothing
+                End If
+                Feature_Impact_MaxMin_dictionary.Add("F" & rst.Fields("FID").Value & "I" & rst.Fields("IID").Value & "MaxMGT", maxMGT)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         ' Second pass: for each active indicator, stores the six ranges taken across all features
@@ -253,84 +255,86 @@ Partial Module modGetDataCore
         ' first pass.
         query = "SELECT * from [A01 Indicator List] where [Active] = 'Y'"
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC2 As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c2 As Object = 0
-        Do
-            c2 = c2 + 1
-            Dim IID = rst.Fields("IID").Value
-            Dim pc As Object = 0
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC2 As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c2 As Object = 0
             Do
-                pc = pc + 1
-                Dim x As String = ""
-                Dim y As String = ""
-                Dim z As String = ""
-                Dim v As String = ""
+                c2 = c2 + 1
+                Dim IID = rst.Fields("IID").Value
+                Dim pc As Object = 0
+                Do
+                    pc = pc + 1
+                    Dim x As String = ""
+                    Dim y As String = ""
+                    Dim z As String = ""
+                    Dim v As String = ""
 
-                ' Odd passes take MIN and even passes take MAX of the matching column. z is only
-                ' the result alias, and v is the key suffix, which matches the suffixes written
-                ' per feature above.
-                If pc = 1 Then
-                    x = "MIN"
-                    y = "Min value"
-                    z = "MinVal"
-                    v = "Min"
-                End If
+                    ' Odd passes take MIN and even passes take MAX of the matching column. z is only
+                    ' the result alias, and v is the key suffix, which matches the suffixes written
+                    ' per feature above.
+                    If pc = 1 Then
+                        x = "MIN"
+                        y = "Min value"
+                        z = "MinVal"
+                        v = "Min"
+                    End If
 
-                If pc = 2 Then
-                    x = "MAX"
-                    y = "Max value"
-                    z = "MaxVal"
-                    v = "Max"
-                End If
+                    If pc = 2 Then
+                        x = "MAX"
+                        y = "Max value"
+                        z = "MaxVal"
+                        v = "Max"
+                    End If
 
-                If pc = 3 Then
-                    x = "MIN"
-                    y = "Min value (baseline)"
-                    z = "MinVal"
-                    v = "MinBase"
-                End If
+                    If pc = 3 Then
+                        x = "MIN"
+                        y = "Min value (baseline)"
+                        z = "MinVal"
+                        v = "MinBase"
+                    End If
 
-                If pc = 4 Then
-                    x = "MAX"
-                    y = "Max value (baseline)"
-                    z = "MaxVal"
-                    v = "MaxBase"
-                End If
+                    If pc = 4 Then
+                        x = "MAX"
+                        y = "Max value (baseline)"
+                        z = "MaxVal"
+                        v = "MaxBase"
+                    End If
 
-                If pc = 5 Then
-                    x = "MIN"
-                    y = "Min value (mgt coeff)"
-                    z = "MinVal"
-                    v = "MinMGT"
-                End If
+                    If pc = 5 Then
+                        x = "MIN"
+                        y = "Min value (mgt coeff)"
+                        z = "MinVal"
+                        v = "MinMGT"
+                    End If
 
-                If pc = 6 Then
-                    x = "MAX"
-                    y = "Max value (mgt coeff)"
-                    z = "MaxVal"
-                    v = "MaxMGT"
-                End If
+                    If pc = 6 Then
+                        x = "MAX"
+                        y = "Max value (mgt coeff)"
+                        z = "MaxVal"
+                        v = "MaxMGT"
+                    End If
 
-                ' An aggregate without GROUP BY always returns exactly one row, so Fields(z) can
-                ' be read without an EOF check. The value is Null when no feature has a value for
-                ' this IID, and that is stored as Nothing.
-                query = "SELECT " & x & "([" & y & "]) AS " & z & " from [I01 Feature-Impact] where [IID] = " & CLng(IID)
-                qrst = g.OpenRecordset(query)
-                Dim minVal As Object
-                If Not IsDBNull(qrst.Fields(z).Value) Then
-                    minVal = qrst.Fields(z).Value
-                Else
-                    minVal = Nothing
-                End If
-                Feature_Impact_MaxMin_dictionary.Add("F0" & "I" & IID & v, minVal) 'feature 0 because impacts not defined for registered combinations
-                qrst.Close()
-                If pc = 6 Then Exit Do
+                    ' An aggregate without GROUP BY always returns exactly one row, so Fields(z) can
+                    ' be read without an EOF check. The value is Null when no feature has a value for
+                    ' this IID, and that is stored as Nothing.
+                    query = "SELECT " & x & "([" & y & "]) AS " & z & " from [I01 Feature-Impact] where [IID] = " & CLng(IID)
+                    qrst = g.OpenRecordset(query)
+                    Dim minVal As Object
+                    If Not IsDBNull(qrst.Fields(z).Value) Then
+                        minVal = qrst.Fields(z).Value
+                    Else
+                        minVal = Nothing
+                    End If
+                    Feature_Impact_MaxMin_dictionary.Add("F0" & "I" & IID & v, minVal) 'feature 0 because impacts not defined for registered combinations
+                    qrst.Close()
+                    If pc = 6 Then Exit Do
+                Loop
+                If c2 = RC2 Then Exit Do
+                rst.MoveNext()
             Loop
-            If c2 = RC2 Then Exit Do
-            rst.MoveNext()
-        Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -354,18 +358,20 @@ Partial Module modGetDataCore
         query = "SELECT * from [F01 Features] where [Hidden] = 'N'"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            ' Only features with Hidden = 'N' are keyed. The Include HabCon value is stored as
-            ' read, so it can be DBNull.
-            HabCon_data_dictionary.Add(rst.Fields("FID").Value, rst.Fields("Include HabCon").Value)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                ' Only features with Hidden = 'N' are keyed. The Include HabCon value is stored as
+                ' read, so it can be DBNull.
+                HabCon_data_dictionary.Add(rst.Fields("FID").Value, rst.Fields("Include HabCon").Value)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -389,19 +395,21 @@ Partial Module modGetDataCore
         query = "SELECT * from [A03 Indicator Groups]"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            IGID_Names_data_dictionary.Add(rst.Fields("IGID").Value, rst.Fields("Indicator group name").Value)
-            ' Loop IDs are 1-based positions in the order the table returns rows, which gives a
-            ' lookup from counter to IGID.
-            IGID_Loop_IDs_data_dictionary.Add(c, rst.Fields("IGID").Value)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                IGID_Names_data_dictionary.Add(rst.Fields("IGID").Value, rst.Fields("Indicator group name").Value)
+                ' Loop IDs are 1-based positions in the order the table returns rows, which gives a
+                ' lookup from counter to IGID.
+                IGID_Loop_IDs_data_dictionary.Add(c, rst.Fields("IGID").Value)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -424,22 +432,24 @@ Partial Module modGetDataCore
         query = "SELECT * from [A04 Indicator Groups IGID-IID Links]"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            ' Needs IID_Type_data_dictionary already loaded with every IID that appears in the
-            ' link table.
-            Dim IT As Object = IID_Type_data_dictionary(rst.Fields("IID").Value)
-            If IT = "S" Then
-                ' Keyed by IGID, so each group can hold only one spatial indicator.
-                IGID_Spatial_IID_data_dictionary.Add(rst.Fields("IGID").Value, rst.Fields("IID").Value)
-            End If
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                ' Needs IID_Type_data_dictionary already loaded with every IID that appears in the
+                ' link table.
+                Dim IT As Object = IID_Type_data_dictionary(rst.Fields("IID").Value)
+                If IT = "S" Then
+                    ' Keyed by IGID, so each group can hold only one spatial indicator.
+                    IGID_Spatial_IID_data_dictionary.Add(rst.Fields("IGID").Value, rst.Fields("IID").Value)
+                End If
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -462,18 +472,20 @@ Partial Module modGetDataCore
         query = "SELECT * from [I03 Impact Equations]"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            ' Key is FID-IID, e.g. 12-3 for FID 12 and IID 3. A repeated pair in the table
-            ' produces the same key.
-            IID_FID_impact_equation_data_dictionary.Add(rst.Fields("FID").Value & "-" & rst.Fields("IID").Value, rst.Fields("Equation").Value)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                ' Key is FID-IID, e.g. 12-3 for FID 12 and IID 3. A repeated pair in the table
+                ' produces the same key.
+                IID_FID_impact_equation_data_dictionary.Add(rst.Fields("FID").Value & "-" & rst.Fields("IID").Value, rst.Fields("Equation").Value)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -497,17 +509,19 @@ Partial Module modGetDataCore
         query = "SELECT * from [I01 Feature-Impact]"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            ' The value 1 only marks that the feature-impact pair exists.
-            IID_FID_combo_data_dictionary.Add(rst.Fields("FID").Value & "-" & rst.Fields("IID").Value, 1)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                ' The value 1 only marks that the feature-impact pair exists.
+                IID_FID_combo_data_dictionary.Add(rst.Fields("FID").Value & "-" & rst.Fields("IID").Value, 1)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing
@@ -530,17 +544,19 @@ Partial Module modGetDataCore
         query = "SELECT * from [A04 Indicator Groups IGID-IID Links]"
         Dim rst As DAO.Recordset
         rst = g.OpenRecordset(query)
-        rst.MoveLast()
-        Dim RC As Object = rst.RecordCount
-        rst.MoveFirst()
-        Dim c As Object = 0
-        Do
-            c = c + 1
-            ' Keyed by IID, so each indicator may link to only one group in this table.
-            IID_IGID_data_dictionary.Add(rst.Fields("IID").Value, rst.Fields("IGID").Value)
-            If c = RC Then Exit Do
-            rst.MoveNext()
-        Loop
+        If Not rst.EOF Then
+            rst.MoveLast()
+            Dim RC As Object = rst.RecordCount
+            rst.MoveFirst()
+            Dim c As Object = 0
+            Do
+                c = c + 1
+                ' Keyed by IID, so each indicator may link to only one group in this table.
+                IID_IGID_data_dictionary.Add(rst.Fields("IID").Value, rst.Fields("IGID").Value)
+                If c = RC Then Exit Do
+                rst.MoveNext()
+            Loop
+        End If
         rst.Close()
 
         rst = Nothing

@@ -114,20 +114,22 @@ Partial Module modGetDataCore
 
         SQLstring = "SELECT * from [F01 Features]"
         RS_dao = DB_dao.OpenRecordset(SQLstring)
-        RS_dao.MoveLast()
-        n = RS_dao.RecordCount
-        RS_dao.MoveFirst()
+        If Not RS_dao.EOF Then
+            RS_dao.MoveLast()
+            n = RS_dao.RecordCount
+            RS_dao.MoveFirst()
 
-        i = 0
-        Do
-            i = i + 1
+            i = 0
+            Do
+                i = i + 1
 
-            Feature_Type_Name_data_dictionary.Add(RS_dao.Fields("FID").Value, RS_dao.Fields("Feature name").Value)
+                Feature_Type_Name_data_dictionary.Add(RS_dao.Fields("FID").Value, RS_dao.Fields("Feature name").Value)
 
-            If i = n Then Exit Do
-            RS_dao.MoveNext()
+                If i = n Then Exit Do
+                RS_dao.MoveNext()
 
-        Loop
+            Loop
+        End If
 
         RS_dao.Close()
         RS_dao = Nothing
@@ -158,29 +160,31 @@ Partial Module modGetDataCore
 
         RS_dao = DB_dao.OpenRecordset(SQLstring)
 
-        RS_dao.MoveLast()
-        n = RS_dao.RecordCount
-        RS_dao.MoveFirst()
+        If Not RS_dao.EOF Then
+            RS_dao.MoveLast()
+            n = RS_dao.RecordCount
+            RS_dao.MoveFirst()
 
-        i = 0
-        Do
+            i = 0
+            Do
 
-            i = i + 1
+                i = i + 1
 
-            ' Only Jan is tested for null; when it is set, all twelve month fields are joined in
-            ' Jan-to-Dec order, so callers read each month by its position in one string.
-            If Not IsDBNull(RS_dao.Fields("Jan").Value) Then
-                Crop_Flowering_data_dictionary.Add(RS_dao.Fields("CID").Value, RS_dao.Fields("Jan").Value & RS_dao.Fields("Feb").Value & RS_dao.Fields("Mar").Value & RS_dao.Fields("Apr").Value & RS_dao.Fields("May").Value & RS_dao.Fields("Jun").Value & RS_dao.Fields("Jul").Value & RS_dao.Fields("Aug").Value & RS_dao.Fields("Sep").Value & RS_dao.Fields("Oct").Value & RS_dao.Fields("Nov").Value & RS_dao.Fields("Dec").Value)
-            Else
-                ' When Jan is null, the crop gets twelve zero characters, one per month, so the
-                ' string length stays the same as a filled row.
-                Crop_Flowering_data_dictionary.Add(RS_dao.Fields("CID").Value, "000000000000")
-            End If
+                ' Only Jan is tested for null; when it is set, all twelve month fields are joined in
+                ' Jan-to-Dec order, so callers read each month by its position in one string.
+                If Not IsDBNull(RS_dao.Fields("Jan").Value) Then
+                    Crop_Flowering_data_dictionary.Add(RS_dao.Fields("CID").Value, RS_dao.Fields("Jan").Value & RS_dao.Fields("Feb").Value & RS_dao.Fields("Mar").Value & RS_dao.Fields("Apr").Value & RS_dao.Fields("May").Value & RS_dao.Fields("Jun").Value & RS_dao.Fields("Jul").Value & RS_dao.Fields("Aug").Value & RS_dao.Fields("Sep").Value & RS_dao.Fields("Oct").Value & RS_dao.Fields("Nov").Value & RS_dao.Fields("Dec").Value)
+                Else
+                    ' When Jan is null, the crop gets twelve zero characters, one per month, so the
+                    ' string length stays the same as a filled row.
+                    Crop_Flowering_data_dictionary.Add(RS_dao.Fields("CID").Value, "000000000000")
+                End If
 
-            If i = n Then Exit Do
-            RS_dao.MoveNext()
+                If i = n Then Exit Do
+                RS_dao.MoveNext()
 
-        Loop
+            Loop
+        End If
 
         RS_dao.Close()
         RS_dao = Nothing
