@@ -72,9 +72,10 @@ Partial Public Class frmLandManager
         ' A cancelled dialog or an empty name creates nothing.
         If sfile = "" Then Exit Sub
 
-        ' The new file starts with the default settings, which are stored in it.
-        CreateNewMDB(sfile, 64, 2)
+        ' The new file is the open one while CreateNewMDB adds the default indicators to it; it
+        ' starts with the default settings, which are stored in it.
         current_fmdb = sfile
+        CreateNewMDB(sfile, 64, 2)
         harmonise_decimal_sym()
         current_MSID = US_default_MSID
         arable_area = 0
@@ -108,6 +109,19 @@ Partial Public Class frmLandManager
     End Sub
 
     ''' <summary>
+    ''' Reloads the groups and features from the file into the tree with nothing selected, so the
+    ''' node selected next is displayed.
+    ''' </summary>
+    Private Sub reload_tree()
+        skipflag = 1
+        Load_LFM_Groups(TreeView)
+        Load_LFM_Items(TreeView)
+        TreeView.ExpandAll()
+        TreeView.SelectedNode = Nothing
+        skipflag = 0
+    End Sub
+
+    ''' <summary>
     ''' A new group goes under the selected group, or at the top level when the root or a feature
     ''' is selected.
     ''' </summary>
@@ -128,9 +142,7 @@ Partial Public Class frmLandManager
         Dim GID As Object = get_new_group_details(1)
         save_group_level(GID, level, parent_ID)
 
-        Load_LFM_Groups(TreeView)
-        Load_LFM_Items(TreeView)
-        TreeView.ExpandAll()
+        reload_tree()
         current_feature = Nothing
         current_group = "G" & GID
         find_item()
@@ -158,9 +170,7 @@ Partial Public Class frmLandManager
         add_new_land(GID, "")
         Dim LID As Object = get_new_land_details(1)
 
-        Load_LFM_Groups(TreeView)
-        Load_LFM_Items(TreeView)
-        TreeView.ExpandAll()
+        reload_tree()
         current_group = Nothing
         current_feature = "L" & LID
         find_item()
@@ -229,9 +239,7 @@ Partial Public Class frmLandManager
         If Not IsNothing(node.Parent) Then
             If node.Parent.Name <> "Root" Then current_group = node.Parent.Name
         End If
-        Load_LFM_Groups(TreeView)
-        Load_LFM_Items(TreeView)
-        TreeView.ExpandAll()
+        reload_tree()
         find_item()
         If IsNothing(current_group) Then TreeView.SelectedNode = TreeView.Nodes(0)
         recalcuate_button_icon()
@@ -261,9 +269,7 @@ Partial Public Class frmLandManager
         End If
         Cursor.Current = Cursors.WaitCursor
         copy_land(LID_copied, GID)
-        Load_LFM_Groups(TreeView)
-        Load_LFM_Items(TreeView)
-        TreeView.ExpandAll()
+        reload_tree()
         current_group = Nothing
         current_feature = "L" & last_LID
         find_item()
@@ -369,9 +375,8 @@ Partial Public Class frmLandManager
         RS.Close()
         db.Close()
 
-        Load_LFM_Groups(TreeView)
-        Load_LFM_Items(TreeView)
-        TreeView.ExpandAll()
+        reload_tree()
+        TreeView.SelectedNode = TreeView.Nodes(0)
         Cursor.Current = Cursors.Default
     End Sub
 

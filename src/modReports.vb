@@ -300,6 +300,43 @@ Module modReports
     End Function
 
     ''' <summary>
+    ''' The name of the item an integer option is set to, found by its conversion value in the
+    ''' option's items, e.g. a background map's name for its number. A value with no item is shown
+    ''' as it is.
+    ''' </summary>
+    Public Function get_setting_conversion(ByVal OPID As Object, ByVal value As Object) As Object
+        get_setting_conversion = value
+
+        Dim DBE As New DAO.DBEngine
+        Dim DBase As DAO.Database = DBE.OpenDatabase(efadb, False, False, "MS Access;PWD=<database-password>")
+        Dim qdf As DAO.QueryDef = DBase.CreateQueryDef("", "PARAMETERS [opid] Long, [cvalue] Double; SELECT * from [O2 Option items] where [OPID] = [opid] and [Conversion value] = [cvalue]")
+        qdf.Parameters("opid").Value = CLng(OPID)
+        qdf.Parameters("cvalue").Value = CDbl(value)
+        Dim RSet As DAO.Recordset = qdf.OpenRecordset()
+        If RSet.EOF = False Then get_setting_conversion = RSet.Fields("Item name").Value
+        RSet.Close()
+        qdf.Close()
+        DBase.Close()
+
+    End Function
+
+    ''' <summary>
+    ''' The name of a spatial habitat suitability index type (US_SHSI_Index_Calc_Type), as the map
+    ''' editor's metric report writes it.
+    ''' </summary>
+    Public Function shsi_index_description(ByVal calc_type As Object) As String
+        If calc_type = 1 Then
+            Return "HSI feature total area weighted"
+        ElseIf calc_type = 2 Then
+            Return "HSI feature total area normalised"
+        ElseIf calc_type = 3 Then
+            Return "HSI habitat max total"
+        Else
+            Return "HSI habitat max total normalised"
+        End If
+    End Function
+
+    ''' <summary>
     ''' This variant shows on/off toggles for the two connectivity overrides instead of the options
     ''' table. It then performs the same reprojection, combination count and time estimate, and
     ''' returns the same count.
@@ -1648,42 +1685,5 @@ Module modReports
         DBaseX = Nothing
 
     End Sub
-
-    ''' <summary>
-    ''' The name of the item an integer option is set to, found by its conversion value in the
-    ''' option's items, e.g. a background map's name for its number. A value with no item is shown
-    ''' as it is.
-    ''' </summary>
-    Public Function get_setting_conversion(ByVal OPID As Object, ByVal value As Object) As Object
-        get_setting_conversion = value
-
-        Dim DBE As New DAO.DBEngine
-        Dim DBase As DAO.Database = DBE.OpenDatabase(efadb, False, False, "MS Access;PWD=<database-password>")
-        Dim qdf As DAO.QueryDef = DBase.CreateQueryDef("", "PARAMETERS [opid] Long, [cvalue] Double; SELECT * from [O2 Option items] where [OPID] = [opid] and [Conversion value] = [cvalue]")
-        qdf.Parameters("opid").Value = CLng(OPID)
-        qdf.Parameters("cvalue").Value = CDbl(value)
-        Dim RSet As DAO.Recordset = qdf.OpenRecordset()
-        If RSet.EOF = False Then get_setting_conversion = RSet.Fields("Item name").Value
-        RSet.Close()
-        qdf.Close()
-        DBase.Close()
-
-    End Function
-
-    ''' <summary>
-    ''' The name of a spatial habitat suitability index type (US_SHSI_Index_Calc_Type), as the map
-    ''' editor's metric report writes it.
-    ''' </summary>
-    Public Function shsi_index_description(ByVal calc_type As Object) As String
-        If calc_type = 1 Then
-            Return "HSI feature total area weighted"
-        ElseIf calc_type = 2 Then
-            Return "HSI feature total area normalised"
-        ElseIf calc_type = 3 Then
-            Return "HSI habitat max total"
-        Else
-            Return "HSI habitat max total normalised"
-        End If
-    End Function
 
 End Module

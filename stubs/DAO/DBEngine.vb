@@ -13,14 +13,14 @@ Namespace DAO
         ''' <summary>
         ''' Opens an existing data file. Options (exclusive) is accepted and has no effect;
         ''' ReadOnly opens the file read-only; a connect string such as "MS Access;PWD=..." is
-        ''' accepted and not checked. With a "dBASE" connect string Name is a folder and each .dbf
+        ''' accepted and not checked (Missing.Value counts as none). With a "dBASE" connect string Name is a folder and each .dbf
         ''' file in it is a table.
         ''' </summary>
         Public Function OpenDatabase(ByVal Name As String, Optional ByVal Options As Object = Nothing, Optional ByVal [ReadOnly] As Object = Nothing, Optional ByVal Connect As Object = Nothing) As Database
             Dim read_only As Boolean = False
             If Not IsNothing([ReadOnly]) AndAlso Not IsDBNull([ReadOnly]) Then read_only = CBool([ReadOnly])
             Dim conn_str As String = ""
-            If Not IsNothing(Connect) AndAlso Not IsDBNull(Connect) Then conn_str = CStr(Connect)
+            If Not IsNothing(Connect) AndAlso Not IsDBNull(Connect) AndAlso Not TypeOf Connect Is System.Reflection.Missing Then conn_str = CStr(Connect)
             If conn_str.Trim().StartsWith("dBASE", StringComparison.OrdinalIgnoreCase) Then
                 Dim folder As String = Database.local_path(Name)
                 If Not Directory.Exists(folder) Then Throw New DirectoryNotFoundException("'" & Name & "' is not a valid path.")
