@@ -35,8 +35,10 @@ Public Class CalendarCell
     End Sub
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' The text cell's own set-up would put its text box in place of the picker, so the picker
+        ' is set up here alone and takes the cell's style itself.
         Dim ctl As CalendarEditingControl = CType(DataGridView.EditingControl, CalendarEditingControl)
+        ctl.ApplyCellStyleToEditingControl(dataGridViewCellStyle)
         ' A new row, or a cell without a date, starts the picker on today. Rows added with a date
         ' string, e.g. Date.Now.ToShortDateString, start on that date.
         If IsNothing(Me.Value) OrElse Not IsDate(Me.Value) Then

@@ -113,8 +113,8 @@ Public Class frmDataAdd
         DBE = New DAO.DBEngine
         FDdb = DBE.OpenDatabase(FEAST_species_data_db)
         ' The GBIF species list row of the species holds its taxonomy (kingdom to genus).
-        qdf = FDdb.CreateQueryDef("", "PARAMETERS [nubkey] Long; SELECT * from [GBIF IUCN Euro species] where [speciesKey] = [nubkey]")
-        qdf.Parameters("nubkey").Value = nubkey
+        qdf = FDdb.CreateQueryDef("", "PARAMETERS [which_speciesKey] Long; SELECT * from [GBIF IUCN Euro species] where [speciesKey] = [which_speciesKey]")
+        qdf.Parameters("which_speciesKey").Value = nubkey
         rsTax = qdf.OpenRecordset()
 
         db = DBE.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")

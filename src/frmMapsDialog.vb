@@ -109,8 +109,8 @@ Public Class frmMapsDialog
             rs.MoveNext()
         Loop
         rs.Close()
-        qdf = db.CreateQueryDef("", "PARAMETERS [mapid] Long; SELECT * from [M01 Maps] where [MapID] = [mapid]")
-        qdf.Parameters("mapid").Value = MapID
+        qdf = db.CreateQueryDef("", "PARAMETERS [which_MapID] Long; SELECT * from [M01 Maps] where [MapID] = [which_MapID]")
+        qdf.Parameters("which_MapID").Value = MapID
         rs = qdf.OpenRecordset()
         If Not rs.EOF Then
             rs.Edit()

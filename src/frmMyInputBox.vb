@@ -151,8 +151,8 @@ Public Class frmMyInputBox
         DBE = New DAO.DBEngine
         db = DBE.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
 
-        qdf = db.CreateQueryDef("", "PARAMETERS [opid] Long; SELECT * from [O1 Options and settings] where [OPID] = [opid]")
-        qdf.Parameters("opid").Value = CLng(current_OPID)
+        qdf = db.CreateQueryDef("", "PARAMETERS [which_OPID] Long; SELECT * from [O1 Options and settings] where [OPID] = [which_OPID]")
+        qdf.Parameters("which_OPID").Value = CLng(current_OPID)
         rs = qdf.OpenRecordset()
         If rs.EOF Then
             rs.Close()
@@ -173,8 +173,8 @@ Public Class frmMyInputBox
         ' stored, e.g. the number of a background map.
         ComboBox1.Items.Clear()
         option_values.Clear()
-        qdf = db.CreateQueryDef("", "PARAMETERS [opid] Long; SELECT * from [O2 Option items] where [OPID] = [opid]")
-        qdf.Parameters("opid").Value = CLng(current_OPID)
+        qdf = db.CreateQueryDef("", "PARAMETERS [which_OPID] Long; SELECT * from [O2 Option items] where [OPID] = [which_OPID]")
+        qdf.Parameters("which_OPID").Value = CLng(current_OPID)
         rs = qdf.OpenRecordset()
         Do While Not rs.EOF
             ComboBox1.Items.Add(rs.Fields("Item name").Value & "")
@@ -245,10 +245,12 @@ Public Class frmMyInputBox
         End If
 
         SaveSetting(Application.ProductName, "Settings", option_variable, CStr(newvalue))
-        ' The settings are read back into the program's variables, and options that travel with
-        ' the data file are written into the open file as well.
-        load_public_setting_variable_dictionary()
-        set_public_setting_variable_values()
+        ' The program's variable of the same name takes the new setting (an option such as
+        ' US_BackgroundMap that is only kept in the settings has none), and options that travel
+        ' with the data file are written into the open file as well.
+        Options_dictionary(option_variable) = newvalue
+        Dim setting_variable As System.Reflection.FieldInfo = GetType(modMain).GetField(option_variable)
+        If Not IsNothing(setting_variable) Then setting_variable.SetValue(Nothing, CTypeDynamic(newvalue, setting_variable.FieldType))
         If option_in_user_file = True And current_fmdb <> "" Then store_file_settings(current_fmdb)
         myinputbox_Text = CStr(newvalue)
         Return True

@@ -112,8 +112,8 @@ Public Class frmSettings
         stored = GetSetting(Application.ProductName, "Settings", varname, stored & "")
         result = stored
 
-        qdf = db.CreateQueryDef("", "PARAMETERS [opid] Long; SELECT * from [O2 Option items] where [OPID] = [opid]")
-        qdf.Parameters("opid").Value = CLng(OPID)
+        qdf = db.CreateQueryDef("", "PARAMETERS [which_OPID] Long; SELECT * from [O2 Option items] where [OPID] = [which_OPID]")
+        qdf.Parameters("which_OPID").Value = CLng(OPID)
         rs = qdf.OpenRecordset()
         Do While Not rs.EOF
             If IsNumeric(stored) And IsNumeric(rs.Fields("Conversion value").Value) Then
