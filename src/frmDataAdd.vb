@@ -32,15 +32,15 @@ Public Class frmDataAdd
         If Me.Location = Point.Empty Then Me.CenterToScreen()
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
-        species_search(ToolStripTextBox1.Text)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        species_search(TextBox2.Text)
     End Sub
 
-    Private Sub ToolStripTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox1.KeyPress
+    Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         ' 13 is the Enter key, so pressing Enter in the box runs the search.
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
-            ToolStripButton1_Click(sender, New System.EventArgs())
+            Button3_Click(sender, New System.EventArgs())
         End If
     End Sub
 

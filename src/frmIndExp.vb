@@ -13,20 +13,20 @@ Public Class frmIndExp
     Private Sub frmIndExp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         skipflag = 1
         If Me.Location = Point.Empty Then Me.CenterToScreen()
-        ToolStripComboBox1.Items.Clear()
-        ToolStripComboBox1.Items.Add(New clsItemData("Indicators", 1))
-        ToolStripComboBox1.Items.Add(New clsItemData("Features", 2))
-        ToolStripComboBox1.Items.Add(New clsItemData("Monitoring methods", 3))
+        ComboBox1.Items.Clear()
+        ComboBox1.Items.Add(New clsItemData("Indicators", 1))
+        ComboBox1.Items.Add(New clsItemData("Features", 2))
+        ComboBox1.Items.Add(New clsItemData("Monitoring methods", 3))
 
         Dim FID As Object = -1
         If IsNumeric(Label1.Text) And current_fmdb <> "" Then FID = get_land_feature_ID(CInt(Label1.Text))
         If FID > 0 Then
-            ToolStripComboBox1.SelectedIndex = 1
+            ComboBox1.SelectedIndex = 1
             load_list()
             select_in_list(FID)
             feature_page(FID)
         Else
-            ToolStripComboBox1.SelectedIndex = 0
+            ComboBox1.SelectedIndex = 0
             load_list()
             If ListBox1.SelectedIndex <> -1 Then show_selected()
         End If
@@ -34,13 +34,13 @@ Public Class frmIndExp
     End Sub
 
     Private Sub load_list()
-        Select Case ToolStripComboBox1.SelectedIndex
+        Select Case ComboBox1.SelectedIndex
             Case 0
-                FEAST_indicator_list_listbox(ListBox1, "", 1, ToolStripTextBox1.Text)
+                FEAST_indicator_list_listbox(ListBox1, "", 1, TextBox1.Text)
             Case 1
                 feature_list_listbox(ListBox1, False)
             Case 2
-                methods_search_listbox(ListBox1, ToolStripTextBox1.Text)
+                methods_search_listbox(ListBox1, TextBox1.Text)
         End Select
     End Sub
 
@@ -57,7 +57,7 @@ Public Class frmIndExp
     Private Sub show_selected()
         If ListBox1.SelectedIndex = -1 Then Exit Sub
         Dim ID As Integer = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
-        Select Case ToolStripComboBox1.SelectedIndex
+        Select Case ComboBox1.SelectedIndex
             Case 0
                 indicator_page(ID)
             Case 1
@@ -67,7 +67,7 @@ Public Class frmIndExp
         End Select
     End Sub
 
-    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If skipflag = 1 Then Exit Sub
         skipflag = 1
         load_list()
@@ -75,15 +75,15 @@ Public Class frmIndExp
         show_selected()
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
-        ToolStripComboBox1_SelectedIndexChanged(sender, New System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ComboBox1_SelectedIndexChanged(sender, New System.EventArgs)
     End Sub
 
-    Private Sub ToolStripTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox1.KeyPress
+    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' 13 is the Enter key, so pressing Enter in the box runs the search.
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
-            ToolStripButton1_Click(sender, New System.EventArgs())
+            Button1_Click(sender, New System.EventArgs())
         End If
     End Sub
 
@@ -148,9 +148,9 @@ Public Class frmIndExp
             e.Cancel = True
             Dim ID As Integer = CInt(Path.GetFileNameWithoutExtension(s))
             skipflag = 1
-            If ending = "iid" Then ToolStripComboBox1.SelectedIndex = 0
-            If ending = "fea" Then ToolStripComboBox1.SelectedIndex = 1
-            If ending = "met" Then ToolStripComboBox1.SelectedIndex = 2
+            If ending = "iid" Then ComboBox1.SelectedIndex = 0
+            If ending = "fea" Then ComboBox1.SelectedIndex = 1
+            If ending = "met" Then ComboBox1.SelectedIndex = 2
             load_list()
             select_in_list(ID)
             skipflag = 0
