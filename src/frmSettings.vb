@@ -19,10 +19,6 @@ Public Class frmSettings
         If Me.Location = Point.Empty Then Me.CenterToScreen()
         indicators_changed = False
 
-        load_OptionsGrid()
-        load_IndGrid()
-        updates_page()
-
         Select Case CStr(GetSetting(Application.ProductName, "Settings", "LastSettingsTab", "0"))
             Case "1"
                 TabControl1.SelectedTab = TabPage2
@@ -31,6 +27,10 @@ Public Class frmSettings
             Case Else
                 TabControl1.SelectedTab = TabPage1
         End Select
+
+        load_OptionsGrid()
+        load_IndGrid()
+        updates_page()
         skipflag = 0
     End Sub
 
