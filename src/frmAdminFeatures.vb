@@ -223,7 +223,7 @@ Public Class frmAdminFeatures
 
         Dim imax As Recordset
         imax = pdb.OpenRecordset(sql)
-        imax.MoveLast()
+        If Not imax.EOF Then imax.MoveLast()
         Dim lastFID = imax.RecordCount
         imax.Close()
 

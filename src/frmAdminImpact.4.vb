@@ -362,4 +362,28 @@ Partial Public Class frmAdminImpact
             Next
         End If
     End Function
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
+        ' Commits the cell being edited. The feature-impact-factor link is saved before the lookup
+        ' values, as the weights are saved after their link.
+        ImpactGrid.EndEdit()
+        save_feature_impact_factor_data()
+        save_feature_lookup_factor_data()
+    End Sub
+
+    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
+        ' Only the IDs are kept; paste reads the lookup values from the database.
+        copied_FID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        copied_IID = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        copied_FactorID = CType(ListBox1.SelectedItem, clsItemData).ItemData
+    End Sub
+
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
+        ' Shows the copied lookup values in the grid; ToolStripButton8 saves them under the
+        ' feature, impact and factor selected now.
+        If copied_FID = Nothing Then Exit Sub
+        If copied_IID = Nothing Then Exit Sub
+        If copied_FactorID = Nothing Then Exit Sub
+        get_feature_lookup_factor_data(copied_IID, copied_FID, copied_FactorID)
+    End Sub
+
 End Class

@@ -300,6 +300,39 @@ Partial Public Class frmAdminImpact
         metamodel_grid_add_names()
     End Sub
 
+    ''' <summary>
+    ''' Puts a column of class names beside each parameter column of ImpactGrid (whose cells hold
+    ''' class IDs), so the grid, its reports and its export can be read by name. A parameter column
+    ''' that already has its names beside it is left as it is.
+    ''' </summary>
+    Private Sub metamodel_grid_add_names()
+        Dim k As Integer = 0
+        Dim colname, namecol
+        Dim col As DataGridViewTextBoxColumn
+        Dim rw As DataGridViewRow
+        Do While k < ImpactGrid.Columns.Count
+            colname = ImpactGrid.Columns(k).Name
+            namecol = colname & " name"
+            If IsNumeric(colname) And Not ImpactGrid.Columns.Contains(namecol) Then
+                col = New DataGridViewTextBoxColumn
+                col.Name = namecol
+                col.HeaderText = ImpactGrid.Columns(k).HeaderText & " (class)"
+                col.ReadOnly = True
+                ImpactGrid.Columns.Insert(k + 1, col)
+                For Each rw In ImpactGrid.Rows
+                    If Not IsNothing(rw.Cells(k).Value) Then rw.Cells(k + 1).Value = parameter_class_from_ID(CInt(colname), rw.Cells(k).Value, 1)
+                Next
+            End If
+            k = k + 1
+        Loop
+    End Sub
+
+    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton12.Click
+        'clear the lookup grid to build a new impact model
+        ImpactGrid.Rows.Clear()
+        ImpactGrid.Columns.Clear()
+    End Sub
+
 #End Region
 
 End Class

@@ -340,4 +340,208 @@ Partial Public Class frmAdminImpact
     End Sub
 
 
+    ''' <summary>
+    ''' Empties the parameter weights grid and gives it its columns: the parameter's PID, its name
+    ''' and its weight. Only the weight is edited in the grid.
+    ''' </summary>
+    Private Sub reset_ParameterWeightGrid()
+        ParameterWeightGrid.Rows.Clear()
+        ParameterWeightGrid.Columns.Clear()
+        ParameterWeightGrid.Columns.Add("PID", "PID")
+        ParameterWeightGrid.Columns.Add("Pname", "Parameter")
+        ParameterWeightGrid.Columns.Add("Weight", "Weight")
+        ParameterWeightGrid.Columns("PID").ReadOnly = True
+        ParameterWeightGrid.Columns("Pname").ReadOnly = True
+    End Sub
+
+    ''' <summary>
+    ''' Lists in ParameterWeightGrid the parameters and weights stored in [I07] for the feature,
+    ''' impact and factor. Adding the first row makes it current, which shows its class scores.
+    ''' </summary>
+    Private Sub get_RF_parameters(ByVal FID, ByVal IID, ByVal FactorID)
+        Dim oDBEngine As New DBEngine
+        Dim oDB As Database = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim qdf As QueryDef = oDB.CreateQueryDef("", "SELECT * from [I07 Impact Feature-RF-Factor-Parameter-Weights] where [FID] = [pFID] and [IID] = [pIID] and [Factor ID] = [pFactorID]")
+        qdf.Parameters("pFID").Value = FID
+        qdf.Parameters("pIID").Value = IID
+        qdf.Parameters("pFactorID").Value = FactorID
+        Dim oRec As Recordset = qdf.OpenRecordset()
+        Do While Not oRec.EOF
+            ParameterWeightGrid.Rows.Add(oRec.Fields("PID").Value, get_parameter_name_fromID(oRec.Fields("PID").Value), oRec.Fields("Weight").Value)
+            oRec.MoveNext()
+        Loop
+        oRec.Close()
+        oRec = Nothing
+        oDB.Close()
+        oDB = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds ClassScoreGrid for parameter PID: the CID and name of each of its classes, and a
+    ''' Score column. Where the scores stored for this feature, impact, factor and parameter vary
+    ''' with a second (variant) parameter, there is one score column per class of that parameter
+    ''' instead, named by its CID as ToolStripButton27 adds them, and the variant's name is shown
+    ''' in ToolStripLabel2. With no PID the grid keeps only its columns.
+    ''' </summary>
+    Private Sub reset_ClassScoreGrid(ByVal FID, ByVal IID, ByVal FactorID, Optional ByVal PID = Nothing)
+        ClassScoreGrid.Rows.Clear()
+        ClassScoreGrid.Columns.Clear()
+        ClassScoreGrid.Columns.Add("CID", "CID")
+        ClassScoreGrid.Columns.Add("Cname", "Class")
+        ClassScoreGrid.Columns("CID").ReadOnly = True
+        ClassScoreGrid.Columns("Cname").ReadOnly = True
+        ToolStripLabel2.Text = ""
+
+        If IsNothing(PID) Then
+            ClassScoreGrid.Columns.Add("Score", "Score")
+            Exit Sub
+        End If
+
+        Dim oDBEngine As New DBEngine
+        Dim oDB As Database = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim qdf As QueryDef = oDB.CreateQueryDef("", "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [FID] = [pFID] and [IID] = [pIID] and [Factor ID] = [pFactorID] and [PID] = [pPID] and [vPID] is not null")
+        qdf.Parameters("pFID").Value = FID
+        qdf.Parameters("pIID").Value = IID
+        qdf.Parameters("pFactorID").Value = FactorID
+        qdf.Parameters("pPID").Value = PID
+        Dim oRec As Recordset = qdf.OpenRecordset()
+        Dim vPID As Object = Nothing
+        If Not oRec.EOF Then vPID = oRec.Fields("vPID").Value
+        oRec.Close()
+
+        If IsNothing(vPID) Then
+            ClassScoreGrid.Columns.Add("Score", "Score")
+        Else
+            ToolStripLabel2.Text = get_parameter_name_fromID(vPID)
+            qdf = oDB.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID]")
+            qdf.Parameters("pPID").Value = vPID
+            oRec = qdf.OpenRecordset()
+            Do While Not oRec.EOF
+                ClassScoreGrid.Columns.Add(oRec.Fields("CID").Value, oRec.Fields("Class name").Value)
+                oRec.MoveNext()
+            Loop
+            oRec.Close()
+        End If
+
+        qdf = oDB.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID]")
+        qdf.Parameters("pPID").Value = PID
+        oRec = qdf.OpenRecordset()
+        Do While Not oRec.EOF
+            ClassScoreGrid.Rows.Add(oRec.Fields("CID").Value, oRec.Fields("Class name").Value)
+            oRec.MoveNext()
+        Loop
+        oRec.Close()
+
+        oRec = Nothing
+        oDB.Close()
+        oDB = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Puts the scores stored in [I08] for parameter PID of the feature, impact and factor into the
+    ''' rows reset_ClassScoreGrid made: under Score, or under the column of the score's variant
+    ''' class. A class with no stored score is left blank.
+    ''' </summary>
+    Private Sub load_RF_Class_Scores(ByVal FID, ByVal IID, ByVal FactorID, ByVal PID)
+        Dim oDBEngine As New DBEngine
+        Dim oDB As Database = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Dim qdf As QueryDef = oDB.CreateQueryDef("", "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [FID] = [pFID] and [IID] = [pIID] and [Factor ID] = [pFactorID] and [PID] = [pPID]")
+        qdf.Parameters("pFID").Value = FID
+        qdf.Parameters("pIID").Value = IID
+        qdf.Parameters("pFactorID").Value = FactorID
+        qdf.Parameters("pPID").Value = PID
+        Dim oRec As Recordset = qdf.OpenRecordset()
+        Dim mColname As Object
+        Dim iIndex As Object
+        Do While Not oRec.EOF
+            If ClassScoreGrid.Columns.Contains("Score") Then
+                mColname = "Score"
+            Else
+                mColname = CStr(oRec.Fields("vCID").Value & "")
+            End If
+            If ClassScoreGrid.Columns.Contains(mColname) Then
+                For iIndex = 0 To ClassScoreGrid.Rows.Count - 1
+                    If ClassScoreGrid.Rows(iIndex).Cells("CID").Value = oRec.Fields("CID").Value Then
+                        ClassScoreGrid.Rows(iIndex).Cells(mColname).Value = oRec.Fields("Score").Value
+                    End If
+                Next
+            End If
+            oRec.MoveNext()
+        Loop
+        oRec.Close()
+        oRec = Nothing
+        oDB.Close()
+        oDB = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Shows the class scores of the parameter in the current row of ParameterWeightGrid, for the
+    ''' feature, impact and factor selected.
+    ''' </summary>
+    Private Sub PWG_parameter_select()
+        If skipflag = 1 Then Exit Sub
+        If IsNothing(ParameterWeightGrid.CurrentCell) Then Exit Sub
+        If Not ParameterWeightGrid.Columns.Contains("PID") Then Exit Sub
+        If IsNothing(ToolStripComboBox1.SelectedItem) Or IsNothing(ToolStripComboBox2.SelectedItem) Or IsNothing(ListBox1.SelectedItem) Then Exit Sub
+        Dim PID As Object = ParameterWeightGrid.Rows(ParameterWeightGrid.CurrentCell.RowIndex).Cells("PID").Value
+        If IsNothing(PID) Then Exit Sub
+
+        Dim FID As Object = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        Dim IID As Object = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        Dim FactorID As Object = CType(ListBox1.SelectedItem, clsItemData).ItemData
+
+        reset_ClassScoreGrid(FID, IID, FactorID, PID)
+        load_RF_Class_Scores(FID, IID, FactorID, PID)
+    End Sub
+
+    Private Sub ParameterWeightGrid_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ParameterWeightGrid.CurrentCellChanged
+        PWG_parameter_select()
+    End Sub
+
+    Private Sub ParameterWeightGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ParameterWeightGrid.Click
+        ' A click on the row already current shows its saved scores again, over any unsaved edits
+        ' or pasted scores.
+        PWG_parameter_select()
+    End Sub
+
+    Private Sub ToolStripButton26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton26.Click
+        '   Add the parameter chosen in ToolStripComboBox5 to the parameter weights, with a weight of
+        '   1, and show its classes for scoring. Weights are stored by ToolStripButton24.
+        If IsNothing(ToolStripComboBox5.SelectedItem) Then Exit Sub
+        If ParameterWeightGrid.Columns.Count = 0 Then Exit Sub
+        Dim PID As Object = CInt(CType(ToolStripComboBox5.SelectedItem, clsItemData).ItemData)
+        Dim iIndex As Object
+        For iIndex = 0 To ParameterWeightGrid.Rows.Count - 1
+            If ParameterWeightGrid.Rows(iIndex).Cells("PID").Value = PID Then Exit Sub
+        Next
+        ParameterWeightGrid.Rows.Add(PID, ToolStripComboBox5.SelectedItem.ToString, 1)
+        ParameterWeightGrid.CurrentCell = ParameterWeightGrid.Rows(ParameterWeightGrid.Rows.Count - 1).Cells("Weight")
+    End Sub
+
+    Private Sub ToolStripButton25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton25.Click
+        '   Take the current parameter off the parameter weights; ToolStripButton24 stores the change
+        If IsNothing(ParameterWeightGrid.CurrentCell) Then Exit Sub
+        ParameterWeightGrid.Rows.RemoveAt(ParameterWeightGrid.CurrentCell.RowIndex)
+    End Sub
+
+    Private Sub ToolStripButton15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton15.Click
+        '   Drop the variant columns ToolStripButton27 added: the classes go back to a single Score
+        '   column, which ToolStripButton21 then saves in place of the variant scores
+        Do While ClassScoreGrid.Columns.Count > 2
+            ClassScoreGrid.Columns.RemoveAt(ClassScoreGrid.Columns.Count - 1)
+        Loop
+        ClassScoreGrid.Columns.Add("Score", "Score")
+        ToolStripLabel2.Text = ""
+    End Sub
+
+    Private Sub ToolStripButton14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton14.Click
+        '   Parameters and factor scores of every feature to Excel, then open the workbook
+        excel_export(0)
+    End Sub
+
+    Private Sub ToolStripButton28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton28.Click
+        '   The same export, saved only
+        excel_export(1)
+    End Sub
+
 End Class

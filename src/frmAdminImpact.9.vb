@@ -322,4 +322,14 @@ Partial Public Class frmAdminImpact
 
     End Sub
 
+    Private Sub ToolStripButton16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton16.Click
+        ' The toolbar copy of Options > Show inactive impacts.
+        ShowInactiveImpactsToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton17.Click
+        ' The toolbar copy of Tools > HTML factor use.
+        HTMLFactorUseToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
 End Class

@@ -304,7 +304,7 @@ skip_save_IID:
 
         strsql = "SELECT * from [A01 Indicator List]"
         Dim rs As DAO.Recordset = db.OpenRecordset(strsql)
-        rs.MoveLast()
+        If Not rs.EOF Then rs.MoveLast()
         lastrow = rs.RecordCount
         rs.Close()
 

@@ -42,6 +42,52 @@ Partial Public Class frmAdminParameters
     End Sub
 
     ''' <summary>
+    ''' Builds the crop details grid: one row per editable field of [P04 Crops]. The Parameter cell
+    ''' is the field name that crop_info_display reads and save_crop_data writes, so a label here
+    ''' must match a field exactly.
+    ''' </summary>
+    Private Sub setup_CropDetailsGrid()
+        Dim rowindex
+        CropDetailsGrid.Rows.Clear()
+        CropDetailsGrid.Columns.Clear()
+        CropDetailsGrid.Columns.Add("Parameter", "Parameter")
+        CropDetailsGrid.Columns.Add("Value", "Value")
+        CropDetailsGrid.Columns("Parameter").ReadOnly = True
+
+        For Each fldname In New String() {"Scientific name", "Common name", "Production", "Cover", "N Fix", "N uptake", "C factor"}
+            CropDetailsGrid.Rows.Add()
+            rowindex = CropDetailsGrid.Rows.Count - 1
+            CropDetailsGrid.Rows(rowindex).Cells("Parameter").Value = fldname
+        Next
+
+        CropDetailsGrid.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+        CropDetailsGrid.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+    End Sub
+
+    ''' <summary>
+    ''' Builds the equation factor details grid, one row per field of [I02 Impact Equation Factors
+    ''' List] that can be edited. load_EqFactorsDetailsGrid and save_EqFactor_details use the
+    ''' Parameter cell as the field name.
+    ''' </summary>
+    Private Sub setup_EqFactorsDetailsGrid()
+        Dim rowindex
+        EqFactorsDetailsGrid.Rows.Clear()
+        EqFactorsDetailsGrid.Columns.Clear()
+        EqFactorsDetailsGrid.Columns.Add("Parameter", "Parameter")
+        EqFactorsDetailsGrid.Columns.Add("Value", "Value")
+        EqFactorsDetailsGrid.Columns("Parameter").ReadOnly = True
+
+        For Each fldname In New String() {"Factor name", "Best case direction", "Best or worst only"}
+            EqFactorsDetailsGrid.Rows.Add()
+            rowindex = EqFactorsDetailsGrid.Rows.Count - 1
+            EqFactorsDetailsGrid.Rows(rowindex).Cells("Parameter").Value = fldname
+        Next
+
+        EqFactorsDetailsGrid.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+        EqFactorsDetailsGrid.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+    End Sub
+
+    ''' <summary>
     ''' Fills ListBox3 with the classes of parameter 106. Each item shows the class name and keeps
     ''' its CID as the value.
     ''' </summary>
@@ -59,7 +105,7 @@ Partial Public Class frmAdminParameters
 
         sql = "SELECT * from [P01 Parameters]"
         rs = db.OpenRecordset(sql)
-        rs.MoveLast()
+        If Not rs.EOF Then rs.MoveLast()
         records = rs.RecordCount
         rs.Close()
 
@@ -71,9 +117,9 @@ Partial Public Class frmAdminParameters
 
         ' DAO only reports a full RecordCount after MoveLast, so the code moves to the end, reads
         ' the count, then returns to the first row before looping.
-        rs.MoveLast()
+        If Not rs.EOF Then rs.MoveLast()
         records = rs.RecordCount
-        rs.MoveFirst()
+        If records > 0 Then rs.MoveFirst()
         For i = 1 To records
             ListBox3.Items.Add(New clsItemData(rs.Fields("Class name").Value, rs.Fields("CID").Value))
             rs.MoveNext()

@@ -128,7 +128,7 @@ theend:
         db = Nothing
 
         'update the list of parameters
-        parameter_list(Me.ListBox6, NewName)
+        parameter_list(Me.ListBox6, NewName, "")
 
     End Sub
 
@@ -200,7 +200,7 @@ theend:
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
 
         'list the parameters
-        parameter_list(Me.ListBox6, , Me.ToolStripTextBox2.Text)
+        parameter_list(Me.ListBox6, "", Me.ToolStripTextBox2.Text)
 
     End Sub
 
@@ -225,7 +225,7 @@ theend:
         ParamDisplay()
 
         'display the parameter's classes
-        parameter_classes_list(Me.ListBox7, PID)
+        parameter_classes_list(Me.ListBox7, PID, "")
 
     End Sub
 
@@ -294,7 +294,7 @@ theend:
         Loop
 
         ' The list is reloaded afterwards so the rewritten class names show up.
-        parameter_classes_list(lst, PID)
+        parameter_classes_list(lst, PID, "")
 
 
         db.Close()
@@ -357,6 +357,280 @@ theend:
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Shows the selected parameter's fields in ParamDetailsGrid, one row per field in the order
+    ''' save_parameter_details reads them back (rows 0 to 13). Coded fields are shown as the text
+    ''' the save expects: Fixed/Variable, Y/N and Standard/Impact only. Values are shown as text,
+    ''' and a Null field as an empty cell.
+    ''' </summary>
+    Private Sub ParamDisplay()
+        Dim PID As Object = DirectCast(Me.ListBox6.SelectedItem, clsItemData).ItemData
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P01 Parameters] where [PID] = [pPID]")
+        qdf.Parameters("pPID").Value = PID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        ParamDetailsGrid.Rows.Clear()
+        ParamDetailsGrid.Columns.Clear()
+        ParamDetailsGrid.Columns.Add("Parameter", "Parameter")
+        ParamDetailsGrid.Columns.Add("Value", "Value")
+        ParamDetailsGrid.Columns("Parameter").ReadOnly = True
+
+        Dim fldname, fldvalue
+        For Each fldname In New String() {"Parameter name", "Description", "URL", "Parameter FV", "Sorted", "Whole farm", "Parameter SEI", "Multi-select", "Class group", "Class source", "User class table", "User class ID field", "User class name field", "PID grouped"}
+            fldvalue = rs.Fields(fldname).Value
+            If IsDBNull(fldvalue) Then
+                fldvalue = Nothing
+            Else
+                ' The stored codes are turned into the words save_parameter_details turns back:
+                ' FV 2 is Fixed, SEI 3 is Impact only, and the flags are Y or N.
+                Select Case fldname
+                    Case "Parameter FV"
+                        If fldvalue = 2 Then fldvalue = "Fixed" Else fldvalue = "Variable"
+                    Case "Parameter SEI"
+                        If fldvalue = 3 Then fldvalue = "Impact only" Else fldvalue = "Standard"
+                    Case "Sorted", "Whole farm", "Multi-select"
+                        If CBool(fldvalue) Then fldvalue = "Y" Else fldvalue = "N"
+                    Case Else
+                        fldvalue = CStr(fldvalue)
+                End Select
+            End If
+            ParamDetailsGrid.Rows.Add(fldname, fldvalue)
+        Next
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        ParamDetailsGrid.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+        ParamDetailsGrid.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+    End Sub
+
+    ''' <summary>
+    ''' Adds a parameter named pname to [P01 Parameters] and lists it selected. A blank name, or a
+    ''' name another parameter already has, is refused with the messages save_parameter_details
+    ''' gives. The new parameter goes last in the parameter order, so parameter_list_grid still
+    ''' finds every Order from 1 to the number of parameters.
+    ''' </summary>
+    Private Sub add_parameter(ByVal pname)
+        If pname = "" Then MsgBox("Parameter name cannot be blank", MsgBoxStyle.Critical, "Parameter name") : Exit Sub
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P01 Parameters] where [Parameter name] = [pname]")
+        qdf.Parameters("pname").Value = pname
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        If Not rs.EOF Then
+            MsgBox("That parameter name already exists. Please enter another name.", MsgBoxStyle.Exclamation, "Name already exists")
+            rs.Close()
+            rs = Nothing
+            db.Close()
+            db = Nothing
+            Me.ToolStripTextBox2.Focus()
+            Exit Sub
+        End If
+
+        Dim count As Object = 0
+        Dim allrs As DAO.Recordset = db.OpenRecordset("P01 Parameters")
+        If Not allrs.EOF Then
+            allrs.MoveLast()
+            count = allrs.RecordCount
+        End If
+        allrs.Close()
+        allrs = Nothing
+
+        ' New parameters start as the blank parameter save_parameter_details would store: variable,
+        ' standard, single-select, not whole farm and with core classes.
+        rs.AddNew()
+        rs.Fields("Parameter name").Value = pname
+        rs.Fields("Parameter FV").Value = 1
+        rs.Fields("Sorted").Value = True
+        rs.Fields("Whole farm").Value = 0
+        rs.Fields("Parameter SEI").Value = 1
+        rs.Fields("Multi-select").Value = 0
+        rs.Fields("Class group").Value = "N"
+        rs.Fields("Class source").Value = "Core"
+        rs.Fields("Order").Value = count + 1
+        rs.Update(1)
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        parameter_list(Me.ListBox6, pname, "")
+        parameter_list_grid(ParamGrid)
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows the crop selected in ListBox5 in the crop details grid, one value per field row set
+    ''' up by setup_CropDetailsGrid.
+    ''' </summary>
+    Private Sub crop_info_display()
+        If Me.ListBox5.SelectedIndex = -1 Then Exit Sub
+        Dim CropID As Object = DirectCast(Me.ListBox5.SelectedItem, clsItemData).ItemData
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P04 Crops] where [CropID] = [pCropID]")
+        qdf.Parameters("pCropID").Value = CropID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        Dim xrow As Object = -1
+        Do
+            xrow = xrow + 1
+            CropDetailsGrid.Rows(xrow).Cells("Value").Value = rs.Fields(CropDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value
+            If xrow = CropDetailsGrid.Rows.Count - 1 Then Exit Do
+        Loop
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+    End Sub
+
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
+        If Me.ListBox6.SelectedIndex = -1 Then Exit Sub
+
+        'save the parameter's details
+        Dim PID As Object = DirectCast(Me.ListBox6.SelectedItem, clsItemData).ItemData
+        save_parameter_details(PID)
+
+    End Sub
+
+    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
+
+        'filter the crops list
+        Dim CropGroup As Object = CInt(DirectCast(Me.ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        crops_listbox(Me.ListBox5, Me.ToolStripTextBox1.Text, 0, CropGroup)
+
+    End Sub
+
+    Private Sub ToolStripTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox1.KeyPress
+
+        If Asc(e.KeyChar) = 13 Then
+
+            'filter the crops list
+            ToolStripButton9_Click(sender, New System.EventArgs())
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Lists in ListBox4 the crops grouped under the crop group (a class of parameter 106)
+    ''' selected in ListBox3. The grouped classes belong to the parameter named in parameter
+    ''' 106's PID grouped field.
+    ''' </summary>
+    Private Sub ListBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox3.SelectedIndexChanged
+        If skipflag = 1 Then Exit Sub
+        If Me.ListBox3.SelectedIndex = -1 Then Exit Sub
+
+        Dim GCID As Object = CInt(DirectCast(Me.ListBox3.SelectedItem, clsItemData).ItemData)
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P01 Parameters] where [PID] = [pPID]")
+        qdf.Parameters("pPID").Value = 106
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+        Dim PIDGroup As Object = Nothing
+        If Not rs.EOF Then PIDGroup = rs.Fields("PID grouped").Value
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        Me.ListBox4.Items.Clear()
+        If IsNumeric(PIDGroup) Then crops_in_group(106, GCID, PIDGroup, Me.ListBox4)
+
+    End Sub
+
+    ''' <summary>
+    ''' Each tab is refilled when it is shown: the parameter order grid and the crop list.
+    ''' </summary>
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
+        If skipflag = 1 Then Exit Sub
+
+        If Me.TabControl1.SelectedIndex = 1 Then
+            parameter_list_grid(ParamGrid)
+        ElseIf Me.TabControl1.SelectedIndex = 2 Then
+            ToolStripButton9_Click(sender, New System.EventArgs())
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected parameter up the order grid by the number of places in ToolStripTextBox3.
+    ''' </summary>
+    Private Sub ToolStripButton26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton26.Click
+        move_parameter_order(-Val(Me.ToolStripTextBox3.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected parameter down the order grid by the number of places in
+    ''' ToolStripTextBox3.
+    ''' </summary>
+    Private Sub ToolStripButton27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton27.Click
+        move_parameter_order(Val(Me.ToolStripTextBox3.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Moves the current row of ParamGrid by places rows (negative is up), stopping at either end,
+    ''' and renumbers the Order column 1, 2, 3... in grid order.
+    ''' </summary>
+    Private Sub move_parameter_order(ByVal places)
+        If IsNothing(ParamGrid.CurrentCell) Then Exit Sub
+        Dim oldrow As Integer = ParamGrid.CurrentCell.RowIndex
+        Dim newrow As Integer = oldrow + places
+        If newrow < 0 Then newrow = 0
+        If newrow > ParamGrid.Rows.Count - 1 Then newrow = ParamGrid.Rows.Count - 1
+
+        Dim rw As DataGridViewRow = ParamGrid.Rows(oldrow)
+        ParamGrid.Rows.RemoveAt(oldrow)
+        ParamGrid.Rows.Insert(newrow, rw)
+
+        For i = 0 To ParamGrid.Rows.Count - 1
+            ParamGrid.Rows(i).Cells("Order").Value = i + 1
+        Next
+        ParamGrid.CurrentCell = ParamGrid.Rows(newrow).Cells("Parameter")
+    End Sub
+
+    ''' <summary>
+    ''' Saves the parameter order: each parameter's Order in [P01 Parameters] becomes its row's
+    ''' Order in the grid.
+    ''' </summary>
+    Private Sub ToolStripButton28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton28.Click
+        ParamGrid.EndEdit()
+        If ParamGrid.Rows.Count = 0 Then Exit Sub
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef
+        Dim rs As DAO.Recordset
+
+        For i = 0 To ParamGrid.Rows.Count - 1
+            qdf = db.CreateQueryDef("", "SELECT * from [P01 Parameters] where [PID] = [pPID]")
+            qdf.Parameters("pPID").Value = ParamGrid.Rows(i).Cells("PID").Value
+            rs = qdf.OpenRecordset()
+            rs.Edit()
+            rs.Fields("Order").Value = ParamGrid.Rows(i).Cells("Order").Value
+            rs.Update(1)
+            rs.Close()
+        Next
+
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        parameter_list_grid(ParamGrid)
+    End Sub
+
 
 #End Region
 
@@ -531,6 +805,193 @@ theend:
         Dim GeoDataID As Object = DirectCast(Me.ToolStripComboBox3.SelectedItem, clsItemData).ItemData
         setup_ClassConvert(PID, GeoDataID, Me.MapClassConvertGrid)
 
+    End Sub
+
+
+    ''' <summary>
+    ''' Builds the class details grid, one row per field of [P02 Parameter classes] that can be
+    ''' edited. The Parameter cell is the field name load_ClassDetailsGrid reads and the class save
+    ''' writes.
+    ''' </summary>
+    Private Sub setup_ClassDetailsGrid()
+        Dim rowindex
+        ClassDetailsGrid.Rows.Clear()
+        ClassDetailsGrid.Columns.Clear()
+        ClassDetailsGrid.Columns.Add("Parameter", "Parameter")
+        ClassDetailsGrid.Columns.Add("Value", "Value")
+        ClassDetailsGrid.Columns("Parameter").ReadOnly = True
+
+        For Each fldname In New String() {"Class name", "Extended data 1", "Extended data 2"}
+            ClassDetailsGrid.Rows.Add()
+            rowindex = ClassDetailsGrid.Rows.Count - 1
+            ClassDetailsGrid.Rows(rowindex).Cells("Parameter").Value = fldname
+        Next
+
+        ClassDetailsGrid.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+        ClassDetailsGrid.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+    End Sub
+
+    Private Sub load_ClassDetailsGrid(ByVal PID, ByVal CID)
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID] and [CID] = [pCID]")
+        qdf.Parameters("pPID").Value = PID
+        qdf.Parameters("pCID").Value = CID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        ' A class listed under the parameter has its row, so the fields are read without an EOF
+        ' check, as the other detail grids do.
+        Dim xrow As Object = -1
+        Do
+            xrow = xrow + 1
+            ClassDetailsGrid.Rows(xrow).Cells("Value").Value = rs.Fields(ClassDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value
+            If xrow = ClassDetailsGrid.Rows.Count - 1 Then Exit Do
+        Loop
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+    End Sub
+
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
+        If Me.ListBox6.SelectedIndex = -1 Or Me.ListBox7.SelectedIndex = -1 Then Exit Sub
+        ClassDetailsGrid.EndEdit()
+
+        'save the class's details
+        Dim PID As Object = DirectCast(Me.ListBox6.SelectedItem, clsItemData).ItemData
+        Dim CID As Object = DirectCast(Me.ListBox7.SelectedItem, clsItemData).ItemData
+        Dim NewName As Object = ClassDetailsGrid.Rows(0).Cells("Value").Value
+        If NewName = "" Then MsgBox("Class name cannot be blank", MsgBoxStyle.Critical, "Class name") : Exit Sub
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID] and [CID] = [pCID]")
+        qdf.Parameters("pPID").Value = PID
+        qdf.Parameters("pCID").Value = CID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        rs.Edit()
+        Dim xrow As Object = -1
+        Do
+            xrow = xrow + 1
+            rs.Fields(ClassDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value = ClassDetailsGrid.Rows(xrow).Cells("Value").Value
+            If xrow = ClassDetailsGrid.Rows.Count - 1 Then Exit Do
+        Loop
+        rs.Update(1)
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        ' The list is reloaded so a renamed class shows its new name; skipflag keeps the selection
+        ' change from reloading the details.
+        skipflag = 1
+        parameter_classes_list(ListBox7, PID, Me.ToolStripTextBox4.Text)
+        For i = 0 To ListBox7.Items.Count - 1
+            If DirectCast(ListBox7.Items(i), clsItemData).ItemData = CID Then ListBox7.SelectedIndex = i
+        Next
+        skipflag = 0
+
+    End Sub
+
+    ''' <summary>
+    ''' Adds a class named cname to parameter PID and lists the parameter's classes with the new
+    ''' one selected. A blank name, or one the parameter already has, is refused.
+    ''' </summary>
+    Private Sub add_class(ByVal PID As Object, ByVal lst As ListBox, ByVal cname As Object)
+        If cname = "" Then MsgBox("Class name cannot be blank", MsgBoxStyle.Critical, "Class name") : Exit Sub
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID] and [Class name] = [pname]")
+        qdf.Parameters("pPID").Value = PID
+        qdf.Parameters("pname").Value = cname
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        If Not rs.EOF Then
+            MsgBox("That class name already exists for this parameter. Please enter another name.", MsgBoxStyle.Exclamation, "Name already exists")
+            rs.Close()
+            rs = Nothing
+            db.Close()
+            db = Nothing
+            Exit Sub
+        End If
+
+        rs.AddNew()
+        rs.Fields("PID").Value = PID
+        rs.Fields("Class name").Value = cname
+        rs.Update(1)
+        ' The new row is the last one; its AutoNumber CID is read from there.
+        rs.MoveLast()
+        Dim CID As Object = rs.Fields("CID").Value
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        parameter_classes_list(lst, PID, "")
+        For i = 0 To lst.Items.Count - 1
+            If DirectCast(lst.Items(i), clsItemData).ItemData = CID Then lst.SelectedIndex = i
+        Next
+
+    End Sub
+
+    ''' <summary>
+    ''' Fills dgv with one row per class of parameter PID for map data source GeoDataID: the
+    ''' class's CID and Name, and the Lower, Upper and GeoData value already saved in [G05_GeoData
+    ''' conversion] for it, which save_map_conversion writes back.
+    ''' </summary>
+    Private Sub setup_ClassConvert(ByVal PID As Object, ByVal GeoDataID As Object, ByVal dgv As DataGridView)
+        dgv.Rows.Clear()
+        dgv.Columns.Clear()
+        dgv.Columns.Add("CID", "CID")
+        dgv.Columns.Add("Name", "Name")
+        dgv.Columns.Add("Lower", "Lower")
+        dgv.Columns.Add("Upper", "Upper")
+        dgv.Columns.Add("GeoData value", "GeoData value")
+        dgv.Columns("CID").ReadOnly = True
+        dgv.Columns("Name").ReadOnly = True
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=PASSWORD_PLACEHOLDER")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID]")
+        qdf.Parameters("pPID").Value = PID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+        Dim rsG As DAO.Recordset
+        Dim rowindex, CID
+
+        Do While Not rs.EOF
+            CID = rs.Fields("CID").Value
+            dgv.Rows.Add()
+            rowindex = dgv.Rows.Count - 1
+            dgv.Rows(rowindex).Cells("CID").Value = CID
+            dgv.Rows(rowindex).Cells("Name").Value = rs.Fields("Class name").Value
+
+            qdf = db.CreateQueryDef("", "SELECT * from [G05_GeoData conversion] where [PID] = [pPID] and [CID] = [pCID] and [GeoDataID] = [pGeoDataID]")
+            qdf.Parameters("pPID").Value = PID
+            qdf.Parameters("pCID").Value = CID
+            qdf.Parameters("pGeoDataID").Value = GeoDataID
+            rsG = qdf.OpenRecordset()
+            If Not rsG.EOF Then
+                dgv.Rows(rowindex).Cells("Lower").Value = rsG.Fields("GeoData lower").Value
+                dgv.Rows(rowindex).Cells("Upper").Value = rsG.Fields("GeoData upper").Value
+                dgv.Rows(rowindex).Cells("GeoData value").Value = rsG.Fields("GeoData value").Value
+            End If
+            rsG.Close()
+
+            rs.MoveNext()
+        Loop
+
+        rs.Close()
+        rs = Nothing
+        rsG = Nothing
+        db.Close()
+        db = Nothing
+
+        dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
 

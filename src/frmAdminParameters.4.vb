@@ -444,4 +444,71 @@ Partial Public Class frmAdminParameters
     Private Sub HTMLFactorUseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLFactorUseToolStripMenuItem.Click
         html_factor_use(ListBox1)
     End Sub
+    Private Sub load_EqFactorsDetailsGrid(ByVal FID)
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = [pFactorID]")
+        qdf.Parameters("pFactorID").Value = FID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+
+        ' Here FID holds the factor's ID, as in the selection handler. Each row's Parameter cell
+        ' names the field it shows.
+        Dim xrow As Object = -1
+        Do
+            xrow = xrow + 1
+            EqFactorsDetailsGrid.Rows(xrow).Cells("Value").Value = rs.Fields(EqFactorsDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value
+            If xrow = EqFactorsDetailsGrid.Rows.Count - 1 Then Exit Do
+        Loop
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Writes the factor details grid back to the factor's row. A blank name, or one another factor
+    ''' already has, is refused as the impact screen refuses it.
+    ''' </summary>
+    Private Sub save_EqFactor_details(ByVal FID)
+        EqFactorsDetailsGrid.EndEdit()
+        Dim NewName As Object = EqFactorsDetailsGrid.Rows(0).Cells("Value").Value
+        If NewName = "" Then Exit Sub
+
+        Dim dbEngine As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [Factor name] = [pname] and [FactorID] <> [pFactorID]")
+        qdf.Parameters("pname").Value = NewName
+        qdf.Parameters("pFactorID").Value = FID
+        Dim rs As DAO.Recordset = qdf.OpenRecordset()
+        If Not rs.EOF Then
+            MsgBox("That Factor name already exists. Please enter another name.", MsgBoxStyle.Exclamation, "Name already exists")
+            rs.Close()
+            rs = Nothing
+            db.Close()
+            db = Nothing
+            Exit Sub
+        End If
+        rs.Close()
+
+        qdf = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = [pFactorID]")
+        qdf.Parameters("pFactorID").Value = FID
+        rs = qdf.OpenRecordset()
+        rs.Edit()
+        Dim xrow As Object = -1
+        Do
+            xrow = xrow + 1
+            rs.Fields(EqFactorsDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value = EqFactorsDetailsGrid.Rows(xrow).Cells("Value").Value
+            If xrow = EqFactorsDetailsGrid.Rows.Count - 1 Then Exit Do
+        Loop
+        rs.Update(1)
+
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
+
+        ' The factor list is refilled so a new name shows, with the factor still selected.
+        Factor_list(ListBox1, NewName, ToolStripTextBox6.Text, False, 0, 0)
+    End Sub
 End Class

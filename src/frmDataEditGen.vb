@@ -851,13 +851,13 @@ skiploop2:
     End Sub
     ''' <summary>
     ''' Keeps the help panel in step with the selected row. The guard covers the grid having no
-    ''' current row, e.g. while rows are built or cleared.
+    ''' current row, or one whose PID is not filled in yet, e.g. while rows are built or cleared.
     ''' </summary>
     Private Sub DGV_Single_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGV_Single.CurrentCellChanged
         Dim columnindex As Object, rowindex As Object, items As Object, PID As Object
 
         If Not (DGV_Single Is Nothing) Then
-            If DGV_Single.CurrentRow Is Nothing Then
+            If DGV_Single.CurrentRow Is Nothing OrElse IsNothing(DGV_Single.CurrentRow.Cells(0).Value) Then
                 GoTo skiprep
             End If
         Else

@@ -1649,4 +1649,138 @@ Module modReports
 
     End Sub
 
+    ''' <summary>
+    ''' Writes a reference page for the parameters listed in lst: each one's name, description,
+    ''' web page and classes, in list order. The page is then opened in the default shell handler,
+    ''' as the factor use page is.
+    ''' </summary>
+    Public Sub html_reference_guide(ByVal lst As ListBox)
+
+        Cursor.Current = Cursors.WaitCursor
+
+        Dim DbeX As New DAO.DBEngine
+        Dim DBaseX As DAO.Database = DbeX.OpenDatabase(efadb, False, False, "MS Access;PWD=<database-password>")
+        Dim qdf As DAO.QueryDef
+        Dim RSetX As DAO.Recordset
+        Dim PID As Object
+        Dim url As Object
+
+        Dim lfile As String = LAD_path & "\parameter-reference-guide.htm"
+        Using REPfile = New StreamWriter(lfile)
+
+            General_header(REPfile, "report")
+
+            REPfile.WriteLine("<div id=""maincontent"" style=""top: 0px; background: #E8EBEE;"">")
+            REPfile.WriteLine("<h1>Parameter reference guide</h1>")
+            REPfile.WriteLine("<p class=s1>Date created:" & Microsoft.VisualBasic.Today & "</p>")
+
+            For Each item In lst.Items
+                PID = CType(item, clsItemData).ItemData
+                REPfile.WriteLine("<h2>" & item.ToString & "</h2>")
+                REPfile.WriteLine("<p>" & get_parameter_desc(PID) & "</p>")
+                url = get_parameter_url(PID)
+                If url <> "" Then REPfile.WriteLine("<p><a href=""" & url & """>" & url & "</a></p>")
+
+                qdf = DBaseX.CreateQueryDef("", "SELECT * from [P02 Parameter classes] where [PID] = [pPID]")
+                qdf.Parameters("pPID").Value = PID
+                RSetX = qdf.OpenRecordset()
+                If RSetX.EOF = False Then
+                    REPfile.WriteLine("<ul>")
+                    Do While Not RSetX.EOF
+                        REPfile.WriteLine("<li>" & RSetX.Fields("Class name").Value & "</li>")
+                        RSetX.MoveNext()
+                    Loop
+                    REPfile.WriteLine("</ul>")
+                End If
+                RSetX.Close()
+            Next
+
+            REPfile.WriteLine("</div>")
+            Endrep(REPfile)
+        End Using
+
+        RSetX = Nothing
+        DBaseX.Close()
+        DBaseX = Nothing
+
+        Cursor.Current = Cursors.Default
+        Open_File_Generic(lfile)
+
+    End Sub
+
+    ''' <summary>
+    ''' Lists, for every active indicator, the parameters it uses, as [A02 Indicator-Parameters]
+    ''' holds them (the admin panel rebuilds that table), then opens the page in the default shell
+    ''' handler.
+    ''' </summary>
+    Public Sub html_indicator_use()
+
+        Cursor.Current = Cursors.WaitCursor
+
+        Dim DbeX As New DAO.DBEngine
+        Dim DBaseX As DAO.Database = DbeX.OpenDatabase(efadb, False, False, "MS Access;PWD=<database-password>")
+        Dim qdf As DAO.QueryDef
+        Dim RSetX As DAO.Recordset
+        Dim RSetP As DAO.Recordset
+        Dim IID As Object
+        Dim PID As Object
+        Dim listed As List(Of Object)
+
+        Dim lfile As String = LAD_path & "\indicator-parameters.htm"
+        Using REPfile = New StreamWriter(lfile)
+
+            General_header(REPfile, "report")
+
+            REPfile.WriteLine("<div id=""maincontent"" style=""top: 0px; background: #E8EBEE;"">")
+            REPfile.WriteLine("<h1>Parameters used by each indicator</h1>")
+            REPfile.WriteLine("<p class=s1>Date created:" & Microsoft.VisualBasic.Today & "</p>")
+
+            qdf = DBaseX.CreateQueryDef("", "SELECT * from [A01 Indicator List] where [Active] = [pActive]")
+            qdf.Parameters("pActive").Value = "Y"
+            RSetX = qdf.OpenRecordset()
+            Do While Not RSetX.EOF
+                IID = RSetX.Fields("IID").Value
+                REPfile.WriteLine("<h2>" & RSetX.Fields("Indicator name").Value & "</h2>")
+
+                ' A parameter used for several features is listed once. Negative PIDs are the data
+                ' items of [P03 Data Items] the rebuild also records, not parameters.
+                listed = New List(Of Object)
+                qdf = DBaseX.CreateQueryDef("", "SELECT * from [A02 Indicator-Parameters] where [IID] = [pIID]")
+                qdf.Parameters("pIID").Value = IID
+                RSetP = qdf.OpenRecordset()
+                Do While Not RSetP.EOF
+                    PID = RSetP.Fields("PID").Value
+                    If PID > 0 And Not listed.Contains(PID) Then listed.Add(PID)
+                    RSetP.MoveNext()
+                Loop
+                RSetP.Close()
+
+                If listed.Count = 0 Then
+                    REPfile.WriteLine("<p>None</p>")
+                Else
+                    REPfile.WriteLine("<ul>")
+                    For Each PID In listed
+                        REPfile.WriteLine("<li>" & get_parameter_name_fromID(PID) & "</li>")
+                    Next
+                    REPfile.WriteLine("</ul>")
+                End If
+
+                RSetX.MoveNext()
+            Loop
+            RSetX.Close()
+
+            REPfile.WriteLine("</div>")
+            Endrep(REPfile)
+        End Using
+
+        RSetX = Nothing
+        RSetP = Nothing
+        DBaseX.Close()
+        DBaseX = Nothing
+
+        Cursor.Current = Cursors.Default
+        Open_File_Generic(lfile)
+
+    End Sub
+
 End Module

@@ -648,5 +648,26 @@ INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-14, 'Gr
 INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-15, 'Slope length', 15);
 INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-16, 'Rainfall erosivity', 16);
 
+-- The items of a biodiversity monitoring record: the fields of [BioMonData] in a .bmd file, in
+-- field order (the record editor takes DID 2 and 3 as latitude and longitude, 12 as the species
+-- group and 14 as the IUCN status); Tools names the look-up its help page offers.
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (1, 'BID', 'Number', 'Y', NULL, 1);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (2, 'Latitude', 'Number', 'N', 'Map', 2);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (3, 'Longitude', 'Number', 'N', 'Map', 3);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (4, 'Institution', 'Text', 'N', NULL, 4);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (5, 'Kingdom', 'Text', 'N', 'DB search', 5);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (6, 'Phylum', 'Text', 'N', 'DB search', 6);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (7, 'Class', 'Text', 'N', 'DB search', 7);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (8, 'Order', 'Text', 'N', 'DB search', 8);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (9, 'Family', 'Text', 'N', 'DB search', 9);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (10, 'Genus', 'Text', 'N', 'DB search', 10);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (11, 'Species', 'Text', 'N', 'DB search', 11);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (12, 'Species group', 'Text', 'N', NULL, 12);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (13, 'SGID', 'Number', 'Y', NULL, 13);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (14, 'IUCN Status', 'Text', 'N', NULL, 14);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (15, 'Year', 'Number', 'N', NULL, 15);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (16, 'Common name', 'Text', 'N', 'DB search', 16);
+INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (17, 'nubkey', 'Text', 'N', 'DB search', 17);
+
 -- The version the start reads with get_database_version.
 INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Indicator data', 0, '2026-12-15');
