@@ -888,7 +888,7 @@ theend:
         ' The list is reloaded so a renamed class shows its new name; skipflag keeps the selection
         ' change from reloading the details.
         skipflag = 1
-        parameter_classes_list(ListBox7, PID, Me.ToolStripTextBox4.Text)
+        parameter_classes_list(ListBox7, PID, "")
         For i = 0 To ListBox7.Items.Count - 1
             If DirectCast(ListBox7.Items(i), clsItemData).ItemData = CID Then ListBox7.SelectedIndex = i
         Next
