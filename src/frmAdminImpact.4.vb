@@ -362,6 +362,7 @@ Partial Public Class frmAdminImpact
             Next
         End If
     End Function
+
     Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
         ' Commits the cell being edited. The feature-impact-factor link is saved before the lookup
         ' values, as the weights are saved after their link.

@@ -444,6 +444,7 @@ Partial Public Class frmAdminParameters
     Private Sub HTMLFactorUseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLFactorUseToolStripMenuItem.Click
         html_factor_use(ListBox1)
     End Sub
+
     Private Sub load_EqFactorsDetailsGrid(ByVal FID)
         Dim dbEngine As New DAO.DBEngine
         Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
