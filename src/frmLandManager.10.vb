@@ -604,6 +604,8 @@ Partial Public Class frmLandManager
         Dim current_value As Object = DGV_Single.Rows(thisrow).Cells(2).Value
         Dim paramID As Object = CInt(DGV_Single.Rows(thisrow).Cells(0).Value)
         If paramID = 0 Or paramID = -1 Or paramID <= -4 Then Exit Sub
+        ' a cell that is a list already is edited as it is
+        If TypeOf DGV_Single.Rows(thisrow).Cells(2) Is DataGridViewComboBoxCell Then Exit Sub
 
         Dim comboxBoxCell As New DataGridViewComboBoxCell()
         Dim last_sorted As Object = False
@@ -637,17 +639,18 @@ Partial Public Class frmLandManager
             last_sorted = modGetDataCore.is_parameter_sorted(paramID)
         End If
 
+        ' The cell becomes the list, holding the current value when it is in the list (or else the
+        ' first item), and the edit begins again on it.
         comboxBoxCell.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
         comboxBoxCell.Sorted = last_sorted
+        e.Cancel = True
         DGV_Single.Item(2, thisrow) = comboxBoxCell
-        ' The current value is kept when it is in the list.
-        For i = 0 To comboxBoxCell.Items.Count - 1
-            If comboxBoxCell.Items(i).ToString = current_value Then
-                comboxBoxCell.Value = comboxBoxCell.Items(i).ToString
-                Exit Sub
-            End If
-        Next
+        DGV_Single.CurrentCell = comboxBoxCell
         If comboxBoxCell.Items.Count > 0 Then comboxBoxCell.Value = comboxBoxCell.Items(0).ToString
+        For i = 0 To comboxBoxCell.Items.Count - 1
+            If comboxBoxCell.Items(i).ToString = current_value Then comboxBoxCell.Value = comboxBoxCell.Items(i).ToString
+        Next
+        DGV_Single.BeginInvoke(New MethodInvoker(Sub() DGV_Single.BeginEdit(False)))
     End Sub
 
     Private Sub DGV_Single_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_Single.CellEndEdit

@@ -340,6 +340,9 @@ Partial Public Class frmLandManager
         End If
 
 
+        ' a cell that is a list already is edited as it is
+        If TypeOf DGV_Group.CurrentCell Is DataGridViewComboBoxCell Then Exit Sub
+
         Dim ilen As Integer = 100 'length of list
         comboxBoxCell = New DataGridViewComboBoxCell()
         last_sorted = False
@@ -383,10 +386,14 @@ Partial Public Class frmLandManager
             last_sorted = modGetDataCore.is_parameter_sorted(paramID)
         End If
 
-        ' The cell is replaced by a combo box before the editor opens, so the dropdown is what the
-        ' user edits. Style Nothing hides its button outside editing.
+        ' The cell is replaced by a combo box and the edit begun again on it, so the dropdown is
+        ' what the user edits (the grid would go on editing the cell it had before this event).
+        ' Style Nothing hides its button outside editing.
         comboxBoxCell.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
+        e.Cancel = True
         DGV_Group.Item(us_cell, thisrow) = comboxBoxCell
+        DGV_Group.CurrentCell = comboxBoxCell
+        DGV_Group.BeginInvoke(New MethodInvoker(Sub() DGV_Group.BeginEdit(False)))
 
         comboxBoxCell = DGV_Group.Rows(CType(thisrow, Integer)).Cells(us_cell)
         comboxBoxCell.Sorted = last_sorted

@@ -84,8 +84,9 @@ Partial Module modHTML
                     End If
                     writer.WriteLine("<td class=s1><a href=" & t & ".fea>" & printRST.Fields("Land Name").Value & "</a></td>")
                     fID = get_land_feature_ID(t)
-                    fname = Feature_Type_Name_data_dictionary(fID)
-                    ' An empty feature-type name becomes a link to the feature page.
+                    ' A land whose type of feature is not chosen yet (-1) has no name, and an empty
+                    ' feature-type name becomes a link to the feature page.
+                    If Feature_Type_Name_data_dictionary.ContainsKey(fID) Then fname = Feature_Type_Name_data_dictionary(fID) Else fname = ""
                     If fname = "" Then
                         fname = "<a href=" & t & ".fea>Enter data</a>"
                     End If

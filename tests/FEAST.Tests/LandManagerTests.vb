@@ -13,9 +13,12 @@ Public Class LandManagerTests
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
+        Feature_Impact_MaxMin_dictionary.Clear()
         modMain.start_up()
         central_data()
-        ' the start again, so its lookups hold the administrator's entries
+        ' the start again, so its lookups hold the administrator's entries (this one lookup is
+        ' only ever filled, once per run of the program)
+        Feature_Impact_MaxMin_dictionary.Clear()
         modMain.start_up()
         current_project = ""
         current_fmdb = ""
@@ -122,34 +125,200 @@ Public Class LandManagerTests
         Throw New Exception("no button " & caption & " on " & f.Text)
     End Sub
 
-    <Fact>
-    Public Sub Explore()
+    ' The row of the feature grid for a parameter (or data item: -1 name, -3 feature, -4 area).
+    Private Shared Function row_of(ByVal dgv As DataGridView, ByVal row_PID As Integer) As DataGridViewRow
+        For Each r As DataGridViewRow In dgv.Rows
+            If CInt(r.Cells(0).Value) = row_PID Then Return r
+        Next
+        Throw New Exception("no row for " & row_PID)
+    End Function
+
+    ' The value the file holds for a feature's parameter: field "Value" or "Value ID".
+    Private Shared Function data_value(ByVal LID As Integer, ByVal row_PID As Integer, ByVal field As String) As Object
+        Dim db = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        Dim rs = db.OpenRecordset("SELECT * from [Data] where [LID] = " & LID & " and [PID] = " & row_PID)
+        data_value = If(rs.EOF, Nothing, rs.Fields(field).Value)
+        rs.Close()
+        db.Close()
+    End Function
+
+    Private Shared Function impact_value(ByVal LID As Integer) As Object
+        Dim db = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        Dim rs = db.OpenRecordset("SELECT * from [Impact] where [LID] = " & LID)
+        impact_value = If(rs.EOF, Nothing, rs.Fields("Value").Value)
+        rs.Close()
+        db.Close()
+    End Function
+
+    ' A group and a feature added with the land manager's toolbar; the feature is then shown in
+    ' the feature grid.
+    Private Function with_feature() As frmLandManager
         Dim lm = opened_on_new_file()
-        Console.WriteLine("nodes=" & lm.TreeView.Nodes.Count & " title=" & lm.Text)
         lm.ToolStripButton1.PerformClick()
-        Console.WriteLine("sel=" & lm.TreeView.SelectedNode.Name)
         lm.ToolStripButton2.PerformClick()
-        Console.WriteLine("sel=" & lm.TreeView.SelectedNode.Name & " single=" & lm.DGV_Single.Visible)
-        US_AutoSave = False
-        set_value(lm.DGV_Single, -3, "Hedgerow")
-        set_value(lm.DGV_Single, -4, "25000")
-        set_value(lm.DGV_Single, PID, "Every year")
-        lm.ToolStripButton10.PerformClick()
+        Return lm
+    End Function
+
+    <Fact>
+    Public Sub Project_file_rows_are_added_edited_read_back_and_deleted()
+        ' a project file as modCreateFile makes it, through the DAO stand-in; the quote in the file
+        ' name goes through the SQL the code writes
+        Dim pfile = Path.Combine(data_home, "farm.feast")
+        Dim efa = Path.Combine(data_home, "Smith's farm.efa")
+        CreateNewMDB_FEAST(pfile, 64, 2)
+        current_project = pfile
+
+        Assert.True(add_file_to_FEAST_project(1, efa))
+        Dim FileID = get_layer_dbid_from_filename(efa)
+        Assert.NotEqual(-1, FileID)
+        set_data_file_status(FileID, 1, 2)
+        Assert.Equal(efa, get_baseline_data_file())
+
+        delete_data_file_in_project_file()
+        Assert.Equal(-1, get_layer_dbid_from_filename(efa))
+    End Sub
+
+    <Fact>
+    Public Sub New_data_file_is_created_and_opened()
+        Dim lm = opened_on_new_file()
+        Dim sfile = Path.Combine(data_home, "new farm.efa")
         answering(Sub(f)
-                      Console.WriteLine("dialog " & f.GetType().FullName & " '" & f.Text & "' modal=" & f.Modal)
-                      For Each c In all_controls(f)
-                          Console.WriteLine("   " & c.GetType().Name & " " & c.Name & " '" & c.Text & "'")
-                      Next
+                      all_controls(f).OfType(Of ComboBox)().First(Function(c) Not c.Text.Contains("(*.")).Text = sfile.Replace("/", "\")
+                      click(f, "Save")
+                  End Sub, Sub() lm.NewToolStripMenuItem.PerformClick())
+
+        Assert.True(File.Exists(sfile))
+        Assert.Equal(sfile, current_fmdb.Replace("\", "/"))
+        Assert.Equal(sfile, lm.ToolStripStatusLabel1.Text.Replace("\", "/"))
+        Assert.Equal("Land and features", lm.TreeView.Nodes(0).Text)
+        Assert.Equal(0, lm.TreeView.Nodes(0).Nodes.Count)
+        Assert.Equal(lm.ToolStripStatusLabel1.Text, recent_files(1))
+    End Sub
+
+    <Fact>
+    Public Sub Group_and_feature_are_added()
+        Dim lm = with_feature()
+
+        Assert.Equal("G1", lm.TreeView.Nodes(0).Nodes(0).Name)
+        Assert.Equal("L1", lm.TreeView.SelectedNode.Name)
+        Assert.Equal(1, get_group_land_is_in(1))
+        Assert.True(lm.DGV_Single.Visible)
+        Assert.Equal("New feature 1", row_of(lm.DGV_Single, -1).Cells(2).Value)
+
+        ' the type of feature is picked from the list of the central database's features
+        lm.DGV_Single.CurrentCell = row_of(lm.DGV_Single, -3).Cells(2)
+        lm.DGV_Single.BeginEdit(False)
+        Application.DoEvents()
+        Dim pick As ComboBox = lm.DGV_Single.EditingControl
+        Assert.Equal({"Hedgerow"}, pick.Items.Cast(Of Object).Select(Function(x) x.ToString))
+        pick.SelectedIndex = 0
+        lm.DGV_Single.EndEdit()
+
+        Assert.Equal(CObj(FID), data_value(1, -3, "Value ID"))
+        ' the feature's own parameters are shown now
+        Assert.True(row_of(lm.DGV_Single, PID).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Parameters_saved_run_the_impact_assessment_and_write_the_report()
+        Dim lm = with_feature()
+        lm.AutoSaveToolStripMenuItem.PerformClick()
+        Assert.False(US_AutoSave)
+
+        row_of(lm.DGV_Single, -3).Cells(2).Value = "Hedgerow"
+        row_of(lm.DGV_Single, -4).Cells(2).Value = "25000"
+        row_of(lm.DGV_Single, PID).Cells(2).Value = "Every year"
+        lm.ToolStripButton10.PerformClick()
+
+        Assert.Equal("25000", data_value(1, -4, "Value"))
+        Assert.Equal("Every year", data_value(1, PID, "Value"))
+        ' twice the area in hectares
+        Assert.Equal(5.0, CDbl(impact_value(1)))
+        Dim icons = File.ReadAllText(LAD_path.Replace("\", "/") & "/impact_icons.htm")
+        Dim data = File.ReadAllText(LAD_path.Replace("\", "/") & "/impact_data.htm")
+        Assert.Contains("<h1>New feature 1</h1>", icons)
+        Assert.Contains("Pollinators", data)
+        Assert.Contains("<td class=s1>5</td>", data)
+    End Sub
+
+    <Fact>
+    Public Sub Whole_farm_parameters_are_edited_from_the_land_manager()
+        Dim lm = with_feature()
+        row_of(lm.DGV_Single, -3).Cells(2).Value = "Hedgerow"
+        lm.manual_save()
+
+        ' the screen asks which parameters to list, then whether the features take the values
+        Dim seen As New List(Of String)
+        answering(Sub(f)
+                      seen.Add(f.Text)
                       If TypeOf f Is frmDataEditGen Then
                           Dim g As frmDataEditGen = f
-                          set_value(g.DGV_Single, PID, "Every third year")
+                          row_of(g.DGV_Single, PID).Cells(2).Value = "Every third year"
                           g.ToolStripButton18.PerformClick()
                           g.Close()
                       Else
                           click(f, "Yes")
                       End If
                   End Sub, Sub() lm.WholeFarmParametersToolStripMenuItem.PerformClick())
-        Console.WriteLine("after wf: " & get_parameter_valueID(1, PID))
+
+        Assert.Contains("Edit whole farm parameters", seen)
+        Assert.Equal(1, DataEditFlag)
+        Assert.Equal("Every third year", data_value(1, PID, "Value"))
+        ' the land manager is back on the file
+        Assert.True(lm.Visible)
+        Assert.Equal("L1", lm.TreeView.SelectedNode.Name)
+    End Sub
+
+    <Fact>
+    Public Sub Impacts_are_recalculated_for_all_features_once_confirmed()
+        Dim lm = with_feature()
+        row_of(lm.DGV_Single, -3).Cells(2).Value = "Hedgerow"
+        row_of(lm.DGV_Single, -4).Cells(2).Value = "25000"
+        lm.manual_save()
+        Assert.Equal(5.0, CDbl(impact_value(1)))
+
+        ' the administrator changes the impact equation
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        db.Execute("UPDATE [I03 Impact Equations] SET [Equation] = '3 * FeatureArea / 10000'")
+        db.Close()
+        load_IID_FID_impact_equation_data_dictionary()
+
+        answering(Sub(f) click(f, "No"), Sub() lm.RecalculateImpactsForAllFeaturesToolStripMenuItem.PerformClick())
+        Assert.Equal(5.0, CDbl(impact_value(1)))
+        answering(Sub(f) click(f, "Yes"), Sub() lm.RecalculateImpactsForAllFeaturesToolStripMenuItem.PerformClick())
+        Assert.Equal(7.5, CDbl(impact_value(1)))
+    End Sub
+
+    <Fact>
+    Public Sub Empty_or_cancelled_entries_change_nothing()
+        Dim lm = with_feature()
+        Dim open_file = current_fmdb
+
+        ' a cancelled file dialog creates and opens nothing
+        answering(Sub(f) click(f, "Cancel"), Sub() lm.NewToolStripMenuItem.PerformClick())
+        Assert.Equal(open_file, current_fmdb)
+        Assert.Equal(1, Directory.GetFiles(data_home, "*.efa").Length)
+
+        ' a blank name is refused and the old one put back
+        Dim messages As New List(Of String)
+        lm.DGV_Single.CurrentCell = row_of(lm.DGV_Single, -1).Cells(2)
+        lm.DGV_Single.CurrentCell.Value = ""
+        answering(Sub(f)
+                      messages.Add(f.Text)
+                      click(f, "OK")
+                  End Sub, Sub() lm.check_and_save_landname_DGV_Single())
+        Assert.Equal({"Land name"}, messages)
+        Assert.Equal("New feature 1", lm.DGV_Single.CurrentCell.Value)
+        Assert.Equal("New feature 1", get_land_name(1))
+
+        ' a cancelled farm area leaves it as it was
+        answering(Sub(f) click(f, "Cancel"), Sub() lm.FarmAreaText.PerformClick())
+        Assert.Equal(0.0, CDbl(farm_area))
+
+        ' a feature needs a group to go into
+        lm.TreeView.SelectedNode = lm.TreeView.Nodes(0)
+        answering(Sub(f) click(f, "OK"), Sub() lm.ToolStripButton2.PerformClick())
+        Assert.Equal(1, lm.TreeView.Nodes(0).Nodes(0).Nodes.Count)
     End Sub
 
 End Class
