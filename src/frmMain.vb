@@ -226,7 +226,7 @@ Partial Public Class frmMain
                 save_project = odloc.FileName
 
 
-                lastpath_project = System.IO.Path.GetDirectoryName(save_project)
+                lastpath_zip_open = System.IO.Path.GetDirectoryName(save_project)
                 SaveSetting(Application.ProductName, "Settings", "lastpath_zip_open", modMain.lastpath_zip_open)
                 project_zip(save_project)
 
@@ -508,5 +508,439 @@ outahere:
     Private Sub ToolStripButton20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton20.Click
         ExportEFADatatoExcelToolStripMenuItem_Click(sender, New System.EventArgs)
     End Sub
+
+    ''' <summary>
+    ''' Opens a project (.feast), feature data (.efa) or biodiversity monitoring (.bmd) file on the
+    ''' home screen and shows its page. A feature data or monitoring file is loaded only while
+    ''' file_already_opened_flag is False; once loaded the flag is set, and a further call only shows
+    ''' its page again. A project is always loaded through open_project_file_local.
+    ''' </summary>
+    Public Sub open_file(ByVal sfile As Object)
+        If sfile = "" Then Exit Sub
+        Dim ext As Object = LCase(System.IO.Path.GetExtension(sfile))
+        If ext = ".efa" Then
+            If file_already_opened_flag = False Then
+                If is_EFA_file_valid(sfile, False) = False Then Exit Sub
+                load_EFA_file_central(sfile)
+                ' Only a data file opened without a project is added to the recent files here.
+                If current_project = "" Then add_to_recent_files(sfile)
+                file_already_opened_flag = True
+            End If
+            efafile_report(WebBrowser1, True, True, True)
+        ElseIf ext = ".bmd" Then
+            If file_already_opened_flag = False Then
+                current_BMDB = sfile
+                lastpath_bmd = System.IO.Path.GetDirectoryName(sfile)
+                SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
+                update_bmd_dbstructure(sfile)
+                If current_project = "" Then add_to_recent_files(sfile)
+                file_already_opened_flag = True
+            End If
+            bmdfile_report(WebBrowser1, True)
+        Else
+            open_project_file_local(sfile)
+            Exit Sub
+        End If
+        ToolStripStatusLabel1.Text = sfile
+        file_menus()
+        recent_files_menu()
+    End Sub
+
+    ''' <summary>
+    ''' Opens a project on the home screen: open_project_file finds its current feature data and
+    ''' biodiversity monitoring files, which are then loaded, and the project page is shown.
+    ''' </summary>
+    Public Sub open_project_file_local(ByVal sfile As Object)
+        If is_project_file_valid(sfile, False) = False Then Exit Sub
+        current_project = sfile
+        open_project_file(current_project)
+        If current_fmdb <> "" Then load_EFA_file_central(current_fmdb)
+        If current_BMDB <> "" Then load_BMD_file_central()
+        file_already_opened_flag = True
+        project_file_report(WebBrowser1, True, True, True)
+        ToolStripStatusLabel1.Text = current_project
+        file_menus()
+        recent_files_menu()
+    End Sub
+
+    ''' <summary>
+    ''' Enables the menu items and buttons that need an open file, the ones the close link ("ccc")
+    ''' disables again: the project items only with a project open, the Save File As items only
+    ''' with that kind of file open.
+    ''' </summary>
+    Private Sub file_menus()
+        PrintToolStripMenuItem.Enabled = True
+        PageSetupToolStripMenuItem.Enabled = True
+        PrintPreviewToolStripMenuItem.Enabled = True
+        OpenFileLocationToolStripMenuItem.Enabled = True
+        EFASaveFileAsToolStripMenuItem.Enabled = (current_fmdb <> "")
+        BMDSaveFileAsToolStripMenuItem.Enabled = (current_BMDB <> "")
+        ToolStripButton12.Enabled = (current_project <> "")
+        ToolStripButton14.Enabled = (current_project <> "")
+        ZipUpProjectFilesToolStripMenuItem.Enabled = (current_project <> "")
+        SaveFEASTProjectAsToolStripMenuItem.Enabled = (current_project <> "")
+    End Sub
+
+    ''' <summary>
+    ''' Shows up to ten recent files of every type (projects, data and monitoring files). With no
+    ''' recent files a single "None" entry is shown.
+    ''' </summary>
+    Private Sub recent_files_menu()
+        Dim items() As ToolStripMenuItem = {File1ToolStripMenuItem, File2ToolStripMenuItem, File3ToolStripMenuItem, File4ToolStripMenuItem, File5ToolStripMenuItem, _
+                                            File6ToolStripMenuItem, File7ToolStripMenuItem, File8ToolStripMenuItem, File9ToolStripMenuItem, File10ToolStripMenuItem}
+        Dim i As Integer
+        For i = 1 To 10
+            items(i - 1).Text = recent_files(i)
+            items(i - 1).Visible = (recent_files(i) <> "")
+        Next
+        If recent_files(1) = "" Then
+            File1ToolStripMenuItem.Visible = True
+            File1ToolStripMenuItem.Text = "None"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reopens a recent file. The folder of its type is remembered, as the file dialogs do; a data or
+    ''' monitoring file goes through open_file_in_project_decision first, as a file opened from the
+    ''' File menu does.
+    ''' </summary>
+    Private Sub open_recent_file(ByVal sfile As Object)
+        If sfile = "" Then Exit Sub
+        Dim ext As Object = LCase(System.IO.Path.GetExtension(sfile))
+        file_already_opened_flag = False
+        If ext = ".efa" Then
+            lastpath_efa = System.IO.Path.GetDirectoryName(sfile)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_efa", lastpath_efa)
+            If is_EFA_file_valid(sfile, False) = False Then Exit Sub
+            open_file_in_project_decision(sfile, 1)
+        ElseIf ext = ".bmd" Then
+            lastpath_bmd = System.IO.Path.GetDirectoryName(sfile)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
+            open_file_in_project_decision(sfile, 2)
+        Else
+            lastpath_project = System.IO.Path.GetDirectoryName(sfile)
+            SaveSetting(Application.ProductName, "Settings", "lastpath_project", lastpath_project)
+        End If
+        open_file(sfile)
+    End Sub
+
+    Private Sub File1ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File1ToolStripMenuItem.Click
+        ' "None" marks an empty recent files list.
+        If File1ToolStripMenuItem.Text = "None" Then Exit Sub
+        open_recent_file(recent_files(1))
+    End Sub
+
+    Private Sub File2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File2ToolStripMenuItem.Click
+        open_recent_file(recent_files(2))
+    End Sub
+
+    Private Sub File3ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File3ToolStripMenuItem.Click
+        open_recent_file(recent_files(3))
+    End Sub
+
+    Private Sub File4ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File4ToolStripMenuItem.Click
+        open_recent_file(recent_files(4))
+    End Sub
+
+    Private Sub File5ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File5ToolStripMenuItem.Click
+        open_recent_file(recent_files(5))
+    End Sub
+
+    Private Sub File6ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File6ToolStripMenuItem.Click
+        open_recent_file(recent_files(6))
+    End Sub
+
+    Private Sub File7ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File7ToolStripMenuItem.Click
+        open_recent_file(recent_files(7))
+    End Sub
+
+    Private Sub File8ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File8ToolStripMenuItem.Click
+        open_recent_file(recent_files(8))
+    End Sub
+
+    Private Sub File9ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File9ToolStripMenuItem.Click
+        open_recent_file(recent_files(9))
+    End Sub
+
+    Private Sub File10ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File10ToolStripMenuItem.Click
+        open_recent_file(recent_files(10))
+    End Sub
+
+#Region "File menu"
+
+    Private Sub NewFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFEASTProjectToolStripMenuItem.Click
+        ' create_new_FEAST_project makes the project with its data and monitoring files; a cancelled
+        ' or empty file name leaves current_project as it was, and nothing more is done.
+        Dim hold As Object = current_project
+        create_new_FEAST_project(SaveFileDialog1)
+        If current_project = hold Then Exit Sub
+        open_file(current_project)
+    End Sub
+
+    Private Sub OpenFEASTProjectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFEASTProjectToolStripMenuItem.Click
+        Dim hold As Object = current_project
+        open_FEAST_project(OpenFileDialog1)
+        If current_project = hold Then Exit Sub
+        open_file(current_project)
+    End Sub
+
+    Private Sub SaveFEASTProjectAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFEASTProjectAsToolStripMenuItem.Click
+        ' project_dialog copies the open project to the new name; the copy is then opened.
+        Dim sfile As Object = project_dialog(2)
+        If sfile = "" Then Exit Sub
+        current_project = sfile
+        open_file(current_project)
+    End Sub
+
+    Private Sub ZipUpProjectFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZipUpProjectFilesToolStripMenuItem.Click
+        zip_project()
+    End Sub
+
+    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton12.Click
+        ZipUpProjectFilesToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ExtractZippedProjectFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExtractZippedProjectFilesToolStripMenuItem.Click
+        unzip_project()
+    End Sub
+
+    Private Sub ToolStripButton13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton13.Click
+        ExtractZippedProjectFilesToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub NewFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFileToolStripMenuItem.Click
+        'new feature data file
+        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 1, False, True)
+        If sfile = "" Then Exit Sub
+        ' CreateNewMDB adds the default indicators to current_fmdb, so it names the new file while
+        ' the file is made and its settings reset to the defaults and stored.
+        Dim hold As Object = current_fmdb
+        current_fmdb = sfile
+        CreateNewMDB(sfile, dbVersion40, 2)
+        harmonise_decimal_sym()
+        current_MSID = US_default_MSID
+        arable_area = 0
+        QuESSA_arable_area = 0
+        farm_area = 0
+        QuESSA_SE_Baseline = US_defaultQuESSASEBaseline
+        store_file_settings(sfile)
+        current_fmdb = hold
+        open_data_file(sfile, 1)
+    End Sub
+
+    Private Sub OpenFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFileToolStripMenuItem.Click
+        'open a feature data file
+        Dim sfile As Object = open_User_file_dialog(OpenFileDialog1, 1)
+        If sfile = "" Then Exit Sub
+        If is_EFA_file_valid(sfile, False) = False Then Exit Sub
+        open_data_file(sfile, 1)
+    End Sub
+
+    Private Sub EFASaveFileAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EFASaveFileAsToolStripMenuItem.Click
+        ' save_User_file_dialog copies the open data file to the new name; the copy is then opened.
+        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 1, True, False)
+        If sfile = "" Then Exit Sub
+        open_data_file(sfile, 1)
+    End Sub
+
+    Private Sub NewFileToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFileToolStripMenuItem1.Click
+        'new biodiversity monitoring data file
+        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 3, False, True)
+        If sfile = "" Then Exit Sub
+        CreateNewMDB_BMDB(sfile, dbVersion40, 4)
+        open_data_file(sfile, 2)
+    End Sub
+
+    Private Sub OpenFileToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFileToolStripMenuItem1.Click
+        'open a biodiversity monitoring data file
+        Dim sfile As Object = open_User_file_dialog(OpenFileDialog1, 2)
+        If sfile = "" Then Exit Sub
+        open_data_file(sfile, 2)
+    End Sub
+
+    Private Sub BMDSaveFileAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMDSaveFileAsToolStripMenuItem.Click
+        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 3, True, False)
+        If sfile = "" Then Exit Sub
+        open_data_file(sfile, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Opens a feature data file (tp = 1) or biodiversity monitoring file (tp = 2) chosen or made from
+    ''' the File menu. open_file_in_project_decision settles it with the open project first; a file
+    ''' that joins the project is shown on the project page.
+    ''' </summary>
+    Private Sub open_data_file(ByVal sfile As Object, ByVal tp As Integer)
+        open_file_in_project_decision(sfile, tp)
+        file_already_opened_flag = False
+        If current_project <> "" Then
+            open_file(current_project)
+        Else
+            open_file(sfile)
+        End If
+    End Sub
+
+    Private Sub OpenFileLocationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenFileLocationToolStripMenuItem.Click
+        ' The folder of the open project, else of the open data file, else of the monitoring file,
+        ' is opened through the shell.
+        Dim fldr As Object
+        If current_project <> "" Then
+            fldr = System.IO.Path.GetDirectoryName(current_project)
+        ElseIf current_fmdb <> "" Then
+            fldr = System.IO.Path.GetDirectoryName(current_fmdb)
+        Else
+            fldr = System.IO.Path.GetDirectoryName(current_BMDB)
+        End If
+        Dim newProc As New System.Diagnostics.Process()
+        newProc.StartInfo = New System.Diagnostics.ProcessStartInfo(fldr) With {.UseShellExecute = True, .WindowStyle = ProcessWindowStyle.Normal}
+        newProc.Start()
+    End Sub
+
+#End Region
+
+#Region "Other screens"
+
+    ''' <summary>
+    ''' Opens another screen the way the land and feature manager button does: the home screen is
+    ''' hidden while a full screen is open (hide_home), and AfterOtherScreens shows it again with the
+    ''' open file reloaded. In HQ mode errors reach the error handlers; otherwise they are swallowed
+    ''' and the home screen is still restored.
+    ''' </summary>
+    Private Sub show_other_screen(ByVal new_screen As Func(Of Form), ByVal hide_home As Boolean)
+        If modMain.HQ_flag = 1 Then
+            Dim other_form As Form = new_screen()
+            other_form.Location = Me.Location
+            If hide_home = True Then Me.Hide()
+            other_form.ShowDialog()
+            AfterOtherScreens()
+        Else
+            Try
+                Dim other_form As Form = new_screen()
+                other_form.Location = Me.Location
+                If hide_home = True Then Me.Hide()
+                other_form.ShowDialog()
+                AfterOtherScreens()
+            Catch ex As Exception
+                AfterOtherScreens()
+            End Try
+        End If
+    End Sub
+
+    Private Sub ToolStripButton19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton19.Click
+        'Project explorer
+        show_other_screen(Function() New frmProjectExp, True)
+    End Sub
+
+    Private Sub ToolStripButton16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton16.Click
+        'Biodiversity monitoring data manager
+        show_other_screen(Function() New frmBioMonData, True)
+    End Sub
+
+    Private Sub ToolStripButton15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton15.Click
+        'Biodiversity Monitoring Mapping
+        show_other_screen(Function() New frmGISBioMon, True)
+    End Sub
+
+    ''' <summary>
+    ''' The button ToolStripButton20 ("Open GBIF map search tool") calls this: it opens the map viewer
+    ''' for adding monitoring records from the map, as the same button of the biodiversity monitoring
+    ''' data manager does.
+    ''' </summary>
+    Private Sub ExportEFADatatoExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MapViewer_Mode = MapViewerMode.BioMonEditor
+        MapViewer_Source = MapViewerDataLocationOf.Biomonitoring
+        show_other_screen(Function() New frmGISGen, True)
+    End Sub
+
+    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
+        'Indicator Explorer
+        show_other_screen(Function() New frmIndExp, False)
+    End Sub
+
+    Private Sub ToolStripButton14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton14.Click
+        'Data import and synchronisation tool
+        show_other_screen(Function() New frmDataSync, True)
+    End Sub
+
+    Private Sub ToolStripButton18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton18.Click
+        ' Map Viewer: the viewer of the user maps, as the home page's map links open it
+        MapViewer_Mode = 5
+        MapViewer_Source = 1
+        show_other_screen(Function() New frmGISGen, True)
+    End Sub
+
+    Private Sub MapViewerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MapViewerToolStripMenuItem.Click
+        ToolStripButton18_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton11.Click
+        ' Spatial Metrics Calculator: the map editor opened with its metrics panel showing (the
+        ' setting holds the panel's collapsed state).
+        SaveSetting(Application.ProductName, "Settings", "GISMetricsPanelShow", CStr(False))
+        show_other_screen(Function() New frmGIS, True)
+    End Sub
+
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
+        'Map Editor
+        show_other_screen(Function() New frmGIS, True)
+    End Sub
+
+    Private Sub MapWinGISToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MapWinGISToolStripMenuItem.Click
+        ToolStripButton6_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
+        ' Maps manager: its own buttons open the chosen map in the map editor or the map viewer.
+        show_other_screen(Function() New frmMapsDialog, False)
+    End Sub
+
+    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
+        ' Report builder: no screen builds reports in this version, so the button does nothing.
+    End Sub
+
+    Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
+        ' FEAST Admin Control Panel; the button shows in development (HQ) mode only.
+        show_other_screen(Function() New frmAdminCentral, True)
+    End Sub
+
+    Private Sub TransformCoordinatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransformCoordinatesToolStripMenuItem.Click
+        ' Development test; ToolStripButton17 ("Farm and field activity record", which has no
+        ' screen in this version) calls it too. It does nothing in this version.
+    End Sub
+
+    Private Sub GetIPAddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetIPAddressToolStripMenuItem.Click
+        ' Development test: the addresses of this computer.
+        Dim addresses As Object = ""
+        For Each ip As System.Net.IPAddress In System.Net.Dns.GetHostAddresses(System.Net.Dns.GetHostName())
+            addresses = addresses & ip.ToString & vbNewLine
+        Next
+        MsgBox(addresses, MsgBoxStyle.Information, "IP address")
+    End Sub
+
+    Private Sub ShowMeHelpCentreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowMeHelpCentreToolStripMenuItem.Click
+        ' opens the online help pages
+        Dim p As New System.Diagnostics.Process()
+        Dim psi As System.Diagnostics.ProcessStartInfo
+        psi = New System.Diagnostics.ProcessStartInfo("http://support.example/help/support.htm")
+        psi.UseShellExecute = True
+        psi.WindowStyle = ProcessWindowStyle.Normal
+        p.StartInfo = psi
+        p.Start()
+    End Sub
+
+    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click
+        ShowMeHelpCentreToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub EFACalculatorWebsiteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EFACalculatorWebsiteToolStripMenuItem.Click
+        ' The website the home page's "few" link opens.
+        Dim proc As New Process
+        Dim procstartinfo As New ProcessStartInfo("http://www.toolhome.example/")
+        procstartinfo.UseShellExecute = True
+        procstartinfo.WindowStyle = ProcessWindowStyle.Normal
+        proc.StartInfo = procstartinfo
+        proc.Start()
+    End Sub
+
+#End Region
 
 End Class

@@ -799,11 +799,12 @@ Public Class frmProjectExp
                 Exit Sub
             Else
 
-                ' current_fmdb is switched to the new file before the defaults are reset and
-                ' stored, and it is not restored afterwards. Area fields start at zero; member
+                ' current_fmdb is switched to the new file before CreateNewMDB adds the default
+                ' indicators to it and the defaults are reset and stored, and it is not restored
+                ' afterwards. Area fields start at zero; member
                 ' state and SE baseline start at the user defaults.
-                CreateNewMDB(sfile, 64, 2)
                 current_fmdb = sfile
+                CreateNewMDB(sfile, 64, 2)
                 harmonise_decimal_sym()
                 current_MSID = US_default_MSID
                 arable_area = 0

@@ -730,6 +730,34 @@ finish:
     End Function
 
     ''' <summary>
+    ''' Settles a data file (tp = 1) or biodiversity monitoring file (tp = 2) that was made or chosen
+    ''' outside the project explorer with the open project, then makes it the open file of its type.
+    ''' With a project open the user decides: Yes adds the file to the project as its current file
+    ''' of that type; No closes the project, so the file is opened on its own. A file opened without
+    ''' a project goes to the recent files.
+    ''' </summary>
+    Public Sub open_file_in_project_decision(ByVal sfile, ByVal tp)
+        If current_project <> "" Then
+            Dim resp = MsgBox("Do you want to add this file to the open FEAST project as its current file?" & vbNewLine & vbNewLine & "If not, the project is closed and the file is opened on its own.", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Open file")
+            If resp = vbYes Then
+                add_file_to_FEAST_project(tp, sfile)
+                set_data_file_status(get_layer_dbid_from_filename(sfile), tp, 1)
+            Else
+                current_project = ""
+                current_fmdb = ""
+                current_BMDB = ""
+            End If
+        End If
+
+        If tp = 1 Then
+            current_fmdb = sfile
+        Else
+            current_BMDB = sfile
+        End If
+        If current_project = "" Then add_to_recent_files(sfile)
+    End Sub
+
+    ''' <summary>
     ''' tp must be 1 or 2 and ftype must be 1 or 2; other values leave sfld or sender_type empty.
     ''' </summary>
     Public Sub set_data_file_status(ByVal NID, ByVal ftype, ByVal tp)
@@ -861,6 +889,31 @@ finish:
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Puts sfile at the top of the recent files (recent_files(1)), moving the others down and
+    ''' dropping an earlier entry of the same file, so at most ten remain. The list is saved under
+    ''' the "Recent files" section as File1 to File10, where the start reads it back.
+    ''' </summary>
+    Public Sub add_to_recent_files(ByVal sfile)
+        If sfile = "" Then Exit Sub
+        Dim i, j As Integer
+        ' j is the slot the file leaves: its old place, or the last slot when it is new.
+        j = 10
+        For i = 1 To 10
+            If recent_files(i) = sfile Then
+                j = i
+                Exit For
+            End If
+        Next
+        For i = j To 2 Step -1
+            recent_files(i) = recent_files(i - 1)
+        Next
+        recent_files(1) = sfile
+        For i = 1 To 10
+            SaveSetting(Application.ProductName, "Recent files", "File" & i, recent_files(i))
+        Next
     End Sub
 
     ''' <summary>
