@@ -228,53 +228,55 @@ Public Class frmProjectExp
         Dim iconpath As Object = LAD_path & "\graphics\feast_project_file_256.png"
         ' Image.FromFile throws if any graphic is absent under LAD_path\graphics, so the tree
         ' cannot be built without all seventeen files.
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ' GDI+ opens the file itself, past the runtime's handling of backslashes, so each path is
+        ' given with forward slashes, which every system takes.
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\LandMan32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\bio_mon_32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
         iconpath = LAD_path & "\graphics\map32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
         iconpath = LAD_path & "\graphics\atlas32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_D.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_B.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\mapscroll32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_current_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_current_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_current_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_current_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_HC.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         TreeView1.Visible = False
         TreeView1.Nodes.Clear()

@@ -306,6 +306,11 @@ Public Module modMain
         Directory.CreateDirectory(LAD_path)
         Directory.CreateDirectory(LAD_path & "\dbases")
         Directory.CreateDirectory(LAD_path & "\graphics")
+        'the pictures the screens load from the data folder (the project explorer's tree icons), copied
+        'from the program's graphics folder where missing
+        For Each pic As String In Directory.GetFiles(Application.StartupPath & "\graphics")
+            If Not File.Exists(LAD_path & "\graphics\" & Path.GetFileName(pic)) Then File.Copy(pic, LAD_path & "\graphics\" & Path.GetFileName(pic))
+        Next
 
         'the central databases, made from the schema where they are missing
         efadb = LAD_path & "\dbases\FEAST.mdb"

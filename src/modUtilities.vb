@@ -5,17 +5,16 @@
 Module modUtilities
 
     ''' <summary>
-    ''' Tells the user about an error no routine caught and offers to report it by email. The
-    ''' screens close themselves afterwards; end_program is True for the home screen, whose error
-    ''' leaves nothing to go back to, so the program closes.
+    ''' Tells the user about an error no routine caught and offers to report it by email. The other
+    ''' screens close themselves after the report, which the message says; the home screen
+    ''' (home_screen True) stays open.
     ''' </summary>
-    Public Sub unhandled_error_reporting(ByVal error_description As Object, ByVal screen_name As Object, ByVal error_number As Object, ByVal error_details As Object, ByVal end_program As Boolean)
-        Dim msg_result As Object = MsgBox("An error occurred in the " & screen_name & ":" & vbNewLine & vbNewLine & error_description & vbNewLine & vbNewLine & "Would you like to report this error via email?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "FEAST Software: Unknown error")
+    Public Sub unhandled_error_reporting(ByVal error_description As Object, ByVal screen_name As Object, ByVal error_number As Object, ByVal error_details As Object, ByVal home_screen As Boolean)
+        Dim closing_text As Object = ""
+        If home_screen = False Then closing_text = vbNewLine & vbNewLine & "The " & screen_name & " will now close."
+        Dim msg_result As Object = MsgBox("An error occurred in the " & screen_name & ":" & vbNewLine & vbNewLine & error_description & closing_text & vbNewLine & vbNewLine & "Would you like to report this error via email?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "FEAST Software: Unknown error")
         If msg_result = vbYes Then
             report_Error(error_number, error_description, screen_name, error_details)
-        End If
-        If end_program = True Then
-            End
         End If
     End Sub
 
