@@ -795,6 +795,19 @@ outahere:
         newProc.Start()
     End Sub
 
+    ' The page on the home screen (the open file's page or the welcome page) is printed.
+    Private Sub PageSetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageSetupToolStripMenuItem.Click
+        WebBrowser1.ShowPageSetupDialog()
+    End Sub
+
+    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click
+        WebBrowser1.ShowPrintDialog()
+    End Sub
+
+    Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
+        WebBrowser1.ShowPrintPreviewDialog()
+    End Sub
+
 #End Region
 
 #Region "Other screens"

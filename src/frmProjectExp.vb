@@ -1227,10 +1227,29 @@ Public Class frmProjectExp
         add_to_recent_files(sfile)
         recent_files_menu()
         ToolStripButton12.Enabled = True
+        ToolStripButton14.Enabled = True
         ZipUpProjectFilesToolStripMenuItem.Enabled = True
         SaveFEASTProjectAsToolStripMenuItem.Enabled = True
         OpenFileLocationToolStripMenuItem.Enabled = True
 
+    End Sub
+
+    ''' <summary>
+    ''' Opens the data import and synchronisation tool on the open project, with the explorer hidden
+    ''' as for the map viewer. The tree is then rebuilt, since the import may add layers to the
+    ''' project.
+    ''' </summary>
+    Private Sub ToolStripButton14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton14.Click
+        Try
+            Dim frm As New frmDataSync
+            frm.Location = Me.Location
+            Me.Hide()
+            frm.ShowDialog()
+            Me.Show()
+            open_project(current_project)
+        Catch ex As Exception
+            Me.Show()
+        End Try
     End Sub
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         OpenFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
