@@ -164,6 +164,45 @@ Partial Public Class frmBioMonData
     End Sub
 
     ''' <summary>
+    ''' Lists the recently opened biodiversity monitoring files (.bmd) in the recent files menu.
+    ''' Other recent files stay hidden, and "None" shows when the list is empty.
+    ''' </summary>
+    Private Sub recent_files_menu()
+        Dim items() As ToolStripMenuItem = {File1ToolStripMenuItem, File2ToolStripMenuItem, File3ToolStripMenuItem, File4ToolStripMenuItem, File5ToolStripMenuItem, File6ToolStripMenuItem, File7ToolStripMenuItem, File8ToolStripMenuItem, File9ToolStripMenuItem, File10ToolStripMenuItem}
+        Dim i As Integer
+        For i = 1 To 10
+            items(i - 1).Text = recent_files(i)
+            items(i - 1).Visible = recent_files(i) <> "" AndAlso LCase(Path.GetExtension(recent_files(i))) = ".bmd"
+        Next
+        If recent_files(1) = "" Then
+            File1ToolStripMenuItem.Visible = True
+            File1ToolStripMenuItem.Text = "None"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the biodiversity monitoring file just opened (current_BMDB): its name, its summary
+    ''' page, the years of its records and its filter lists. Records found in the file shown before
+    ''' are cleared.
+    ''' </summary>
+    Private Sub bmd_file_display()
+        recent_files_menu()
+        If current_BMDB = "" Then Exit Sub
+        ToolStripStatusLabel1.Text = Path.GetFileName(current_BMDB)
+        bmdfile_report(WebBrowser1, False)
+        ToolStripButton4.Enabled = True
+        ToolStripButton5.Enabled = True
+        YearFilterGrid.Rows.Clear()
+        YearFilterGrid.Rows.Add()
+        YearFilterGrid.Rows.Item(0).Cells("Year (start)").Value = biomon_data_get_min_max_year("All", "All", "", 1)
+        YearFilterGrid.Rows.Item(0).Cells("Year (end)").Value = biomon_data_get_min_max_year("All", "All", "", 2)
+        FEAST_species_search_filters_from_BMD_checkedlistbox(CheckedListBox1, "Institution")
+        FEAST_species_search_filters_from_BMD_checkedlistbox(CheckedListBox2, "IUCN status")
+        BMDB_DataGrid.Rows.Clear()
+        ToolStripStatusLabel2.Text = "No. of records"
+    End Sub
+
+    ''' <summary>
     ''' Builds the page index of 1000 rows per page. For rcount 2500 this gives page 1 = 0..1000,
     ''' page 2 = 1001..2000 and page 3 = 2001..2500. At least one page row is always added, so
     ''' rcount 0 gives page 1 = 0..0.

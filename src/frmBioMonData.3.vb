@@ -344,4 +344,344 @@ Partial Public Class frmBioMonData
             ToolStripButton1_Click(sender, New System.EventArgs)
         End If
     End Sub
+#Region "SEARCH"
+
+    ''' <summary>
+    ''' The simple search: the name typed in the search box, within the species group chosen in the
+    ''' tree ("All" for every group).
+    ''' </summary>
+    Private Sub treeview_search()
+        Dim current_code
+        'sets up search for grid
+        SimpleSearchFiltersGrid.Rows.Clear()
+        SimpleSearchFiltersGrid.Columns.Clear()
+        SimpleSearchFiltersGrid.Columns.Add("Scientific or common name", "Scientific or common name")
+        SimpleSearchFiltersGrid.Rows.Add()
+        SimpleSearchFiltersGrid.Rows(0).Cells("Scientific or common name").Value = ToolStripTextBox1.Text
+        current_code = get_details_from_node(TreeView1.SelectedNode, 2) 'gets current node - the species group to search in
+        If TreeView1.SelectedNode.Text <> "All" Then
+            SimpleSearchFiltersGrid.Columns.Add("Species group", "Species group")
+            SimpleSearchFiltersGrid.Rows(0).Cells("Species group").Value = current_code
+        End If
+        biomon_search(1)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the simple (mode 1) or the advanced search (mode 2) on the open file and shows the
+    ''' records found in the grid and on the report page. search_mode keeps the mode so the search
+    ''' can be run again after records change.
+    ''' </summary>
+    Private Sub biomon_search(ByVal mode As Integer)
+        search_mode = mode
+        Cursor.Current = Cursors.WaitCursor
+        UseWaitCursor = True
+        reset_biomon_results_grid(BMDB_DataGrid, True)
+        If mode = 1 Then
+            biomon_data_search_using_grid(SimpleSearchFiltersGrid, BMDB_DataGrid, ToolStripStatusLabel5, ToolStripProgressBar1, True)
+        Else
+            biomon_data_search_using_grid(SearchFiltersGrid, BMDB_DataGrid, ToolStripStatusLabel5, ToolStripProgressBar1, True)
+        End If
+        ToolStripStatusLabel2.Text = "No. of records: " & CStr(BMDB_DataGrid.Rows.Count) 'update status label with number of records returned
+        create_NavLinksGrid(BMDB_DataGrid.Rows.Count)
+        biomon_search_results_report(1)
+        UseWaitCursor = False
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub add_filter()
+
+        'Add one filter chosen by the user at a time.
+
+        Dim counter
+        Dim Filter_column_to_add = "" 'This is the column to add
+        Dim rows_to_set, end_year, rowcounter, start_year As Object
+        Dim IUCN_statuses, sources As Object
+
+
+        'Find out which filter does the user want to search by, depending on which filter tab is active.
+        If TabControl4.SelectedIndex = 0 Then
+            Filter_column_to_add = "Scientific or common name"
+        ElseIf TabControl4.SelectedIndex = 1 Then
+            Filter_column_to_add = "Species group"
+
+        ElseIf TabControl4.SelectedIndex = 2 Then
+            ' Commit any pending cell edit so the year typed last is the value read below.
+            YearFilterGrid.EndEdit()
+
+            'set the initial desired column
+            Filter_column_to_add = "Year"
+        ElseIf TabControl4.SelectedIndex = 3 Then
+            Filter_column_to_add = "IUCN status"
+        ElseIf TabControl4.SelectedIndex = 4 Then
+            Filter_column_to_add = "Source"
+
+        ElseIf TabControl4.SelectedIndex = 5 Then
+            Filter_column_to_add = ComboBox2.SelectedItem.ToString
+
+
+        End If
+
+        ' The first filter also creates the grid's columns. The year filter always takes two
+        ' columns, start and end.
+        If SearchFiltersGrid.Columns.Count = 0 Then
+            If Filter_column_to_add = "Year" Then
+                SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
+                SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
+            Else
+                SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
+            End If
+
+        Else
+            'If the column is already present in the columns collection...
+            counter = -1
+            ' Each column is checked once, and the new column is added only after the last one has
+            ' been checked without a match. This keeps each filter to one column, or two for Year.
+            Do
+                counter = counter + 1
+                'If the column is already present in the columns collection...
+                If Filter_column_to_add = "Year" Then
+                    If SearchFiltersGrid.Columns.Item(counter).name = "Year (start)" OrElse SearchFiltersGrid.Columns.Item(counter).name = "Year (end)" Then
+                        Exit Do
+                    End If
+
+                ElseIf SearchFiltersGrid.Columns.Item(counter).name = Filter_column_to_add Then
+                    Exit Do
+
+                End If
+
+                If counter = SearchFiltersGrid.Columns.Count - 1 Then
+                    If Filter_column_to_add = "Year" Then
+                        SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
+                        SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
+                    Else
+                        SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
+                    End If
+                    Exit Do
+                End If
+            Loop
+        End If
+
+        ' All filters live in row 0, so adding a filter again overwrites its cell rather than
+        ' adding a row.
+        If SearchFiltersGrid.Rows.Count = 0 Then
+            SearchFiltersGrid.Rows.Add()
+        End If
+
+        ' On the custom tab, ComboBox2 names the column and ComboBox3 supplies its value.
+        If TabControl4.SelectedIndex = 5 Then
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = ComboBox3.SelectedItem.ToString
+        End If
+
+
+        If Filter_column_to_add = "Scientific or common name" Then
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = TextBox1.Text
+        End If
+
+        If Filter_column_to_add = "Species group" Then
+            sources = get_details_from_node(TreeView2.SelectedNode, 2) 'getting Codes Count Level 3 and 4 (species groups; e.g. birds); Code (001...999) are incremented for each new group, no matter what levels are above them
+            rows_to_set = CInt(sources)
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = rows_to_set
+        End If
+
+        If Filter_column_to_add = "Year" Then
+            start_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (start)").Value 'This was the starting year
+            end_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (end)").Value 'This was the ending year
+
+            ' An inverted range is not rejected; start is clamped to end. For example 2015 to 2010
+            ' is stored as 2010 to 2010.
+            If start_year > end_year Then
+                MsgBox("Year (start) cannot be greater than Year (end)", MsgBoxStyle.Critical, "Invalid filter")
+                start_year = end_year
+            End If
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (start)").Value = start_year
+            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (end)").Value = end_year
+        End If
+
+        If Filter_column_to_add = "IUCN status" Then
+            IUCN_statuses = ""
+            rowcounter = -1
+            Do
+                rowcounter = rowcounter + 1
+                ' Check state 1 is Checked, so indeterminate items are left out. Checked names are
+                ' joined with "; ", for example "EN; VU".
+                If CheckedListBox2.GetItemCheckState(rowcounter) = 1 Then
+                    If IUCN_statuses <> "" Then
+                        IUCN_statuses = IUCN_statuses & "; "
+                    End If
+                    IUCN_statuses = IUCN_statuses & CheckedListBox2.Items.Item(rowcounter).ToString
+                End If
+
+                If rowcounter = CheckedListBox2.Items.Count - 1 Then
+                    Exit Do
+                End If
+            Loop
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = IUCN_statuses
+        End If
+
+        If Filter_column_to_add = "Source" Then
+            sources = ""
+            rowcounter = -1
+            Do
+                rowcounter = rowcounter + 1
+                ' Same joining rule as the IUCN list; no checked sources gives an empty value.
+                If CheckedListBox1.GetItemCheckState(rowcounter) = 1 Then
+                    If sources <> "" Then
+                        sources = sources & "; "
+                    End If
+                    sources = sources & CheckedListBox1.Items.Item(rowcounter).ToString
+                End If
+
+                If rowcounter = CheckedListBox1.Items.Count - 1 Then
+                    Exit Do
+                End If
+            Loop
+
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = sources
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+        ' The report is rebuilt from the whole filter grid after every change.
+        display_search_filters_report(SearchFiltersGrid, WebBrowser2)
+        Cursor.Current = Cursors.Default
+
+    End Sub
+
+    Private Sub ToolStripButton20_Click(sender As Object, e As EventArgs) Handles ToolStripButton20.Click
+        treeview_search()
+    End Sub
+
+    Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
+        ' The Load selects the root node while the form is being set up; no search is run then.
+        If skipflag = 1 Then Exit Sub
+        treeview_search()
+    End Sub
+
+    Private Sub TreeView1_MouseDown(sender As Object, e As MouseEventArgs) Handles TreeView1.MouseDown
+        ' A right-click does not move the selection by itself, so the node under the pointer is
+        ' selected here.
+        Dim node As TreeNode = TreeView1.GetNodeAt(e.X, e.Y)
+        If Not IsNothing(node) Then TreeView1.SelectedNode = node
+    End Sub
+
+    Private Sub TreeView2_DoubleClick(sender As Object, e As EventArgs) Handles TreeView2.DoubleClick
+        add_filter()
+    End Sub
+
+    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
+        ' 13 is the Enter key: the name typed is added as a filter.
+        If Asc(e.KeyChar) = 13 Then
+            e.Handled = True
+            add_filter()
+        End If
+    End Sub
+
+    Private Sub ToolStripButton22_Click(sender As Object, e As EventArgs) Handles ToolStripButton22.Click
+        add_filter()
+    End Sub
+
+    Private Sub ToolStripButton27_Click(sender As Object, e As EventArgs) Handles ToolStripButton27.Click
+        SearchFiltersGrid.Rows.Clear()
+        SearchFiltersGrid.Columns.Clear()
+        display_search_filters_report(SearchFiltersGrid, WebBrowser2)
+    End Sub
+
+    Private Sub ToolStripButton21_Click(sender As Object, e As EventArgs) Handles ToolStripButton21.Click
+        biomon_search(2)
+    End Sub
+
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        ' The values held in the file for the taxonomic rank chosen.
+        If current_BMDB = "" Then Exit Sub
+        FEAST_species_search_filters_from_BMD_ComboBox(ComboBox3, ComboBox2.SelectedItem.ToString)
+    End Sub
+
+    Private Sub YearFilterGrid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles YearFilterGrid.CellBeginEdit
+        ' The years are picked from those the records of the file span, from the first to the last.
+        If TypeOf YearFilterGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell Then Exit Sub
+        Dim first_year = biomon_data_get_min_max_year("All", "All", "", 1)
+        Dim last_year = biomon_data_get_min_max_year("All", "All", "", 2)
+        If IsNothing(first_year) Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        Dim cbo As New DataGridViewComboBoxCell
+        Dim y As Integer
+        For y = first_year To last_year
+            cbo.Items.Add(y)
+        Next
+        If IsNumeric(YearFilterGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then cbo.Value = CInt(YearFilterGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        YearFilterGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = cbo
+    End Sub
+
+    Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
+        AddHandler WebBrowser1.Document.ContextMenuShowing, AddressOf WebContextMenuShowing
+    End Sub
+
+    Private Sub WebBrowser2_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
+        AddHandler WebBrowser2.Document.ContextMenuShowing, AddressOf WebContextMenuShowing
+    End Sub
+
+    ''' <summary>
+    ''' Links of the records page: web pages (GBIF species, maps) open outside, and "n.nav" shows
+    ''' page n of the records found.
+    ''' </summary>
+    Private Sub WebBrowser1_Navigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
+        Dim s As String = e.Url.ToString
+        If s.Substring(0, 4) = "http" Then
+            e.Cancel = True
+            Open_File_Generic(s)
+        ElseIf s.Substring(s.Length - 3) = "nav" Then
+            e.Cancel = True
+            biomon_search_results_report(CInt(Path.GetFileNameWithoutExtension(s)))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' "filter.rem" on the filters page removes that filter; the year range takes both year
+    ''' columns with it.
+    ''' </summary>
+    Private Sub WebBrowser2_Navigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
+        Dim s As String = e.Url.ToString
+        If s.Substring(s.Length - 3) <> "rem" Then Exit Sub
+        e.Cancel = True
+        Dim filter As String = Uri.UnescapeDataString(Path.GetFileNameWithoutExtension(s))
+        If filter = "Year range" Then
+            SearchFiltersGrid.Columns.Remove("Year (start)")
+            SearchFiltersGrid.Columns.Remove("Year (end)")
+        ElseIf SearchFiltersGrid.Columns.Contains(filter) Then
+            SearchFiltersGrid.Columns.Remove(filter)
+        End If
+        If SearchFiltersGrid.Columns.Count = 0 Then SearchFiltersGrid.Rows.Clear()
+        display_search_filters_report(SearchFiltersGrid, WebBrowser2)
+    End Sub
+
+#End Region
+
+#Region "GBIF AND GOOGLE LINKS"
+
+    ''' <summary>
+    ''' The GBIF species page and the map location can be opened for an import row when the grid
+    ''' holds GBIF's species key and coordinates.
+    ''' </summary>
+    Private Sub enable_gbif_google_buttons()
+        ToolStripButton1.Enabled = ImportGrid.Columns.Contains("speciesKey")
+        ToolStripButton2.Enabled = ImportGrid.Columns.Contains("decimalLatitude") And ImportGrid.Columns.Contains("decimalLongitude")
+    End Sub
+
+    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
+        If IsNothing(ImportGrid.CurrentRow) Or Not ImportGrid.Columns.Contains("speciesKey") Then Exit Sub
+        Dim nubkey As Object = ImportGrid.CurrentRow.Cells("speciesKey").Value
+        If nubkey & "" = "" Then Exit Sub
+        Open_File_Generic("https://www.gbif.org/species/" & nubkey)
+    End Sub
+
+    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
+        If IsNothing(ImportGrid.CurrentRow) Or Not ImportGrid.Columns.Contains("decimalLatitude") Then Exit Sub
+        Open_File_Generic("https://maps.google.com/?q=" & ImportGrid.CurrentRow.Cells("decimalLatitude").Value & "," & ImportGrid.CurrentRow.Cells("decimalLongitude").Value)
+    End Sub
+
+#End Region
 End Class

@@ -411,6 +411,7 @@ skip:
 
         'this is the front end, this opens it
         open_file_in_project_decision(strFinalName, 2)
+        bmd_file_display()
     End Sub
 
     Private Sub OpenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles OpenToolStripMenuItem.Click
@@ -422,6 +423,203 @@ skip:
             Exit Sub
         End If
         open_file_in_project_decision(strFinalName, 2)
+        bmd_file_display()
+    End Sub
+
+    Private Sub ToolStripButton6_Click(sender As Object, e As EventArgs) Handles ToolStripButton6.Click
+        NewToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton10_Click(sender As Object, e As EventArgs) Handles ToolStripButton10.Click
+        OpenToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' A project brings its own biodiversity monitoring file (the project's current one), which is
+    ''' then shown here.
+    ''' </summary>
+    Private Sub NewFEASTProjectToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewFEASTProjectToolStripMenuItem.Click
+        create_new_FEAST_project(SaveFileDialog1)
+        ' An empty project path means creation was abandoned, so there is nothing to open.
+        If current_project = "" Then Exit Sub
+        open_project_file(current_project)
+        bmd_file_display()
+    End Sub
+
+    Private Sub OpenFEASTProjectToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenFEASTProjectToolStripMenuItem.Click
+        open_FEAST_project(OpenFileDialog1)
+        If current_project = "" Then Exit Sub
+        open_project_file(current_project)
+        bmd_file_display()
+    End Sub
+
+    Private Sub SaveFEASTProjectAsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveFEASTProjectAsToolStripMenuItem.Click
+        Dim user_selection As Object = save_User_file_dialog(SaveFileDialog1, 2, True, True)
+        If user_selection = "" Then Exit Sub
+        current_project = user_selection
+        open_project_file(current_project)
+        bmd_file_display()
+    End Sub
+
+    Private Sub ToolStripButton23_Click(sender As Object, e As EventArgs) Handles ToolStripButton23.Click
+        NewFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton24_Click(sender As Object, e As EventArgs) Handles ToolStripButton24.Click
+        OpenFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' The recent files menu holds biodiversity monitoring files only; "None" marks an empty list.
+    ''' </summary>
+    Private Sub open_recent_bmd_file(ByVal item As ToolStripMenuItem, ByVal n As Integer)
+        If item.Text = "None" Then Exit Sub
+        open_file_in_project_decision(recent_files(n), 2)
+        bmd_file_display()
+    End Sub
+
+    Private Sub File1ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File1ToolStripMenuItem.Click
+        open_recent_bmd_file(File1ToolStripMenuItem, 1)
+    End Sub
+
+    Private Sub File2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File2ToolStripMenuItem.Click
+        open_recent_bmd_file(File2ToolStripMenuItem, 2)
+    End Sub
+
+    Private Sub File3ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File3ToolStripMenuItem.Click
+        open_recent_bmd_file(File3ToolStripMenuItem, 3)
+    End Sub
+
+    Private Sub File4ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File4ToolStripMenuItem.Click
+        open_recent_bmd_file(File4ToolStripMenuItem, 4)
+    End Sub
+
+    Private Sub File5ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File5ToolStripMenuItem.Click
+        open_recent_bmd_file(File5ToolStripMenuItem, 5)
+    End Sub
+
+    Private Sub File6ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File6ToolStripMenuItem.Click
+        open_recent_bmd_file(File6ToolStripMenuItem, 6)
+    End Sub
+
+    Private Sub File7ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File7ToolStripMenuItem.Click
+        open_recent_bmd_file(File7ToolStripMenuItem, 7)
+    End Sub
+
+    Private Sub File8ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File8ToolStripMenuItem.Click
+        open_recent_bmd_file(File8ToolStripMenuItem, 8)
+    End Sub
+
+    Private Sub File9ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File9ToolStripMenuItem.Click
+        open_recent_bmd_file(File9ToolStripMenuItem, 9)
+    End Sub
+
+    Private Sub File10ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles File10ToolStripMenuItem.Click
+        open_recent_bmd_file(File10ToolStripMenuItem, 10)
+    End Sub
+
+    Private Sub OnlineHelpCentreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnlineHelpCentreToolStripMenuItem.Click
+        Dim myProcess As New Process
+        Dim myStartInfo As New ProcessStartInfo("http://help.example/support.htm")
+        myStartInfo.UseShellExecute = True
+        myStartInfo.WindowStyle = ProcessWindowStyle.Normal
+        myProcess.StartInfo = myStartInfo
+        myProcess.Start()
+    End Sub
+
+#End Region
+
+#Region "RECORDS"
+
+    ''' <summary>
+    ''' A new record of a species found in the species database; its details (location and the
+    ''' rest) are then filled in the record editor.
+    ''' </summary>
+    Private Sub ToolStripButton4_Click(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
+        Dim last_BID As Integer = current_BID
+        selected_lat = -1000
+        selected_long = -1000
+        BioMonDataSearchFlag = 1
+        Dim f As New frmDataAdd
+        f.Location = Me.Location
+        f.ShowDialog()
+        ' frmDataAdd makes the record it adds current; a cancelled search leaves current_BID as
+        ' it was.
+        If current_BID <> last_BID Then
+            biomon_record_edit()
+        End If
+        bmd_file_records_changed()
+    End Sub
+
+    ''' <summary>
+    ''' Records are added from the map viewer at the locations picked there.
+    ''' </summary>
+    Private Sub ToolStripButton5_Click(sender As Object, e As EventArgs) Handles ToolStripButton5.Click
+        ToolStripButton11_Click(sender, New System.EventArgs)
+        bmd_file_records_changed()
+    End Sub
+
+    Private Sub ToolStripButton9_Click(sender As Object, e As EventArgs) Handles ToolStripButton9.Click
+        If IsNothing(BMDB_DataGrid.CurrentRow) Then
+            MsgBox("Please select the record to edit.", MsgBoxStyle.Critical, "Edit biodiversity monitoring record")
+            Exit Sub
+        End If
+        current_BID = CInt(BMDB_DataGrid.CurrentRow.Cells("BID").Value)
+        biomon_record_edit()
+        bmd_file_records_changed()
+    End Sub
+
+    Private Sub ToolStripButton8_Click(sender As Object, e As EventArgs) Handles ToolStripButton8.Click
+        BMDB_DataGrid.SelectAll()
+    End Sub
+
+    Private Sub ToolStripButton25_Click(sender As Object, e As EventArgs) Handles ToolStripButton25.Click
+        If BMDB_DataGrid.SelectedRows.Count = 0 Then
+            MsgBox("Please select the records to delete.", MsgBoxStyle.Critical, "Delete biodiversity monitoring records")
+            Exit Sub
+        End If
+        If MsgBox("Delete the " & BMDB_DataGrid.SelectedRows.Count & " selected records?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Delete biodiversity monitoring records") <> MsgBoxResult.Yes Then Exit Sub
+        biomon_delete_records(BMDB_DataGrid.SelectedRows)
+        bmd_file_records_changed()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the records of the rows given (by their BID) from the open file.
+    ''' </summary>
+    Public Sub biomon_delete_records(ByVal rows As DataGridViewSelectedRowCollection)
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "PARAMETERS [rec] Long; SELECT * from [BioMonData] where [BID] = [rec]")
+        Dim rs As DAO.Recordset
+        Dim row As DataGridViewRow
+        For Each row In rows
+            qdf.Parameters("rec").Value = CInt(row.Cells("BID").Value)
+            rs = qdf.OpenRecordset()
+            If Not rs.EOF Then rs.Delete()
+            rs.Close()
+        Next
+        db.Close()
+        db = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Opens the record editor on the record held in current_BID.
+    ''' </summary>
+    Private Sub biomon_record_edit()
+        DataEditFlag = 2
+        Dim f As New frmDataEditGen
+        f.Location = Me.Location
+        f.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' After records are added, changed or deleted: the file's summary and years are shown again
+    ''' and the last search is run again.
+    ''' </summary>
+    Private Sub bmd_file_records_changed()
+        Dim mode As Integer = search_mode
+        bmd_file_display()
+        If mode <> 0 Then biomon_search(mode)
     End Sub
 
 #End Region

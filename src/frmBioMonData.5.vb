@@ -30,6 +30,88 @@ Partial Public Class frmBioMonData
 
 #Region "IMPORT CONTROLS"
 
+    Private Sub PollinatorDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PollinatorDataToolStripMenuItem.Click
+        Dim sFile = OpenExcelFile_Dialog()
+        If sFile = "" Then Exit Sub
+        FW_open_excel_data(sFile, "Framework_poll")
+    End Sub
+
+    Private Sub PanTrapDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PanTrapDataToolStripMenuItem.Click
+        Dim sFile = OpenExcelFile_Dialog()
+        If sFile = "" Then Exit Sub
+        FW_open_excel_data(sFile, "Framework_pantrap")
+    End Sub
+
+    Private Sub GenericDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GenericDataToolStripMenuItem.Click
+        Dim sFile = OpenExcelFile_Dialog()
+        If sFile = "" Then Exit Sub
+        FW_open_excel_data(sFile, "Framework_generic")
+    End Sub
+
+    ''' <summary>
+    ''' Reads the records of a Framework workbook into the import grid, ready for the import: every
+    ''' sheet whose first row has a "Recorded species" heading, one record a row from row 2 down to
+    ''' the first row with no recorded species. The columns are named by the headings; the columns
+    ''' the import steps fill in (scientific name, GBIF key, taxonomy, common name, IUCN status,
+    ''' species group) are added where the workbook has none.
+    ''' </summary>
+    Public Sub FW_open_excel_data(ByVal sFile As String, ByVal source As String)
+        Dim LGE, s, x, c, sp_col, ncols, rc, hd
+
+        import_source = source
+        setup_ImportProcessGrid()
+        ToolStripStatusLabel3.Text = Path.GetFileName(sFile)
+        Cursor.Current = Cursors.WaitCursor
+        ImportGrid.Rows.Clear()
+        ImportGrid.Columns.Clear()
+
+        Dim xlApp As Excel.Application = CreateObject("Excel.Application")
+        Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sFile)
+
+        For s = 1 To xlBook.Worksheets.Count
+            LGE = xlBook.Worksheets(s)
+            LGE.Activate()
+
+            'the headings run along row 1 to the first empty cell
+            sp_col = 0
+            ncols = 0
+            Do
+                hd = xlApp.Cells(1, ncols + 1).value
+                If IsNothing(hd) Then Exit Do
+                ncols = ncols + 1
+                If CStr(hd) = "Recorded species" Then sp_col = ncols
+            Loop
+            If sp_col = 0 Then Continue For
+
+            For c = 1 To ncols
+                hd = CStr(xlApp.Cells(1, c).value)
+                If Not ImportGrid.Columns.Contains(hd) Then ImportGrid.Columns.Add(hd, hd)
+            Next
+
+            x = 1
+            Do
+                x = x + 1
+                If IsNothing(xlApp.Cells(x, sp_col).value) Then Exit Do
+                ImportGrid.Rows.Add()
+                rc = ImportGrid.Rows.Count - 1
+                For c = 1 To ncols
+                    ImportGrid.Rows(rc).Cells(CStr(xlApp.Cells(1, c).value)).Value = xlApp.Cells(x, c).value
+                Next
+            Loop
+        Next
+
+        xlBook.Close(False)
+        xlApp.Quit()
+
+        For Each hd In New String() {"Scientific name", "nubkey", "Kingdom", "Phylum", "Class", "Order", "Family", "Genus", "Common name", "IUCN Status", "Species group", "SGID", "Lat", "Long", "Year"}
+            If Not ImportGrid.Columns.Contains(hd) Then ImportGrid.Columns.Add(hd, hd)
+        Next
+
+        ToolStripStatusLabel4.Text = "No. of records: " & ImportGrid.Rows.Count
+        enable_gbif_google_buttons()
+        Cursor.Current = Cursors.Default
+    End Sub
+
 
 #End Region 'IMPORT CONTROLS
 
@@ -224,6 +306,235 @@ Partial Public Class frmBioMonData
         db1 = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Identifies the recorded species of import row rc: the name goes into "Scientific name", and
+    ''' its GBIF key, when the species database or a GBIF search finds one, into "nubkey". db is the
+    ''' species database.
+    ''' </summary>
+    Private Sub FW_import_search_species(ByVal species_name As Object, ByVal rc As Object, ByVal db As DAO.Database)
+        species_name = Trim(CStr(species_name))
+        ImportGrid.Rows(rc).Cells("Scientific name").Value = species_name
+        Dim nubkey = find_gbif_nubkey(species_name, db)
+        If nubkey <> "" Then
+            ImportGrid.Rows(rc).Cells("nubkey").Value = nubkey
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The GBIF key of a species by its scientific name: from the GBIF European species list of the
+    ''' species database, or else from a GBIF species search. "" when neither finds it.
+    ''' </summary>
+    Private Function find_gbif_nubkey(ByVal sciname As String, ByVal db As DAO.Database) As String
+        Dim nubkey As Object = get_gbif_nubkey_by_sciname(sciname, db)
+        If nubkey & "" = "" Then
+            nubkey = get_species_common_name_GBIF_nubKey(sciname)
+        End If
+        If IsNumeric(nubkey) Then
+            Return CStr(nubkey)
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Fills the taxonomy (kingdom to genus) of import row rc from the GBIF record of nubkey. Ranks
+    ''' GBIF does not give, and every rank when GBIF does not answer, keep what the row holds.
+    ''' </summary>
+    Private Sub FW_get_taxonomy_data_from_gbif(ByVal nubkey, ByVal rc)
+        Dim lit, rank, startpos, lit_part, endpos
+        lit = get_species_details_from_GBIF_using_nubKey(CStr(nubkey), 1)
+        If IsNothing(lit) Then Exit Sub
+
+        For Each rank In New String() {"Kingdom", "Phylum", "Class", "Order", "Family", "Genus"}
+            ' GBIF writes each rank as "kingdom":"Animalia", so the value starts after the
+            ' opening quote and runs to the next quote.
+            startpos = InStr(lit, """" & LCase(rank) & """:""")
+            If startpos > 0 Then
+                lit_part = lit.substring(startpos + Len(rank) + 3)
+                endpos = InStr(lit_part, """")
+                ImportGrid.Rows(rc).Cells(rank).Value = lit_part.substring(0, endpos - 1)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The common name of a species: from the species database, or else GBIF's vernacular name,
+    ''' which is then kept in the species database. Nothing when neither has the species.
+    ''' </summary>
+    Private Function find_species_common_name(ByVal nubkey, ByVal sciname)
+        Dim cname = get_species_common_name_local(nubkey, sciname)
+        If IsNothing(cname) And IsNumeric(nubkey) Then
+            cname = get_species_common_name_GBIF_vernacularName(CStr(nubkey))
+            If Not IsNothing(cname) Then
+                If cname <> "No common name" Then add_species_common_name_to_core_db(nubkey, sciname, cname, "GBIF")
+            End If
+        End If
+        Return cname
+    End Function
+
+    ''' <summary>
+    ''' The IUCN status of a species from the species database: by its GBIF key when it has one,
+    ''' else by its scientific name.
+    ''' </summary>
+    Private Function find_iucn_status(ByVal nubkey As Object, ByVal sciname As Object, ByVal db As DAO.Database)
+        If IsNumeric(nubkey) Then
+            Return get_iucn_gbif_status_local_by_nubkey(CInt(nubkey), db)
+        ElseIf sciname <> "" Then
+            Return get_iucn_status_local_by_sciname(sciname, db)
+        End If
+        Return "Unknown"
+    End Function
+
+    ''' <summary>
+    ''' Common names for the import rows; overwrite False keeps the names rows already have.
+    ''' </summary>
+    Private Sub add_species_common_names_FW(ByVal overwrite As Boolean)
+        Dim rc, cname
+        If ImportGrid.Rows.Count = 0 Then Exit Sub
+        ToolStripProgressBar1.Maximum = ImportGrid.Rows.Count
+        For rc = 0 To ImportGrid.Rows.Count - 1
+            ToolStripProgressBar1.Value = rc
+            If overwrite Or ImportGrid.Rows(rc).Cells("Common name").Value & "" = "" Then
+                cname = find_species_common_name(ImportGrid.Rows(rc).Cells("nubkey").Value & "", ImportGrid.Rows(rc).Cells("Scientific name").Value & "")
+                If Not IsNothing(cname) Then ImportGrid.Rows(rc).Cells("Common name").Value = cname
+            End If
+            System.Windows.Forms.Application.DoEvents()
+        Next
+    End Sub
+
+    Private Sub add_iucn_status_FW()
+        Dim rc
+        If ImportGrid.Rows.Count = 0 Then Exit Sub
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db1 As DAO.Database = dbEngine1.OpenDatabase(FEAST_species_data_db, False, False)
+        ToolStripProgressBar1.Maximum = ImportGrid.Rows.Count
+        For rc = 0 To ImportGrid.Rows.Count - 1
+            ToolStripProgressBar1.Value = rc
+            ImportGrid.Rows(rc).Cells("IUCN Status").Value = find_iucn_status(ImportGrid.Rows(rc).Cells("nubkey").Value & "", ImportGrid.Rows(rc).Cells("Scientific name").Value & "", db1)
+        Next
+        db1.Close()
+        db1 = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' GBIF keys for the records of the open file that have none, found by their species name.
+    ''' </summary>
+    Private Sub add_gbif_nubkey()
+        Dim nubkey
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim db1 As DAO.Database = dbEngine1.OpenDatabase(FEAST_species_data_db, False, False)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [BioMonData] where [nubkey] is null or [nubkey] = ''")
+        ToolStripStatusLabel5.Text = "Identifying species (GBIF)..."
+        Do While Not rs.EOF
+            If rs.Fields("Species").Value & "" <> "" Then
+                nubkey = find_gbif_nubkey(rs.Fields("Species").Value, db1)
+                If nubkey <> "" Then
+                    rs.Edit()
+                    rs.Fields("nubkey").Value = nubkey
+                    rs.Update()
+                End If
+            End If
+            System.Windows.Forms.Application.DoEvents()
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db1.Close()
+        db.Close()
+        ToolStripStatusLabel5.Text = "Status"
+    End Sub
+
+    ''' <summary>
+    ''' Common names for the records of the open file; overwrite False keeps the names records
+    ''' already have.
+    ''' </summary>
+    Private Sub add_species_common_names(ByVal overwrite As Boolean)
+        Dim cname
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [BioMonData]")
+        ToolStripStatusLabel5.Text = "Adding common names..."
+        Do While Not rs.EOF
+            If overwrite Or rs.Fields("Common name").Value & "" = "" Then
+                cname = find_species_common_name(rs.Fields("nubkey").Value & "", rs.Fields("Species").Value & "")
+                If Not IsNothing(cname) Then
+                    rs.Edit()
+                    rs.Fields("Common name").Value = cname
+                    rs.Update()
+                End If
+            End If
+            System.Windows.Forms.Application.DoEvents()
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db.Close()
+        ToolStripStatusLabel5.Text = "Status"
+    End Sub
+
+    Private Sub add_iucn_status()
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim db1 As DAO.Database = dbEngine1.OpenDatabase(FEAST_species_data_db, False, False)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [BioMonData]")
+        ToolStripStatusLabel5.Text = "Adding IUCN status..."
+        Do While Not rs.EOF
+            rs.Edit()
+            rs.Fields("IUCN Status").Value = find_iucn_status(rs.Fields("nubkey").Value & "", rs.Fields("Species").Value & "", db1)
+            rs.Update()
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db1.Close()
+        db.Close()
+        ToolStripStatusLabel5.Text = "Status"
+    End Sub
+
+    ''' <summary>
+    ''' Allocates the records of the open file to species groups as FW_determine_species_group does
+    ''' for the import rows: the group of [Sp01 Species Groups] that matches the record's genus, or
+    ''' else each rank up to its kingdom, the first match winning.
+    ''' </summary>
+    Private Sub add_species_groups()
+        Dim grp, sgid, sp_name
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim db1 As DAO.Database = dbEngine1.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
+        Dim qdf As DAO.QueryDef = db1.CreateQueryDef("", "PARAMETERS [fld] Text, [val] Text; SELECT * from [Sp01 Species Groups] where [BM Field] = [fld] and [BM Value] = [val]")
+        Dim rs_sg As DAO.Recordset
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [BioMonData]")
+        ToolStripStatusLabel5.Text = "Allocating species to groups..."
+        Do While Not rs.EOF
+            sgid = Nothing
+            sp_name = Nothing
+            For Each grp In New String() {"Genus", "Family", "Order", "Class", "Phylum", "Kingdom"}
+                qdf.Parameters("fld").Value = grp
+                qdf.Parameters("val").Value = rs.Fields(grp).Value & ""
+                rs_sg = qdf.OpenRecordset()
+                If Not rs_sg.EOF Then
+                    ' A non-zero catch-all child replaces the matched group with that child group.
+                    If rs_sg.Fields("Child_SGID_Catch_all").Value <> 0 Then
+                        sgid = rs_sg.Fields("Child_SGID_Catch_all").Value
+                        sp_name = rs_sg.Fields("Child_SGID_Catch_all_name").Value
+                    Else
+                        sgid = rs_sg.Fields("SGID").Value
+                        sp_name = rs_sg.Fields("Species group name").Value
+                    End If
+                    rs_sg.Close()
+                    Exit For
+                End If
+                rs_sg.Close()
+            Next
+            rs.Edit()
+            rs.Fields("Species group").Value = sp_name
+            rs.Fields("SGID").Value = sgid
+            rs.Update()
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db1.Close()
+        db.Close()
+        ToolStripStatusLabel5.Text = "Status"
+    End Sub
+
 #End Region 'GBIF SPECIES DATA
 
 #End Region 'IMPORT TAB FUNCTIONS
@@ -355,6 +666,24 @@ Partial Public Class frmBioMonData
         xlBook.Close(True)
         xlApp.Quit()
     End Sub
+
+    ''' <summary>
+    ''' The latitude (tp 1) or longitude (tp 2) of the sampling point of a pan trap location, from
+    ''' the points read into FWSitesLocsGrid from the sampling points sheet; Nothing when the
+    ''' location is not among them. A site, when given, must begin the location's name.
+    ''' </summary>
+    Private Function get_FW_lat_long_pantrap(ByVal site, ByVal loc, ByVal tp)
+        get_FW_lat_long_pantrap = Nothing
+        If IsNothing(loc) Then Exit Function
+        Dim y
+        For y = 0 To FWSitesLocsGrid.Rows.Count - 1
+            If CStr(FWSitesLocsGrid.Rows(y).Cells("Loc name").Value) = CStr(loc) And CStr(loc).StartsWith(CStr(site)) Then
+                If tp = 1 Then get_FW_lat_long_pantrap = FWSitesLocsGrid.Rows(y).Cells("Lat").Value
+                If tp = 2 Then get_FW_lat_long_pantrap = FWSitesLocsGrid.Rows(y).Cells("Long").Value
+                Exit Function
+            End If
+        Next
+    End Function
 
 #End Region 'TEMP FUNCTIONS
 

@@ -4,6 +4,90 @@ Imports MapWinGIS
 Partial Public Class frmGISBioMon
     Inherits System.Windows.Forms.Form
 
+    Private Sub frmGISBioMon_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' skipflag stays 1 while the form is set up and is reset to 0 at the end.
+        skipflag = 1
+        Cursor.Current = Cursors.WaitCursor
+        Me.Text = My.Application.Info.Title & " - " & dev_version & " Version: " _
+                        & My.Application.Info.Version.ToString & ": Biodiversity monitoring mapping"
+        If HQ_flag = 0 Then DevelopmentToolStripMenuItem.Visible = False
+
+        With AxMap1
+            .SendMouseDown = True
+            .CursorMode = MapWinGIS.tkCursorMode.cmPan
+            .ScalebarUnits = MapWinGIS.tkScalebarUnits.Metric
+            .ScalebarVisible = True
+        End With
+        mapProj = "+proj=merc +a=6378137 +b=6378137 +lat_ts=0.0 +lon_0=0.0 +x_0=0.0 +y_0=0 +k=1.0 +units=m +nadgrids=@null +wktext +no_defs"
+
+        'the background map last chosen
+        BM = GetSetting(Application.ProductName, "Settings", "US_BackgroundMap", 13)
+        background_map_ToolStripComboBox(ToolStripComboBox1, BM)
+        Background_Map(BM, True, AxMap1, Label5)
+
+        'the records found, and the layer they are drawn on
+        reset_biomon_results_grid(BioMonResults, False)
+        setup_BioMonMapDataGrid()
+        setup_MapDataSelectedGrid()
+        EditMode = False
+        current_layer = biomon_create_memory_shapefile()
+
+        'the search panel
+        SpGH_treeview(TreeView1, "All", "All", True)
+        TreeView1.SelectedNode = TreeView1.Nodes(0)
+        SpGH_treeview(TreeView2, "All", "All", True)
+        TreeView2.SelectedNode = TreeView2.Nodes(0)
+        ComboBox2.Items.Clear()
+        ComboBox2.Items.Add(New clsItemData("Kingdom", 1))
+        ComboBox2.Items.Add(New clsItemData("Phylum", 2))
+        ComboBox2.Items.Add(New clsItemData("Class", 3))
+        ComboBox2.Items.Add(New clsItemData("Order", 4))
+        ComboBox2.Items.Add(New clsItemData("Family", 5))
+        ComboBox2.Items.Add(New clsItemData("Genus", 6))
+        ComboBox2.SelectedIndex = 0
+        YearFilterGrid.Rows.Clear()
+        YearFilterGrid.Columns.Clear()
+        YearFilterGrid.Columns.Add("Year (start)", "Year (start)")
+        YearFilterGrid.Columns.Add("Year (end)", "Year (end)")
+
+        'the charts: ItemData 2 is the chart by percent of the group chosen
+        CheckedListBox3.Items.Clear()
+        CheckedListBox3.Items.Add(New clsItemData("Number of observations", 1))
+        CheckedListBox3.Items.Add(New clsItemData("Number of observations as percent of group", 2))
+        CheckedListBox3.Items.Add(New clsItemData("Number of species", 3))
+        biodiv_taxonomy_section_list(ToolStripComboBox2)
+
+        If current_BMDB <> "" Then
+            ToolStripStatusLabel1.Text = System.IO.Path.GetFileName(current_BMDB)
+            YearFilterGrid.Rows.Add()
+            YearFilterGrid.Rows.Item(0).Cells("Year (start)").Value = biomon_data_get_min_max_year("All", "All", "", 1)
+            YearFilterGrid.Rows.Item(0).Cells("Year (end)").Value = biomon_data_get_min_max_year("All", "All", "", 2)
+            FEAST_species_search_filters_from_BMD_checkedlistbox(CheckedListBox1, "Institution")
+            FEAST_species_search_filters_from_BMD_checkedlistbox(CheckedListBox2, "IUCN status")
+            FEAST_species_search_filters_from_BMD_ToolStripComboBox(ToolStripComboBox3, ToolStripComboBox2.SelectedItem.ToString)
+        Else
+            ToolStripStatusLabel1.Text = "No BMD database open"
+        End If
+
+        DataPanelToolStripMenuItem.Checked = Not SplitContainer2.Panel2Collapsed
+        skipflag = 0
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the data panel (records and charts) below the map, keeping the map's scale.
+    ''' </summary>
+    Private Sub DataPanelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataPanelToolStripMenuItem.Click
+        Dim map_scale As Double = AxMap1.CurrentScale 'to stop map zooming
+        DataPanelToolStripMenuItem.Checked = Not DataPanelToolStripMenuItem.Checked
+        SplitContainer2.Panel2Collapsed = Not DataPanelToolStripMenuItem.Checked
+        AxMap1.CurrentScale = map_scale
+    End Sub
+
+    Private Sub ToolStripButton55_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton55.Click
+        biomon_import_data_to_memory_shapefile()
+    End Sub
+
     Private Sub add_filter()
 
         'Add one filter chosen by the user at a time.
@@ -165,7 +249,7 @@ Partial Public Class frmGISBioMon
 
     End Sub
 
-    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
         Call Me.Close()
     End Sub
 
@@ -395,7 +479,7 @@ skip:
 
     End Sub
 
-    Private Sub EndEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EndEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndEditToolStripMenuItem.Click
         Dim Shp As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
 
         ' The first true applies the edits made in the session; Save then writes the shapefile.
@@ -404,7 +488,7 @@ skip:
         Shp.Save()
     End Sub
 
-    Private Sub AxMap1_MouseDownEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseDownEvent)
+    Private Sub AxMap1_MouseDownEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseDownEvent) Handles AxMap1.MouseDownEvent
         If e.button = 2 Then
             Dim cursor_mode
 
@@ -422,10 +506,10 @@ skip:
         End If
     End Sub
 
-    Private Sub AxMap1_MouseUpEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseUpEvent)
+    Private Sub AxMap1_MouseUpEvent(ByVal sender As System.Object, ByVal e As AxMapWinGIS._DMapEvents_MouseUpEvent) Handles AxMap1.MouseUpEvent
     End Sub
 
-    Private Sub StartEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartEditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartEditToolStripMenuItem.Click
         Dim ShpMemoryShpfile As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
 
         'Begin the editing session with the new shapefile
@@ -439,7 +523,7 @@ skip:
 
     End Sub
 
-    Private Sub AxMap1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub AxMap1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles AxMap1.PreviewKeyDown
     End Sub
 
 End Class

@@ -139,11 +139,11 @@ Partial Public Class frmGISBioMon
         End Using
         WebBrowser1.Navigate(file2)
     End Sub
-    Private Sub HTMLChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HTMLChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLChartToolStripMenuItem.Click
         chart_generate()
     End Sub
 
-    Private Sub ChartTesterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChartTesterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChartTesterToolStripMenuItem.Click
         Dim txtURL As String
         txtURL = "https://www.fusioncharts.com/charts/column-bar-charts/simple-column-chart?framework=javascript"
         ' http_skipper is True only while the Navigate call runs and is cleared straight after it
@@ -155,7 +155,7 @@ Partial Public Class frmGISBioMon
     ''' <summary>
     ''' Checks the chart selection before building anything. At least one item must be checked.
     ''' </summary>
-    Private Sub ToolStripButton13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton13.Click
         Dim count_checked_charts As Object = 0
         Dim lngItemData As Object
         Dim i As Object = -1
@@ -288,7 +288,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value")
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select yr = row.Cells("Year").Value.ToString()).Distinct().ToArray
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
             ' Blank years are skipped. Every other year string must convert with CInt.
@@ -346,7 +346,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value")
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select yr = row.Cells("Year").Value.ToString()).Distinct().ToArray
 
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
@@ -416,7 +416,7 @@ Partial Public Class frmGISBioMon
         ChartDataGrid.Columns.Add("Item", "Item")
         ChartDataGrid.Columns.Add("Value", "Value") ' Number species
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select row.Cells("Year").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Year").Value.ToString() Is Nothing = False Select yr = row.Cells("Year").Value.ToString()).Distinct().ToArray
 
         Dim count_index As Object
         For i As Integer = 0 To uniqueID.GetUpperBound(0) Step 1
@@ -455,7 +455,7 @@ Partial Public Class frmGISBioMon
     Function chart_get_species_number_for_year(ByVal Y1) As Object
         chart_get_species_number_for_year = 0
         Dim uniqueID As String()
-        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Species").Value.ToString() Is Nothing = False Select row.Cells("Species").Value.ToString()).Distinct().ToArray
+        uniqueID = (From row As DataGridViewRow In BioMonResults.Rows.Cast(Of DataGridViewRow)() Where row.Cells("Species").Value.ToString() Is Nothing = False Select sp = row.Cells("Species").Value.ToString()).Distinct().ToArray
         Dim index As Object
         Dim SpecCount As Object
         SpecCount = 0
@@ -481,11 +481,72 @@ Partial Public Class frmGISBioMon
         Next
         chart_get_species_number_for_year = SpecCount
     End Function
-    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton11.Click
         reset_map()
     End Sub
-    Private Sub ToolStripButton20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton20.Click
         treeview_search()
     End Sub
+
+    ''' <summary>
+    ''' The simple search: the name typed in the search box, within the species group chosen in the
+    ''' tree ("All" for every group). The records found are listed in the data panel.
+    ''' </summary>
+    Private Sub treeview_search()
+        Dim current_code
+        'sets up search for grid
+        SimpleSearchFiltersGrid.Rows.Clear()
+        SimpleSearchFiltersGrid.Columns.Clear()
+        SimpleSearchFiltersGrid.Columns.Add("Scientific or common name", "Scientific or common name")
+        SimpleSearchFiltersGrid.Rows.Add()
+        SimpleSearchFiltersGrid.Rows(0).Cells("Scientific or common name").Value = ToolStripTextBox1.Text
+        current_code = get_details_from_node(TreeView1.SelectedNode, 2) 'gets current node - the species group to search in
+        If TreeView1.SelectedNode.Text <> "All" Then
+            SimpleSearchFiltersGrid.Columns.Add("Species group", "Species group")
+            SimpleSearchFiltersGrid.Rows(0).Cells("Species group").Value = current_code
+        End If
+        Cursor.Current = Cursors.WaitCursor 'signifies data extract is in progress
+        UseWaitCursor = True
+        BioMonResults.Visible = False
+        Application.DoEvents()
+        reset_biomon_results_grid(BioMonResults, False)
+        ToolStripStatusLabel2.Visible = True
+        biomon_data_search_using_grid(SimpleSearchFiltersGrid, BioMonResults, ToolStripStatusLabel2, ToolStripProgressBar1, False) 'performs search
+        ToolStripStatusLabel3.Text = "No. of records: " & CStr(BioMonResults.Rows.Count) 'update status label with number of records returned
+        UseWaitCursor = False
+        BioMonResults.Visible = True
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Clears the records from the map, which starts again with an empty layer for them.
+    ''' </summary>
+    Private Sub reset_map()
+        AxMap1.RemoveAllLayers()
+        setup_BioMonMapDataGrid()
+        setup_MapDataSelectedGrid()
+        EditMode = False
+        current_layer = biomon_create_memory_shapefile()
+        AxMap1.Redraw()
+    End Sub
+
+    ''' <summary>
+    ''' The search the charted records come from, e.g. "Scientific or common name: bombus; Species
+    ''' group: Bees", or "All records" when it had no filter.
+    ''' </summary>
+    Private Function chart_subtitle() As String
+        Dim subtitle As String = ""
+        Dim i, filter_value
+        For i = 0 To SimpleSearchFiltersGrid.Columns.Count - 1
+            filter_value = SimpleSearchFiltersGrid.Rows(0).Cells(i).Value
+            If filter_value & "" <> "" Then
+                If SimpleSearchFiltersGrid.Columns(i).Name = "Species group" Then filter_value = get_species_group_info(CInt(filter_value), 1)
+                If subtitle <> "" Then subtitle = subtitle & "; "
+                subtitle = subtitle & SimpleSearchFiltersGrid.Columns(i).Name & ": " & filter_value
+            End If
+        Next
+        If subtitle = "" Then subtitle = "All records"
+        Return subtitle
+    End Function
 
 End Class

@@ -191,6 +191,175 @@ Partial Public Class frmGISGen
 
     End Sub
 
+    ''' <summary>
+    ''' Sets the map up for the mode it is opened in (MapViewer_Mode): 2 shows one layer of the
+    ''' project (layertoview), 5 the project's map current_user_map, BioMonEditor the records of the
+    ''' open biodiversity monitoring file at their sampling points; the modes that ask for a location
+    ''' (1 and 3) start where the record or the last map was.
+    ''' </summary>
+    Private Sub frmGISGen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AddHandler Application.ThreadException, AddressOf Application_ThreadException
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+        ' skipflag stays 1 while the map is set up and is reset to 0 at the end.
+        skipflag = 1
+        Cursor.Current = Cursors.WaitCursor
+        Me.Text = My.Application.Info.Title & " - " & dev_version & " Version: " & My.Application.Info.Version.ToString & ": Map viewer"
+
+        With AxMap1
+            .SendMouseDown = True
+            .SendSelectBoxFinal = True
+            .CursorMode = MapWinGIS.tkCursorMode.cmPan
+            .ScalebarUnits = MapWinGIS.tkScalebarUnits.Metric
+            .ScalebarVisible = True
+        End With
+
+        'the background map last chosen
+        Dim BM As Object = GetSetting(Application.ProductName, "Settings", "US_BackgroundMap", 13)
+        background_map_ToolStripComboBox(ToolStripComboBox1, BM)
+        Background_Map(BM, True, AxMap1, Label5)
+
+        current_layer = -1
+        selected_clicked = False
+        ' OK and Cancel are for the screens that ask for a location; records are added where the
+        ' viewer is opened to add them.
+        ToolStripButton1.Visible = (MapViewer_Mode = PageItems.select_target_sites_on_biodiversity_map Or MapViewer_Mode = PageItems.biodiversity_map_assessment)
+        ToolStripButton2.Visible = ToolStripButton1.Visible
+        ToolStripButton3.Visible = (MapViewer_Mode = MapViewerMode.BioMonEditor)
+
+        Select Case MapViewer_Mode
+            Case 2
+                If File.Exists(layertoview) Then
+                    open_shapefile(layertoview, True)
+                Else
+                    MsgBox("The map layer " & layertoview & " is missing. Please locate this file to view it.", MsgBoxStyle.Critical, "Missing map layer")
+                End If
+            Case 5
+                open_user_map_layers()
+            Case MapViewerMode.BioMonEditor
+                current_layer = biomon_create_memory_shapefile()
+                colours_set_Layer_colours(current_layer)
+                biomon_records_to_map()
+            Case Else
+                ' A scale of 0 or -1000 means no location is known, so the background map's
+                ' default view stays.
+                If current_scale > 0 Then
+                    AxMap1.CurrentScale = current_scale
+                    AxMap1.Latitude = current_lat
+                    AxMap1.Longitude = current_long
+                End If
+        End Select
+
+        LayerList(True)
+        If MapViewer_Mode = 2 Or MapViewer_Mode = 5 Then
+            setup_layers_from_project_data()
+        End If
+        layer_combo()
+
+        skipflag = 0
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Opens the layers of the project's map current_user_map as the map editor keeps them in
+    ''' [M02 Map details]: the highest Order first, so that Order 0 is drawn on top.
+    ''' </summary>
+    Private Sub open_user_map_layers()
+        If current_project = "" Then Exit Sub
+        Dim dbe As New DAO.DBEngine
+        Dim db As DAO.Database = dbe.OpenDatabase(current_project)
+        Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "PARAMETERS [map] Long; SELECT * from [M02 Map details] where [MapID] = [map] ORDER BY [Order] DESC")
+        qdf.Parameters("map").Value = current_user_map
+        Dim data As DAO.Recordset = qdf.OpenRecordset()
+        Do While Not data.EOF
+            If File.Exists(data.Fields("File name").Value) Then
+                open_shapefile(data.Fields("File name").Value, True)
+            Else
+                MsgBox("One or more map layers are missing. Please locate these files to view this map", MsgBoxStyle.Critical, "Missing map layers")
+                Exit Do
+            End If
+            data.MoveNext()
+        Loop
+        data.Close()
+        db.Close()
+        db = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Draws the layers as the project keeps them for the map (visibility, colours, transparency,
+    ''' line width, categories and labels), as the map editor does. The layer the project marks as
+    ''' current becomes current_layer.
+    ''' </summary>
+    Private Sub setup_layers_from_project_data()
+        Dim layer_visible, fillcolour, lineColour, Fill_Trans, line_width, lbl_fld, dbid, LH, ii
+        Dim thisShapefile As MapWinGIS.Shapefile
+
+        For ii = LayerGrid.Rows.Count - 1 To 0 Step -1
+            dbid = LayerGrid.Rows(ii).Cells("DBID").Value
+            LH = LayerGrid.Rows(ii).Cells("LH").Value
+
+            ' A saved "Y" shows the layer and any other saved value hides it.
+            layer_visible = get_layer_details_from_db(current_user_map, dbid, 3)
+            If Not IsNothing(layer_visible) Then AxMap1.set_LayerVisible(LH, layer_visible = "Y")
+            If get_layer_details_from_db(current_user_map, dbid, 4) = "Y" Then current_layer = LH
+
+            ' Colours are kept as HTML strings, e.g. "#FF0000".
+            fillcolour = get_layer_details_from_db(current_user_map, dbid, 5)
+            If Not IsNothing(fillcolour) Then AxMap1.set_ShapeLayerFillColor(LH, ColorTranslator.ToWin32(ColorTranslator.FromHtml(fillcolour)))
+            Fill_Trans = get_layer_details_from_db(current_user_map, dbid, 6)
+            If Not IsNothing(Fill_Trans) Then AxMap1.set_ShapeLayerFillTransparency(LH, Fill_Trans)
+            lineColour = get_layer_details_from_db(current_user_map, dbid, 7)
+            If Not IsNothing(lineColour) Then AxMap1.set_ShapeLayerLineColor(LH, ColorTranslator.ToWin32(ColorTranslator.FromHtml(lineColour)))
+            line_width = get_layer_details_from_db(current_user_map, dbid, 8)
+            If Not IsNothing(line_width) Then AxMap1.set_ShapeLayerLineWidth(LH, line_width)
+
+            cat_load(LH, dbid)
+
+            lbl_fld = get_layer_details_from_db(current_user_map, dbid, 16)
+            thisShapefile = AxMap1.get_Shapefile(LH)
+            With thisShapefile.Labels
+                .FloatNumberFormat = "%.2f" 'sets rounding on any numbers
+                .Generate(lbl_fld, tkLabelPositioning.lpCenter, False)
+            End With
+        Next
+        set_layers_visible_checked()
+        AxMap1.Redraw()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the map's layers (top first) in the layer box, the current layer chosen.
+    ''' </summary>
+    Private Sub layer_combo()
+        Dim i
+        ToolStripComboBox2.Items.Clear()
+        For i = 0 To LayerGrid.Rows.Count - 1
+            ToolStripComboBox2.Items.Add(New clsItemData(LayerGrid.Rows(i).Cells("Layer").Value, LayerGrid.Rows(i).Cells("LH").Value))
+            If LayerGrid.Rows(i).Cells("LH").Value = current_layer Then ToolStripComboBox2.SelectedIndex = i
+        Next
+        If ToolStripComboBox2.SelectedIndex = -1 And ToolStripComboBox2.Items.Count > 0 Then ToolStripComboBox2.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Draws each record of the open biodiversity monitoring file that has a location as a small
+    ''' circle on the records layer (current_layer), then shows them all.
+    ''' </summary>
+    Private Sub biomon_records_to_map()
+        If current_BMDB = "" Then Exit Sub
+        Dim dbEngine1 As New DAO.DBEngine
+        Dim db As DAO.Database = dbEngine1.OpenDatabase(current_BMDB)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [BioMonData] where [Latitude] is not null and [Longitude] is not null")
+        ToolStripStatusLabel4.Text = "Adding records to map..."
+        Application.DoEvents()
+        Do While Not rs.EOF
+            create_circle_hub(rs.Fields("Longitude").Value, rs.Fields("Latitude").Value, AxMap1, 50)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db.Close()
+        db = Nothing
+        ToolStripStatusLabel4.Text = "Status"
+        If AxMap1.get_Shapefile(current_layer).NumShapes > 0 Then AxMap1.ZoomToLayer(current_layer)
+    End Sub
+
     Private Sub frmGISGen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         current_scale = AxMap1.CurrentScale 'Save current_scale before form closes
         current_lat = AxMap1.Latitude
@@ -495,4 +664,146 @@ Partial Public Class frmGISGen
 
     End Sub
 
+#Region "panels and layer tools"
+
+    ''' <summary>
+    ''' The layer handle of the layer chosen in the layer box, or -1 when none is chosen.
+    ''' </summary>
+    Private Function chosen_layer() As Integer
+        If ToolStripComboBox2.SelectedIndex = -1 Then Return -1
+        Return CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+    End Function
+
+    Private Sub MapPropertiesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MapPropertiesToolStripMenuItem.Click
+        skipflag = 1
+        TabControl1.SelectedIndex = 0
+        skipflag = 0
+        display_map_properties()
+    End Sub
+
+    ''' <summary>
+    ''' Each tab of the data panel shows the map as it is now: its properties, its layers, or the
+    ''' data of the chosen layer's shapes.
+    ''' </summary>
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
+        If skipflag = 1 Then Exit Sub
+        Dim LH As Integer = chosen_layer()
+        Select Case TabControl1.SelectedIndex
+            Case 0
+                display_map_properties()
+            Case 1
+                LayerList(False)
+            Case 3
+                If LH = -1 Then Exit Sub
+                setup_display_data_grid_horizontal(LH)
+                Dim shp_id As Integer
+                For shp_id = 0 To AxMap1.get_Shapefile(LH).NumShapes - 1
+                    display_data_horizontal(shp_id, LH)
+                Next
+        End Select
+    End Sub
+
+    Private Sub ToolStripButton6_Click(sender As Object, e As EventArgs) Handles ToolStripButton6.Click
+        ' The key of the chosen layer, from its categories, in the key panel.
+        If chosen_layer() = -1 Then Exit Sub
+        displaykey = True
+        key_report(0)
+    End Sub
+
+    Private Sub ToolStripButton7_Click(sender As Object, e As EventArgs) Handles ToolStripButton7.Click
+        SplitContainer2.Panel2Collapsed = False
+        TabControl1_SelectedIndexChanged(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton50_Click(sender As Object, e As EventArgs) Handles ToolStripButton50.Click
+        SplitContainer1.Panel2Collapsed = True
+    End Sub
+
+    Private Sub ToolStripButton53_Click(sender As Object, e As EventArgs) Handles ToolStripButton53.Click
+        SplitContainer2.Panel2Collapsed = True
+    End Sub
+
+    Private Sub ToolStripButton13_Click(sender As Object, e As EventArgs) Handles ToolStripButton13.Click
+        ' Select by identifying the shapes under the pointer on all layers.
+        selection_mode = 1
+        ToolStripButton12_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton14_Click(sender As Object, e As EventArgs) Handles ToolStripButton14.Click
+        ' Select the shapes within a box drawn on the map.
+        selection_mode = 2
+        ToolStripButton12_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton18_Click(sender As Object, e As EventArgs) Handles ToolStripButton18.Click
+        If chosen_layer() = -1 Then Exit Sub
+        AxMap1.ZoomToLayer(chosen_layer())
+    End Sub
+
+    ''' <summary>
+    ''' Selects the shapes of the chosen layer with a value holding the text typed in the box, and
+    ''' shows the first of them.
+    ''' </summary>
+    Private Sub ToolStripButton19_Click(sender As Object, e As EventArgs) Handles ToolStripButton19.Click
+        Dim LH As Integer = chosen_layer()
+        If LH = -1 Or ToolStripTextBox1.Text = "" Then Exit Sub
+        Dim sf As Shapefile = AxMap1.get_Shapefile(LH)
+        Dim shp_id, f, first_found
+        first_found = -1
+        sf.SelectNone()
+        For shp_id = 0 To sf.NumShapes - 1
+            For f = 0 To sf.NumFields - 1
+                If InStr(sf.CellValue(f, shp_id) & "", ToolStripTextBox1.Text, CompareMethod.Text) > 0 Then
+                    sf.ShapeSelected(shp_id) = True
+                    If first_found = -1 Then first_found = shp_id
+                    Exit For
+                End If
+            Next
+        Next
+        If first_found = -1 Then
+            MsgBox("Not found", MsgBoxStyle.Information, "Find in layer")
+        Else
+            AxMap1.ZoomToShape(LH, first_found)
+        End If
+        AxMap1.Redraw()
+    End Sub
+
+    Private Sub ToolStripButton20_Click(sender As Object, e As EventArgs) Handles ToolStripButton20.Click
+        ' Moves the chosen layer up, over the layer above it.
+        Dim LH As Integer = chosen_layer()
+        If LH = -1 Then Exit Sub
+        AxMap1.MoveLayerUp(AxMap1.LayerPosition(LH))
+        current_layer = LH
+        LayerList(False)
+        layer_combo()
+    End Sub
+
+    Private Sub ToolStripButton21_Click(sender As Object, e As EventArgs) Handles ToolStripButton21.Click
+        ' Moves the chosen layer down, under the layer below it.
+        Dim LH As Integer = chosen_layer()
+        If LH = -1 Then Exit Sub
+        AxMap1.MoveLayerDown(AxMap1.LayerPosition(LH))
+        current_layer = LH
+        LayerList(False)
+        layer_combo()
+    End Sub
+
+    Private Sub ToolStripButton22_Click(sender As Object, e As EventArgs) Handles ToolStripButton22.Click
+        ' Clears the selection on every layer.
+        Dim i As Integer
+        For i = 0 To AxMap1.NumLayers - 1
+            AxMap1.get_Shapefile(AxMap1.get_LayerHandle(i)).SelectNone()
+        Next
+        FeatureInfoGrid.Rows.Clear()
+        AxMap1.Redraw()
+    End Sub
+
+    Private Sub FinishAddingShapeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FinishAddingShapeToolStripMenuItem.Click
+        ' Ends the shape being added; the map goes back to selecting.
+        Shape_Started = False
+        Add_Shape_Dynamic = False
+        ToolStripButton12_Click(sender, New System.EventArgs)
+    End Sub
+
+#End Region
 End Class

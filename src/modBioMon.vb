@@ -996,4 +996,48 @@ skip_method:
 
     End Function
 
+    ''' <summary>
+    ''' Brings the common names of the species database up to date: each species of the GBIF
+    ''' European species list that has no entry in [GBIF_cnames_en] gets one with GBIF's vernacular
+    ''' name (empty when GBIF has none). Species GBIF does not answer for are left for the next run.
+    ''' </summary>
+    Public Sub Admin_Update_species_database()
+        Dim cname
+        Dim added As Integer = 0
+        Cursor.Current = Cursors.WaitCursor
+        Dim dbengine_obj As New DAO.DBEngine
+        Dim db_obj As DAO.Database = dbengine_obj.OpenDatabase(FEAST_species_data_db, False, False)
+        Dim qdf As DAO.QueryDef = db_obj.CreateQueryDef("", "PARAMETERS [key] Long; SELECT * from [GBIF_cnames_en] where [speciesKey] = [key]")
+        Dim rst_names As DAO.Recordset
+        Dim rst_obj As DAO.Recordset = db_obj.OpenRecordset("SELECT * from [GBIF IUCN Euro species]")
+
+        Do While Not rst_obj.EOF
+            If Not IsDBNull(rst_obj.Fields.Item("speciesKey").Value) Then
+                qdf.Parameters("key").Value = rst_obj.Fields.Item("speciesKey").Value
+                rst_names = qdf.OpenRecordset()
+                If rst_names.EOF Then
+                    cname = get_species_common_name_GBIF_vernacularName(CStr(rst_obj.Fields.Item("speciesKey").Value))
+                    If Not IsNothing(cname) Then
+                        If cname = "No common name" Then cname = ""
+                        rst_names.AddNew()
+                        rst_names.Fields.Item("speciesKey").Value = rst_obj.Fields.Item("speciesKey").Value
+                        rst_names.Fields.Item("Scientific name").Value = rst_obj.Fields.Item("species").Value
+                        rst_names.Fields.Item("Common name").Value = cname
+                        rst_names.Update()
+                        added = added + 1
+                    End If
+                End If
+                rst_names.Close()
+            End If
+            rst_obj.MoveNext()
+        Loop
+
+        rst_obj.Close()
+        db_obj.Close()
+        rst_obj = Nothing
+        db_obj = Nothing
+        Cursor.Current = Cursors.Default
+        MsgBox("Common names added to the species database: " & added, MsgBoxStyle.Information, "Update species database")
+    End Sub
+
 End Module
