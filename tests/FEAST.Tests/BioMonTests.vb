@@ -20,7 +20,7 @@ Public Class BioMonTests
         Directory.CreateDirectory(folder)
         modMain.start_up()
         current_project = "" : current_fmdb = "" : current_BMDB = ""
-        SaveSetting(Application.ProductName, "Settings", "US_BackgroundMap", "0")
+        SaveSetting(GetType(modMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product, "Settings", "US_BackgroundMap", "0")
         central_rows(efadb, "O2 Option items", "OPID", 28, "Item name", "None", "Conversion value", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 1, "SG parent ID", 0, "Species group name", "Insects", "SG Level", 1, "BM Field", "Class", "BM Value", "Insecta", "Child_SGID_Catch_all", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 2, "SG parent ID", 1, "Species group name", "Bees", "SG Level", 2, "BM Field", "Family", "BM Value", "Apidae", "Child_SGID_Catch_all", 0)
@@ -218,7 +218,7 @@ Public Class BioMonTests
         Assert.Equal(1, map.NumLayers)
         Dim LH = map.get_LayerHandle(0)
         Assert.Equal(1, map.get_Shapefile(LH).NumShapes)
-        Assert.Equal(ColorTranslator.ToWin32(Color.Lime), CInt(map.get_ShapeLayerFillColor(LH)))
+        Assert.Equal(Color.Lime.ToArgb(), CType(map.get_ShapeLayerFillColor(LH), Color).ToArgb())
         Assert.Equal(1, CType(ctl(g, "LayerGrid"), DataGridView).Rows.Count)
         g.Close()
         current_project = ""
