@@ -191,6 +191,59 @@ Public Class BioMonTests
     End Sub
 
     <Fact>
+    Public Sub Filters_are_listed_and_removed_on_the_filters_page()
+        Dim f = open_new_file()
+        import_pan_traps_and_pollinators(f)
+        Dim tabs As TabControl = ctl(f, "TabControl4")
+        tabs.SelectedIndex = 0
+        CType(ctl(f, "TextBox1"), TextBox).Text = "Bombus"
+        click(f, "ToolStripButton22_Click")
+        tabs.SelectedIndex = 2
+        Dim years As DataGridView = ctl(f, "YearFilterGrid")
+        years.Rows(0).Cells("Year (start)").Value = 2020
+        years.Rows(0).Cells("Year (end)").Value = 2021
+        click(f, "ToolStripButton22_Click")
+        Dim page As String = File.ReadAllText(LAD_path & "\bmsfilters.htm")
+        Assert.Contains("Scientific or common name: Bombus", page)
+        Assert.Contains("Year range: 2020 to 2021", page)
+        click(f, "ToolStripButton21_Click")
+        Assert.Equal({"Bombus terrestris"}, grid_species(f).ToArray())
+        ' The remove link of the year range takes both year columns away.
+        f.GetType().GetMethod("WebBrowser2_Navigating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f, New WebBrowserNavigatingEventArgs(New Uri("file:///tmp/Year range.rem"), "")})
+        Dim filters As DataGridView = ctl(f, "SearchFiltersGrid")
+        Assert.Equal({"Scientific or common name"}, filters.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.Name).ToArray())
+        click(f, "ToolStripButton21_Click")
+        Assert.Equal(2, grid_species(f).Count)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub No_matching_records_are_not_added_to_the_biodiversity_monitoring_map()
+        Dim f = open_new_file()
+        import_pan_traps_and_pollinators(f)
+        f.Close()
+        Dim m As New frmGISBioMon
+        m.Show()
+        CType(ctl(m, "ToolStripTextBox1"), ToolStripTextBox).Text = "Apis mellifera"
+        click(m, "ToolStripButton20_Click")
+        ' The message the map gives is answered by a timer.
+        Dim message As String = ""
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dlg = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
+                               If dlg Is Nothing Then Return
+                               message = dlg.Text
+                               dlg.Close()
+                           End Sub
+        t.Start()
+        click(m, "ToolStripButton55_Click")
+        t.Dispose()
+        Assert.Equal("No data to import", message)
+        Assert.Equal(0, CType(ctl(m, "AxMap1"), AxMapWinGIS.AxMap).get_Shapefile(current_layer).NumShapes)
+        m.Close()
+    End Sub
+
+    <Fact>
     Public Sub Map_viewer_opens_the_map_of_a_land_manager_file()
         ' A project whose map holds the feature layer of its land manager file, as the map
         ' editor keeps it.
