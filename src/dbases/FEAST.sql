@@ -669,5 +669,15 @@ INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidd
 INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (16, 'Common name', 'Text', 'N', 'DB search', 16);
 INSERT INTO [A10_BioMon_Data_Items] ([DID], [Data Item Name], [Data type], [Hidden], [Tools], [Order]) VALUES (17, 'nubkey', 'Text', 'N', 'DB search', 17);
 
+-- The background maps the map viewers offer (option 28), by the number Background_Map takes:
+-- 0 none, 1 to 3 Bing, 4 OpenStreetMap, 13 ESRI World Imagery (the default), 14 OpenTopoMap.
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'None', 0);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'Bing Maps', 1);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'Bing Hybrid', 2);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'Bing Satellite', 3);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'OpenStreetMap', 4);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'ESRI World Imagery', 13);
+INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (28, 'OpenTopoMap', 14);
+
 -- The version the start reads with get_database_version.
 INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Indicator data', 0, '2026-12-15');

@@ -14,14 +14,13 @@ Public Class BioMonTests
 
     ' The program started afresh in a data folder of the test's own, with no background map (the
     ' tests run without the internet) and what an administrator keeps in the central databases:
-    ' the background map choices, the species groups and the species the workbooks hold.
+    ' the species groups and the species the workbooks hold.
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "data"))
         Directory.CreateDirectory(folder)
         modMain.start_up()
         current_project = "" : current_fmdb = "" : current_BMDB = ""
         SaveSetting(GetType(modMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product, "Settings", "US_BackgroundMap", "0")
-        central_rows(efadb, "O2 Option items", "OPID", 28, "Item name", "None", "Conversion value", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 1, "SG parent ID", 0, "Species group name", "Insects", "SG Level", 1, "BM Field", "Class", "BM Value", "Insecta", "Child_SGID_Catch_all", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 2, "SG parent ID", 1, "Species group name", "Bees", "SG Level", 2, "BM Field", "Family", "BM Value", "Apidae", "Child_SGID_Catch_all", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 3, "SG parent ID", 1, "Species group name", "Butterflies", "SG Level", 2, "BM Field", "Order", "BM Value", "Lepidoptera", "Child_SGID_Catch_all", 0)
