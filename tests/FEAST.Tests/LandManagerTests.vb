@@ -99,7 +99,7 @@ Public Class LandManagerTests
         ' Only the dialog on top is answered, after the tick, so the dialogs it opens in turn
         ' are answered by later ticks.
         AddHandler t.Tick, Sub()
-                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal)
+                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
                                If top IsNot Nothing AndAlso seen.Add(top) Then top.BeginInvoke(Sub() answer(top))
                            End Sub
         t.Start()
@@ -178,19 +178,43 @@ Public Class LandManagerTests
         Assert.Equal(-1, get_layer_dbid_from_filename(efa))
     End Sub
 
+    ' Types the file name into a file dialog and presses its Save button.
+    Private Shared Sub save_as(ByVal f As Form, ByVal sfile As String)
+        all_controls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sfile
+        click(f, "Save")
+    End Sub
+
     <Fact>
-    Public Sub New_data_file_is_created_and_opened()
+    Public Sub New_data_file_made_on_the_home_screen_opens_in_the_land_manager()
+        US_ShowSplash = False
+        Dim home As New frmMain
+        forms.Add(home)
+        home.Show()
+        Application.DoEvents()
+        Dim sfile = Path.Combine(data_home, "new farm.efa")
+        answering(Sub(f) save_as(f, sfile), Sub() home.NewFileToolStripMenuItem.PerformClick())
+
+        Dim file_shown As String = "", tree_root As String = ""
+        answering(Sub(f)
+                      Dim lm As frmLandManager = f
+                      file_shown = lm.ToolStripStatusLabel1.Text
+                      tree_root = lm.TreeView.Nodes(0).Text & " " & lm.TreeView.Nodes(0).Nodes.Count
+                      lm.Close()
+                  End Sub, Sub() home.ToolStripButton4.PerformClick())
+
+        Assert.Equal(sfile, file_shown.Replace("\", "/"))
+        Assert.Equal("Land and features 0", tree_root)
+    End Sub
+
+    <Fact>
+    Public Sub New_data_file_is_created_and_opened_in_the_land_manager()
         Dim lm = opened_on_new_file()
         Dim sfile = Path.Combine(data_home, "new farm.efa")
-        answering(Sub(f)
-                      all_controls(f).OfType(Of ComboBox)().First(Function(c) Not c.Text.Contains("(*.")).Text = sfile.Replace("/", "\")
-                      click(f, "Save")
-                  End Sub, Sub() lm.NewToolStripMenuItem.PerformClick())
+        answering(Sub(f) save_as(f, sfile), Sub() lm.NewToolStripMenuItem.PerformClick())
 
         Assert.True(File.Exists(sfile))
         Assert.Equal(sfile, current_fmdb.Replace("\", "/"))
         Assert.Equal(sfile, lm.ToolStripStatusLabel1.Text.Replace("\", "/"))
-        Assert.Equal("Land and features", lm.TreeView.Nodes(0).Text)
         Assert.Equal(0, lm.TreeView.Nodes(0).Nodes.Count)
         Assert.Equal(lm.ToolStripStatusLabel1.Text, recent_files(1))
     End Sub
