@@ -26,6 +26,7 @@ Partial Public Class frmLandManager
         DGV_Single.Dock = DockStyle.Fill
         DGV_Group.Dock = DockStyle.Fill
         WebBrowser3.Dock = DockStyle.Fill
+        locate_all_selector()
         initialise_dgv_input_single(DGV_Single, False, False)
         initialise_dgv_input_group(DGV_Group)
 
