@@ -360,12 +360,11 @@ Partial Public Class frmLandManager
                     gname = Feature_Type_Name_data_dictionary(FID)
                 End If
                 ' one group per feature type, made when its first feature is met
-                GID = get_group_ID_from_name(gname)
-                If IsNothing(GID) OrElse CStr(GID) = "" OrElse GID = 0 Then
+                If does_group_exist(gname) = False Then
                     add_new_group_withname(gname)
-                    GID = get_new_group_details(1)
-                    save_group_level(GID, 1, 0)
+                    save_group_level(get_new_group_details(1), 1, 0)
                 End If
+                GID = get_group_ID_from_name(gname)
                 RS.Edit()
                 RS.Fields("GID").Value = GID
                 RS.Update()
