@@ -84,14 +84,6 @@ Public Class LandManagerTests
         Return f
     End Function
 
-    ' Writes a value into the feature grid's row of a parameter, as the user picks or types it.
-    Private Shared Sub set_value(ByVal dgv As DataGridView, ByVal row_PID As Integer, ByVal value As String)
-        For Each r As DataGridViewRow In dgv.Rows
-            If CInt(r.Cells(0).Value) = row_PID Then r.Cells(2).Value = value : Exit Sub
-        Next
-        Throw New Exception("no row for " & row_PID)
-    End Sub
-
     ' Runs act while a timer hands each dialog it opens to answer, once.
     Private Shared Sub answering(ByVal answer As Action(Of Form), ByVal act As Action)
         Dim seen As New HashSet(Of Form)
@@ -324,25 +316,31 @@ Public Class LandManagerTests
         Assert.Equal(1, Directory.GetFiles(data_home, "*.efa").Length)
 
         ' a blank name is refused and the old one put back
-        Dim messages As New List(Of String)
+        Dim dialogs As New List(Of String)
         lm.DGV_Single.CurrentCell = row_of(lm.DGV_Single, -1).Cells(2)
         lm.DGV_Single.CurrentCell.Value = ""
         answering(Sub(f)
-                      messages.Add(f.Text)
+                      dialogs.Add(f.Text)
                       click(f, "OK")
                   End Sub, Sub() lm.check_and_save_landname_DGV_Single())
-        Assert.Equal({"Land name"}, messages)
         Assert.Equal("New feature 1", lm.DGV_Single.CurrentCell.Value)
         Assert.Equal("New feature 1", get_land_name(1))
 
         ' a cancelled farm area leaves it as it was
-        answering(Sub(f) click(f, "Cancel"), Sub() lm.FarmAreaText.PerformClick())
+        answering(Sub(f)
+                      dialogs.Add(f.Text)
+                      click(f, "Cancel")
+                  End Sub, Sub() lm.FarmAreaText.PerformClick())
         Assert.Equal(0.0, CDbl(farm_area))
 
         ' a feature needs a group to go into
         lm.TreeView.SelectedNode = lm.TreeView.Nodes(0)
-        answering(Sub(f) click(f, "OK"), Sub() lm.ToolStripButton2.PerformClick())
+        answering(Sub(f)
+                      dialogs.Add(f.Text)
+                      click(f, "OK")
+                  End Sub, Sub() lm.ToolStripButton2.PerformClick())
         Assert.Equal(1, lm.TreeView.Nodes(0).Nodes(0).Nodes.Count)
+        Assert.Equal({"Land name", "Farm area", "Cannot proceed"}, dialogs)
     End Sub
 
 End Class
