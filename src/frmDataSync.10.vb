@@ -539,6 +539,42 @@ Partial Public Class frmDataSync
     End Sub
 
 
+    ''' <summary>
+    ''' Selects the polygons of the current layer that intersect any polygon of a shapefile the user
+    ''' opens, in place of the selection there was. A cancelled dialog leaves the selection as it is.
+    ''' </summary>
+    Private Sub ToolStripButton38_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton38.Click
+        If AxMap2.NumLayers = 0 Then Exit Sub
+        Dim OpenFileDialog1 As OpenFileDialog = New OpenFileDialog()
+        OpenFileDialog1.Filter = "Shapefile (*.shp)|*.shp"
+        OpenFileDialog1.Title = "Open Shapefile"
+        If lastpath_shp = "" Then
+            OpenFileDialog1.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Else
+            OpenFileDialog1.InitialDirectory = lastpath_shp
+        End If
+        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.FileName = "" Then Exit Sub
+        lastpath_shp = System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName)
+        SaveSetting(Application.ProductName, "Settings", "lastpath_shp", lastpath_shp)
+
+        Dim sfSelect As MapWinGIS.Shapefile = New ShapefileClass()
+        sfSelect.Open(OpenFileDialog1.FileName)
+        Dim shapefile_layer As MapWinGIS.Shapefile = AxMap2.Shapefile(current_layer)
+        Dim selected_shapes As Object = Nothing
+        shapefile_layer.SelectNone()
+        If shapefile_layer.SelectByShapefile(sfSelect, tkSpatialRelation.srIntersects, False, selected_shapes) Then
+            For Each sIndex As Integer In selected_shapes
+                shapefile_layer.ShapeSelected(sIndex) = True
+            Next
+        End If
+        sfSelect.Close()
+        AxMap2.Redraw()
+
+        'Refresh feature records report
+        import_report(WebBrowser4, 1)
+    End Sub
+
     Private Sub ToolStripButton20_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton20.Click
         add_labels(AxMap2, ToolStripComboBox9)
     End Sub

@@ -412,9 +412,10 @@ gotnext:
         Dim field_val() As String
 
         ' Only rows not yet linked (LID = 0) are offered for the schema, and each distinct value
-        ' appears once.
+        ' appears once. A shapefile without an LID field has no linked rows.
+        Dim has_LID As Boolean = MapDataImportGrid.Columns.Contains("LID")
         field_val = MapDataImportGrid.Rows.Cast(Of DataGridViewRow)().
-                Where(Function(r) r.Cells("LID").Value = 0).
+                Where(Function(r) Not has_LID OrElse r.Cells("LID").Value = 0).
                 Select(Function(r) CStr(r.Cells(strcrit).Value)).
                 Distinct().ToArray()
 

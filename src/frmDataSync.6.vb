@@ -427,6 +427,36 @@ Partial Public Class frmDataSync
 
     End Sub
 
+    Private Sub MapDataImportGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MapDataImportGrid.KeyDown
+        dgv_key_down_generic(MapDataImportGrid, e)
+    End Sub
+
+    Private Sub ToolStripButton36_Click(sender As Object, e As EventArgs) Handles ToolStripButton36.Click
+        'refresh the grid from the layer, dropping edits not saved
+        If AxMap2.NumLayers = 0 Then Exit Sub
+        Load_MapDataGrid(current_layer, MapDataImportGrid, ToolStripStatusLabel9)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the cells edited in the grid into the attribute table of the layer. Each row's SID is
+    ''' its shape index, and each field takes the cell of the grid column of the same name.
+    ''' </summary>
+    Private Sub ToolStripButton37_Click(sender As Object, e As EventArgs) Handles ToolStripButton37.Click
+        If MapDataImportGrid.Rows.Count = 0 Then Exit Sub
+        Dim shapefile_layer As MapWinGIS.Shapefile = AxMap2.Shapefile(current_layer)
+        Dim fname As String
+        shapefile_layer.StartEditingTable()
+        For Each grid_row As DataGridViewRow In MapDataImportGrid.Rows
+            For f As Integer = 0 To shapefile_layer.NumFields - 1
+                fname = shapefile_layer.Field(f).Name
+                If MapDataImportGrid.Columns.Contains(fname) Then
+                    shapefile_layer.EditCellValue(f, grid_row.Cells("SID").Value, grid_row.Cells(fname).Value)
+                End If
+            Next
+        Next
+        shapefile_layer.StopEditingTable(True)
+    End Sub
+
     Private Sub ToolStripButton9_Click(sender As Object, e As EventArgs) Handles ToolStripButton9.Click
 
         import_09_features_to_data_file()

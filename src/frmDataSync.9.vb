@@ -365,6 +365,53 @@ Partial Public Class frmDataSync
 
     End Sub
 
+    ''' <summary>
+    ''' Adds an attribute to the FEAST feature type of the selected schema row: a parameter of that
+    ''' feature type and one of its classes, each picked in the input box. The PID cell keeps it as
+    ''' "&lt;PID-CID&gt;", in place of a class set before for the same parameter, and is saved with
+    ''' the schema.
+    ''' </summary>
+    Private Sub ToolStripButton40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton40.Click
+        If IsNothing(ImportSchemaGrid.CurrentCell) Then Exit Sub
+        Dim p_current_row As Object = ImportSchemaGrid.CurrentCell.RowIndex
+        Dim FID As Object = ImportSchemaGrid.Rows(p_current_row).Cells("FID").Value
+        If CStr(FID) = "" OrElse CInt(FID) = 0 Then
+            MsgBox("Please select a FEAST feature type for this row first", vbInformation, "Set attributes")
+            Exit Sub
+        End If
+
+        'the parameters of the feature type
+        Dim parameter_combo As New ComboBox
+        parameters_by_feature(parameter_combo, CInt(FID))
+        If parameter_combo.Items.Count = 0 Then
+            MsgBox("This FEAST feature type has no attributes to set", vbInformation, "Set attributes")
+            Exit Sub
+        End If
+        myinputbox_Type = 6
+        Dim myinputbox As New frmMyInputBox
+        myinputbox.Location = Me.Location
+        For Each parameter_item In parameter_combo.Items
+            myinputbox.ListBox3.Items.Add(parameter_item)
+        Next
+        myinputbox.ShowDialog()
+        If myinputbox_Cancel = True Then Exit Sub
+        Dim PID As Integer = myinputbox_ID
+
+        'the class of the parameter
+        myinputbox_Type = 3
+        myinputbox_PID = PID
+        myinputbox_Text = ""
+        myinputbox = New frmMyInputBox
+        myinputbox.Location = Me.Location
+        myinputbox.ShowDialog()
+        If myinputbox_Cancel = True Then Exit Sub
+
+        Dim attributes As String = ImportSchemaGrid.Rows(p_current_row).Cells("PID").Value & ""
+        attributes = System.Text.RegularExpressions.Regex.Replace(attributes, "<" & PID & "-[0-9]+>", "")
+        ImportSchemaGrid.Rows(p_current_row).Cells("PID").Value = attributes & "<" & PID & "-" & myinputbox_ID & ">"
+        Import_translate_attributes()
+    End Sub
+
     Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
         If ImportSchemaGrid.Rows.Count = 0 Then
             MsgBox("Please create an import schema first", vbInformation, "Save import schema")

@@ -418,4 +418,59 @@ Public Module modMain
 
     End Sub
 
+    ''' <summary>
+    ''' Fills Options_dictionary with the user's setting of every option in the options table, by
+    ''' its software variable name. An option never saved keeps the value of the program's
+    ''' variable of that name (or the one already in the dictionary).
+    ''' </summary>
+    Public Sub load_public_setting_variable_dictionary()
+        Dim dbE As New DAO.DBEngine
+        Dim db As DAO.Database = dbE.OpenDatabase(efadb, False, False, "MS Access;PWD=<DB_PASSWORD>")
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [O1 Options and settings]")
+        Dim OV, data_type, stored As String
+        Dim current As Object
+
+        Do While Not rs.EOF
+            OV = rs.Fields("Software variable name").Value & ""
+            data_type = rs.Fields("Data type").Value & ""
+            If OV <> "" Then
+                current = ""
+                If Options_dictionary.ContainsKey(OV) Then current = Options_dictionary(OV)
+                Dim setting_variable As System.Reflection.FieldInfo = GetType(modMain).GetField(OV)
+                If Not IsNothing(setting_variable) Then current = setting_variable.GetValue(Nothing)
+                stored = GetSetting(Application.ProductName, "Settings", OV, current & "")
+
+                'the value is kept in the option's data type, e.g. "13" as 13 for an Integer option
+                If stored = "" Then
+                    Options_dictionary(OV) = stored
+                ElseIf data_type = "Boolean" Then
+                    Options_dictionary(OV) = CBool(stored)
+                ElseIf data_type = "Integer" Then
+                    Options_dictionary(OV) = CInt(stored)
+                ElseIf data_type = "Double" Then
+                    Options_dictionary(OV) = CDbl(stored)
+                Else
+                    Options_dictionary(OV) = stored
+                End If
+            End If
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Gives each of the program's setting variables the value Options_dictionary holds under its
+    ''' name. Options without a variable (such as US_BackgroundMap) and empty values are left out.
+    ''' </summary>
+    Public Sub set_public_setting_variable_values()
+        Dim setting_variable As System.Reflection.FieldInfo
+        For Each OV As String In Options_dictionary.Keys
+            setting_variable = GetType(modMain).GetField(OV)
+            If Not IsNothing(setting_variable) And Options_dictionary(OV) & "" <> "" Then
+                setting_variable.SetValue(Nothing, CTypeDynamic(Options_dictionary(OV), setting_variable.FieldType))
+            End If
+        Next
+    End Sub
+
 End Module
