@@ -292,8 +292,21 @@ Partial Public Class frmDataSync
         ' Hides the drop-down arrow when the cell is not being edited.
         combocell.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
         ImportSchemaGrid.Item(p_current_column, p_current_row) = combocell
+        ' Mono's grid puts the new cell in front of the old one instead of in its place, and goes
+        ' on editing the old one: the old one is dropped so each cell stays under its column, and
+        ' the edit starts again on the new cell once this handler is done.
+        If ImportSchemaGrid.Rows(p_current_row).Cells.Count > ImportSchemaGrid.Columns.Count Then ImportSchemaGrid.Rows(p_current_row).Cells.RemoveAt(p_current_column + 1)
         combo = ImportSchemaGrid.Rows(p_current_row).Cells(p_current_column)
         combo.Sorted = p_sorted
+        If ImportSchemaGrid.CurrentCell IsNot combo Then
+            e.Cancel = True
+            ImportSchemaGrid.BeginInvoke(New MethodInvoker(Sub()
+                                                               ImportSchemaGrid.CurrentCell = combo
+                                                               RemoveHandler ImportSchemaGrid.CellBeginEdit, AddressOf ImportSchemaGrid_CellBeginEdit
+                                                               ImportSchemaGrid.BeginEdit(False)
+                                                               AddHandler ImportSchemaGrid.CellBeginEdit, AddressOf ImportSchemaGrid_CellBeginEdit
+                                                           End Sub))
+        End If
         'Set the current item 
         Dim iCounter As Integer
         ' If the value is "Unknown" or matches no item, the first item is chosen. If the list is

@@ -648,7 +648,8 @@ skip2:
 
         data_rs = db.OpenRecordset(strSQL)
 
-        ' DAO's MoveLast raises on an empty recordset, so at least one feature must be flagged.
+        ' With no feature flagged the count stays 0.
+        If Not data_rs.EOF Then
         data_rs.MoveLast()
         vr = data_rs.RecordCount
         data_rs.MoveFirst()
@@ -694,6 +695,7 @@ skip2:
 
             data_rs.MoveLast()
             FEAST.habitat_features_count = data_rs.RecordCount
+        End If
         End If
 
         data_rs.Close()
@@ -1201,6 +1203,7 @@ S1:
         strSQL = "SELECT * from [P01 Parameters]"
 
         data_rs = db.OpenRecordset(strSQL)
+        If Not data_rs.EOF Then
         data_rs.MoveLast()
         vr = data_rs.RecordCount
         data_rs.MoveFirst()
@@ -1253,6 +1256,7 @@ skkk:
             End If
 
         Loop
+        End If
 
         data_rs = Nothing
 
