@@ -1,4 +1,4 @@
-Imports System.Reflection
+Imports FEAST
 
 ''' <summary>
 ''' The data import and synchronisation tool (frmDataSync): opened from the home screen, a
@@ -8,34 +8,31 @@ Imports System.Reflection
 Public Class DataSyncTests
     Implements IDisposable
 
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "feast_sync_" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-sync-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly dir As String = Path.Combine(data_home, "files")
 
-    ' The program's start, a new project with its data file made by File > New FEAST project in a
-    ' folder the file dialogs open in, and a feature type in the central database as the admin
-    ' screens add one.
+    ' The program's start in a data folder of its own, a new project with its data file made by
+    ' File > New FEAST project in a folder the file dialogs open in, and a feature type in the
+    ' central database as the admin screens add one.
     Public Sub New()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
         modMain.start_up()
         Directory.CreateDirectory(dir)
-        modMain.lastpath_project = dir
-        modMain.lastpath_shp = dir
-        modMain.lastpath_csv = dir
+        lastpath_project = dir : lastpath_shp = dir : lastpath_csv = dir
         Using New DialogAnswers(Path.Combine(dir, "Farm.feast"))
-            run("modCreateFile", "create_new_FEAST_project", New SaveFileDialog)
+            modCreateFile.create_new_FEAST_project(New SaveFileDialog)
         End Using
-        Dim db = (New DAO.DBEngine).OpenDatabase(modMain.efadb)
-        Dim rs = db.OpenRecordset("SELECT * from [F01 Features] where [Feature name] = 'Hedgerow'")
-        If rs.EOF Then
-            rs.AddNew()
-            rs.Fields("Feature name").Value = "Hedgerow"
-            rs.Update()
-        End If
-        rs.Close()
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        Dim rs = db.OpenRecordset("SELECT * from [F01 Features]")
+        rs.AddNew()
+        rs.Fields("Feature name").Value = "Hedgerow"
+        rs.Update()
         db.Close()
-        run("modGetDataCore", "load_Feature_Type_Name_data_dictionary")
+        modGetDataCore.load_Feature_Type_Name_data_dictionary()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
+        Directory.Delete(data_home, True)
     End Sub
 
     ' Three 100 m squares in EPSG:3857 with a land use and a code each.
@@ -68,15 +65,6 @@ Public Class DataSyncTests
         Return name
     End Function
 
-    ' A routine of one of the program's modules (Friend to the program).
-    Private Shared Sub run(module_name As String, routine As String, ParamArray args() As Object)
-        GetType(frmMain).Assembly.GetType("FEAST." & module_name).GetMethod(routine).Invoke(Nothing, args)
-    End Sub
-
-    Private Shared Function ctl(f As Form, name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-    End Function
-
     ' The tool opened on the project, its shapefile loaded and (with_schema) its schema set up:
     ' "Hedge" made the feature type Hedgerow in the grid, as a user picks it from the list.
     Private Function open_tool(with_shapefile As Boolean, with_schema As Boolean) As frmDataSync
@@ -84,14 +72,14 @@ Public Class DataSyncTests
         f.Show()
         If with_shapefile Then
             Using New DialogAnswers(make_shapefile())
-                ctl(f, "ToolStripButton32").PerformClick()
+                f.ToolStripButton32.PerformClick()
             End Using
         End If
         If with_schema Then
-            ctl(f, "TabControl5").SelectedIndex = 2
-            ctl(f, "ToolStripComboBox7").SelectedItem = "LandUse"
-            ctl(f, "ToolStripButton5").PerformClick()
-            Dim grid As DataGridView = ctl(f, "ImportSchemaGrid")
+            f.TabControl5.SelectedIndex = 2
+            f.ToolStripComboBox7.SelectedItem = "LandUse"
+            f.ToolStripButton5.PerformClick()
+            Dim grid As DataGridView = f.ImportSchemaGrid
             grid.CurrentCell = grid(1, 0)
             grid.BeginEdit(False)
             Application.DoEvents()
@@ -101,7 +89,7 @@ Public Class DataSyncTests
     End Function
 
     Private Function land_rows(sql As String) As Integer
-        Dim db = (New DAO.DBEngine).OpenDatabase(modMain.current_fmdb)
+        Dim db = (New DAO.DBEngine).OpenDatabase(current_fmdb)
         Dim rs = db.OpenRecordset(sql)
         land_rows = 0
         Do While Not rs.EOF
@@ -113,37 +101,39 @@ Public Class DataSyncTests
 
     <Fact>
     Public Sub Home_screen_opens_the_data_import_tool_on_the_project()
+        modGetDataUser.add_new_group_withname("Fields")
+        US_ShowSplash = False
         Dim home As New frmMain
         home.Show()
-        Dim groups As String = ""
-        Using New DialogAnswers(New Action(Of Form)(Sub(f) groups = ctl(f, "ToolStripComboBox3").Text))
-            ctl(home, "ToolStripButton14").PerformClick()
+        Dim groups As String() = Nothing
+        Using New DialogAnswers(New Action(Of Form)(Sub(f) groups = CType(f, frmDataSync).ToolStripComboBox3.Items.Cast(Of Object).Select(Function(g) g.ToString).ToArray()))
+            home.ToolStripButton14.PerformClick()
         End Using
-        Assert.Equal("All", groups)
-        Assert.Equal(Path.Combine(dir, "Farm.efa").Replace("/", "\"), modMain.current_fmdb.Replace("/", "\"))
+        Assert.Equal({"All", "Fields"}, groups)
+        Assert.Equal(Path.Combine(dir, "Farm.efa").Replace("/", "\"), current_fmdb.Replace("/", "\"))
         home.Close()
     End Sub
 
     <Fact>
     Public Sub Shapefile_loads_and_its_import_schema_is_set_up_saved_and_opened()
         Dim f = open_tool(True, True)
-        Assert.Equal(3, CType(ctl(f, "MapDataSourceGrid"), DataGridView).Rows.Count)
-        Assert.Equal(3, CType(ctl(f, "MapDataImportGrid"), DataGridView).Rows.Count)
-        Dim grid As DataGridView = ctl(f, "ImportSchemaGrid")
+        Assert.Equal(3, f.MapDataSourceGrid.Rows.Count)
+        Assert.Equal(3, f.MapDataImportGrid.Rows.Count)
+        Dim grid As DataGridView = f.ImportSchemaGrid
         Assert.Equal({"Hedge", "Wheat"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Import data").Value)).ToArray())
         Assert.Equal("Hedgerow", grid.Rows(0).Cells("FEAST feature").Value)
         Dim FID = grid.Rows(0).Cells("FID").Value
 
         Dim schema = Path.Combine(dir, "schema.csv")
         Using New DialogAnswers(schema)
-            ctl(f, "ToolStripButton7").PerformClick()
+            f.ToolStripButton7.PerformClick()
         End Using
         Assert.Equal({"FEAST import schema", "LandUse", "Import data" & vbTab & "Action" & vbTab & "FID" & vbTab & "PID",
                       "Hedge" & vbTab & "Import as is" & vbTab & FID & vbTab, "Wheat" & vbTab & "Import as is" & vbTab & vbTab}, File.ReadAllLines(schema))
 
         grid.Rows.Clear()
         Using New DialogAnswers(schema)
-            ctl(f, "ToolStripButton28").PerformClick()
+            f.ToolStripButton28.PerformClick()
         End Using
         Assert.Equal("Hedgerow", grid.Rows(0).Cells("FEAST feature").Value)
         Assert.Equal("Unknown", grid.Rows(1).Cells("FEAST feature").Value)
@@ -153,38 +143,38 @@ Public Class DataSyncTests
     <Fact>
     Public Sub Import_adds_the_polygons_as_linked_features_and_saves_the_shapefile()
         Dim f = open_tool(True, True)
-        ctl(f, "ToolStripButton15").PerformClick()
+        f.ToolStripButton15.PerformClick()
 
         Assert.Equal(3, land_rows("SELECT * from [Land]"))
-        Assert.Equal(1, land_rows("SELECT * from [Data] where [PID] = -3 and [Value ID] = " & modMain.Feature_Type_Name_data_dictionary.First(Function(k) k.Value = "Hedgerow").Key))
+        Assert.Equal(1, land_rows("SELECT * from [Data] where [PID] = -3 and [Value ID] = " & Feature_Type_Name_data_dictionary.First(Function(k) k.Value = "Hedgerow").Key))
         Assert.Equal(3, land_rows("SELECT * from [Data] where [PID] = -4 and [Value] > 3000 and [Value] < 5000"))
-        Dim layer As MapWinGIS.Shapefile = CType(ctl(f, "AxMap2"), AxMapWinGIS.AxMap).get_Shapefile(1)
+        Dim layer As MapWinGIS.Shapefile = f.AxMap2.get_Shapefile(1)
         For s = 0 To 2
             Assert.Equal(1, land_rows("SELECT * from [Land] where [LID] = " & layer.CellValue(0, s) & " and [Land name] = '" & layer.CellValue(1, s) & "'"))
         Next
 
         Dim saved = Path.Combine(dir, "imported.shp")
         Using New DialogAnswers(MsgBoxResult.Yes, saved)
-            ctl(f, "ToolStripButton31").PerformClick()
+            f.ToolStripButton31.PerformClick()
         End Using
         Dim sf As New MapWinGIS.Shapefile
         Assert.True(sf.Open(saved))
         Assert.Equal("LID", sf.Field(0).Name)
         Assert.Equal(layer.CellValue(0, 2), sf.CellValue(0, 2))
         sf.Close()
-        Dim project = (New DAO.DBEngine).OpenDatabase(modMain.current_project)
+        Dim project = (New DAO.DBEngine).OpenDatabase(current_project)
         Assert.False(project.OpenRecordset("SELECT * from [A01 Project files] where [Type] = 'Layer'").EOF)
         project.Close()
 
         ' The saved layer is offered for synchronisation, where a polygon is linked to a feature by hand.
-        ctl(f, "TabControl6").SelectedIndex = 1
-        ctl(f, "ToolStripComboBox5").SelectedIndex = 0
-        ctl(f, "ToolStripComboBox3").SelectedIndex = 1
-        Dim features As DataGridView = ctl(f, "FeatureGrid"), shapes As DataGridView = ctl(f, "MapDataGrid")
+        f.TabControl6.SelectedIndex = 1
+        f.ToolStripComboBox5.SelectedIndex = 0
+        f.ToolStripComboBox3.SelectedIndex = 1
+        Dim features As DataGridView = f.FeatureGrid, shapes As DataGridView = f.MapDataGrid
         features.CurrentCell = features(1, 2)
         shapes.CurrentCell = shapes(1, 0)
-        ctl(f, "ToolStripButton11").PerformClick()
-        Assert.Equal(features(0, 2).Value, CType(ctl(f, "AxMap1"), AxMapWinGIS.AxMap).get_Shapefile(0).CellValue(0, 0))
+        f.ToolStripButton11.PerformClick()
+        Assert.Equal(features(0, 2).Value, f.AxMap1.get_Shapefile(0).CellValue(0, 0))
         f.Close()
     End Sub
 
@@ -192,36 +182,36 @@ Public Class DataSyncTests
     Public Sub Cancelled_dialogs_and_an_empty_selection_stop_as_the_code_intends()
         Dim f = open_tool(False, False)
         Using New DialogAnswers(DialogAnswers.Cancel)
-            ctl(f, "ToolStripButton32").PerformClick()
+            f.ToolStripButton32.PerformClick()
         End Using
-        Assert.Equal(0, CType(ctl(f, "AxMap2"), AxMapWinGIS.AxMap).NumLayers)
+        Assert.Equal(0, f.AxMap2.NumLayers)
         f.Close()
 
         ' With no schema, or with only selected polygons to import and none selected, the import
         ' does not start and the report says why.
         f = open_tool(True, False)
-        Dim report = Path.Combine(modMain.LAD_path, "shapefile_import_report.htm")
+        Dim report = Path.Combine(LAD_path, "shapefile_import_report.htm")
         Using New DialogAnswers(MsgBoxResult.Ok)
-            ctl(f, "ToolStripButton15").PerformClick()
+            f.ToolStripButton15.PerformClick()
         End Using
         Assert.Contains("No import scheme has been created", File.ReadAllText(report))
         f.Close()
-        modMain.US_Shape_Import_Selected_Only = 1
+        US_Shape_Import_Selected_Only = 1
         Try
             f = open_tool(True, True)
             Using New DialogAnswers(MsgBoxResult.Ok)
-                ctl(f, "ToolStripButton15").PerformClick()
+                f.ToolStripButton15.PerformClick()
             End Using
             Assert.Contains("No polygons have been selected", File.ReadAllText(report))
         Finally
-            modMain.US_Shape_Import_Selected_Only = 0
+            US_Shape_Import_Selected_Only = 0
         End Try
         Assert.Equal(0, land_rows("SELECT * from [Land]"))
 
         ' A cancelled save dialog writes nothing, and closing then asks about the unsaved import.
-        ctl(f, "ToolStripButton15").PerformClick()
+        f.ToolStripButton15.PerformClick()
         Using New DialogAnswers(MsgBoxResult.Yes, DialogAnswers.Cancel)
-            ctl(f, "ToolStripButton31").PerformClick()
+            f.ToolStripButton31.PerformClick()
         End Using
         Assert.Empty(Directory.GetFiles(dir, "*.shp").Where(Function(s) Not s.EndsWith("fields.shp")))
         Using New DialogAnswers(MsgBoxResult.Cancel)
