@@ -730,8 +730,9 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton12.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton12.Name = "ToolStripButton12"
-        Me.ToolStripButton12.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton12.Text = "ToolStripButton12"
+        Me.ToolStripButton12.Size = New System.Drawing.Size(80, 22)
+        Me.ToolStripButton12.Text = "Clear grid"
+        Me.ToolStripButton12.ToolTipText = "Clear the lookup grid to build a new impact model"
         '
         'ToolStrip4
         '
@@ -762,15 +763,17 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton5.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton5.Name = "ToolStripButton5"
-        Me.ToolStripButton5.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripButton5.Text = "ToolStripButton5"
+        Me.ToolStripButton5.Size = New System.Drawing.Size(38, 22)
+        Me.ToolStripButton5.Text = "Copy"
+        Me.ToolStripButton5.ToolTipText = "Copy the lookup values"
         '
         'ToolStripButton6
         '
         Me.ToolStripButton6.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton6.Name = "ToolStripButton6"
-        Me.ToolStripButton6.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripButton6.Text = "ToolStripButton6"
+        Me.ToolStripButton6.Size = New System.Drawing.Size(45, 22)
+        Me.ToolStripButton6.Text = "Paste"
+        Me.ToolStripButton6.ToolTipText = "Paste the copied lookup values"
         '
         'ToolStripSeparator2
         '
@@ -850,7 +853,7 @@ Partial Class frmAdminImpact
         '
         Me.SplitContainer2.Panel2.Controls.Add(Me.ToolStripContainer5)
         Me.SplitContainer2.Size = New System.Drawing.Size(908, 628)
-        Me.SplitContainer2.SplitterDistance = 360
+        Me.SplitContainer2.SplitterDistance = 420
         Me.SplitContainer2.TabIndex = 0
         '
         'ToolStripContainer4
@@ -859,11 +862,11 @@ Partial Class frmAdminImpact
         'ToolStripContainer4.ContentPanel
         '
         Me.ToolStripContainer4.ContentPanel.Controls.Add(Me.ParameterWeightGrid)
-        Me.ToolStripContainer4.ContentPanel.Size = New System.Drawing.Size(360, 603)
+        Me.ToolStripContainer4.ContentPanel.Size = New System.Drawing.Size(420, 603)
         Me.ToolStripContainer4.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ToolStripContainer4.Location = New System.Drawing.Point(0, 0)
         Me.ToolStripContainer4.Name = "ToolStripContainer4"
-        Me.ToolStripContainer4.Size = New System.Drawing.Size(360, 628)
+        Me.ToolStripContainer4.Size = New System.Drawing.Size(420, 628)
         Me.ToolStripContainer4.TabIndex = 0
         Me.ToolStripContainer4.Text = "ToolStripContainer4"
         '
@@ -878,13 +881,13 @@ Partial Class frmAdminImpact
         Me.ParameterWeightGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ParameterWeightGrid.Location = New System.Drawing.Point(0, 0)
         Me.ParameterWeightGrid.Name = "ParameterWeightGrid"
-        Me.ParameterWeightGrid.Size = New System.Drawing.Size(360, 603)
+        Me.ParameterWeightGrid.Size = New System.Drawing.Size(420, 603)
         Me.ParameterWeightGrid.TabIndex = 0
         '
         'ToolStrip5
         '
         Me.ToolStrip5.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStrip5.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripComboBox5, Me.ToolStripButton27, Me.ToolStripButton26, Me.ToolStripButton25, Me.ToolStripButton14, Me.ToolStripButton28, Me.ToolStripButton15})
+        Me.ToolStrip5.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripComboBox5, Me.ToolStripButton26, Me.ToolStripButton25, Me.ToolStripButton27, Me.ToolStripButton15})
         Me.ToolStrip5.Location = New System.Drawing.Point(3, 0)
         Me.ToolStrip5.Name = "ToolStrip5"
         Me.ToolStrip5.Size = New System.Drawing.Size(355, 25)
@@ -909,36 +912,41 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton26.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton26.Name = "ToolStripButton26"
-        Me.ToolStripButton26.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton26.Text = "ToolStripButton26"
+        Me.ToolStripButton26.Size = New System.Drawing.Size(31, 22)
+        Me.ToolStripButton26.Text = "Add"
+        Me.ToolStripButton26.ToolTipText = "Add the parameter to the parameter weights"
         '
         'ToolStripButton25
         '
         Me.ToolStripButton25.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton25.Name = "ToolStripButton25"
-        Me.ToolStripButton25.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton25.Text = "ToolStripButton25"
+        Me.ToolStripButton25.Size = New System.Drawing.Size(52, 22)
+        Me.ToolStripButton25.Text = "Remove"
+        Me.ToolStripButton25.ToolTipText = "Take the current parameter off the parameter weights"
         '
         'ToolStripButton14
         '
         Me.ToolStripButton14.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton14.Name = "ToolStripButton14"
-        Me.ToolStripButton14.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton14.Text = "ToolStripButton14"
+        Me.ToolStripButton14.Size = New System.Drawing.Size(157, 22)
+        Me.ToolStripButton14.Text = "All features to Excel"
+        Me.ToolStripButton14.ToolTipText = "Parameters and factor scores of every feature to Excel"
         '
         'ToolStripButton28
         '
         Me.ToolStripButton28.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton28.Name = "ToolStripButton28"
-        Me.ToolStripButton28.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton28.Text = "ToolStripButton28"
+        Me.ToolStripButton28.Size = New System.Drawing.Size(241, 22)
+        Me.ToolStripButton28.Text = "All features to Excel (save only)"
+        Me.ToolStripButton28.ToolTipText = "Parameters and factor scores of every feature to Excel, saved only"
         '
         'ToolStripButton15
         '
         Me.ToolStripButton15.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton15.Name = "ToolStripButton15"
-        Me.ToolStripButton15.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton15.Text = "ToolStripButton15"
+        Me.ToolStripButton15.Size = New System.Drawing.Size(80, 22)
+        Me.ToolStripButton15.Text = "No variant"
+        Me.ToolStripButton15.ToolTipText = "Go back to a single Score column"
         '
         'ToolStripContainer5
         '
@@ -946,11 +954,11 @@ Partial Class frmAdminImpact
         'ToolStripContainer5.ContentPanel
         '
         Me.ToolStripContainer5.ContentPanel.Controls.Add(Me.ClassScoreGrid)
-        Me.ToolStripContainer5.ContentPanel.Size = New System.Drawing.Size(544, 603)
+        Me.ToolStripContainer5.ContentPanel.Size = New System.Drawing.Size(484, 603)
         Me.ToolStripContainer5.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ToolStripContainer5.Location = New System.Drawing.Point(0, 0)
         Me.ToolStripContainer5.Name = "ToolStripContainer5"
-        Me.ToolStripContainer5.Size = New System.Drawing.Size(544, 628)
+        Me.ToolStripContainer5.Size = New System.Drawing.Size(484, 628)
         Me.ToolStripContainer5.TabIndex = 0
         Me.ToolStripContainer5.Text = "ToolStripContainer5"
         '
@@ -965,7 +973,7 @@ Partial Class frmAdminImpact
         Me.ClassScoreGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ClassScoreGrid.Location = New System.Drawing.Point(0, 0)
         Me.ClassScoreGrid.Name = "ClassScoreGrid"
-        Me.ClassScoreGrid.Size = New System.Drawing.Size(544, 603)
+        Me.ClassScoreGrid.Size = New System.Drawing.Size(484, 603)
         Me.ClassScoreGrid.TabIndex = 0
         '
         'ToolStrip10
@@ -981,24 +989,24 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton21.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton21.Name = "ToolStripButton21"
-        Me.ToolStripButton21.Size = New System.Drawing.Size(87, 22)
-        Me.ToolStripButton21.Text = "Save scores"
+        Me.ToolStripButton21.Size = New System.Drawing.Size(38, 22)
+        Me.ToolStripButton21.Text = "Save"
         Me.ToolStripButton21.ToolTipText = "Save the class scores"
         '
         'ToolStripButton22
         '
         Me.ToolStripButton22.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton22.Name = "ToolStripButton22"
-        Me.ToolStripButton22.Size = New System.Drawing.Size(87, 22)
-        Me.ToolStripButton22.Text = "Copy scores"
+        Me.ToolStripButton22.Size = New System.Drawing.Size(38, 22)
+        Me.ToolStripButton22.Text = "Copy"
         Me.ToolStripButton22.ToolTipText = "Copy the class scores"
         '
         'ToolStripButton23
         '
         Me.ToolStripButton23.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton23.Name = "ToolStripButton23"
-        Me.ToolStripButton23.Size = New System.Drawing.Size(94, 22)
-        Me.ToolStripButton23.Text = "Paste scores"
+        Me.ToolStripButton23.Size = New System.Drawing.Size(45, 22)
+        Me.ToolStripButton23.Text = "Paste"
         Me.ToolStripButton23.ToolTipText = "Paste the class scores"
         '
         'ToolStripSeparator3
@@ -1029,25 +1037,25 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton39.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton39.Name = "ToolStripButton39"
-        Me.ToolStripButton39.Size = New System.Drawing.Size(143, 22)
-        Me.ToolStripButton39.Text = "Fill from crop data"
+        Me.ToolStripButton39.Size = New System.Drawing.Size(73, 22)
+        Me.ToolStripButton39.Text = "Crop data"
         Me.ToolStripButton39.ToolTipText = "Fill the scores from crop data"
         '
         'ToolStripButton18
         '
         Me.ToolStripButton18.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton18.Name = "ToolStripButton18"
-        Me.ToolStripButton18.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripButton18.Text = "Copy crop scores"
+        Me.ToolStripButton18.Size = New System.Drawing.Size(87, 22)
+        Me.ToolStripButton18.Text = "Crop scores"
         Me.ToolStripButton18.ToolTipText = "Copy the scores of the linked crops"
         '
         'ToolStrip6
         '
         Me.ToolStrip6.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStrip6.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton24, Me.ToolStripButton29, Me.ToolStripButton30, Me.ToolStripButton31, Me.ToolStripButton32, Me.ToolStripButton33, Me.ToolStripButton34})
+        Me.ToolStrip6.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton24, Me.ToolStripButton29, Me.ToolStripButton30, Me.ToolStripButton31, Me.ToolStripButton32, Me.ToolStripButton33, Me.ToolStripButton14, Me.ToolStripButton28, Me.ToolStripButton34})
         Me.ToolStrip6.Location = New System.Drawing.Point(3, 0)
         Me.ToolStrip6.Name = "ToolStrip6"
-        Me.ToolStrip6.Size = New System.Drawing.Size(700, 25)
+        Me.ToolStrip6.Size = New System.Drawing.Size(900, 25)
         Me.ToolStrip6.TabIndex = 0
         '
         'ToolStripButton24
@@ -1165,15 +1173,15 @@ Partial Class frmAdminImpact
         '
         Me.ToolStripButton16.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton16.Name = "ToolStripButton16"
-        Me.ToolStripButton16.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton16.Text = "ToolStripButton16"
+        Me.ToolStripButton16.Size = New System.Drawing.Size(157, 22)
+        Me.ToolStripButton16.Text = "Show inactive impacts"
         '
         'ToolStripButton17
         '
         Me.ToolStripButton17.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton17.Name = "ToolStripButton17"
-        Me.ToolStripButton17.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton17.Text = "ToolStripButton17"
+        Me.ToolStripButton17.Size = New System.Drawing.Size(115, 22)
+        Me.ToolStripButton17.Text = "HTML factor use"
         '
         'frmAdminImpact
         '
