@@ -364,7 +364,7 @@ Partial Public Class frmGISGen
         'ToolStrip1
         '
         Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel2, Me.ToolStripComboBox2, Me.ToolStripComboBox3, Me.ToolStripSeparator5, Me.ToolStripTextBox1, Me.ToolStripButton19, Me.ToolStripButton13, Me.ToolStripButton14, Me.ToolStripButton18, Me.ToolStripButton20, Me.ToolStripButton21, Me.ToolStripSeparator4, Me.ToolStripButton5, Me.ToolStripButton6, Me.ToolStripButton7, Me.ToolStripButton8, Me.ToolStripSeparator6, Me.ToolStripButton22})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel2, Me.ToolStripComboBox2, Me.ToolStripButton18, Me.ToolStripButton20, Me.ToolStripButton21, Me.ToolStripButton6, Me.ToolStripSeparator5, Me.ToolStripTextBox1, Me.ToolStripButton19, Me.ToolStripSeparator4, Me.ToolStripButton13, Me.ToolStripButton14, Me.ToolStripButton22, Me.ToolStripSeparator6, Me.ToolStripButton7, Me.ToolStripButton5, Me.ToolStripButton8, Me.ToolStripComboBox3})
         Me.ToolStrip1.Location = New System.Drawing.Point(3, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(990, 25)
@@ -397,50 +397,56 @@ Partial Public Class frmGISGen
         'ToolStripTextBox1
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
-        Me.ToolStripTextBox1.Size = New System.Drawing.Size(80, 25)
-        Me.ToolStripTextBox1.TextBox.MinimumSize = New System.Drawing.Size(80, 0)
+        Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox1.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
+        Me.ToolStripTextBox1.ToolTipText = "Text to find in the chosen layer"
         '
         'ToolStripButton19
         '
         Me.ToolStripButton19.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton19.Name = "ToolStripButton19"
-        Me.ToolStripButton19.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton19.Text = "ToolStripButton19"
+        Me.ToolStripButton19.Size = New System.Drawing.Size(38, 22)
+        Me.ToolStripButton19.Text = "Find"
+        Me.ToolStripButton19.ToolTipText = "Find the text in the chosen layer"
         '
         'ToolStripButton13
         '
         Me.ToolStripButton13.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton13.Name = "ToolStripButton13"
-        Me.ToolStripButton13.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton13.Text = "ToolStripButton13"
+        Me.ToolStripButton13.Size = New System.Drawing.Size(66, 22)
+        Me.ToolStripButton13.Text = "Identify"
+        Me.ToolStripButton13.ToolTipText = "Select by identifying the shapes under the pointer on all layers"
         '
         'ToolStripButton14
         '
         Me.ToolStripButton14.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton14.Name = "ToolStripButton14"
-        Me.ToolStripButton14.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton14.Text = "ToolStripButton14"
+        Me.ToolStripButton14.Size = New System.Drawing.Size(80, 22)
+        Me.ToolStripButton14.Text = "Select box"
+        Me.ToolStripButton14.ToolTipText = "Select the shapes within a box drawn on the map"
         '
         'ToolStripButton18
         '
         Me.ToolStripButton18.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton18.Name = "ToolStripButton18"
-        Me.ToolStripButton18.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton18.Text = "ToolStripButton18"
+        Me.ToolStripButton18.Size = New System.Drawing.Size(150, 22)
+        Me.ToolStripButton18.Text = "Zoom to chosen layer"
         '
         'ToolStripButton20
         '
         Me.ToolStripButton20.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton20.Name = "ToolStripButton20"
-        Me.ToolStripButton20.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton20.Text = "ToolStripButton20"
+        Me.ToolStripButton20.Size = New System.Drawing.Size(66, 22)
+        Me.ToolStripButton20.Text = "Layer up"
+        Me.ToolStripButton20.ToolTipText = "Move the chosen layer up"
         '
         'ToolStripButton21
         '
         Me.ToolStripButton21.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton21.Name = "ToolStripButton21"
-        Me.ToolStripButton21.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton21.Text = "ToolStripButton21"
+        Me.ToolStripButton21.Size = New System.Drawing.Size(80, 22)
+        Me.ToolStripButton21.Text = "Layer down"
+        Me.ToolStripButton21.ToolTipText = "Move the chosen layer down"
         '
         'ToolStripSeparator4
         '
@@ -458,15 +464,17 @@ Partial Public Class frmGISGen
         '
         Me.ToolStripButton6.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton6.Name = "ToolStripButton6"
-        Me.ToolStripButton6.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripButton6.Text = "ToolStripButton6"
+        Me.ToolStripButton6.Size = New System.Drawing.Size(31, 22)
+        Me.ToolStripButton6.Text = "Key"
+        Me.ToolStripButton6.ToolTipText = "Show the key of the chosen layer"
         '
         'ToolStripButton7
         '
         Me.ToolStripButton7.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton7.Name = "ToolStripButton7"
-        Me.ToolStripButton7.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripButton7.Text = "ToolStripButton7"
+        Me.ToolStripButton7.Size = New System.Drawing.Size(80, 22)
+        Me.ToolStripButton7.Text = "Data panel"
+        Me.ToolStripButton7.ToolTipText = "Show the data panel"
         '
         'ToolStripButton8
         '
@@ -484,8 +492,8 @@ Partial Public Class frmGISGen
         '
         Me.ToolStripButton22.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.ToolStripButton22.Name = "ToolStripButton22"
-        Me.ToolStripButton22.Size = New System.Drawing.Size(129, 22)
-        Me.ToolStripButton22.Text = "ToolStripButton22"
+        Me.ToolStripButton22.Size = New System.Drawing.Size(115, 22)
+        Me.ToolStripButton22.Text = "Clear selection"
         '
         'ToolStripContainer3
         '
