@@ -325,6 +325,8 @@ Public Module modMain
         End If
 
         load_user_settings()
+        'the options the settings screen and the reports read by their variable names
+        load_public_setting_variable_dictionary()
 
         'the number format's decimal symbol, e.g. "," (44) or "." (46)
         decimal_sym = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
