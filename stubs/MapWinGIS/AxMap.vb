@@ -108,7 +108,6 @@ Namespace AxMapWinGIS
         Friend ReadOnly layers As New Dictionary(Of Integer, MapLayer)
         ' handles from the bottom layer (position 0) to the top
         Friend ReadOnly order As New List(Of Integer)
-        Private next_handle As Integer
 
         Friend Function layer(LayerHandle As Integer) As MapLayer
             Dim l As MapLayer = Nothing
@@ -116,9 +115,13 @@ Namespace AxMapWinGIS
             Return l
         End Function
 
+        ' a new layer takes the lowest free handle, so handles start again at 0 once the map is cleared
         Friend Function new_layer(data As Object, visible As Boolean) As MapLayer
-            Dim l As New MapLayer With {.handle = next_handle, .data = data, .visible = visible}
-            next_handle += 1
+            Dim handle As Integer = 0
+            While layers.ContainsKey(handle)
+                handle += 1
+            End While
+            Dim l As New MapLayer With {.handle = handle, .data = data, .visible = visible}
             layers(l.handle) = l
             order.Add(l.handle)
             Return l
