@@ -60,12 +60,16 @@ Partial Public Class frmLandManager
 
     Private Sub File1ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles File1ToolStripMenuItem.Click, File2ToolStripMenuItem.Click, File3ToolStripMenuItem.Click, _
         File4ToolStripMenuItem.Click, File5ToolStripMenuItem.Click, File6ToolStripMenuItem.Click, File7ToolStripMenuItem.Click, File8ToolStripMenuItem.Click, File9ToolStripMenuItem.Click, File10ToolStripMenuItem.Click
-        ' the menu item holds the file name
+        ' the menu item holds the file name; a data file is settled with the open project first
         Dim item As ToolStripMenuItem = sender
         If item.Text = "None" Then Exit Sub
-        current_feature = Nothing
-        current_group = Nothing
-        open_file(item.Text)
+        If System.IO.Path.GetExtension(item.Text) = ".efa" Then
+            open_data_file(item.Text)
+        Else
+            current_feature = Nothing
+            current_group = Nothing
+            open_file(item.Text)
+        End If
     End Sub
 
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click, ToolStripButton3.Click
@@ -73,8 +77,9 @@ Partial Public Class frmLandManager
         ' A cancelled dialog or an empty name creates nothing.
         If sfile = "" Then Exit Sub
 
-        ' The new file is the open one while CreateNewMDB adds the default indicators to it; it
-        ' starts with the default settings, which are stored in it.
+        ' CreateNewMDB adds the default indicators to current_fmdb, so it names the new file while
+        ' the file is made and its settings reset to the defaults and stored.
+        Dim hold As Object = current_fmdb
         current_fmdb = sfile
         CreateNewMDB(sfile, 64, 2)
         harmonise_decimal_sym()
@@ -84,25 +89,38 @@ Partial Public Class frmLandManager
         farm_area = 0
         QuESSA_SE_Baseline = US_defaultQuESSASEBaseline
         store_file_settings(sfile)
-
-        current_feature = Nothing
-        current_group = Nothing
-        open_file(sfile)
+        current_fmdb = hold
+        open_data_file(sfile)
     End Sub
 
     Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click, ToolStripButton4.Click
         Dim sfile As Object = open_User_file_dialog(OpenFileDialog1, 1)
         If sfile = "" Then Exit Sub
-        current_feature = Nothing
-        current_group = Nothing
-        open_file(sfile)
+        If is_EFA_file_valid(sfile, False) = False Then Exit Sub
+        open_data_file(sfile)
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
         ' the open file is copied under the new name, which is then opened
         If current_fmdb = "" Then Exit Sub
-        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 1, True, True)
-        open_file(sfile)
+        Dim sfile As Object = save_User_file_dialog(SaveFileDialog1, 1, True, False)
+        If sfile = "" Then Exit Sub
+        open_data_file(sfile)
+    End Sub
+
+    ''' <summary>
+    ''' A data file made or chosen here is settled with the open project first, as on the home
+    ''' screen; a file that joins the project opens with it.
+    ''' </summary>
+    Private Sub open_data_file(ByVal sfile As Object)
+        open_file_in_project_decision(sfile, 1)
+        current_feature = Nothing
+        current_group = Nothing
+        If current_project <> "" Then
+            open_file(current_project)
+        Else
+            open_file(sfile)
+        End If
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
