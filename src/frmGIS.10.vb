@@ -457,6 +457,84 @@ exiting:
         End If
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
+    Private Sub Axmap_Identify(ByVal sender As Object, ByVal e As AxMapWinGIS._DMapEvents_ShapeIdentifiedEvent)
+        'This subroutine identifies the shape under the mouse coordinates and loads its data (used by the identify tool and by the selection tool when it is set to load data)
+        'As Axmap_Select_Only, the selection tool toggles the shape's selection; the shape identified on the current layer also becomes the current shape,
+        'and its map data, feature data and impacts are shown
+        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Dim S As Shapefile
+        Dim ID As Object
+        Dim idx As Object
+        Dim lid_index As Object
+        Dim LID As Object
+        Dim SelectedShapes As MapWinGIS.SelectionList
+        SelectedShapes = AxMap1.IdentifiedShapes
+        If SelectedShapes.Count > 0 Then
+            Dim hdl As Object
+            Dim j As Object
+            j = AxMap1.NumLayers
+            ' Layers are walked from the highest position down to 0, as in Axmap_Select_Only.
+            Do
+                j = j - 1
+                hdl = AxMap1.LayerHandle(CInt(j))
+                For i As Integer = 0 To SelectedShapes.Count - 1
+                    ID = SelectedShapes.LayerHandle(i)
+                    If ID = hdl Then
+                        idx = SelectedShapes.ShapeIndex(i)
+                        Dim fn As Object
+                        Dim Shapetyp As Object
+                        fn = AxMap1.LayerFilename(CInt(hdl))
+                        Shapetyp = 0
+                        If fn <> "" Then
+                            Shapetyp = get_shapefile_type_without_opening_file(fn)
+                        Else
+                            S = AxMap1.Shapefile(CInt(ID))
+                            Shapetyp = get_shapefile_feast_type(S)
+                        End If
+                        ' Only type 1 layers respond to clicks.
+                        If Shapetyp <> 1 Then Continue For
+                        If Not AllLayerSelect Then
+                            If ID <> current_layer Then Continue For
+                        End If
+                        S = AxMap1.Shapefile(CInt(ID))
+                        If ID_Select Then
+                            If S.ShapeSelected(CInt(idx)) Then
+                                S.ShapeSelected(CInt(idx)) = False
+                            Else
+                                S.ShapeSelected(CInt(idx)) = True
+                            End If
+                            Call MapSelectionChanged(1)
+                            AxMap1.Redraw()
+                        End If
+                        ' The data shown is that of the shape identified on the current layer; a
+                        ' shape the click has just deselected is not loaded.
+                        If ID = current_layer And (ID_Select = False Or S.ShapeSelected(CInt(idx)) = True) Then
+                            current_shape = idx
+                            lid_index = get_shape_index_from_name(S, "LID")
+                            LID = S.CellValue(lid_index, CInt(idx))
+                            current_LID = LID
+                            ' skipflag stays 1 while the grids are filled, so their selection
+                            ' events do not load the shape a second time.
+                            skipflag = 1
+                            display_data_for_selected_polygon()
+                            select_shape(LID)
+                            ' A shape with LID 0 is not yet linked to a feature of the data file.
+                            If current_fmdb <> "" And LID <> 0 Then
+                                sycn_ToolStripComboBox3(LID)
+                                load_feature_data_local(LID)
+                                FeatureDataGrid.Visible = True
+                                WebBrowser5.Visible = True
+                                ToolStrip16.Visible = True
+                            End If
+                            skipflag = 0
+                        End If
+                    End If
+                Next i
+                If j = 0 Then Exit Do
+            Loop
+        End If
+        System.Windows.Forms.Cursor.Current = Cursors.Default
+    End Sub
 
 
 End Class

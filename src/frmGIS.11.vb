@@ -123,6 +123,122 @@ CleanUpAndExit:
 
     End Sub
 
+    ''' <summary>
+    ''' Fills the metrics panel for the current feature layer: ToolStripComboBox15 lists the
+    ''' spatial metrics (type S) selected in the data file, and CheckedListBox2 the indicators of
+    ''' the category chosen in ToolStripComboBox4 whose data can be put on the layer, ticked where
+    ''' the layer already holds them. The report of the spatial metric selected is then shown.
+    ''' </summary>
+    Private Sub indicators_on_map()
+        Dim cat_item, Cat01 As Object
+        Dim skipflag_store As Object
+
+        ' The lists are refilled without their change events running the metric each time.
+        skipflag_store = skipflag
+        skipflag = 1
+
+        FEAST_indicator_list_toolstrip_combobox(ToolStripComboBox15, "S", 1, True)
+        ToolStripComboBox15.Visible = True
+
+        ' The category codes of ToolStripComboBox4 stand for these Category 01 values: 0 all, 1
+        ' biodiversity (B), 2 ecosystem service (E) and 3 biodiversity framework (F).
+        Cat01 = ""
+        If Not IsNothing(ToolStripComboBox4.SelectedItem) Then
+            cat_item = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)
+            If cat_item = 1 Then Cat01 = "B"
+            If cat_item = 2 Then Cat01 = "E"
+            If cat_item = 3 Then Cat01 = "F"
+        End If
+        indicator_search_CheckedListBox(CheckedListBox2, "", "", Cat01, 0, current_IID, True, True, False)
+        sync_indicator_checkedlst_with_map_field()
+
+        skipflag = skipflag_store
+
+        If Not IsNothing(ToolStripComboBox15.SelectedItem) Then
+            current_IID = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
+            SMA_00_Spatial_Metric_Assessment_Hub(current_IID, False, False)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Ticks the indicators of CheckedListBox2 whose field (DBF name) is in the current layer and
+    ''' clears the others.
+    ''' </summary>
+    Private Sub sync_indicator_checkedlst_with_map_field()
+        If current_layer = -1 Then Exit Sub
+        If CheckedListBox2.Items.Count = 0 Then Exit Sub
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        If IsNothing(sf) Then Exit Sub
+        Dim c, IID, dbf_name As Object
+        c = -1
+        Do
+            c += 1
+            IID = CInt(CType(CheckedListBox2.Items(c), clsItemData).ItemData)
+            dbf_name = get_indicator_details(IID, 5)
+            If IsDBNull(dbf_name) Or IsNothing(dbf_name) Then
+                CheckedListBox2.SetItemChecked(c, False)
+            Else
+                CheckedListBox2.SetItemChecked(c, get_shape_index_from_name(sf, dbf_name) <> -1)
+            End If
+        Loop Until c = CheckedListBox2.Items.Count - 1
+    End Sub
+
+    Private Sub ToolStripButton24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton24.Click
+        'Add the data of the ticked indicators to the current layer: a field per indicator (its DBF name) holding each feature's value
+        If current_layer = -1 Then
+            MsgBox("Please select a valid map layer to use this tool.", MsgBoxStyle.Critical, "Add metrics to map layer")
+            Exit Sub
+        End If
+        If current_fmdb = "" Then
+            MsgBox("Please open a valid data file to use this tool.", MsgBoxStyle.Critical, "Add metrics to map layer")
+            Exit Sub
+        End If
+        If CheckedListBox2.CheckedItems.Count = 0 Then
+            MsgBox("No metrics are selected. Please select the metrics to add to the map layer.", MsgBoxStyle.Critical, "Add metrics to map layer")
+            Exit Sub
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        Dim IID, dbf_name As Object
+        For Each itm As Object In CheckedListBox2.CheckedItems
+            IID = CInt(CType(itm, clsItemData).ItemData)
+            dbf_name = get_indicator_details(IID, 5)
+            If IsDBNull(dbf_name) Then Continue For
+            If get_shape_index_from_name(sf, dbf_name) = -1 Then
+                Add_Field_to_DBF(dbf_name, 2, current_layer, AxMap1)
+            End If
+            add_impact_data_to_map_layer_NEW(IID, sf)
+        Next
+
+        ' The new fields show in the map data, the calculator and the label lists.
+        shp_fields_grid(MapFieldGrid, False, False)
+        shp_fields_checkedlistbox(CheckedListBox3, True, True)
+        sync_indicator_checkedlst_with_map_field()
+        If current_shape >= 0 Then
+            setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
+            display_data_horizontal(current_shape, current_layer, MapDataGrid)
+        End If
+        If TabControl7.SelectedIndex = 1 Then view_attribute_table()
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub ToolStripComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox4.SelectedIndexChanged
+        'the category of the indicators listed
+        If skipflag = 1 Then Exit Sub
+        If current_layer_SFT <> 1 Then Exit Sub
+        indicators_on_map()
+    End Sub
+
+    Private Sub ToolStripComboBox15_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox15.SelectedIndexChanged
+        'the spatial metric shown in the metrics panel; the choice is kept for the next session
+        If skipflag = 1 Then Exit Sub
+        If IsNothing(ToolStripComboBox15.SelectedItem) Then Exit Sub
+        current_IID = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
+        SaveSetting(Application.ProductName, "Settings", "SM_IID_Selected", current_IID)
+        SMA_00_Spatial_Metric_Assessment_Hub(current_IID, False, False)
+    End Sub
+
     Private Sub ToolStripButton27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton27.Click
 
 

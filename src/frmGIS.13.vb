@@ -87,6 +87,24 @@ Partial Public Class frmGIS
         Call LandscapeFeaturesToolStripMenuItem_Click(sender, New EventArgs())
 
     End Sub
+    Private Sub LandscapeFeaturesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LandscapeFeaturesToolStripMenuItem.Click
+        'new polygon layer for landscape features (LID and Land name fields)
+        NewShapeFile(1, 1)
+
+    End Sub
+    Private Sub BiodiversityMonitoringToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BiodiversityMonitoringToolStripMenuItem.Click
+        'new polygon layer for biodiversity monitoring records (BID, Species, Com name, IUCN, nubKey and Year fields)
+        NewShapeFile(1, 2)
+
+    End Sub
+    Private Sub ToolStripButton19_Click(sender As Object, e As EventArgs) Handles ToolStripButton19.Click
+        Remove_Layer(current_layer)
+
+    End Sub
+    Private Sub ToolStripButton17_Click(sender As Object, e As EventArgs) Handles ToolStripButton17.Click
+        ZoomToCurrentLayerToolStripMenuItem_Click(sender, New EventArgs())
+
+    End Sub
     Private Sub ToolStripButton30_Click(sender As Object, e As EventArgs) Handles ToolStripButton30.Click
         ' skipflag is 1 only while the map and grid are being reordered, and it is cleared at the
         ' end.
@@ -489,6 +507,37 @@ Partial Public Class frmGIS
 
         Label4.Visible = False
 
+    End Sub
+    ''' <summary>
+    ''' Opens the data file sfile with the map: its features are the land of the feature layers,
+    ''' linked to their shapes by LID. With reload_efa_central the file is loaded and brought up to
+    ''' date first, as when it is opened from the welcome screen; otherwise it is already loaded.
+    ''' </summary>
+    Private Sub load_EFA_file_local(ByVal sfile, ByVal reload_efa_central)
+        Cursor.Current = Cursors.WaitCursor
+        If reload_efa_central = True Then
+            load_EFA_file_central(sfile)
+        Else
+            current_fmdb = sfile
+        End If
+        ' The features of the file and their feature types.
+        load_EFA_land_data_to_grid(LandDataGrid)
+        ' The groups that new features drawn on the map can go in.
+        land_groups_toolstripcombo(ToolStripComboBox1, False, 0)
+        status_text()
+        Cursor.Current = Cursors.Default
+    End Sub
+    ''' <summary>
+    ''' Opens the biodiversity monitoring file sfile with the map. Its structure is brought up to
+    ''' date as it is whenever it is loaded, and its records are then searched from the Bio Mon
+    ''' Data tab.
+    ''' </summary>
+    Private Sub load_BMD_file_local(ByVal sfile)
+        current_BMDB = sfile
+        update_bmd_dbstructure(sfile)
+        BioMonResults.Rows.Clear()
+        ToolStripStatusLabel7.Text = ""
+        status_text()
     End Sub
 
 End Class

@@ -86,6 +86,38 @@ Partial Public Class frmGIS
         sf.StopEditingTable(True)
     End Sub
 
+    Private Sub EditFieldNameToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditFieldNameToolStripMenuItem.Click
+        'Rename the field of the current layer selected in the attribute table
+        If current_layer = -1 Then Exit Sub
+        If IsNothing(AttributeTableGrid.CurrentCell) Then
+            MsgBox("Please select the field to rename in the attribute table.", MsgBoxStyle.Critical, "Edit field name")
+            Exit Sub
+        End If
+        Dim old_name As Object = AttributeTableGrid.Columns(AttributeTableGrid.CurrentCell.ColumnIndex).Name
+        Dim new_name As Object = InputBox("Enter the new name of the field:", "Edit field name", old_name)
+        ' A cancelled input box returns an empty string, and nothing is renamed.
+        If new_name = "" Or new_name = old_name Then Exit Sub
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        Dim field_index As Object = get_shape_index_from_name(sf, old_name)
+        If field_index = -1 Then Exit Sub
+        sf.StartEditingTable()
+        sf.Field(field_index).Name = new_name
+        sf.StopEditingTable(True)
+        sf.Save()
+        view_attribute_table()
+        shp_fields_grid(MapFieldGrid, False, False)
+        shp_fields_checkedlistbox(CheckedListBox3, True, True)
+    End Sub
+
+    Private Sub CreateMemoryLayerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateMemoryLayerToolStripMenuItem.Click
+        'Add an empty feature layer (LID and Land name fields) that is held in memory only
+        Dim LH As Object = create_memory_layer_features(AxMap1, "Memory layer", True)
+        current_layer = LH
+        LayerList(True)
+        colours_set_ColourGrid()
+        status_text()
+    End Sub
+
     Private Sub ToolStripComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox3.SelectedIndexChanged
 
         ' While layer_changed is reloading the grids, changing the combo box must not trigger a
@@ -295,6 +327,32 @@ Partial Public Class frmGIS
 
     Private Sub GetSpatialDataForSelectedFeatureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetSpatialDataForSelectedFeatureToolStripMenuItem.Click
         get_spatial_data()
+    End Sub
+
+    Private Sub get_spatial_data()
+        'Read the spatial data maps (G01 GeoData maps) under the selected feature, reduce them to one value per map
+        'and put the classes they give into the feature's parameters
+        If current_layer = -1 Then
+            MsgBox("Please select a valid map layer to use this tool.", MsgBoxStyle.Critical, "Get spatial data")
+            Exit Sub
+        End If
+        If current_shape = -1 Then
+            MsgBox("No polygon selected", MsgBoxStyle.Critical, "Get spatial data")
+            Exit Sub
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+        get_data_for_location_selected_central_by_selected_shapes(AxMap1, FeatureInfoGrid, ToolStripProgressBar1)
+        If Display_Diagnostics = True Then PrintGrid("geodata", FeatureInfoGrid)
+        process_and_store_geodata(FeatureInfoGrid, GeoDataSumGrid, GeoDataMajGrid)
+
+        ' The values go into the feature data grid of the feature shown, which is saved as any edit
+        ' of the grid is.
+        If current_fmdb <> "" And current_LID <> 0 And FeatureDataGrid.Rows.Count > 0 Then
+            convert_geodata_to_classes(1, FeatureDataGrid, Nothing, 0)
+            If US_AutoSave = True Then save_land_data_single_local(current_LID, 0, 0, False, False, False, False)
+        End If
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub CreateMargin()

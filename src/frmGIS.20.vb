@@ -338,6 +338,27 @@ Partial Public Class frmGIS
             If edit_cell.Items.Count > 0 Then edit_cell.Value = edit_cell.Items(0).ToString()
         End If
     End Sub
+    ''' <summary>
+    ''' Fills the combo of the categorisation grid's metric row with the fields of layer LH. A field
+    ''' holding an indicator is listed under the indicator's name, which CatSettingsGrid_CellEndEdit
+    ''' turns back into its IID; any other field under its own name.
+    ''' </summary>
+    Private Sub shp_fields_pop_grid_combo(ByVal lst As DataGridViewComboBoxCell, ByVal LH As Object)
+        lst.Items.Clear()
+        If LH = -1 Then Exit Sub
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(LH)
+        If IsNothing(sf) Then Exit Sub
+        Dim fname, IID As Object
+        For f As Integer = 0 To sf.NumFields - 1
+            fname = sf.Field(f).Name
+            IID = get_IID_from_DBFname(fname)
+            If IsNothing(IID) Then
+                lst.Items.Add(fname)
+            Else
+                lst.Items.Add(get_indicator_details(IID, 1))
+            End If
+        Next
+    End Sub
     Private Sub CatSettingsGrid_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles CatSettingsGrid.CellEndEdit
         Dim column_index As Object = CatSettingsGrid.CurrentCell.ColumnIndex
         Dim row_index As Object = CatSettingsGrid.CurrentCell.RowIndex

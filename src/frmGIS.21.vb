@@ -583,4 +583,34 @@ LL:
 
     End Sub
 
+    'The editing tools of the map's right-click menu (ContextMenuStrip1) are those of the editing tool bar
+
+    Private Sub EditShapesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles EditShapesToolStripMenuItem.Click
+        ToolStripButton56_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub CancelEditToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CancelEditToolStripMenuItem.Click
+        ToolStripButton58_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub SaveEditsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SaveEditsToolStripMenuItem.Click
+        ToolStripButton57_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub AddShapeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddShapeToolStripMenuItem.Click
+        ToolStripButton59_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub EditPointsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles EditPointsToolStripMenuItem.Click
+        ToolStripButton63_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub MoveShapeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MoveShapeToolStripMenuItem.Click
+        ToolStripButton64_Click(sender, New System.EventArgs())
+    End Sub
+
+    Private Sub DeleteShapeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DeleteShapeToolStripMenuItem.Click
+        ToolStripButton62_Click(sender, New System.EventArgs())
+    End Sub
+
 End Class

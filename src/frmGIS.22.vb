@@ -308,6 +308,45 @@ Partial Public Class frmGIS
         display_data_horizontal(current_shape, current_layer, MapDataGrid)
 
     End Sub
+    Private Sub setup_display_data_grid_horizontal(ByVal LH As Object, ByVal dgv As DataGridView, ByVal all_read_only As Boolean)
+
+        dgv.Rows.Clear()
+        dgv.Columns.Clear()
+
+        Dim sf As Shapefile = AxMap1.get_Shapefile(LH)
+        If IsNothing(sf) Then Exit Sub
+        For f As Integer = 0 To sf.NumFields - 1
+            ' Each column is named after its DBF field, and display_data_horizontal fills cells by
+            ' that name. The header text comes from get_impact_from_DBF_name instead.
+            dgv.Columns.Add(sf.Table.Field(f).Name, get_impact_from_DBF_name(sf.Table.Field(f).Name))
+            ' Only the land name can be edited on the map data grid (MapDataGrid_CellEndEdit); the
+            ' attribute table is read only.
+            If all_read_only = True Or sf.Table.Field(f).Name <> "Land name" Then dgv.Columns(f).ReadOnly = True
+        Next
+
+    End Sub
+    Private Sub display_data_horizontal(ByVal shp_id As Object, ByVal Lhandle As Object, ByVal dgv As DataGridView)
+
+        Dim sf As Shapefile = AxMap1.get_Shapefile(Lhandle)
+        ' setup_display_data_grid_horizontal must have been run first, for the same layer, so that
+        ' every field name has a column. A shp_id of -1 means no shape is current.
+        If IsNothing(sf) Then Exit Sub
+        If dgv.Columns.Count = 0 Then Exit Sub
+        If shp_id < 0 Or shp_id > sf.NumShapes - 1 Then Exit Sub
+        dgv.Rows.Add()
+        Dim Count = dgv.Rows.Count - 1
+
+        For f As Integer = 0 To sf.NumFields - 1
+            If IsNumeric(sf.CellValue(f, shp_id)) Then
+                ' Numeric values of -999 leave the cell empty. Other values are copied as they
+                ' are.
+                If sf.CellValue(f, shp_id) <> -999 Then dgv.Rows(Count).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
+            Else
+                dgv.Rows(Count).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
+            End If
+        Next
+
+    End Sub
     Private Sub TabControl7_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl7.SelectedIndexChanged
         data_display()
     End Sub
@@ -716,7 +755,83 @@ Partial Public Class frmGIS
         feature_button_select(41)
     End Sub
 
+    Private Sub LandscapeFeaturePaletteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LandscapeFeaturePaletteToolStripMenuItem.Click
+        'show or hide the landscape feature palette while drawing; the choice holds for the next shapes drawn
+        LandscapeFeaturePaletteToolStripMenuItem.Checked = Not LandscapeFeaturePaletteToolStripMenuItem.Checked
+        AMCS = AxMap1.CurrentScale 'to stop map zooming
+        ToolStrip14.Visible = LandscapeFeaturePaletteToolStripMenuItem.Checked
+        AxMap1.CurrentScale = AMCS
+    End Sub
+
+    Private Sub ToolStripButton33_Click(sender As Object, e As EventArgs) Handles ToolStripButton33.Click
+        LandscapeFeaturePaletteToolStripMenuItem_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ToolStripButton23_Click(sender As Object, e As EventArgs) Handles ToolStripButton23.Click
+        'close the palette
+        LandscapeFeaturePaletteToolStripMenuItem.Checked = False
+        AMCS = AxMap1.CurrentScale
+        ToolStrip14.Visible = False
+        AxMap1.CurrentScale = AMCS
+    End Sub
+
+    ''' <summary>
+    ''' A polygon picked in the list is selected on the map (when SelectPolyList is set), zoomed to
+    ''' (when ZoomToShape is set) and becomes the current shape, whose data is shown.
+    ''' </summary>
+    Private Sub ShapeGrid_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles ShapeGrid.CellClick
+        If skipflag = 1 Then Exit Sub
+        If current_layer = -1 Then Exit Sub
+        If IsNothing(ShapeGrid.CurrentCell) Then Exit Sub
+        Dim r As Object = ShapeGrid.CurrentCell.RowIndex
+        Dim SID As Object = ShapeGrid.Rows(r).Cells("SID").Value
+        Dim sf As Shapefile = AxMap1.Shapefile(current_layer)
+        If SelectPolyList = True Then
+            sf.SelectNone()
+            sf.ShapeSelected(CInt(SID)) = True
+            MapSelectionChanged(2)
+        End If
+        If ZoomToShape = True Then AxMap1.ZoomToShape(current_layer, CInt(SID))
+        current_shape = SID
+        skipflag = 1
+        display_data_for_selected_polygon()
+        ' Only feature layers (type 1) link a shape to a feature of the data file.
+        If current_layer_SFT = 1 Then
+            Dim LID As Object = ShapeGrid.Rows(r).Cells("LID").Value
+            current_LID = LID
+            If current_fmdb <> "" And LID <> 0 Then
+                sycn_ToolStripComboBox3(LID)
+                load_feature_data_local(LID)
+                FeatureDataGrid.Visible = True
+                WebBrowser5.Visible = True
+                ToolStrip16.Visible = True
+            End If
+        End If
+        skipflag = 0
+        AxMap1.Redraw()
+    End Sub
+
+    Private Sub TabControl8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl8.SelectedIndexChanged
+        'description, impact icons or impact data of the feature shown
+        feature_report_display()
+    End Sub
+
     Private Sub ToolStripButton32_Click(sender As Object, e As EventArgs) Handles ToolStripButton32.Click
         add_group_button()
+    End Sub
+
+    ''' <summary>
+    ''' Adds a new group ("New Group n") at the top level of the data file's groups and makes it
+    ''' the current group for new features.
+    ''' </summary>
+    Private Sub add_group_button()
+        If current_fmdb = "" Then
+            MsgBox("Please open a valid data file to add a group.", MsgBoxStyle.Critical, "Add new group")
+            Exit Sub
+        End If
+        add_new_group()
+        Dim GID As Object = get_new_group_details(1)
+        save_group_level(GID, 1, 0)
+        land_groups_toolstripcombo(ToolStripComboBox1, False, GID)
     End Sub
 End Class

@@ -10,6 +10,28 @@ Partial Public Class frmGIS
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' The spatial metric calculator for IID. With run_assess True the metric is first calculated
+    ''' for the features of the current layer (conn_01_hub_NEW scores each feature and writes the
+    ''' score to the layer's field for the metric); the report is then written, and shown in the
+    ''' metrics panel unless display_fulltext asks for the full-text file.
+    ''' </summary>
+    Private Sub SMA_00_Spatial_Metric_Assessment_Hub(ByVal IID As Integer, ByVal display_fulltext As Boolean, ByVal run_assess As Boolean)
+
+        ' A calculation needs a feature layer (FEAST type 1) to write to; without one only the
+        ' report runs, and it says so.
+        If run_assess = True And current_layer <> -1 Then
+            If get_shapefile_feast_type(AxMap1.get_Shapefile(current_layer)) = 1 Then
+                Application.UseWaitCursor = True
+                conn_01_hub_NEW(IID, CalcDataGrid, ToolStripStatusLabel6, ToolStripProgressBar1, ToolStripProgressBar2, AxMap1, IndirectStrings, RouteGrid, RouteGridRev, IndirectGrid, WebBrowser4, SelectedFeaturesOnlyforSM)
+                Application.UseWaitCursor = False
+            End If
+        End If
+
+        Spatial_Metric_Assessment(IID, display_fulltext, run_assess)
+
+    End Sub
+
+    ''' <summary>
     ''' Writes the HTML report for spatial metric IID: prerequisites, calculate and categorise
     ''' links, time estimate, features flagged for recalculation, species observations, diagnostics
     ''' and bibliography. When run_assess is True it also runs the post-assessment and can

@@ -130,6 +130,46 @@ Partial Public Class frmGIS
     Private Sub WebBrowser4_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser4.DocumentCompleted
         AddHandler WebBrowser4.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
     End Sub
+    ' The other report panes likewise have no browser context menu.
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
+        AddHandler WebBrowser1.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
+    End Sub
+    Private Sub WebBrowser2_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
+        AddHandler WebBrowser2.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
+    End Sub
+    Private Sub WebBrowser5_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser5.DocumentCompleted
+        AddHandler WebBrowser5.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
+    End Sub
+    Private Sub WebBrowser6_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser6.DocumentCompleted
+        AddHandler WebBrowser6.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
+    End Sub
+    ''' <summary>
+    ''' The guidance pane: web links open in the default browser.
+    ''' </summary>
+    Private Sub WebBrowser2_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
+        Dim myURL As String = e.Url.ToString
+        If myURL.StartsWith("http") Then
+            e.Cancel = True
+            Open_File_Generic(myURL)
+        End If
+    End Sub
+    ''' <summary>
+    ''' The impacts pane of the feature shown: web links open in the default browser, and the
+    ''' "impact_display.ion" link of the impacts-off page switches the impacts display on.
+    ''' </summary>
+    Private Sub WebBrowser5_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser5.Navigating
+        Dim myURL As String = e.Url.ToString
+        If myURL.StartsWith("http") Then
+            e.Cancel = True
+            Open_File_Generic(myURL)
+        ElseIf myURL.EndsWith(".ion") Then
+            e.Cancel = True
+            US_DisplayImpactsLFM = True
+            DisplayFeatureImpactsToolStripMenuItem.Checked = True
+            SaveSetting(Application.ProductName, "Settings", "US_DisplayImpactsLFM", US_DisplayImpactsLFM)
+            If current_fmdb <> "" And current_LID <> 0 Then generate_feature_report(current_LID)
+        End If
+    End Sub
     ''' <summary>
     ''' Links either open externally or act as commands. The last three characters pick the action,
     ''' and the file name without extension carries the id. For example, ".../12.run" reruns the

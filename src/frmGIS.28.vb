@@ -334,6 +334,94 @@ Partial Public Class frmGIS
     ''' Returns True if the survey database has any record matching the indicator's group by nubkey,
     ''' scientific name or a group search rule. Returns False when no survey database is set.
     ''' </summary>
+    ''' <summary>
+    ''' Puts the observations of the indicator's species in the biodiversity monitoring file on the
+    ''' map, as a new memory layer named after the indicator: each record matched, as in
+    ''' are_there_observations_for_indicator_species, by nubkey or species name of the indicator
+    ''' group (A06) or by its specific searches (A07), becomes a 50 m circle at its location with its
+    ''' BID, species, common name, IUCN status, nubKey and year.
+    ''' </summary>
+    Private Sub add_indicator_species_to_map(ByVal IID As Object)
+        If current_BMDB = "" Then Exit Sub
+
+        Dim l_IGID As Object = get_indicator_group_from_IID(IID)
+        Dim l_db_efa As DAO.Database, l_db_bmdb As DAO.Database
+        Dim l_qd As DAO.QueryDef
+        Dim l_rs_links As DAO.Recordset, l_rs_bmdb As DAO.Recordset
+        Dim found As New List(Of Object)
+        ' Each rule is a field of the monitoring records and the value it must hold.
+        Dim rule_fields As New List(Of String)
+        Dim rule_values As New List(Of String)
+
+        l_db_efa = New DAO.DBEngine().OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
+        l_qd = l_db_efa.CreateQueryDef("", "PARAMETERS prmIGID Long; SELECT * from [A06 Indicator Groups IGID-GBIF nubkey Links] where [IGID] = prmIGID")
+        l_qd.Parameters("prmIGID").Value = l_IGID
+        l_rs_links = l_qd.OpenRecordset()
+        Do While Not l_rs_links.EOF
+            rule_fields.Add("nubkey") : rule_values.Add(CStr(l_rs_links.Fields("nubkey").Value))
+            rule_fields.Add("Species") : rule_values.Add(CStr(l_rs_links.Fields("SciName").Value))
+            l_rs_links.MoveNext()
+        Loop
+        l_rs_links.Close()
+        l_qd.Close()
+        l_qd = l_db_efa.CreateQueryDef("", "PARAMETERS prmIGID Long; SELECT * from [A07 Indicator Groups IGID-Specific searches] where [IGID] = prmIGID")
+        l_qd.Parameters("prmIGID").Value = l_IGID
+        l_rs_links = l_qd.OpenRecordset()
+        Do While Not l_rs_links.EOF
+            rule_fields.Add(CStr(l_rs_links.Fields("Field name").Value)) : rule_values.Add(CStr(l_rs_links.Fields("Search text").Value))
+            l_rs_links.MoveNext()
+        Loop
+        l_rs_links.Close()
+        l_qd.Close()
+        l_db_efa.Close()
+        l_db_efa = Nothing
+
+        If rule_fields.Count = 0 Then Exit Sub
+
+        Cursor.Current = Cursors.WaitCursor
+        Dim layer_store As Object = current_layer
+        Dim LH As Object = create_memory_layer_biomon(AxMap1, get_indicator_details(IID, 1))
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(LH)
+        ' The circles are pasted into the current layer, so the new layer is current while they are
+        ' added.
+        current_layer = LH
+        sf.StartEditingShapes(True)
+
+        Dim fields() As String = {"BID", "Species", "Com name", "IUCN", "nubKey", "Year"}
+        Dim columns() As String = {"BID", "Species", "Common name", "IUCN Status", "nubkey", "Year"}
+        Dim k, s, fidx, cv As Object
+        l_db_bmdb = New DAO.DBEngine().OpenDatabase(current_BMDB, False, False)
+        For r As Integer = 0 To rule_fields.Count - 1
+            l_qd = l_db_bmdb.CreateQueryDef("", "PARAMETERS prmValue Text; SELECT * from [BioMonData] where [" & rule_fields(r) & "] = prmValue")
+            l_qd.Parameters("prmValue").Value = rule_values(r)
+            l_rs_bmdb = l_qd.OpenRecordset()
+            Do While Not l_rs_bmdb.EOF
+                ' A record matched by more than one rule is put on the map once.
+                If Not found.Contains(l_rs_bmdb.Fields("BID").Value) Then
+                    found.Add(l_rs_bmdb.Fields("BID").Value)
+                    create_circle_hub(l_rs_bmdb.Fields("Longitude").Value, l_rs_bmdb.Fields("Latitude").Value, AxMap1, 50)
+                    s = sf.NumShapes - 1
+                    For k = 0 To fields.Length - 1
+                        fidx = get_shape_index_from_name(sf, fields(k))
+                        cv = l_rs_bmdb.Fields(columns(k)).Value
+                        If fidx <> -1 And Not IsDBNull(cv) Then sf.EditCellValue(fidx, s, cv)
+                    Next
+                End If
+                l_rs_bmdb.MoveNext()
+            Loop
+            l_rs_bmdb.Close()
+            l_qd.Close()
+        Next
+        l_db_bmdb.Close()
+        l_db_bmdb = Nothing
+        sf.StopEditingShapes(True, True)
+
+        current_layer = layer_store
+        LayerList(True)
+        AxMap1.Redraw()
+        Cursor.Current = Cursors.Default
+    End Sub
+
     Function are_there_observations_for_indicator_species(ByVal IID) As Object
 
         Dim l_result As Object = False

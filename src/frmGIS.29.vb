@@ -362,6 +362,89 @@ Partial Public Class frmGIS
 
     End Sub
 
+    ''' <summary>
+    ''' Lists the fields of the current layer for the map calculator, one row per field: Select
+    ''' (column 0, "X" when the field is picked), the field's name (the indicator's name where the
+    ''' field holds an indicator), ID (the field's index, written [F&lt;ID&gt;] in equations) and
+    ''' IID (that indicator, if any). Text fields are listed only with include_text_fields, as an
+    ''' equation works on numbers.
+    ''' </summary>
+    Sub shp_fields_grid(ByVal dgv As DataGridView, ByVal include_text_fields As Boolean, ByVal select_all As Boolean)
+        dgv.Rows.Clear()
+        dgv.Columns.Clear()
+        dgv.Columns.Add("Select", "")
+        dgv.Columns.Add("Field", "Field")
+        dgv.Columns.Add("ID", "ID")
+        dgv.Columns.Add("IID", "IID")
+        dgv.Columns("Select").Width = 30
+        dgv.Columns("Select").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+        dgv.Columns("ID").Visible = False
+        dgv.Columns("IID").Visible = False
+        ' The grid is picked from by clicking, not typed into.
+        dgv.ReadOnly = True
+        dgv.Columns("Field").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+
+        If current_layer = -1 Then Exit Sub
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        If IsNothing(sf) Then Exit Sub
+        If sf.NumFields = 0 Then Exit Sub
+
+        Dim f, r, fname, IID As Object
+        f = -1
+        Do
+            f += 1
+            fname = sf.Field(f).Name
+            If include_text_fields = True Or sf.Field(f).Type <> MapWinGIS.FieldType.STRING_FIELD Then
+                r = dgv.Rows.Add()
+                If select_all = True Then
+                    dgv.Rows(r).Cells("Select").Value = "X"
+                Else
+                    dgv.Rows(r).Cells("Select").Value = ""
+                End If
+                IID = get_IID_from_DBFname(fname)
+                dgv.Rows(r).Cells("IID").Value = IID
+                If IsNothing(IID) Then
+                    dgv.Rows(r).Cells("Field").Value = fname
+                Else
+                    dgv.Rows(r).Cells("Field").Value = get_indicator_details(IID, 1)
+                End If
+                dgv.Rows(r).Cells("ID").Value = f
+            End If
+            If f = sf.NumFields - 1 Then Exit Do
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Lists the fields of the current layer for the map labels. An item's ItemData is 0 for a
+    ''' plain field, whose text is the field name; with indicator_names a field holding an
+    ''' indicator is listed under the indicator's name with its IID, as label_save and label_load
+    ''' read them. Text fields are listed only with include_text_fields.
+    ''' </summary>
+    Sub shp_fields_checkedlistbox(ByVal lst As CheckedListBox, ByVal include_text_fields As Boolean, ByVal indicator_names As Boolean)
+        lst.Items.Clear()
+        If current_layer = -1 Then Exit Sub
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        If IsNothing(sf) Then Exit Sub
+        If sf.NumFields = 0 Then Exit Sub
+
+        Dim f, fname, IID As Object
+        f = -1
+        Do
+            f += 1
+            fname = sf.Field(f).Name
+            If include_text_fields = True Or sf.Field(f).Type <> MapWinGIS.FieldType.STRING_FIELD Then
+                IID = Nothing
+                If indicator_names = True Then IID = get_IID_from_DBFname(fname)
+                If IsNothing(IID) Then
+                    lst.Items.Add(New clsItemData(CStr(fname), 0))
+                Else
+                    lst.Items.Add(New clsItemData(CStr(get_indicator_details(IID, 1)), CLng(IID)))
+                End If
+            End If
+            If f = sf.NumFields - 1 Then Exit Do
+        Loop
+    End Sub
+
     Private Sub ToolStripButton69_Click(sender As Object, e As EventArgs) Handles ToolStripButton69.Click
         TextBox5.Text = ""
 

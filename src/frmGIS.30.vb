@@ -408,6 +408,47 @@ Partial Public Class frmGIS
         SaveSetting(Application.ProductName, "Settings", "SelectShapeOnly", SelectShapeOnly)
     End Sub
 
+    ''' <summary>
+    ''' New shapes are linked to the data file either automatically, as new features of the type
+    ''' and group selected (AutoAdd), or through the allocation dialog when the edits are saved
+    ''' (PromptToLink). Exactly one of the two is on.
+    ''' </summary>
+    Private Sub AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem.Click
+        AutoAdd = True
+        PromptToLink = False
+        AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem.Checked = True
+        PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem.Checked = False
+    End Sub
+    Private Sub PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem.Click
+        PromptToLink = True
+        AutoAdd = False
+        PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem.Checked = True
+        AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem.Checked = False
+    End Sub
+    Private Sub AutomaticallyGetAreaForNewShapesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AutomaticallyGetAreaForNewShapesToolStripMenuItem.Click
+        AutoArea = Not AutoArea
+        AutomaticallyGetAreaForNewShapesToolStripMenuItem.Checked = AutoArea
+    End Sub
+    Private Sub SelectShapesInAllLayersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SelectShapesInAllLayersToolStripMenuItem.Click
+        AllLayerSelect = Not AllLayerSelect
+        SelectShapesInAllLayersToolStripMenuItem.Checked = AllLayerSelect
+        ' Stored so it survives restarts; the layers are made selectable to match.
+        SaveSetting(Application.ProductName, "Settings", "AllLayerSelect", AllLayerSelect)
+        reset_shapefile_selectable()
+    End Sub
+    Private Sub DisplayFeatureImpactsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DisplayFeatureImpactsToolStripMenuItem.Click
+        US_DisplayImpactsLFM = Not US_DisplayImpactsLFM
+        DisplayFeatureImpactsToolStripMenuItem.Checked = US_DisplayImpactsLFM
+        SaveSetting(Application.ProductName, "Settings", "US_DisplayImpactsLFM", US_DisplayImpactsLFM)
+        ' The impacts of the feature shown are written again with the new setting.
+        If current_fmdb <> "" And current_LID <> 0 Then generate_feature_report(current_LID)
+    End Sub
+    Private Sub DisplayDiagnosticInfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DisplayDiagnosticInfoToolStripMenuItem.Click
+        Display_Diagnostics = Not Display_Diagnostics
+        DisplayDiagnosticInfoToolStripMenuItem.Checked = Display_Diagnostics
+        SaveSetting(Application.ProductName, "Settings", "Display_Diagnostics", Display_Diagnostics)
+    End Sub
+
     Private Sub ToolStripButton39_Click(sender As Object, e As EventArgs) Handles ToolStripButton39.Click
         Aggregate_Features_00_Hub()
     End Sub

@@ -101,6 +101,7 @@ Partial Public Class frmGIS
         If PromptToLink = True Then
             PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem.Checked = True
         Else
+            AutoAdd = True
             AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem.Checked = True
         End If
         AutomaticallyGetAreaForNewShapesToolStripMenuItem.Checked = AutoArea

@@ -68,6 +68,89 @@ Partial Public Class frmGIS
         Cursor.Current = Cursors.Default
     End Sub
 
+    Private Sub ToolStripButton51_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton51.Click
+        'search the biodiversity monitoring records (name in ToolStripTextBox7, group selected in TreeView1)
+        If current_BMDB = "" Then
+            MsgBox("Please open a biodiversity monitoring data file to search.", MsgBoxStyle.Critical, "Search")
+            Exit Sub
+        End If
+        treeview_search()
+    End Sub
+
+    Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
+        ' The species group picked is searched straight away; the tree is set up during the load
+        ' with skipflag at 1.
+        If skipflag = 1 Then Exit Sub
+        If current_BMDB = "" Then Exit Sub
+        treeview_search()
+    End Sub
+
+    Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
+        ' A right click selects the node under the mouse, as a left click does.
+        If e.Button = System.Windows.Forms.MouseButtons.Right Then
+            Dim node As TreeNode = TreeView1.GetNodeAt(e.X, e.Y)
+            If Not IsNothing(node) Then TreeView1.SelectedNode = node
+        End If
+    End Sub
+
+    Private Sub ToolStripButton52_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton52.Click
+        'open a biodiversity monitoring data file for the map
+        Dim sfile As Object = open_User_file_dialog(OpenFileDialog1, 2)
+        If sfile = "" Then Exit Sub
+        load_BMD_file_local(sfile)
+    End Sub
+
+    Private Sub ToolStripButton54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton54.Click
+        'new biodiversity monitoring layer
+        NewShapeFile(1, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the records found (BioMonResults) on the current biodiversity monitoring layer: each
+    ''' record becomes a 50 m circle at its location holding its BID, species, common name, IUCN
+    ''' status, nubKey and year. The layer is put into edit mode, so the records are kept when the
+    ''' edits are saved.
+    ''' </summary>
+    Private Sub ToolStripButton55_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton55.Click
+        If current_layer = -1 Then
+            MsgBox("Please select a biodiversity monitoring map layer to add the records to.", MsgBoxStyle.Critical, "Add records to map")
+            Exit Sub
+        End If
+        Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
+        If get_shapefile_feast_type(sf) <> 2 Then
+            MsgBox("Please select a biodiversity monitoring map layer to add the records to.", MsgBoxStyle.Critical, "Add records to map")
+            Exit Sub
+        End If
+        If BioMonResults.Rows.Count = 0 Then
+            MsgBox("There are no records to import. Please adjust your search parameters.", MsgBoxStyle.Critical, "No data to import")
+            Exit Sub
+        End If
+        If EditMode = False Then start_editing()
+
+        Cursor.Current = Cursors.WaitCursor
+        Dim fields() As String = {"BID", "Species", "Com name", "IUCN", "nubKey", "Year"}
+        Dim columns() As String = {"BID", "Species", "Common name", "IUCN Status", "nubkey", "Year"}
+        Dim r, k, s, fidx, cv As Object
+        r = -1
+        Do
+            r += 1
+            create_circle_hub(BioMonResults.Rows(r).Cells("Longitude").Value, BioMonResults.Rows(r).Cells("Latitude").Value, AxMap1, 50)
+            ' The circle is pasted as the layer's last shape.
+            s = sf.NumShapes - 1
+            For k = 0 To fields.Length - 1
+                fidx = get_shape_index_from_name(sf, fields(k))
+                If fidx <> -1 And BioMonResults.Columns.Contains(columns(k)) Then
+                    cv = BioMonResults.Rows(r).Cells(columns(k)).Value
+                    If Not IsDBNull(cv) Then sf.EditCellValue(fidx, s, cv)
+                End If
+            Next
+            If r = BioMonResults.Rows.Count - 1 Then Exit Do
+        Loop
+        ShapeList_Grid()
+        AxMap1.Redraw()
+        Cursor.Current = Cursors.Default
+    End Sub
+
     Public Sub select_shape(ByVal LID)
         Dim tempLID
         Dim fileShape As MapWinGIS.Shapefile

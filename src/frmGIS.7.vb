@@ -466,6 +466,80 @@ Partial Public Class frmGIS
         set_map_cursor(True)
     End Sub
 
+    ''' <summary>
+    ''' Turns current_cursor into the map's cursor mode and the drawing flags: 0 none, 1 pan, 2
+    ''' select polygon, 3 identify, 4 zoom in, 5 zoom out, 6 measure, 7 add polygon, 8 edit points,
+    ''' 9 move polygon, 10 selection box, 11 add line. ID_Select, Selection_Box_Started,
+    ''' Add_Shape_Dynamic and Move_Shape are cleared on every call, so only the mode chosen turns
+    ''' its own flag on. In the drawing modes (7 and 11) the palette and the group list are shown,
+    ''' and the list of groups is read again from the data file when refresh_land_groups_list is
+    ''' True.
+    ''' </summary>
+    Public Sub set_map_cursor(ByVal refresh_land_groups_list As Boolean)
+        Selection_Box_Started = False
+        ID_Select = False
+        Add_Shape_Dynamic = False
+        Move_Shape = False
+        If current_cursor = 0 Then
+            AxMap1.CursorMode = tkCursorMode.cmNone
+        ElseIf current_cursor = 1 Then
+            AxMap1.CursorMode = tkCursorMode.cmPan
+        ElseIf current_cursor = 2 Then
+            'select polygon: a click toggles the shape's selection
+            ID_Select = True
+            AxMap1.Identifier.IdentifierMode = MapWinGIS.tkIdentifierMode.imAllLayers
+            AxMap1.CursorMode = tkCursorMode.cmIdentify
+        ElseIf current_cursor = 3 Then
+            'identify: a click loads the shape's data
+            AxMap1.Identifier.IdentifierMode = MapWinGIS.tkIdentifierMode.imAllLayers
+            AxMap1.CursorMode = tkCursorMode.cmIdentify
+        ElseIf current_cursor = 4 Then
+            AxMap1.CursorMode = tkCursorMode.cmZoomIn
+        ElseIf current_cursor = 5 Then
+            AxMap1.CursorMode = tkCursorMode.cmZoomOut
+        ElseIf current_cursor = 6 Then
+            AxMap1.CursorMode = tkCursorMode.cmMeasure
+        ElseIf current_cursor = 7 Or current_cursor = 11 Then
+            'add polygon (7) or line (11): each click on the map adds a vertex (AxMap1 MouseDown)
+            Add_Shape_Dynamic = True
+            If current_cursor = 11 Then Draw_Line = True
+            AxMap1.CursorMode = tkCursorMode.cmNone
+            If current_fmdb <> "" Then
+                ' New shapes become features of the open data file: the palette gives their type
+                ' and the list their group. The scale is kept while the tool strips appear.
+                AMCS = AxMap1.CurrentScale
+                LandscapeFeaturePaletteToolStripMenuItem.Enabled = True
+                ToolStripButton33.Enabled = True
+                ToolStrip14.Visible = LandscapeFeaturePaletteToolStripMenuItem.Checked
+                ToolStripLabel6.Visible = True
+                ToolStripComboBox1.Visible = True
+                ToolStripButton32.Visible = True
+                ToolStripLabel8.Visible = True
+                AxMap1.CurrentScale = AMCS
+                If refresh_land_groups_list = True Then
+                    ' The group chosen before stays chosen when it is still in the file.
+                    Dim GID As Object = 0
+                    If Not IsNothing(ToolStripComboBox1.SelectedItem) Then GID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+                    land_groups_toolstripcombo(ToolStripComboBox1, False, GID)
+                End If
+            End If
+        ElseIf current_cursor = 8 Then
+            'edit points: the vertices of the shapes being edited are moved on the map itself
+            AxMap1.CursorMode = tkCursorMode.cmNone
+        ElseIf current_cursor = 9 Then
+            'move polygon: a drag moves the current shape (AxMap1 MouseDown, MouseMove and MouseUp)
+            ID_Select = True
+            Move_Shape = True
+            AxMap1.Identifier.IdentifierMode = MapWinGIS.tkIdentifierMode.imAllLayers
+            AxMap1.CursorMode = tkCursorMode.cmMoveShapes
+        ElseIf current_cursor = 10 Then
+            Selection_Box_Started = True
+            ' cmNone is set first, so assigning cmSelection is always a change of mode.
+            AxMap1.CursorMode = tkCursorMode.cmNone
+            AxMap1.CursorMode = tkCursorMode.cmSelection
+        End If
+    End Sub
+
     Public Sub clear_selection(ByVal CallOrigin)
         'deselect everything
         If LayerGrid.Rows.Count = 0 Then
@@ -508,6 +582,40 @@ Partial Public Class frmGIS
     Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
         current_cursor = 3
         set_map_cursor(True)
+    End Sub
+
+    'The map's right-click menu (ContextMenuStrip1) offers the same tools as the tool bar
+
+    Private Sub ZoomInToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInToolStripMenuItem.Click
+        ToolStripButton3_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ZoomOutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutToolStripMenuItem.Click
+        ToolStripButton4_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub PanToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PanToolStripMenuItem.Click
+        ToolStripButton5_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub MeasureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasureToolStripMenuItem.Click
+        ToolStripButton6_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub SelectToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectToolStripMenuItem.Click
+        ToolStripButton7_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub SelectionBoxToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectionBoxToolStripMenuItem.Click
+        ToolStripButton48_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub ClearSelectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearSelectionToolStripMenuItem.Click
+        ToolStripButton8_Click(sender, New System.EventArgs)
+    End Sub
+
+    Private Sub IdentifyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IdentifyToolStripMenuItem.Click
+        ToolStripButton9_Click(sender, New System.EventArgs)
     End Sub
     ''' <summary>
     ''' Paste is disabled first, so a False call always leaves it off. It is enabled only when both

@@ -225,6 +225,60 @@ Partial Public Class frmGIS
     End Sub
 
     ''' <summary>
+    ''' Categorises the current layer with the settings of CatSettingsGrid (cat_hub) and, with
+    ''' save_settings, keeps them for the layer in the project (cat_save).
+    ''' </summary>
+    Private Sub cat_button(ByVal save_settings As Boolean)
+        If current_layer = -1 Then
+            MsgBox("Please select a valid map layer to use this tool.", MsgBoxStyle.Critical, "Categorise map layer")
+            Exit Sub
+        End If
+        ' Ends any cell edit still in progress, so the typed value is used.
+        CatSettingsGrid.EndEdit()
+        If IsNothing(CatSettingsGrid.Rows(0).Cells("Value").Value) Then
+            MsgBox("Please select the metric to categorise the map layer by.", MsgBoxStyle.Critical, "Categorise map layer")
+            Exit Sub
+        End If
+        If CatSettingsGrid.Rows(0).Cells("Value").Value = "" Then
+            MsgBox("Please select the metric to categorise the map layer by.", MsgBoxStyle.Critical, "Categorise map layer")
+            Exit Sub
+        End If
+        Cat_clear = False
+        cat_hub(current_layer, True)
+        AxMap1.Redraw()
+        If save_settings = True And current_project <> "" Then
+            Dim i As Object = LayerGrid.CurrentCell.RowIndex
+            cat_save(LayerGrid.Rows(i).Cells("DBID").Value)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Clears the categorisation shown: the key, and the flag cat_save reads, so that saving now
+    ''' stores no categories for the layer.
+    ''' </summary>
+    Private Sub cat_reset()
+        KeyGrid.Rows.Clear()
+        KeyGrid.Columns.Clear()
+        Cat_clear = True
+    End Sub
+
+    Private Sub ToolStripButton18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton18.Click
+        cat_button(True)
+    End Sub
+
+    Private Sub ToolStripButton16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton16.Click
+        'clear categories
+        If current_layer = -1 Then Exit Sub
+        cat_reset()
+        cat_setup_CatSettingsGrid()
+        AxMap1.Redraw()
+        If current_project <> "" Then
+            Dim i As Object = LayerGrid.CurrentCell.RowIndex
+            cat_save(LayerGrid.Rows(i).Cells("DBID").Value)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Rebuilds the grid with exactly eight rows in a fixed order: metric, scale, exclusion,
     ''' colour, count, min, max, transparency. Both loaders address these rows by index 0 to 7, so
     ''' the order must not change.

@@ -304,6 +304,28 @@ Partial Public Class frmGIS
         ToolStripProgressBar1.Value = 0
         ToolStripStatusLabel6.Visible = False
     End Sub
+    ''' <summary>
+    ''' After feature LID has been saved, its new impact values are written into the impact fields
+    ''' of the current layer, in the form the metric settings grid asks for: per ha (as stored),
+    ''' per ha normalised against the worst and best cases, scaled by area, or compared to the
+    ''' baseline data file.
+    ''' </summary>
+    Private Sub Update_Impact_Data_in_map_layer(ByVal LID)
+        If current_layer = -1 Then Exit Sub
+        If IsNothing(LayerGrid.CurrentCell) Then Exit Sub
+        Dim use_scaled As Object = False
+        Dim norm_type As Object = 0
+        Dim baseline_comp As Object = False
+        If MetSetGrid.Rows(0).Cells(1).Value = "Per ha (normalised)" Then
+            norm_type = 2
+        ElseIf MetSetGrid.Rows(0).Cells(1).Value = "Scaled by area" Then
+            use_scaled = True
+        ElseIf MetSetGrid.Rows(0).Cells(1).Value = "Compared to baseline" Then
+            norm_type = 1
+            baseline_comp = True
+        End If
+        Add_Impact_Data_to_DBF(use_scaled, norm_type, baseline_comp, LID)
+    End Sub
     Private Sub SnapshotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SnapshotToolStripMenuItem.Click
         'PURPOSE: SAVE IMAGE OF CURRENT MAP TO IMAGE FILE
         'INPUT: SENDER AND EVENT INFORMATION
