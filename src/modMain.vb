@@ -313,6 +313,8 @@ Public Module modMain
         FEAST_contacts_db = LAD_path & "\dbases\FEAST_contacts.mdb"
         DW_XL_data = Application.StartupPath & "\dbases\DW_XL_data.xlsx"
         create_central_databases()
+        'the background map tiles are cached in this file (ClearTileCache swaps it with mwtiles2.db3)
+        tile_cache_file = LAD_path & "\dbases\mwtiles1.db3"
 
         'style sheets the reports link to
         If Not File.Exists(LAD_path & "\" & CSS_file_screen) Or Not File.Exists(LAD_path & "\" & CSS_file_print) Then
