@@ -88,7 +88,7 @@ Partial Public Class frmGIS
         Dim result As Object
         ' Button 2 is the right mouse button. It opens a context menu instead of editing.
         If e.button = 2 Then
-            shape_started = Shape_Started
+            shape_started = Me.Shape_Started
             If shape_started = True Then
                 ' Map panning and zooming are turned off while the menu is open, so the right
                 ' click does not change the view.
@@ -140,9 +140,9 @@ Partial Public Class frmGIS
                 AxMap1.PixelToProj(e.x, e.y, x_pos, y_pos)
                 ' Shape_Started is set on the first click only, so later clicks extend the same
                 ' shape instead of creating a new one.
-                shape_started = (Shape_Started = False)
+                shape_started = (Me.Shape_Started = False)
                 If shape_started = True Then
-                    Shape_Started = True
+                    Me.Shape_Started = True
                     sf_add = AxMap1.Shapefile(current_layer)
                     sf_add.StartEditingShapes()
                     sf_add.Snappable = False
