@@ -151,6 +151,7 @@ Partial Public Class frmGIS
                     ' The new shape takes the layer's geometry: polygon on a polygon layer,
                     ' otherwise polyline.
                     shape_started = (result = ShpfileType.SHP_POLYGON)
+                    shp_add = New Shape
                     If shape_started = True Then
                         shp_add.Create(ShpfileType.SHP_POLYGON)
                     Else
