@@ -144,6 +144,16 @@ Partial Public Class frmGIS
         AddHandler WebBrowser6.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
     End Sub
     ''' <summary>
+    ''' The layers pane: web links open in the default browser.
+    ''' </summary>
+    Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
+        Dim myURL As String = e.Url.ToString
+        If myURL.StartsWith("http") Then
+            e.Cancel = True
+            Open_File_Generic(myURL)
+        End If
+    End Sub
+    ''' <summary>
     ''' The guidance pane: web links open in the default browser.
     ''' </summary>
     Private Sub WebBrowser2_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
