@@ -228,53 +228,55 @@ Public Class frmProjectExp
         Dim iconpath As Object = LAD_path & "\graphics\feast_project_file_256.png"
         ' Image.FromFile throws if any graphic is absent under LAD_path\graphics, so the tree
         ' cannot be built without all seventeen files.
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ' GDI+ opens the file itself, past the runtime's handling of backslashes, so each path is
+        ' given with forward slashes, which every system takes.
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\LandMan32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\bio_mon_32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
         iconpath = LAD_path & "\graphics\map32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
         iconpath = LAD_path & "\graphics\atlas32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_D.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_B.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\mapscroll32.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_current_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_efa_file_current_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_current_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\feast_bmd_file_current_base_256.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         iconpath = LAD_path & "\graphics\map48_HC.png"
-        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath))
+        ImageList1.Images.Add(System.Drawing.Image.FromFile(iconpath.Replace("\", "/")))
 
         TreeView1.Visible = False
         TreeView1.Nodes.Clear()
@@ -799,11 +801,12 @@ Public Class frmProjectExp
                 Exit Sub
             Else
 
-                ' current_fmdb is switched to the new file before the defaults are reset and
-                ' stored, and it is not restored afterwards. Area fields start at zero; member
+                ' current_fmdb is switched to the new file before CreateNewMDB adds the default
+                ' indicators to it and the defaults are reset and stored, and it is not restored
+                ' afterwards. Area fields start at zero; member
                 ' state and SE baseline start at the user defaults.
-                CreateNewMDB(sfile, 64, 2)
                 current_fmdb = sfile
+                CreateNewMDB(sfile, 64, 2)
                 harmonise_decimal_sym()
                 current_MSID = US_default_MSID
                 arable_area = 0
@@ -1224,10 +1227,29 @@ Public Class frmProjectExp
         add_to_recent_files(sfile)
         recent_files_menu()
         ToolStripButton12.Enabled = True
+        ToolStripButton14.Enabled = True
         ZipUpProjectFilesToolStripMenuItem.Enabled = True
         SaveFEASTProjectAsToolStripMenuItem.Enabled = True
         OpenFileLocationToolStripMenuItem.Enabled = True
 
+    End Sub
+
+    ''' <summary>
+    ''' Opens the data import and synchronisation tool on the open project, with the explorer hidden
+    ''' as for the map viewer. The tree is then rebuilt, since the import may add layers to the
+    ''' project.
+    ''' </summary>
+    Private Sub ToolStripButton14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton14.Click
+        Try
+            Dim frm As New frmDataSync
+            frm.Location = Me.Location
+            Me.Hide()
+            frm.ShowDialog()
+            Me.Show()
+            open_project(current_project)
+        Catch ex As Exception
+            Me.Show()
+        End Try
     End Sub
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         OpenFEASTProjectToolStripMenuItem_Click(sender, New System.EventArgs)
