@@ -21,7 +21,7 @@ Public Class MapEditorTests
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "data"))
         Directory.CreateDirectory(folder)
         modMain.start_up()
-        current_project = "" : current_fmdb = "" : current_BMDB = ""
+        current_project = "" : current_fmdb = "" : current_BMDB = "" : current_user_map = 0
         SaveSetting(Application.ProductName, "Settings", "US_BackgroundMap", "0")
         SaveSetting(Application.ProductName, "Settings", "SelectShapeOnly", "False")
         ' What an administrator keeps in the central database: a feature type with its area, and a
@@ -128,6 +128,11 @@ Public Class MapEditorTests
         map.ProjToPixel(x, y, px, py)
         GetType(Control).GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(map, New Object() {New MouseEventArgs(MouseButtons.Left, 1, CInt(px), CInt(py), 0)})
     End Sub
+
+    ''' <summary>Map units per pixel: a mouse position is known to within one.</summary>
+    Private Shared Function pixel(map As AxMapWinGIS.AxMap) As Double
+        Return (map.Extents.xMax - map.Extents.xMin) / map.ClientSize.Width
+    End Function
 
     Private Shared Sub map_click(map As AxMapWinGIS.AxMap, x As Double, y As Double)
         map_mouse(map, "OnMouseDown", x, y)
@@ -257,7 +262,7 @@ Public Class MapEditorTests
         click(f, "ToolStripButton57_Click")
         Dim sf = saved_layer()
         Assert.Equal(3, sf.NumShapes)
-        Assert.InRange(sf.Shape(2).Extents.yMax, Y0 + 399, Y0 + 401)
+        Assert.InRange(sf.Shape(2).Extents.yMax, Y0 + 400 - pixel(f.AxMap1), Y0 + 400 + pixel(f.AxMap1))
         Assert.Equal(3, f.ShapeGrid.Rows.Count)
         Assert.Empty(unexpected)
         f.Close()
@@ -274,7 +279,7 @@ Public Class MapEditorTests
         map_mouse(f.AxMap1, "OnMouseMove", X0 + 150, Y0 + 100)
         map_mouse(f.AxMap1, "OnMouseUp", X0 + 150, Y0 + 100)
         click(f, "ToolStripButton57_Click")
-        Assert.InRange(saved_layer().Shape(0).Extents.xMin, X0 + 49, X0 + 51)
+        Assert.InRange(saved_layer().Shape(0).Extents.xMin, X0 + 50 - 2 * pixel(f.AxMap1), X0 + 50 + 2 * pixel(f.AxMap1))
         Assert.Empty(unexpected)
         f.Close()
     End Sub
