@@ -412,6 +412,11 @@ blong1:
             End If
         End If
 
+        ' The error handlers the load added go with the form, so errors after it has closed are
+        ' not reported as errors of the map editor.
+        RemoveHandler Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+
         'Reset the map - none of this is necessary really on closing the 
         AxMap1.RemoveAllLayers()
 
