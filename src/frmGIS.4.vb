@@ -101,6 +101,7 @@ Partial Public Class frmGIS
         If PromptToLink = True Then
             PromptToLinkNewShapesToLandscapeFeatureDataToolStripMenuItem.Checked = True
         Else
+            AutoAdd = True
             AutoAddUsingSelectedFeatureAndGroupToolStripMenuItem.Checked = True
         End If
         AutomaticallyGetAreaForNewShapesToolStripMenuItem.Checked = AutoArea
@@ -410,6 +411,11 @@ blong1:
                 Exit Sub
             End If
         End If
+
+        ' The error handlers the load added go with the form, so errors after it has closed are
+        ' not reported as errors of the map editor.
+        RemoveHandler Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
 
         'Reset the map - none of this is necessary really on closing the 
         AxMap1.RemoveAllLayers()
