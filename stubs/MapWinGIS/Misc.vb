@@ -138,7 +138,20 @@ Namespace MapWinGIS
 
         Public Property Visible As Boolean = True
         Public Property ProviderId As Integer = -1
-        Public Property DiskCacheFilename As String = ""
+        Private cache_file As String = ""
+
+        ' the tile cache: naming it creates the (empty) cache file where it is missing; no tiles are
+        ' fetched into it here
+        Public Property DiskCacheFilename As String
+            Get
+                Return cache_file
+            End Get
+            Set(value As String)
+                cache_file = value
+                Dim f As String = value.Replace("\", "/")
+                If f <> "" AndAlso Not IO.File.Exists(f) Then IO.File.Create(f).Dispose()
+            End Set
+        End Property
         Public ReadOnly Property Providers As New TileProviders()
 
         Public Property DoCaching(CacheType As tkCacheType) As Boolean
