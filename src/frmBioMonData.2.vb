@@ -63,6 +63,14 @@ Partial Public Class frmBioMonData
         ' Setting ReturnValue to False stops the browser's own context menu from appearing.
         e.ReturnValue = False
     End Sub
+    ''' <summary>
+    ''' The error handlers the load added go with the form, so errors after it has closed are not
+    ''' reported as errors of this screen.
+    ''' </summary>
+    Private Sub frmBioMonData_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+    End Sub
     Private Sub frmBioMonData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Exceptions on the UI thread are routed to Application_ThreadException, which reports
         ' them and then closes this form.

@@ -52,6 +52,14 @@ Public Class frmDataEditGen
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' The error handlers the load added go with the form, so errors after it has closed are not
+    ''' reported as errors of this screen.
+    ''' </summary>
+    Private Sub frmDataEditGen_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+    End Sub
     Private Sub frmDataEditGen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler Application.ThreadException, AddressOf Application_ThreadException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException

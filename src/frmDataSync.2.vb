@@ -59,6 +59,14 @@ Partial Public Class frmDataSync
         Me.AxMap2.RemoveAllLayers()
 
     End Sub
+    ''' <summary>
+    ''' The error handlers the load added go with the form, so errors after it has closed are not
+    ''' reported as errors of this screen.
+    ''' </summary>
+    Private Sub frmDataSync_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+    End Sub
     Private Sub frmDataSync_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
         'Application level error handling

@@ -197,6 +197,14 @@ Partial Public Class frmGISGen
     ''' open biodiversity monitoring file at their sampling points; the modes that ask for a location
     ''' (1 and 3) start where the record or the last map was.
     ''' </summary>
+    ''' <summary>
+    ''' The error handlers the load added go with the form, so errors after it has closed are not
+    ''' reported as errors of this screen.
+    ''' </summary>
+    Private Sub frmGISGen_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Application.ThreadException, AddressOf Application_ThreadException
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
+    End Sub
     Private Sub frmGISGen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler Application.ThreadException, AddressOf Application_ThreadException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
