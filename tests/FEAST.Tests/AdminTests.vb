@@ -3,7 +3,7 @@ Imports FEAST
 ' The admin screens (development mode) driven through their own controls and handlers: each test
 ' starts the program's data folder afresh, so the central database is the one the start makes.
 Public Class AdminTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-admin-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
@@ -15,11 +15,12 @@ Public Class AdminTests
         HQ_flag = 1
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f In forms
             f.Dispose()
         Next
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
+        MyBase.Dispose()
     End Sub
 
     Private Function shown(Of T As {Form, New})() As T

@@ -9,6 +9,7 @@ Imports FEAST
 ''' are identified from the species database and the taxonomy the workbooks carry.
 ''' </summary>
 Public Class BioMonTests
+    Inherits ProgramTest
 
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "feast-biomon-" & Guid.NewGuid().ToString("N"))
 

@@ -6,7 +6,7 @@ Imports FEAST
 ''' landscape features linked to the polygons, and the shapefile saved.
 ''' </summary>
 Public Class DataSyncTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-sync-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly dir As String = Path.Combine(data_home, "files")
@@ -31,8 +31,9 @@ Public Class DataSyncTests
         modGetDataCore.load_Feature_Type_Name_data_dictionary()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Directory.Delete(data_home, True)
+        MyBase.Dispose()
     End Sub
 
     ' Three 100 m squares in EPSG:3857 with a land use and a code each.

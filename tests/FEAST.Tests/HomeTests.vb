@@ -5,7 +5,7 @@ Imports FEAST
 ' toolbar's screens. Each test starts the program afresh in its own data folder; a timer answers
 ' the dialogs the home screen opens.
 Public Class HomeTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-home-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly dir As String = Path.Combine(data_home, "files")
@@ -17,8 +17,9 @@ Public Class HomeTests
         Directory.CreateDirectory(dir)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         If home IsNot Nothing Then home.Dispose()
+        MyBase.Dispose()
     End Sub
 
     ' The program's start and its home screen, with no file open and without the splash. The

@@ -4,7 +4,7 @@ Imports FEAST
 ' tree and grids. Each test starts the program on a fresh data folder; the central database then
 ' gets one landscape feature, one parameter and one indicator, as an administrator enters them.
 Public Class LandManagerTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-land-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
@@ -29,11 +29,12 @@ Public Class LandManagerTests
         US_WorstBestCase = 2
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f In forms
             f.Dispose()
         Next
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
+        MyBase.Dispose()
     End Sub
 
     Private Sub central_data()

@@ -7,7 +7,7 @@ Imports FEAST
 ''' web mercator (EPSG:3857) about 10°E 52°N.
 ''' </summary>
 Public Class MapEditorTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "feast-gis-" & Guid.NewGuid().ToString("N"))
 
@@ -36,9 +36,10 @@ Public Class MapEditorTests
     End Sub
 
     ' The message box answers of one test are not left running into the next.
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         box_timer.Stop()
         box_timer.Dispose()
+        MyBase.Dispose()
     End Sub
 
     Private Shared Sub central_row(table As String, ParamArray field_values() As Object)
