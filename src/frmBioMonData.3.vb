@@ -388,166 +388,6 @@ Partial Public Class frmBioMonData
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub add_filter()
-
-        'Add one filter chosen by the user at a time.
-
-        Dim counter
-        Dim Filter_column_to_add = "" 'This is the column to add
-        Dim rows_to_set, end_year, rowcounter, start_year As Object
-        Dim IUCN_statuses, sources As Object
-
-
-        'Find out which filter does the user want to search by, depending on which filter tab is active.
-        If TabControl4.SelectedIndex = 0 Then
-            Filter_column_to_add = "Scientific or common name"
-        ElseIf TabControl4.SelectedIndex = 1 Then
-            Filter_column_to_add = "Species group"
-
-        ElseIf TabControl4.SelectedIndex = 2 Then
-            ' Commit any pending cell edit so the year typed last is the value read below.
-            YearFilterGrid.EndEdit()
-
-            'set the initial desired column
-            Filter_column_to_add = "Year"
-        ElseIf TabControl4.SelectedIndex = 3 Then
-            Filter_column_to_add = "IUCN status"
-        ElseIf TabControl4.SelectedIndex = 4 Then
-            Filter_column_to_add = "Source"
-
-        ElseIf TabControl4.SelectedIndex = 5 Then
-            Filter_column_to_add = ComboBox2.SelectedItem.ToString
-
-
-        End If
-
-        ' The first filter also creates the grid's columns. The year filter always takes two
-        ' columns, start and end.
-        If SearchFiltersGrid.Columns.Count = 0 Then
-            If Filter_column_to_add = "Year" Then
-                SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
-                SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
-            Else
-                SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
-            End If
-
-        Else
-            'If the column is already present in the columns collection...
-            counter = -1
-            ' Each column is checked once, and the new column is added only after the last one has
-            ' been checked without a match. This keeps each filter to one column, or two for Year.
-            Do
-                counter = counter + 1
-                'If the column is already present in the columns collection...
-                If Filter_column_to_add = "Year" Then
-                    If SearchFiltersGrid.Columns.Item(counter).name = "Year (start)" OrElse SearchFiltersGrid.Columns.Item(counter).name = "Year (end)" Then
-                        Exit Do
-                    End If
-
-                ElseIf SearchFiltersGrid.Columns.Item(counter).name = Filter_column_to_add Then
-                    Exit Do
-
-                End If
-
-                If counter = SearchFiltersGrid.Columns.Count - 1 Then
-                    If Filter_column_to_add = "Year" Then
-                        SearchFiltersGrid.Columns.Add("Year (start)", "Year (start)")
-                        SearchFiltersGrid.Columns.Add("Year (end)", "Year (end)")
-                    Else
-                        SearchFiltersGrid.Columns.Add(Filter_column_to_add, Filter_column_to_add)
-                    End If
-                    Exit Do
-                End If
-            Loop
-        End If
-
-        ' All filters live in row 0, so adding a filter again overwrites its cell rather than
-        ' adding a row.
-        If SearchFiltersGrid.Rows.Count = 0 Then
-            SearchFiltersGrid.Rows.Add()
-        End If
-
-        ' On the custom tab, ComboBox2 names the column and ComboBox3 supplies its value.
-        If TabControl4.SelectedIndex = 5 Then
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = ComboBox3.SelectedItem.ToString
-        End If
-
-
-        If Filter_column_to_add = "Scientific or common name" Then
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = TextBox1.Text
-        End If
-
-        If Filter_column_to_add = "Species group" Then
-            sources = get_details_from_node(TreeView2.SelectedNode, 2) 'getting Codes Count Level 3 and 4 (species groups; e.g. birds); Code (001...999) are incremented for each new group, no matter what levels are above them
-            rows_to_set = CInt(sources)
-
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = rows_to_set
-        End If
-
-        If Filter_column_to_add = "Year" Then
-            start_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (start)").Value 'This was the starting year
-            end_year = YearFilterGrid.Rows.Item(0).Cells.Item("Year (end)").Value 'This was the ending year
-
-            ' An inverted range is not rejected; start is clamped to end. For example 2015 to 2010
-            ' is stored as 2010 to 2010.
-            If start_year > end_year Then
-                MsgBox("Year (start) cannot be greater than Year (end)", MsgBoxStyle.Critical, "Invalid filter")
-                start_year = end_year
-            End If
-
-            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (start)").Value = start_year
-            SearchFiltersGrid.Rows.Item(0).Cells.Item("Year (end)").Value = end_year
-        End If
-
-        If Filter_column_to_add = "IUCN status" Then
-            IUCN_statuses = ""
-            rowcounter = -1
-            Do
-                rowcounter = rowcounter + 1
-                ' Check state 1 is Checked, so indeterminate items are left out. Checked names are
-                ' joined with "; ", for example "EN; VU".
-                If CheckedListBox2.GetItemCheckState(rowcounter) = 1 Then
-                    If IUCN_statuses <> "" Then
-                        IUCN_statuses = IUCN_statuses & "; "
-                    End If
-                    IUCN_statuses = IUCN_statuses & CheckedListBox2.Items.Item(rowcounter).ToString
-                End If
-
-                If rowcounter = CheckedListBox2.Items.Count - 1 Then
-                    Exit Do
-                End If
-            Loop
-
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = IUCN_statuses
-        End If
-
-        If Filter_column_to_add = "Source" Then
-            sources = ""
-            rowcounter = -1
-            Do
-                rowcounter = rowcounter + 1
-                ' Same joining rule as the IUCN list; no checked sources gives an empty value.
-                If CheckedListBox1.GetItemCheckState(rowcounter) = 1 Then
-                    If sources <> "" Then
-                        sources = sources & "; "
-                    End If
-                    sources = sources & CheckedListBox1.Items.Item(rowcounter).ToString
-                End If
-
-                If rowcounter = CheckedListBox1.Items.Count - 1 Then
-                    Exit Do
-                End If
-            Loop
-
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = sources
-        End If
-
-        Cursor.Current = Cursors.WaitCursor
-        ' The report is rebuilt from the whole filter grid after every change.
-        display_search_filters_report(SearchFiltersGrid, WebBrowser2)
-        Cursor.Current = Cursors.Default
-
-    End Sub
 
     Private Sub ToolStripButton20_Click(sender As Object, e As EventArgs) Handles ToolStripButton20.Click
         treeview_search()
@@ -567,19 +407,19 @@ Partial Public Class frmBioMonData
     End Sub
 
     Private Sub TreeView2_DoubleClick(sender As Object, e As EventArgs) Handles TreeView2.DoubleClick
-        add_filter()
+        add_filter(SearchFiltersGrid, YearFilterGrid, CheckedListBox1, CheckedListBox2, ComboBox2, ComboBox3, TextBox1, TreeView2, TabControl4, WebBrowser2)
     End Sub
 
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
         ' 13 is the Enter key: the name typed is added as a filter.
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
-            add_filter()
+            add_filter(SearchFiltersGrid, YearFilterGrid, CheckedListBox1, CheckedListBox2, ComboBox2, ComboBox3, TextBox1, TreeView2, TabControl4, WebBrowser2)
         End If
     End Sub
 
     Private Sub ToolStripButton22_Click(sender As Object, e As EventArgs) Handles ToolStripButton22.Click
-        add_filter()
+        add_filter(SearchFiltersGrid, YearFilterGrid, CheckedListBox1, CheckedListBox2, ComboBox2, ComboBox3, TextBox1, TreeView2, TabControl4, WebBrowser2)
     End Sub
 
     Private Sub ToolStripButton27_Click(sender As Object, e As EventArgs) Handles ToolStripButton27.Click
