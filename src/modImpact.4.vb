@@ -93,6 +93,7 @@ Partial Module modImpact
             strSQL = "SELECT * from [A03 Indicator Groups]"
             rs = db.OpenRecordset(strSQL)
 
+            If Not rs.EOF Then
             rs.MoveLast()
             NumberofListItems = rs.RecordCount
             rs.MoveFirst()
@@ -170,6 +171,7 @@ Partial Module modImpact
                 rs.MoveNext()
 
             Loop
+            End If
 
             rs.Close()
 

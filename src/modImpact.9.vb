@@ -156,9 +156,10 @@ line1:
 
 
 
-            ' Incremented before use, so keys 1 to Count must all be present; an empty dictionary
-            ' fails at the first lookup.
+            ' Incremented before use, so keys 1 to Count must all be present; with no indicator
+            ' groups there is nothing to look up.
             Dim row_count3 = 0
+            If IGID_Loop_IDs_data_dictionary.Count > 0 Then
             Do
                 row_count3 += 1
                 igid = IGID_Loop_IDs_data_dictionary.Item(row_count3)
@@ -216,6 +217,7 @@ line1:
                     Exit Do
                 End If
             Loop
+            End If
 
 
 

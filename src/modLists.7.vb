@@ -142,6 +142,9 @@ continue_loop:
         rs = qdf.OpenRecordset(sqry)
 
         lst.Items.Clear()
+        ' "All" is added before the sorted names so it is always the first entry, and its ID of 0
+        ' stands for no particular feature; with no features it is the only entry.
+        If add_all = True Then lst.Items.Add(New clsItemData("All", 0))
 
         If rs.EOF Then
             rs.Close()
@@ -167,10 +170,6 @@ continue_loop:
             Loop
 
             rs.Close()
-
-            ' "All" is added before the sorted names so it is always the first entry, and its ID
-            ' of 0 stands for no particular feature.
-            If add_all = True Then lst.Items.Add(New clsItemData("All", 0))
 
             ' Sorting the whole array includes the empty slot 0, and a Nothing entry sorts ahead
             ' of every name, so the names are then read back from index 1.
