@@ -49,13 +49,6 @@ Public Class AdminTests
         Return seen
     End Function
 
-    Private Shared Sub pick(ByVal items As System.Collections.IList, ByVal text As String, ByVal select_index As Action(Of Integer))
-        For i = 0 To items.Count - 1
-            If items(i).ToString = text Then select_index(i) : Return
-        Next
-        Throw New Exception(text & " is not listed")
-    End Sub
-
     ' The rows of a central table whose field equals value.
     Private Shared Function rows(ByVal table As String, ByVal field As String, ByVal value As Object) As List(Of Dictionary(Of String, Object))
         Dim db = New DAO.DBEngine().OpenDatabase(efadb)

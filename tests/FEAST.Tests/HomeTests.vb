@@ -45,7 +45,7 @@ Public Class HomeTests
     ' typed and its Open or Save button pressed, "close" closes the dialog or screen, any other
     ' answer presses the button of that name. Dialogs beyond the answers are closed. The type of
     ' each dialog answered is kept in seen.
-    Private Sub answering(ByVal act As Action, ParamArray answers() As String)
+    Private Shadows Sub answering(ByVal act As Action, ParamArray answers() As String)
         Dim queue As New Queue(Of String)(answers)
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()

@@ -85,31 +85,6 @@ Public Class LandManagerTests
         Return f
     End Function
 
-    ' Runs act while a timer hands each dialog it opens to answer, once.
-    Private Shared Sub answering(ByVal answer As Action(Of Form), ByVal act As Action)
-        Dim seen As New HashSet(Of Form)
-        Dim t As New Timer With {.Interval = 200}
-        ' Only the dialog on top is answered, after the tick, so the dialogs it opens in turn
-        ' are answered by later ticks.
-        AddHandler t.Tick, Sub()
-                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                               If top IsNot Nothing AndAlso seen.Add(top) Then top.BeginInvoke(Sub() answer(top))
-                           End Sub
-        t.Start()
-        act()
-        t.Stop()
-        t.Dispose()
-    End Sub
-
-    Private Shared Function all_controls(ByVal c As Control) As List(Of Control)
-        Dim found As New List(Of Control)
-        For Each child As Control In c.Controls
-            found.Add(child)
-            found.AddRange(all_controls(child))
-        Next
-        Return found
-    End Function
-
     ' Clicks the dialog's button with this caption.
     Private Shared Sub click(ByVal f As Form, ByVal caption As String)
         For Each b In all_controls(f).OfType(Of Button)()
@@ -117,14 +92,6 @@ Public Class LandManagerTests
         Next
         Throw New Exception("no button " & caption & " on " & f.Text)
     End Sub
-
-    ' The row of the feature grid for a parameter (or data item: -1 name, -3 feature, -4 area).
-    Private Shared Function row_of(ByVal dgv As DataGridView, ByVal row_PID As Integer) As DataGridViewRow
-        For Each r As DataGridViewRow In dgv.Rows
-            If CInt(r.Cells(0).Value) = row_PID Then Return r
-        Next
-        Throw New Exception("no row for " & row_PID)
-    End Function
 
     ' The value the file holds for a feature's parameter: field "Value" or "Value ID".
     Private Shared Function data_value(ByVal LID As Integer, ByVal row_PID As Integer, ByVal field As String) As Object
@@ -169,12 +136,6 @@ Public Class LandManagerTests
 
         delete_data_file_in_project_file()
         Assert.Equal(-1, get_layer_dbid_from_filename(efa))
-    End Sub
-
-    ' Types the file name into a file dialog and presses its Save button.
-    Private Shared Sub save_as(ByVal f As Form, ByVal sfile As String)
-        all_controls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sfile
-        click(f, "Save")
     End Sub
 
     <Fact>

@@ -24,4 +24,52 @@ Public MustInherit Class ProgramTest
         current_project = "" : current_fmdb = "" : current_BMDB = ""
     End Sub
 
+    ' Runs act while a timer hands each dialog it opens to answer, once.
+    Protected Shared Sub answering(ByVal answer As Action(Of Form), ByVal act As Action)
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 200}
+        ' Only the dialog on top is answered, after the tick, so the dialogs it opens in turn
+        ' are answered by later ticks.
+        AddHandler t.Tick, Sub()
+                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                               If top IsNot Nothing AndAlso seen.Add(top) Then top.BeginInvoke(Sub() answer(top))
+                           End Sub
+        t.Start()
+        act()
+        t.Stop()
+        t.Dispose()
+    End Sub
+
+    Protected Shared Function all_controls(ByVal c As Control) As List(Of Control)
+        Dim found As New List(Of Control)
+        For Each child As Control In c.Controls
+            found.Add(child)
+            found.AddRange(all_controls(child))
+        Next
+        Return found
+    End Function
+
+    ' Types the file name into a file dialog and presses its Save button.
+    Protected Shared Sub save_as(ByVal f As Form, ByVal sfile As String)
+        all_controls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sfile
+        all_controls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+    End Sub
+
+    ' Selects the item shown as text in a list or combo box.
+    Protected Shared Sub pick(ByVal items As System.Collections.IList, ByVal text As String, ByVal select_index As Action(Of Integer))
+        For i = 0 To items.Count - 1
+            If items(i).ToString = text Then select_index(i) : Return
+        Next
+        Throw New Exception(text & " is not listed")
+    End Sub
+
+    ' The row of the land manager's feature grid for a parameter (or data item: -1 name, -3
+    ' feature, -4 area).
+    Protected Shared Function row_of(ByVal dgv As DataGridView, ByVal row_PID As Integer) As DataGridViewRow
+        For Each r As DataGridViewRow In dgv.Rows
+            If CInt(r.Cells(0).Value) = row_PID Then Return r
+        Next
+        Throw New Exception("no row for " & row_PID)
+    End Function
+
 End Class
