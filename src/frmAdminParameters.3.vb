@@ -112,7 +112,7 @@ Partial Public Class frmAdminParameters
         rs.Fields("User class ID field").Value = ParamDetailsGrid.Rows(11).Cells("Value").Value
         rs.Fields("User class name field").Value = ParamDetailsGrid.Rows(12).Cells("Value").Value
 
-        If ParamDetailsGrid.Rows(13).Cells("Value").Value = "Y" Then
+        If ParamDetailsGrid.Rows(8).Cells("Value").Value = "Y" Then
             If IsNothing(ParamDetailsGrid.Rows(13).Cells("Value").Value) Then MsgBox("No PID has been entered for the group.", MsgBoxStyle.Critical, "Missing CID")
 
         End If
@@ -316,7 +316,7 @@ theend:
         load_ClassDetailsGrid(PID, CID)
 
         Dim GroupID As Object = CID
-        Dim PIDGroup As Object = ParamDetailsGrid.Rows(9).Cells("Value").Value
+        Dim PIDGroup As Object = ParamDetailsGrid.Rows(13).Cells("Value").Value
 
         Me.ListBox12.Items.Clear()
         ' The crops list stays empty unless that grid value is numeric.

@@ -267,9 +267,9 @@ Partial Public Class frmAdminParameters
         Dim n As Object
 
         CropID = CType(ListBox11.SelectedItem, clsItemData).ItemData
-        ' Row 9 of the details grid holds the ID of the parameter whose classes are grouped here;
-        ' CLng fails if that cell is not numeric.
-        catvalue = ParamDetailsGrid.Rows(9).Cells("Value").Value
+        ' Row 13 of the details grid (PID grouped) holds the ID of the parameter whose classes are
+        ' grouped here; CLng fails if that cell is not numeric.
+        catvalue = ParamDetailsGrid.Rows(13).Cells("Value").Value
         PID = CType(ListBox6.SelectedItem, clsItemData).ItemData
         variable = New DAO.DBEngine
         dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
@@ -350,7 +350,7 @@ Partial Public Class frmAdminParameters
 
         PID = CInt(CType(ListBox6.SelectedItem, clsItemData).ItemData)
         GCID = CInt(CType(ListBox7.SelectedItem, clsItemData).ItemData)
-        catvalue = ParamDetailsGrid.Rows(9).Cells("Value").Value
+        catvalue = ParamDetailsGrid.Rows(13).Cells("Value").Value
 
         variable = New DAO.DBEngine
         dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
