@@ -790,7 +790,7 @@ proceed_to_add:
 
         rs.AddNew()
 
-        rs.Fields("SE parent ID").Value = parent_ESID
+        rs.Fields("ES parent ID").Value = parent_ESID
         rs.Fields("ES name").Value = Gname
         ' Both name columns get the same text. The tree shows the "ES name plain english" column,
         ' so the new group appears under the name typed.

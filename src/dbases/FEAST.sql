@@ -115,7 +115,6 @@ CREATE TABLE [D01 Definitions] (
 CREATE TABLE [E01 ES CICES] (
     [ESID] INTEGER PRIMARY KEY AUTOINCREMENT,
     [ES parent ID] LONG DEFAULT 0,
-    [SE parent ID] LONG,
     [ES name] TEXT(255),
     [ES name plain english] TEXT(255),
     [ES Level] LONG,
