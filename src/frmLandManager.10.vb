@@ -423,6 +423,8 @@ Partial Public Class frmLandManager
     End Sub
 
     Private Sub TreeView_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView.AfterSelect
+        ' the selected key, which a drag of a feature onto another group reads
+        TreeViewKeyLabel.Text = e.Node.Name
         ' Loading and renaming select nodes themselves; they display once they are done.
         If skipflag = 1 Or skip_land_display = True Then Exit Sub
         data_display()
