@@ -230,6 +230,7 @@ Partial Class frmAdminFW
         '
         Me.ToolStripTextBox6.Name = "ToolStripTextBox6"
         Me.ToolStripTextBox6.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox6.AutoSize = False
         Me.ToolStripTextBox6.Text = "0.5"
         '
         'ToolStripButton29
@@ -342,6 +343,7 @@ Partial Class frmAdminFW
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox7.AutoSize = False
         '
         'ToolStripButton26
         '

@@ -244,6 +244,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox1.AutoSize = False
         '
         'ToolStripButton1
         '
@@ -545,6 +546,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox2.Name = "ToolStripTextBox2"
         Me.ToolStripTextBox2.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox2.AutoSize = False
         '
         'ToolStripButton7
         '
@@ -735,6 +737,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox3.AutoSize = False
         '
         'ToolStripButton10
         '

@@ -485,6 +485,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox3.AutoSize = False
         '
         'ToolStripButton10
         '
@@ -626,6 +627,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox1.AutoSize = False
         '
         'ToolStripComboBox2
         '
@@ -661,6 +663,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox7.AutoSize = False
         '
         'ToolStripButton26
         '

@@ -304,6 +304,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox2.Name = "ToolStripTextBox2"
         Me.ToolStripTextBox2.Size = New System.Drawing.Size(150, 25)
+        Me.ToolStripTextBox2.AutoSize = False
         '
         'ToolStripButton5
         '
@@ -499,6 +500,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox4.Name = "ToolStripTextBox4"
         Me.ToolStripTextBox4.Size = New System.Drawing.Size(75, 25)
+        Me.ToolStripTextBox4.AutoSize = False
         '
         'ToolStripButton10
         '
@@ -773,6 +775,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox5.Name = "ToolStripTextBox5"
         Me.ToolStripTextBox5.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox5.AutoSize = False
         '
         'ToolStripComboBox1
         '
@@ -967,6 +970,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(20, 23)
+        Me.ToolStripTextBox3.AutoSize = False
         Me.ToolStripTextBox3.Text = "1"
         '
         'TabPage1
@@ -1073,6 +1077,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox1.AutoSize = False
         '
         'ToolStripComboBox2
         '
@@ -1344,6 +1349,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox6.Name = "ToolStripTextBox6"
         Me.ToolStripTextBox6.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox6.AutoSize = False
         '
         'ToolStripButton1
         '

@@ -507,6 +507,7 @@ Partial Class frmAdminSpatial
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 27)
+        Me.ToolStripTextBox3.AutoSize = False
         '
         'ToolStripComboBox3
         '
@@ -547,6 +548,7 @@ Partial Class frmAdminSpatial
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox1.AutoSize = False
         '
         'ToolStripComboBox2
         '

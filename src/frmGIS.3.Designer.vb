@@ -191,6 +191,7 @@ Partial Class frmGIS
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 27)
+        Me.ToolStripTextBox7.AutoSize = False
         '
         'ToolStripButton51
         '
