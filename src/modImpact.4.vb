@@ -94,83 +94,83 @@ Partial Module modImpact
             rs = db.OpenRecordset(strSQL)
 
             If Not rs.EOF Then
-            rs.MoveLast()
-            NumberofListItems = rs.RecordCount
-            rs.MoveFirst()
-            j = 0
-            Do
+                rs.MoveLast()
+                NumberofListItems = rs.RecordCount
+                rs.MoveFirst()
+                j = 0
+                Do
 
-                j = j + 1
+                    j = j + 1
 
-                ' This query has no Active filter, so a group whose indicators are all inactive
-                ' still gets a header. Those inactive IIDs then match no grid row below.
-                sgroup = "SELECT * from [A01 Indicator List] where [Group] = " & rs.Fields("IGID").Value
-                rs2 = db.OpenRecordset(sgroup)
+                    ' This query has no Active filter, so a group whose indicators are all inactive
+                    ' still gets a header. Those inactive IIDs then match no grid row below.
+                    sgroup = "SELECT * from [A01 Indicator List] where [Group] = " & rs.Fields("IGID").Value
+                    rs2 = db.OpenRecordset(sgroup)
 
-                'If an indicator group has indicators then display the group header
-                If rs2.EOF = False Then
+                    'If an indicator group has indicators then display the group header
+                    If rs2.EOF = False Then
 
-                    dgv.Rows.Add()
-                    m = dgv.Rows.Count - 1
-                    If tp = 1 Then
-                        'editor
-                        dgv.Rows(m).Cells("IID").Value = 0
-                        dgv.Rows(m).Cells("IGID").Value = rs.Fields("IGID").Value
-                        dgv.Rows(m).Cells("Type").Value = "G"
-                        dgv.Rows(m).Cells("Indicator name").Value = rs.Fields("Indicator group name").Value
-                        dgv.Rows(m).Cells("DBF name").Value = ""
-                    Else
-                        'user
-                        dgv.Rows(m).Cells("IID").Value = 0
-                        dgv.Rows(m).Cells("IGID").Value = rs.Fields("IGID").Value
-                        dgv.Rows(m).Cells("Type").Value = "G"
-                        dgv.Rows(m).Cells("Indicator name").Value = rs.Fields("Indicator group name").Value
-                        ' The header starts blank and becomes "X" as soon as any member indicator
-                        ' is "X".
-                        dgv.Rows(m).Cells("Selected").Value = ""
+                        dgv.Rows.Add()
+                        m = dgv.Rows.Count - 1
+                        If tp = 1 Then
+                            'editor
+                            dgv.Rows(m).Cells("IID").Value = 0
+                            dgv.Rows(m).Cells("IGID").Value = rs.Fields("IGID").Value
+                            dgv.Rows(m).Cells("Type").Value = "G"
+                            dgv.Rows(m).Cells("Indicator name").Value = rs.Fields("Indicator group name").Value
+                            dgv.Rows(m).Cells("DBF name").Value = ""
+                        Else
+                            'user
+                            dgv.Rows(m).Cells("IID").Value = 0
+                            dgv.Rows(m).Cells("IGID").Value = rs.Fields("IGID").Value
+                            dgv.Rows(m).Cells("Type").Value = "G"
+                            dgv.Rows(m).Cells("Indicator name").Value = rs.Fields("Indicator group name").Value
+                            ' The header starts blank and becomes "X" as soon as any member indicator
+                            ' is "X".
+                            dgv.Rows(m).Cells("Selected").Value = ""
 
-                        rs2.MoveLast()
-                        NumberofGroupItems = rs2.RecordCount
-                        rs2.MoveFirst()
-                        n = 0
+                            rs2.MoveLast()
+                            NumberofGroupItems = rs2.RecordCount
+                            rs2.MoveFirst()
+                            n = 0
 
-                        Do
+                            Do
 
-                            n = n + 1
-                            For l As Integer = 0 To dgv.Rows.Count - 1
-                                If dgv.Rows(l).Cells("IID").Value = rs2.Fields("IID").Value Then
-                                    If user = False Then
-                                        dgv.Rows(l).Cells("Selected").Value = rs2.Fields("Selected").Value
-                                    Else
-                                        dgv.Rows(l).Cells("Selected").Value = is_IID_selected_in_user_file(rs2.Fields("IID").Value)
-                                    End If
-                                    ' Selected can be Null from the database, so it is checked
-                                    ' before comparing it with "X".
-                                    If Not IsDBNull(dgv.Rows(l).Cells("Selected").Value) Then
-                                        If dgv.Rows(l).Cells("Selected").Value = "X" Then
-                                            dgv.Rows(m).Cells("Selected").Value = "X"
+                                n = n + 1
+                                For l As Integer = 0 To dgv.Rows.Count - 1
+                                    If dgv.Rows(l).Cells("IID").Value = rs2.Fields("IID").Value Then
+                                        If user = False Then
+                                            dgv.Rows(l).Cells("Selected").Value = rs2.Fields("Selected").Value
+                                        Else
+                                            dgv.Rows(l).Cells("Selected").Value = is_IID_selected_in_user_file(rs2.Fields("IID").Value)
                                         End If
+                                        ' Selected can be Null from the database, so it is checked
+                                        ' before comparing it with "X".
+                                        If Not IsDBNull(dgv.Rows(l).Cells("Selected").Value) Then
+                                            If dgv.Rows(l).Cells("Selected").Value = "X" Then
+                                                dgv.Rows(m).Cells("Selected").Value = "X"
+                                            End If
+                                        End If
+                                        Exit For
+                                    ElseIf l = dgv.Rows.Count - 1 Then
+                                        Exit For
                                     End If
-                                    Exit For
-                                ElseIf l = dgv.Rows.Count - 1 Then
-                                    Exit For
-                                End If
-                            Next l
+                                Next l
 
-                            If n = NumberofGroupItems Then Exit Do
-                            rs2.MoveNext()
+                                If n = NumberofGroupItems Then Exit Do
+                                rs2.MoveNext()
 
-                        Loop
+                            Loop
+
+                        End If
 
                     End If
 
-                End If
+                    rs2.Close()
+                    If j = NumberofListItems Then Exit Do
+                    rs.MoveNext()
 
-                rs2.Close()
-                If j = NumberofListItems Then Exit Do
-                rs.MoveNext()
-
-            Loop
+                Loop
             End If
 
             rs.Close()

@@ -160,63 +160,63 @@ line1:
             ' groups there is nothing to look up.
             Dim row_count3 = 0
             If IGID_Loop_IDs_data_dictionary.Count > 0 Then
-            Do
-                row_count3 += 1
-                igid = IGID_Loop_IDs_data_dictionary.Item(row_count3)
-                If IGID_Spatial_IID_data_dictionary.ContainsKey(igid) Then
-                    Spatial_IID = IGID_Spatial_IID_data_dictionary.Item(igid)
-                Else
-                    Spatial_IID = 0
-                End If
-                If Spatial_IID <> 0 Then
-
-                    Dim type = IID_Type_data_dictionary.Item(Spatial_IID)
-                    If type = "S" Then
-                        ' FID still holds the last grid row's value. Key example: FID 12 and IID
-                        ' 305 give "12-305".
-                        If IID_FID_combo_data_dictionary.ContainsKey(FID & "-" & Spatial_IID) Then
-                            exists = IID_FID_combo_data_dictionary.Item(FID & "-" & Spatial_IID)
-                        Else
-                            exists = 0
-                        End If
-                        If exists = 1 Then
-                            If User_IID_Selection_data_dictionary.ContainsKey(Spatial_IID) Then
-                                Spatial_Selection = User_IID_Selection_data_dictionary.Item(Spatial_IID)
-                            Else
-                                Spatial_Selection = ""
-                            End If
-
-                            ' Only impacts the user marked "X" get an empty placeholder row, and
-                            ' only if this LID has no row for that IID yet.
-                            If Spatial_Selection = "X" Then
-                                sSQL = "SELECT * from [Impact] where [LID] = " & LID & " and [IID] = " & Spatial_IID
-                                rst_user = current_project_db.OpenRecordset(sSQL)
-                                If rst_user.EOF Then
-                                    rst_user.AddNew()
-                                    rst_user.Fields("LID").Value = LID
-                                    rst_user.Fields("FID").Value = FID
-                                    rst_user.Fields("IType").Value = 2
-                                    rst_user.Fields("IID").Value = Spatial_IID
-                                    rst_user.Fields("Range1").Value = Nothing
-                                    rst_user.Fields("Value").Value = Nothing
-                                    rst_user.Fields("Range2").Value = Nothing
-                                    rst_user.Fields("Scaled").Value = Nothing
-                                    rst_user.Update()
-                                End If
-                                rst_user.Close()
-                            End If
-
-                        End If
-
-
+                Do
+                    row_count3 += 1
+                    igid = IGID_Loop_IDs_data_dictionary.Item(row_count3)
+                    If IGID_Spatial_IID_data_dictionary.ContainsKey(igid) Then
+                        Spatial_IID = IGID_Spatial_IID_data_dictionary.Item(igid)
+                    Else
+                        Spatial_IID = 0
                     End If
-                End If
+                    If Spatial_IID <> 0 Then
+
+                        Dim type = IID_Type_data_dictionary.Item(Spatial_IID)
+                        If type = "S" Then
+                            ' FID still holds the last grid row's value. Key example: FID 12 and IID
+                            ' 305 give "12-305".
+                            If IID_FID_combo_data_dictionary.ContainsKey(FID & "-" & Spatial_IID) Then
+                                exists = IID_FID_combo_data_dictionary.Item(FID & "-" & Spatial_IID)
+                            Else
+                                exists = 0
+                            End If
+                            If exists = 1 Then
+                                If User_IID_Selection_data_dictionary.ContainsKey(Spatial_IID) Then
+                                    Spatial_Selection = User_IID_Selection_data_dictionary.Item(Spatial_IID)
+                                Else
+                                    Spatial_Selection = ""
+                                End If
+
+                                ' Only impacts the user marked "X" get an empty placeholder row, and
+                                ' only if this LID has no row for that IID yet.
+                                If Spatial_Selection = "X" Then
+                                    sSQL = "SELECT * from [Impact] where [LID] = " & LID & " and [IID] = " & Spatial_IID
+                                    rst_user = current_project_db.OpenRecordset(sSQL)
+                                    If rst_user.EOF Then
+                                        rst_user.AddNew()
+                                        rst_user.Fields("LID").Value = LID
+                                        rst_user.Fields("FID").Value = FID
+                                        rst_user.Fields("IType").Value = 2
+                                        rst_user.Fields("IID").Value = Spatial_IID
+                                        rst_user.Fields("Range1").Value = Nothing
+                                        rst_user.Fields("Value").Value = Nothing
+                                        rst_user.Fields("Range2").Value = Nothing
+                                        rst_user.Fields("Scaled").Value = Nothing
+                                        rst_user.Update()
+                                    End If
+                                    rst_user.Close()
+                                End If
+
+                            End If
 
 
-                If row_count3 = IGID_Loop_IDs_data_dictionary.Count Then
-                    Exit Do
-                End If
-            Loop
+                        End If
+                    End If
+
+
+                    If row_count3 = IGID_Loop_IDs_data_dictionary.Count Then
+                        Exit Do
+                    End If
+                Loop
             End If
 
 
