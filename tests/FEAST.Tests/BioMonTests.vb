@@ -21,7 +21,7 @@ Public Class BioMonTests
         Directory.CreateDirectory(folder)
         modMain.start_up()
         current_project = "" : current_fmdb = "" : current_BMDB = ""
-        SaveSetting(GetType(modMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product, "Settings", "US_BackgroundMap", "0")
+        SaveSetting(program_name, "Settings", "US_BackgroundMap", "0")
         central_rows(efadb, "Sp01 Species Groups", "SGID", 1, "SG parent ID", 0, "Species group name", "Insects", "SG Level", 1, "BM Field", "Class", "BM Value", "Insecta", "Child_SGID_Catch_all", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 2, "SG parent ID", 1, "Species group name", "Bees", "SG Level", 2, "BM Field", "Family", "BM Value", "Apidae", "Child_SGID_Catch_all", 0)
         central_rows(efadb, "Sp01 Species Groups", "SGID", 3, "SG parent ID", 1, "Species group name", "Butterflies", "SG Level", 2, "BM Field", "Order", "BM Value", "Lepidoptera", "Child_SGID_Catch_all", 0)

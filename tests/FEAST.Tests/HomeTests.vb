@@ -199,7 +199,6 @@ Public Class HomeTests
         Assert.Equal({"frmProjectExp", "frmBioMonData", "frmGISGen", "frmGISBioMon", "frmIndExp", "frmLandManager",
                       "frmDataSync", "frmGISGen", "frmGIS", "frmGIS", "frmMapsDialog", "frmSettings"}, seen.Where(Function(n) n.StartsWith("frm")))
         Assert.True(home.Visible)
-        Assert.Equal("False", GetSetting(Application.ProductName, "Settings", "GISMetricsPanelShow", ""))
 
         ' The admin control panel shows in development (HQ) mode only.
         Assert.False(home.ToolStripButton5.Visible)

@@ -22,8 +22,8 @@ Public Class MapEditorTests
         Directory.CreateDirectory(folder)
         modMain.start_up()
         current_project = "" : current_fmdb = "" : current_BMDB = "" : current_user_map = 0
-        SaveSetting(Application.ProductName, "Settings", "US_BackgroundMap", "0")
-        SaveSetting(Application.ProductName, "Settings", "SelectShapeOnly", "False")
+        SaveSetting(program_name, "Settings", "US_BackgroundMap", "0")
+        SaveSetting(program_name, "Settings", "SelectShapeOnly", "False")
         ' What an administrator keeps in the central database: a feature type with its area, and a
         ' parameter.
         central_row("F01 Features", "FID", 1, "Feature name", "Grassland", "Include HabCon", True)

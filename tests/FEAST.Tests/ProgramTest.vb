@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports FEAST
 
 ''' <summary>
@@ -7,6 +8,9 @@ Imports FEAST
 ''' </summary>
 Public MustInherit Class ProgramTest
     Implements IDisposable
+
+    ' The name the program keeps its settings under.
+    Protected Shared ReadOnly program_name As String = GetType(modMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product
 
     Public Sub New()
         clean_up()
