@@ -2200,9 +2200,9 @@ pp3:
         strSQL = "SELECT * from [P01 Parameters]"
 
         data_rs = db.OpenRecordset(strSQL)
-        data_rs.MoveLast()
+        If Not data_rs.EOF Then data_rs.MoveLast()
         vr = data_rs.RecordCount
-        data_rs.MoveFirst()
+        If Not data_rs.EOF Then data_rs.MoveFirst()
 
         data_rs.Close()
 
@@ -2211,7 +2211,7 @@ pp3:
         i = 0
 
 
-        Do While 1 = 1
+        Do While i < vr
 
             i = i + 1
 

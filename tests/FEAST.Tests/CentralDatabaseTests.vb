@@ -83,7 +83,8 @@ Public Class CentralDatabaseTests
         ' ever filled, once per run of the program)
         Feature_Impact_MaxMin_dictionary.Clear()
         modMain.start_up()
-        US_AutoSave = True
+        ' data saved as it is entered and its impacts shown, whatever an earlier run chose
+        US_AutoSave = True : US_DisplayImpactsLFM = True
         Dim lm As New frmLandManager
         lm.Show()
         answering(Sub(f) save_as(f, Path.Combine(data_home, "farm.efa")), Sub() lm.NewToolStripMenuItem.PerformClick())

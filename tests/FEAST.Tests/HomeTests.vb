@@ -198,6 +198,9 @@ Public Class HomeTests
         Next
         Assert.Equal({"frmProjectExp", "frmBioMonData", "frmGISGen", "frmGISBioMon", "frmIndExp", "frmLandManager",
                       "frmDataSync", "frmGISGen", "frmGIS", "frmGIS", "frmMapsDialog", "frmSettings"}, seen.Where(Function(n) n.StartsWith("frm")))
+        ' the one message is the map viewer's request for a map name: no screen reports an error on
+        ' a fresh install
+        Assert.Single(seen.Where(Function(n) n = "MessageBoxForm"))
         Assert.True(home.Visible)
 
         ' The admin control panel shows in development (HQ) mode only.

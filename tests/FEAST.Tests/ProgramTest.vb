@@ -12,6 +12,16 @@ Public MustInherit Class ProgramTest
     ' The name the program keeps its settings under.
     Protected Shared ReadOnly program_name As String = GetType(modMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product
 
+    ' Mono's stand-in browser engine counts no browsers, so disposing any browser marks the engine
+    ' stopped, and a browser of a screen made before that fails to navigate: at whatever moment the
+    ' collector disposes a closed screen. One entry in its count keeps the engine started.
+    Shared Sub New()
+        Dim engine = Type.GetType("Mono.NullBrowser.Base, Mono.WebBrowser, Version=4.0.0.0, Culture=neutral, PublicKeyToken=0738eb9f132ed756")
+        If engine IsNot Nothing Then
+            CType(engine.GetField("boundControls", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Hashtable).Add(New Object, Nothing)
+        End If
+    End Sub
+
     Public Sub New()
         clean_up()
     End Sub
