@@ -131,32 +131,13 @@ Partial Public Class frmGIS
         AddHandler WebBrowser4.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
     End Sub
     ' The other report panes likewise have no browser context menu.
-    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        AddHandler WebBrowser1.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
-    End Sub
-    Private Sub WebBrowser2_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
-        AddHandler WebBrowser2.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
-    End Sub
-    Private Sub WebBrowser5_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser5.DocumentCompleted
-        AddHandler WebBrowser5.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
-    End Sub
-    Private Sub WebBrowser6_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser6.DocumentCompleted
-        AddHandler WebBrowser6.Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted, WebBrowser2.DocumentCompleted, WebBrowser5.DocumentCompleted, WebBrowser6.DocumentCompleted
+        AddHandler CType(sender, WebBrowser).Document.ContextMenuShowing, AddressOf Me.WebContextMenuShowing
     End Sub
     ''' <summary>
-    ''' The layers pane: web links open in the default browser.
+    ''' The layers and guidance panes: web links open in the default browser.
     ''' </summary>
-    Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
-        Dim myURL As String = e.Url.ToString
-        If myURL.StartsWith("http") Then
-            e.Cancel = True
-            Open_File_Generic(myURL)
-        End If
-    End Sub
-    ''' <summary>
-    ''' The guidance pane: web links open in the default browser.
-    ''' </summary>
-    Private Sub WebBrowser2_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
+    Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating, WebBrowser2.Navigating
         Dim myURL As String = e.Url.ToString
         If myURL.StartsWith("http") Then
             e.Cancel = True
