@@ -351,18 +351,7 @@ Partial Public Class frmBioMonData
     ''' tree ("All" for every group).
     ''' </summary>
     Private Sub treeview_search()
-        Dim current_code
-        'sets up search for grid
-        SimpleSearchFiltersGrid.Rows.Clear()
-        SimpleSearchFiltersGrid.Columns.Clear()
-        SimpleSearchFiltersGrid.Columns.Add("Scientific or common name", "Scientific or common name")
-        SimpleSearchFiltersGrid.Rows.Add()
-        SimpleSearchFiltersGrid.Rows(0).Cells("Scientific or common name").Value = ToolStripTextBox1.Text
-        current_code = get_details_from_node(TreeView1.SelectedNode, 2) 'gets current node - the species group to search in
-        If TreeView1.SelectedNode.Text <> "All" Then
-            SimpleSearchFiltersGrid.Columns.Add("Species group", "Species group")
-            SimpleSearchFiltersGrid.Rows(0).Cells("Species group").Value = current_code
-        End If
+        set_simple_search_filters(SimpleSearchFiltersGrid, ToolStripTextBox1.Text, TreeView1)
         biomon_search(1)
     End Sub
 

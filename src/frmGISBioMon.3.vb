@@ -493,18 +493,7 @@ Partial Public Class frmGISBioMon
     ''' tree ("All" for every group). The records found are listed in the data panel.
     ''' </summary>
     Private Sub treeview_search()
-        Dim current_code
-        'sets up search for grid
-        SimpleSearchFiltersGrid.Rows.Clear()
-        SimpleSearchFiltersGrid.Columns.Clear()
-        SimpleSearchFiltersGrid.Columns.Add("Scientific or common name", "Scientific or common name")
-        SimpleSearchFiltersGrid.Rows.Add()
-        SimpleSearchFiltersGrid.Rows(0).Cells("Scientific or common name").Value = ToolStripTextBox1.Text
-        current_code = get_details_from_node(TreeView1.SelectedNode, 2) 'gets current node - the species group to search in
-        If TreeView1.SelectedNode.Text <> "All" Then
-            SimpleSearchFiltersGrid.Columns.Add("Species group", "Species group")
-            SimpleSearchFiltersGrid.Rows(0).Cells("Species group").Value = current_code
-        End If
+        set_simple_search_filters(SimpleSearchFiltersGrid, ToolStripTextBox1.Text, TreeView1)
         Cursor.Current = Cursors.WaitCursor 'signifies data extract is in progress
         UseWaitCursor = True
         BioMonResults.Visible = False

@@ -1042,6 +1042,24 @@ skip_method:
 
 
     ''' <summary>
+    ''' Sets up the filters grid of a simple search (the data manager's or the monitoring map's): the
+    ''' name typed, within the species group of the node selected in the tree ("All" for every group).
+    ''' </summary>
+    Public Sub set_simple_search_filters(ByVal SimpleSearchFiltersGrid As DataGridView, ByVal search_text As String, ByVal TreeView1 As TreeView)
+        Dim current_code
+        SimpleSearchFiltersGrid.Rows.Clear()
+        SimpleSearchFiltersGrid.Columns.Clear()
+        SimpleSearchFiltersGrid.Columns.Add("Scientific or common name", "Scientific or common name")
+        SimpleSearchFiltersGrid.Rows.Add()
+        SimpleSearchFiltersGrid.Rows(0).Cells("Scientific or common name").Value = search_text
+        current_code = get_details_from_node(TreeView1.SelectedNode, 2) 'gets current node - the species group to search in
+        If TreeView1.SelectedNode.Text <> "All" Then
+            SimpleSearchFiltersGrid.Columns.Add("Species group", "Species group")
+            SimpleSearchFiltersGrid.Rows(0).Cells("Species group").Value = current_code
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Adds the filter chosen on a biodiversity search panel (the data manager's or the monitoring
     ''' map's) to its filters grid.
     ''' </summary>
