@@ -519,12 +519,7 @@ skip:
     End Sub
 
     Private Sub OnlineHelpCentreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnlineHelpCentreToolStripMenuItem.Click
-        Dim myProcess As New Process
-        Dim myStartInfo As New ProcessStartInfo("http://help.example/support.htm")
-        myStartInfo.UseShellExecute = True
-        myStartInfo.WindowStyle = ProcessWindowStyle.Normal
-        myProcess.StartInfo = myStartInfo
-        myProcess.Start()
+        Open_File_Generic("http://help.example/support.htm")
     End Sub
 
 #End Region

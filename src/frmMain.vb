@@ -790,9 +790,7 @@ outahere:
         Else
             fldr = System.IO.Path.GetDirectoryName(current_BMDB)
         End If
-        Dim newProc As New System.Diagnostics.Process()
-        newProc.StartInfo = New System.Diagnostics.ProcessStartInfo(fldr) With {.UseShellExecute = True, .WindowStyle = ProcessWindowStyle.Normal}
-        newProc.Start()
+        Open_File_Generic(fldr)
     End Sub
 
     ' The page on the home screen (the open file's page or the welcome page) is printed.
@@ -931,13 +929,7 @@ outahere:
 
     Private Sub ShowMeHelpCentreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowMeHelpCentreToolStripMenuItem.Click
         ' opens the online help pages
-        Dim p As New System.Diagnostics.Process()
-        Dim psi As System.Diagnostics.ProcessStartInfo
-        psi = New System.Diagnostics.ProcessStartInfo("http://support.example/help/support.htm")
-        psi.UseShellExecute = True
-        psi.WindowStyle = ProcessWindowStyle.Normal
-        p.StartInfo = psi
-        p.Start()
+        Open_File_Generic("http://support.example/help/support.htm")
     End Sub
 
     Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click
@@ -946,12 +938,7 @@ outahere:
 
     Private Sub EFACalculatorWebsiteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EFACalculatorWebsiteToolStripMenuItem.Click
         ' The website the home page's "few" link opens.
-        Dim proc As New Process
-        Dim procstartinfo As New ProcessStartInfo("http://www.toolhome.example/")
-        procstartinfo.UseShellExecute = True
-        procstartinfo.WindowStyle = ProcessWindowStyle.Normal
-        proc.StartInfo = procstartinfo
-        proc.Start()
+        Open_File_Generic("http://www.toolhome.example/")
     End Sub
 
 #End Region

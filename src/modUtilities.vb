@@ -48,12 +48,7 @@ Module modUtilities
     ''' installer, and the program closes so the installer can replace it.
     ''' </summary>
     Public Sub installer_download()
-        Dim proc As New Process
-        Dim procstartinfo As New ProcessStartInfo("https://www.feast-software.example/")
-        procstartinfo.UseShellExecute = True
-        procstartinfo.WindowStyle = ProcessWindowStyle.Normal
-        proc.StartInfo = procstartinfo
-        proc.Start()
+        Open_File_Generic("https://www.feast-software.example/")
         End
     End Sub
 
