@@ -230,7 +230,7 @@ Partial Class frmAdminFW
         '
         Me.ToolStripTextBox6.Name = "ToolStripTextBox6"
         Me.ToolStripTextBox6.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox6.AutoSize = False
+        Me.ToolStripTextBox6.Control.MinimumSize = Me.ToolStripTextBox6.Size
         Me.ToolStripTextBox6.Text = "0.5"
         '
         'ToolStripButton29
@@ -343,7 +343,7 @@ Partial Class frmAdminFW
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox7.AutoSize = False
+        Me.ToolStripTextBox7.Control.MinimumSize = Me.ToolStripTextBox7.Size
         '
         'ToolStripButton26
         '

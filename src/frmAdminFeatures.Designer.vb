@@ -244,7 +244,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Control.MinimumSize = Me.ToolStripTextBox1.Size
         '
         'ToolStripButton1
         '
@@ -546,7 +546,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox2.Name = "ToolStripTextBox2"
         Me.ToolStripTextBox2.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox2.AutoSize = False
+        Me.ToolStripTextBox2.Control.MinimumSize = Me.ToolStripTextBox2.Size
         '
         'ToolStripButton7
         '
@@ -737,7 +737,7 @@ Partial Class frmAdminFeatures
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox3.AutoSize = False
+        Me.ToolStripTextBox3.Control.MinimumSize = Me.ToolStripTextBox3.Size
         '
         'ToolStripButton10
         '

@@ -485,7 +485,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox3.AutoSize = False
+        Me.ToolStripTextBox3.Control.MinimumSize = Me.ToolStripTextBox3.Size
         '
         'ToolStripButton10
         '
@@ -627,7 +627,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Control.MinimumSize = Me.ToolStripTextBox1.Size
         '
         'ToolStripComboBox2
         '
@@ -663,7 +663,7 @@ Partial Class frmAdminIndicators
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox7.AutoSize = False
+        Me.ToolStripTextBox7.Control.MinimumSize = Me.ToolStripTextBox7.Size
         '
         'ToolStripButton26
         '

@@ -304,7 +304,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox2.Name = "ToolStripTextBox2"
         Me.ToolStripTextBox2.Size = New System.Drawing.Size(150, 25)
-        Me.ToolStripTextBox2.AutoSize = False
+        Me.ToolStripTextBox2.Control.MinimumSize = Me.ToolStripTextBox2.Size
         '
         'ToolStripButton5
         '
@@ -500,7 +500,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox4.Name = "ToolStripTextBox4"
         Me.ToolStripTextBox4.Size = New System.Drawing.Size(75, 25)
-        Me.ToolStripTextBox4.AutoSize = False
+        Me.ToolStripTextBox4.Control.MinimumSize = Me.ToolStripTextBox4.Size
         '
         'ToolStripButton10
         '
@@ -775,7 +775,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox5.Name = "ToolStripTextBox5"
         Me.ToolStripTextBox5.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox5.AutoSize = False
+        Me.ToolStripTextBox5.Control.MinimumSize = Me.ToolStripTextBox5.Size
         '
         'ToolStripComboBox1
         '
@@ -970,7 +970,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(20, 23)
-        Me.ToolStripTextBox3.AutoSize = False
+        Me.ToolStripTextBox3.Control.MinimumSize = Me.ToolStripTextBox3.Size
         Me.ToolStripTextBox3.Text = "1"
         '
         'TabPage1
@@ -1077,7 +1077,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Control.MinimumSize = Me.ToolStripTextBox1.Size
         '
         'ToolStripComboBox2
         '
@@ -1349,7 +1349,7 @@ Partial Class frmAdminParameters
         '
         Me.ToolStripTextBox6.Name = "ToolStripTextBox6"
         Me.ToolStripTextBox6.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox6.AutoSize = False
+        Me.ToolStripTextBox6.Control.MinimumSize = Me.ToolStripTextBox6.Size
         '
         'ToolStripButton1
         '

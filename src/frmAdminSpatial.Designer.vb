@@ -507,7 +507,7 @@ Partial Class frmAdminSpatial
         '
         Me.ToolStripTextBox3.Name = "ToolStripTextBox3"
         Me.ToolStripTextBox3.Size = New System.Drawing.Size(100, 27)
-        Me.ToolStripTextBox3.AutoSize = False
+        Me.ToolStripTextBox3.Control.MinimumSize = Me.ToolStripTextBox3.Size
         '
         'ToolStripComboBox3
         '
@@ -548,7 +548,7 @@ Partial Class frmAdminSpatial
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
-        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Control.MinimumSize = Me.ToolStripTextBox1.Size
         '
         'ToolStripComboBox2
         '

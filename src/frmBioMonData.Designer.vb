@@ -658,7 +658,7 @@ Partial Class frmBioMonData
         '
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(150, 39)
-        Me.ToolStripTextBox1.AutoSize = False
+        Me.ToolStripTextBox1.Control.MinimumSize = Me.ToolStripTextBox1.Size
         '
         'ToolStripButton20
         '

@@ -191,7 +191,7 @@ Partial Class frmGIS
         '
         Me.ToolStripTextBox7.Name = "ToolStripTextBox7"
         Me.ToolStripTextBox7.Size = New System.Drawing.Size(100, 27)
-        Me.ToolStripTextBox7.AutoSize = False
+        Me.ToolStripTextBox7.Control.MinimumSize = Me.ToolStripTextBox7.Size
         '
         'ToolStripButton51
         '

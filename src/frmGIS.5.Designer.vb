@@ -457,7 +457,7 @@ Partial Class frmGIS
         ToolStripLabel10.ToolTipText = "Name of the new or existing map field (10 chrs or less)"
         ToolStripTextBox1.Name = "ToolStripTextBox1"
         ToolStripTextBox1.Size = New System.Drawing.Size(100, 27)
-        ToolStripTextBox1.AutoSize = False
+        ToolStripTextBox1.Control.MinimumSize = ToolStripTextBox1.Size
         ToolStripButton49.Image = CType(resources.GetObject("ToolStripButton49.Image"), System.Drawing.Image)
         ToolStripButton49.ImageTransparentColor = System.Drawing.Color.Magenta
         ToolStripButton49.Name = "ToolStripButton49"
