@@ -905,7 +905,8 @@ outahere:
     End Sub
 
     Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
-        ' Report builder: no screen builds reports in this version, so the button does nothing.
+        'Report builder
+        show_other_screen(Function() New frmReportBuilder, True)
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click

@@ -680,3 +680,30 @@ INSERT INTO [O2 Option items] ([OPID], [Item name], [Conversion value]) VALUES (
 
 -- The version the start reads with get_database_version.
 INSERT INTO [Version] ([Version type], [EFA Year], [Version]) VALUES ('Indicator data', 0, '2026-12-15');
+
+-- The report builder's reports and contents. Each content is one thing the report builder writes
+-- and exports, by its Content ID: 1 the group's name, 2 the land table of a group, 3 a feature's
+-- description, 4 a feature's details, 5 a feature's parameters, 6 the whole farm parameters, 7 the
+-- impacts of a feature, 8 the impact icons of a feature, 9 the impacts of an indicator on each
+-- feature. A report lists its contents in Order, ticked where Selected is 1.
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (1, 'Group name', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (2, 'Land table', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (3, 'Feature description', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (4, 'Feature details', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (5, 'Feature parameters', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (6, 'Whole farm parameters', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (7, 'Impacts of the feature', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (8, 'Impact icons of the feature', 'N', 'N');
+INSERT INTO [R03 Reports contents list] ([Content ID], [Content Desc], [EFA only], [QuESSA only]) VALUES (9, 'Impacts of the indicator', 'N', 'N');
+INSERT INTO [R01 Reports] ([RID], [Report name], [Order]) VALUES (1, 'Land and features', 1);
+INSERT INTO [R01 Reports] ([RID], [Report name], [Order]) VALUES (2, 'Feature', 2);
+INSERT INTO [R01 Reports] ([RID], [Report name], [Order]) VALUES (3, 'Indicator', 3);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (1, 1, 1, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (1, 2, 2, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (1, 6, 3, 0);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (2, 3, 1, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (2, 4, 2, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (2, 5, 3, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (2, 7, 4, 1);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (2, 8, 5, 0);
+INSERT INTO [R02 Reports content] ([RID], [Content ID], [Order], [Selected]) VALUES (3, 9, 1, 1);
