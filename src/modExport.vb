@@ -925,7 +925,7 @@ next_feature_validB:
                         EGrid.Rows.Item(FGID).Cells("Name").Value = Rowset2.Fields("Land Name").Value
 
                         PTFeatureID = get_land_feature_ID(LID)
-                        FTName = Feature_Type_Name_data_dictionary(PTFeatureID)
+                        If Feature_Type_Name_data_dictionary.ContainsKey(PTFeatureID) Then FTName = Feature_Type_Name_data_dictionary(PTFeatureID) Else FTName = ""
                         EGrid.Rows.Item(FGID).Cells("Type of feature").Value = FTName
 
 

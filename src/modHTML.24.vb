@@ -7,7 +7,9 @@ Partial Module modHTML
 
     Public Sub land_desc_html(ByVal writer, ByVal LID)
         writer.WriteLine("<p align=left><h2>" & get_land_name(LID) & "</h2></p>")
-        writer.WriteLine("<p align=left>Feature type: " & Feature_Type_Name_data_dictionary(get_land_feature_ID(LID)) & "<br>")
+        Dim FID As Object = get_land_feature_ID(LID)
+        ' A feature whose type is not chosen yet (-1) shows no type name.
+        writer.WriteLine("<p align=left>Feature type: " & If(Feature_Type_Name_data_dictionary.ContainsKey(FID), Feature_Type_Name_data_dictionary(FID), "") & "<br>")
         Dim area_value, length_value, width_value, trees_value As Object
         Dim dim_text As Object
         area_value = Nothing
