@@ -75,7 +75,6 @@ Partial Module modHTML
                         Exit While
                     End If
                 End While
-                writer.WriteLine("</tr>")
                 If (j = cnt) Then
                     Exit While
                 End If
