@@ -320,7 +320,7 @@ skip_method:
         Dim url As String
         Try
 
-            url = "http://epsg.io/trans?x=" & easting_X & "&y=" & northing_Y & "&z=" & utm_zone & "&s_srs=" & source_EPSG & "&t_srs=" & target_EPSG & "&callback=jsonpFunction"
+            url = US_WebService_EPSG & "trans?x=" & easting_X & "&y=" & northing_Y & "&z=" & utm_zone & "&s_srs=" & source_EPSG & "&t_srs=" & target_EPSG & "&callback=jsonpFunction"
             ' This timed request makes an unreachable server throw within 3 seconds into the
             ' Catch, before the untimed DownloadString. Parsing reads only strResponse.
             Dim oRequest As Net.WebRequest = Net.WebRequest.Create(url)
@@ -432,7 +432,7 @@ skip_method:
         Dim url_GBIF As String
         Try
 
-            url_GBIF = "http://api.gbif.org/v1/species/search?q=" + sciname
+            url_GBIF = US_WebService_GBIF + "species/search?q=" + sciname
             'check internet connection
             Dim oRequest_temp As Net.WebRequest = Net.WebRequest.Create(url_GBIF)
             oRequest_temp.Timeout = 2000
@@ -871,7 +871,7 @@ skip_method:
         Dim url_GBIF As String
         Try
 
-            url_GBIF = "http://api.gbif.org/v1/species/" + nubKey
+            url_GBIF = US_WebService_GBIF + "species/" + nubKey
             'check internet connection
             Dim oRequest_temp As Net.WebRequest = Net.WebRequest.Create(url_GBIF)
             oRequest_temp.Timeout = 2000
@@ -921,9 +921,9 @@ skip_method:
         Dim url_GBIF As String
         Try
             If tp = 1 Then
-                url_GBIF = "http://api.gbif.org/v1/species/" + nubKey
+                url_GBIF = US_WebService_GBIF + "species/" + nubKey
             Else
-                url_GBIF = "http://api.gbif.org/v1/species/search?q=" + nubKey
+                url_GBIF = US_WebService_GBIF + "species/search?q=" + nubKey
             End If
             'check internet connection
             Dim oRequest_temp As Net.WebRequest = Net.WebRequest.Create(url_GBIF)

@@ -20,12 +20,19 @@ Partial Module modGISCore
         Dim key = "YOUR_LOCATIONIQ_API_KEY"
         ' Rquery goes into the URL as given, so the caller supplies any escaping of spaces or
         ' symbols.
-        query = "https://us1.locationiq.com/v1/search?key=" + key + "&q=" + Rquery + "&format=json"
+        query = US_WebService_LocationIQ + "search?key=" + key + "&q=" + Rquery + "&format=json"
 
         'get, read from web site data-----------------------------------------------------------------
 
         Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(query)
-        Dim response As System.Net.HttpWebResponse = request.GetResponse()
+        Dim response As System.Net.HttpWebResponse
+        ' A place the service cannot find is answered with 404 ("Unable to geocode"), which
+        ' GetResponse throws; that response goes on to the status check below.
+        Try
+            response = request.GetResponse()
+        Catch ex As System.Net.WebException When ex.Response IsNot Nothing
+            response = ex.Response
+        End Try
 
         If response.StatusCode <> System.Net.HttpStatusCode.OK Then
             myLatLon = Nothing

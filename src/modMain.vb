@@ -180,6 +180,10 @@ Public Module modMain
     Public US_ShowSplash As Boolean = True
     Public US_SHSI_Index_Calc_Type As Integer = 1
     Public US_UseMgCoeff As Integer = 0
+    'the addresses of the web services, before the path each lookup adds
+    Public US_WebService_EPSG As String = "http://epsg.io/"
+    Public US_WebService_GBIF As String = "http://api.gbif.org/v1/"
+    Public US_WebService_LocationIQ As String = "https://us1.locationiq.com/v1/"
     Public US_WorstBestCase As Integer = 2 '0 worst, 1 best, 2 average case
 
     Public Options_dictionary As New Dictionary(Of String, Object) 'option values by software variable name
@@ -417,6 +421,9 @@ Public Module modMain
         US_ShowSplash = GetSetting(app, "Settings", "US_ShowSplash", CStr(US_ShowSplash))
         US_SHSI_Index_Calc_Type = GetSetting(app, "Settings", "US_SHSI_Index_Calc_Type", CStr(US_SHSI_Index_Calc_Type))
         US_UseMgCoeff = GetSetting(app, "Settings", "US_UseMgCoeff", CStr(US_UseMgCoeff))
+        US_WebService_EPSG = GetSetting(app, "Settings", "US_WebService_EPSG", US_WebService_EPSG)
+        US_WebService_GBIF = GetSetting(app, "Settings", "US_WebService_GBIF", US_WebService_GBIF)
+        US_WebService_LocationIQ = GetSetting(app, "Settings", "US_WebService_LocationIQ", US_WebService_LocationIQ)
         US_WorstBestCase = GetSetting(app, "Settings", "US_WorstBestCase", CStr(US_WorstBestCase))
 
         'processing time history of the indicators and of the four estimation equations
