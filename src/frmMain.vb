@@ -915,7 +915,27 @@ outahere:
 
     Private Sub TransformCoordinatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransformCoordinatesToolStripMenuItem.Click
         ' Development test; ToolStripButton17 ("Farm and field activity record", which has no
-        ' screen in this version) calls it too. It does nothing in this version.
+        ' screen in this version) calls it too. A point is asked for, one entry a box, and shown
+        ' as the coordinate web service transforms it; an empty or cancelled entry ends it
+        ' without a lookup.
+        Dim prompts() As String = {"Easting / X:", "Northing / Y:", "UTM zone:", "Source coordinate system (EPSG code, e.g. 3035):", "Target coordinate system (EPSG code, e.g. 4326):"}
+        Dim entries(4) As String
+        For i = 0 To 4
+            myinputbox_Type = 4
+            Dim myinputbox_form As New frmMyInputBox
+            myinputbox_form.Text = "Transform coordinates"
+            myinputbox_form.Label1.Text = prompts(i)
+            myinputbox_form.ShowDialog()
+            If myinputbox_Cancel = True Or myinputbox_Text = "" Then Exit Sub
+            entries(i) = myinputbox_Text
+        Next
+        get_transformed_coordinates(entries(0), entries(1), entries(2), entries(3), entries(4))
+        ' The routine leaves 0, 0 where the lookup found nothing.
+        If transformed_coordinates.Latitude = 0 And transformed_coordinates.Longitude = 0 Then
+            MsgBox("Not found", MsgBoxStyle.Information, "Transform coordinates")
+        Else
+            MsgBox("Latitude: " & transformed_coordinates.Latitude & vbNewLine & "Longitude: " & transformed_coordinates.Longitude, MsgBoxStyle.Information, "Transform coordinates")
+        End If
     End Sub
 
     Private Sub GetIPAddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetIPAddressToolStripMenuItem.Click

@@ -5,6 +5,8 @@
 ''' 2 = allocate the shapes of the map layer layertoview (in Amap_trans) to the features of the
 '''     data file, and the PromptToLink choice;
 ''' 3 = a class of parameter myinputbox_PID (the crop species), starting from myinputbox_Text;
+''' 4 = a line of text (TextBox1), under the caller's title and prompt (Label1), returned in
+'''     myinputbox_Text;
 ''' 5 = the setting of option current_OPID, saved under its software variable name;
 ''' 6 = one item of ListBox3, filled by the caller, returned in myinputbox_ID and myinputbox_Text.
 ''' myinputbox_Cancel is True unless the box is closed with OK.
@@ -46,6 +48,9 @@ Public Class frmMyInputBox
                 TextBox2.Text = ""
                 parameter_classes_list(ListBox1, myinputbox_PID, "")
                 select_current_class()
+            Case 4
+                Panel1.Visible = True
+                Me.ClientSize = New Size(420, 150)
             Case 5
                 Panel5.Visible = True
                 Me.ClientSize = New Size(480, 300)
@@ -86,6 +91,8 @@ Public Class frmMyInputBox
                 End If
                 myinputbox_Text = ListBox1.SelectedItem.ToString
                 myinputbox_ID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
+            Case 4
+                myinputbox_Text = Trim(TextBox1.Text)
             Case 5
                 If save_option() = False Then Exit Sub
             Case 6

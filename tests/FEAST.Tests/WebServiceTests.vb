@@ -6,7 +6,7 @@ Imports FEAST
 ''' <summary>
 ''' The lookups on the web services (GBIF species, epsg.io coordinates, LocationIQ places),
 ''' against the stand-in stubs/WebServices started on a free port, with the program's settings
-''' pointed at it.
+''' pointed at it; and Development > Transform coordinates on the home screen.
 ''' </summary>
 Public Class WebServiceTests
     Inherits ProgramTest
@@ -60,6 +60,28 @@ Public Class WebServiceTests
         Assert.Equal(51.9692, place.Latitude)
         Assert.Equal(5.6654, place.Longitude)
         Assert.Null(GetLatLon_locationIQ("Nowhereville"))
+    End Sub
+
+    <Fact>
+    Public Sub Transform_coordinates_shows_the_point_in_the_target_system()
+        US_ShowSplash = False
+        Dim home As New frmMain
+        home.Show()
+        Dim entries As New Queue(Of String)({"3620438", "3203903", "0", "3035", "4326"})
+        Dim message As String = ""
+        answering(Sub(f)
+                      If TypeOf f Is frmMyInputBox Then
+                          CType(f, frmMyInputBox).TextBox1.Text = entries.Dequeue()
+                          CType(f, frmMyInputBox).Button1.PerformClick()
+                      Else
+                          ' a message box: its text is kept in a field of its own
+                          message = String.Join(" | ", f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f))))
+                          f.Close()
+                      End If
+                  End Sub, Sub() home.TransformCoordinatesToolStripMenuItem.PerformClick())
+        Assert.Empty(entries)
+        Assert.Matches("Latitude: 51\.50\d*\s+Longitude: -0\.12\d*", message)
+        home.Dispose()
     End Sub
 
 End Class
