@@ -1137,21 +1137,17 @@ Module modReports
                     REPfile.WriteLine("<p>" & desc & "</p>")
 
 
-                    ' -3 lists the habitat types after feature_list_listbox fills lst. The loop
-                    ' reads item 0 even when nothing else is there, so the list must have at least
-                    ' one entry.
+                    ' -3 lists the habitat types after feature_list_listbox fills lst; with no
+                    ' features the list is empty.
                     If PID = -3 Then
                         ' display any habitat types as list
                         REPfile.WriteLine("<p>Options available:</p>")
                         REPfile.WriteLine("<ul>")
                         Call feature_list_listbox(lst, False)
                         Dim r As Object
-                        r = -1
-                        Do
-                            r = r + 1
+                        For r = 0 To lst.Items.Count - 1
                             REPfile.WriteLine("<li>" & lst.Items(r).ToString & "</li>")
-                            If r = lst.Items.Count - 1 Then Exit Do
-                        Loop
+                        Next
                         REPfile.WriteLine("</ul>")
                     End If
 
