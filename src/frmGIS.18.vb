@@ -327,6 +327,10 @@ Partial Public Class frmGIS
         set_map_cursor(True)
     End Sub
 
+    Private Sub TempToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TempToolStripMenuItem1.Click
+        temp_hole1()
+    End Sub
+
     Private Sub temp_hole1()
 
         Dim n As Object
