@@ -2,9 +2,10 @@ Imports System.IO
 
 ''' <summary>
 ''' The Indicator and Biodiversity Monitoring Methods Explorer: lists the indicators, the feature
-''' types and the monitoring methods, and shows the page of the one chosen, with links between
-''' them (".iid" an indicator, ".fea" a feature type, ".met" a method). When Label1 holds the LID
-''' of a feature of the open data file, it opens on the page of that feature's type.
+''' types, the monitoring methods, the ecosystem-service groups and the species groups, and shows
+''' the page of the one chosen, with links between them (".iid" an indicator, ".fea" a feature
+''' type, ".met" a method). When Label1 holds the LID of a feature of the open data file, it opens
+''' on the page of that feature's type.
 ''' </summary>
 Public Class frmIndExp
 
@@ -17,6 +18,8 @@ Public Class frmIndExp
         ComboBox1.Items.Add(New clsItemData("Indicators", 1))
         ComboBox1.Items.Add(New clsItemData("Features", 2))
         ComboBox1.Items.Add(New clsItemData("Monitoring methods", 3))
+        ComboBox1.Items.Add(New clsItemData("Ecosystem services", 4))
+        ComboBox1.Items.Add(New clsItemData("Species groups", 5))
 
         Dim FID As Object = -1
         If IsNumeric(Label1.Text) And current_fmdb <> "" Then FID = get_land_feature_ID(CInt(Label1.Text))
@@ -41,7 +44,33 @@ Public Class frmIndExp
                 feature_list_listbox(ListBox1, False)
             Case 2
                 methods_search_listbox(ListBox1, TextBox1.Text)
+            Case 3
+                es_groups_listbox()
+            Case 4
+                FEAST_species_groups_listbox(ListBox1, False)
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' The ecosystem-service groups in the order of the admin screen's tree, each under its full
+    ''' path, after "All" (0) as the species groups list has it.
+    ''' </summary>
+    Private Sub es_groups_listbox()
+        ListBox1.Items.Clear()
+        ListBox1.Items.Add(New clsItemData("All", 0))
+        Dim tv As New TreeView
+        ES_treeview(tv, "All", "All", False, "ES name plain english")
+        add_es_nodes(tv.Nodes(0).Nodes)
+        tv.Dispose()
+        ListBox1.SelectedIndex = 0
+    End Sub
+
+    Private Sub add_es_nodes(ByVal nodes As TreeNodeCollection)
+        For Each nd As TreeNode In nodes
+            Dim ESID As Integer = CInt(get_details_from_node(nd, 2))
+            ListBox1.Items.Add(New clsItemData(get_es_group_details(ESID, 4), ESID))
+            add_es_nodes(nd.Nodes)
+        Next
     End Sub
 
     Private Sub select_in_list(ByVal ID As Object)
@@ -64,6 +93,10 @@ Public Class frmIndExp
                 feature_page(ID)
             Case 2
                 method_page(ID)
+            Case 3
+                es_group_page(ID)
+            Case 4
+                species_group_page(ID)
         End Select
     End Sub
 
@@ -137,6 +170,38 @@ Public Class frmIndExp
         method_explore_species_html(sw, MethID, True)
         method_explore_criteria_html(sw, MethID)
         end_page(sw)
+    End Sub
+
+    Private Sub es_group_page(ByVal ESID As Integer)
+        Cursor.Current = Cursors.WaitCursor
+        Dim sw As StreamWriter = start_page()
+        indi_explore_es_header(sw, ESID)
+        group_indicators(8, ESID)
+        indi_explore_indicators(sw, ListBox2, True)
+        end_page(sw)
+    End Sub
+
+    Private Sub species_group_page(ByVal SGID As Integer)
+        Cursor.Current = Cursors.WaitCursor
+        Dim sw As StreamWriter = start_page()
+        indi_explore_species_group_header(sw, SGID)
+        group_indicators(9, SGID)
+        indi_explore_indicators(sw, ListBox2, True)
+        end_page(sw)
+    End Sub
+
+    ''' <summary>
+    ''' Leaves in ListBox2 the indicators linked to the group: those whose detail tp (8 the ESID, 9
+    ''' the SGID, as the admin indicators screen links them) is GID, or, for GID 0 (All), is any
+    ''' group. An empty or 0 link is no link.
+    ''' </summary>
+    Private Sub group_indicators(ByVal tp As Integer, ByVal GID As Integer)
+        FEAST_indicator_list_listbox(ListBox2, "", 1, "")
+        For i As Integer = ListBox2.Items.Count - 1 To 0 Step -1
+            Dim linked = get_indicator_details(CType(ListBox2.Items(i), clsItemData).ItemData, tp)
+            If IsDBNull(linked) Then linked = 0
+            If linked = 0 Or (GID <> 0 And linked <> GID) Then ListBox2.Items.RemoveAt(i)
+        Next
     End Sub
 
     Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
