@@ -20,6 +20,9 @@ Public MustInherit Class ProgramTest
         If engine IsNot Nothing Then
             CType(engine.GetField("boundControls", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Hashtable).Add(New Object, Nothing)
         End If
+        ' Mono's file dialog opens in the desktop folder when the folder it used last (a folder of
+        ' an earlier test, now deleted) is gone, and stops on a message box where there is none.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
     End Sub
 
     Public Sub New()
