@@ -38,7 +38,7 @@ Public MustInherit Class ProgramTest
             f.Dispose()
         Next
         Application.DoEvents()
-        current_project = "" : current_fmdb = "" : current_BMDB = ""
+        current_project = "" : current_fmdb = "" : current_BMDB = "" : current_user_map = 0
     End Sub
 
     ' Runs act while a timer hands each dialog it opens to answer, once.
