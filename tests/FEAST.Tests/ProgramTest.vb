@@ -23,6 +23,19 @@ Public MustInherit Class ProgramTest
         ' Mono's file dialog opens in the desktop folder when the folder it used last (a folder of
         ' an earlier test, now deleted) is gone, and stops on a message box where there is none.
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf stop_timers
+    End Sub
+
+    ' When the runner unloads the tests' domain, Mono aborts its timer thread; an abort that lands
+    ' while that thread sorts its timers (the registry's pending writes, delays) comes out of the
+    ' sort as an unhandled exception, and the runner hangs in its exit. So no timer is left then.
+    Private Shared Sub stop_timers(ByVal sender As Object, ByVal e As EventArgs)
+        Dim scheduler = GetType(Threading.Timer).GetNestedType("Scheduler", BindingFlags.NonPublic)
+        If scheduler Is Nothing Then Return
+        Dim instance = scheduler.GetField("instance", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        SyncLock instance
+            scheduler.GetField("list", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(instance).Clear()
+        End SyncLock
     End Sub
 
     Public Sub New()
