@@ -6,7 +6,6 @@ Public Class AdminTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-admin-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
     Private ReadOnly forms As New List(Of Form)
 
     Public Sub New()
@@ -19,7 +18,6 @@ Public Class AdminTests
         For Each f In forms
             f.Dispose()
         Next
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
         MyBase.Dispose()
     End Sub
 

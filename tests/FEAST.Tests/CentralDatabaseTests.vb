@@ -6,15 +6,9 @@ Public Class CentralDatabaseTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-central-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
-        MyBase.Dispose()
     End Sub
 
     ' Opens a screen with a button of the admin panel, fills it in and closes it.

@@ -6,17 +6,11 @@ Public Class IndicatorExplorerTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-indexp-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
         modMain.start_up()
         HQ_flag = 1
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
-        MyBase.Dispose()
     End Sub
 
     ' Clicks a node of the screen's group tree, as a person does.

@@ -7,7 +7,6 @@ Public Class LandManagerTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-land-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
     Private ReadOnly forms As New List(Of Form)
     Private PID, FID, IID As Integer
 
@@ -33,7 +32,6 @@ Public Class LandManagerTests
         For Each f In forms
             f.Dispose()
         Next
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
         MyBase.Dispose()
     End Sub
 

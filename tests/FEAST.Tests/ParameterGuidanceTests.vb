@@ -6,7 +6,6 @@ Public Class ParameterGuidanceTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-guidance-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
@@ -16,11 +15,6 @@ Public Class ParameterGuidanceTests
         current_feature = Nothing
         current_group = Nothing
         US_AutoSave = True
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
-        MyBase.Dispose()
     End Sub
 
     <Fact>

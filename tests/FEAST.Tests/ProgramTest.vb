@@ -38,12 +38,16 @@ Public MustInherit Class ProgramTest
         End SyncLock
     End Sub
 
+    ' The data folder before the test, given back after it: a test points the program at its own.
+    Private ReadOnly data_home_before As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+
     Public Sub New()
         clean_up()
     End Sub
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         clean_up()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home_before)
     End Sub
 
     Private Shared Sub clean_up()

@@ -6,7 +6,6 @@ Public Class ReportBuilderTests
     Inherits ProgramTest
 
     Private ReadOnly data_home As String = Path.Combine(Path.GetTempPath(), "feast-reports-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly old_home As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
@@ -20,11 +19,6 @@ Public Class ReportBuilderTests
         lm.ToolStripButton2.PerformClick()
         lm.ToolStripButton2.PerformClick()
         lm.Dispose()
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", old_home)
-        MyBase.Dispose()
     End Sub
 
     <Fact>
