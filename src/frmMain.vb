@@ -912,6 +912,8 @@ outahere:
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         ' FEAST Admin Control Panel; the button shows in development (HQ) mode only.
         show_other_screen(Function() New frmAdminCentral, True)
+        'the lookups again, as the admin screens may have changed the central tables they are read from
+        load_central_lookups()
     End Sub
 
     Private Sub TransformCoordinatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransformCoordinatesToolStripMenuItem.Click

@@ -171,9 +171,10 @@ Partial Module modGetDataCore
     ''' <summary>
     ''' Adds six keys for each feature-impact row, e.g. F12I3Min, F12I3Max, F12I3MinBase,
     ''' F12I3MaxBase, F12I3MinMGT and F12I3MaxMGT. Null fields are stored as Nothing. The dictionary
-    ''' is not cleared here, so it must not already hold these keys.
+    ''' is cleared first, so a repeated call starts from empty.
     ''' </summary>
     Public Sub load_feature_impact_max_min_dictionary()
+        Feature_Impact_MaxMin_dictionary.Clear()
 
         Dim gdb As DAO.DBEngine
         gdb = New DAO.DBEngine

@@ -345,7 +345,16 @@ Public Module modMain
         impactdb_version = get_database_version("Indicator data", 0)
         FEAST_species_version = get_FEAST_species_database_version("Species data")
 
-        'lookups from the central database; the spatial IIDs need the indicator types first
+        load_central_lookups()
+
+    End Sub
+
+    ''' <summary>
+    ''' Fills the lookups from the central database. The start calls it, and the home screen again
+    ''' when the admin screens, which write the tables these are read from, are closed.
+    ''' </summary>
+    Public Sub load_central_lookups()
+        'the spatial IIDs need the indicator types first
         load_IID_data_dictionaries()
         load_Feature_Type_Name_data_dictionary()
         load_Crop_Flowering_data_dictionary()
@@ -357,7 +366,6 @@ Public Module modMain
         load_IID_FID_impact_equation_data_dictionary()
         load_feature_impact_max_min_dictionary()
         load_PPDB_data_dictionaries()
-
     End Sub
 
     ''' <summary>

@@ -73,9 +73,7 @@ Public Class CentralDatabaseTests
         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fs.IndGrid, {New DataGridViewCellEventArgs(0, 0)})
         fs.Close()
 
-        ' the program started again reads the administrator's entries (this one lookup is only
-        ' ever filled, once per run of the program)
-        Feature_Impact_MaxMin_dictionary.Clear()
+        ' the program started again reads the administrator's entries
         modMain.start_up()
         ' data saved as it is entered and its impacts shown, whatever an earlier run chose
         US_AutoSave = True : US_DisplayImpactsLFM = True

@@ -212,6 +212,29 @@ Public Class HomeTests
     End Sub
 
     <Fact>
+    Public Sub Feature_type_added_after_the_start_is_known_once_the_admin_panel_closes()
+        ' start_home adds Hedgerow to the central database after the start has read its lookups
+        start_home()
+        HQ_flag = 1
+        answering(Sub() home.ToolStripButton5.PerformClick(), "close")
+        HQ_flag = 0
+        answering(Sub() home.NewFileToolStripMenuItem.PerformClick(), dir & "/farm.efa")
+        US_AutoSave = True
+        Dim lm As New frmLandManager
+        lm.Show()
+        lm.ToolStripButton1.PerformClick()
+        lm.ToolStripButton2.PerformClick()
+
+        lm.DGV_Single.CurrentCell = row_of(lm.DGV_Single, -3).Cells(2)
+        lm.DGV_Single.BeginEdit(False)
+        Application.DoEvents()
+        CType(lm.DGV_Single.EditingControl, ComboBox).SelectedIndex = 0
+        lm.DGV_Single.EndEdit()
+        Assert.Equal("Hedgerow", row_of(lm.DGV_Single, -3).Cells(2).Value)
+        Assert.True(row_of(lm.DGV_Single, -4).Visible)
+    End Sub
+
+    <Fact>
     Public Sub Cancelled_or_unusable_file_names_change_nothing()
         start_home()
         answering(Sub() home.NewFEASTProjectToolStripMenuItem.PerformClick(), "Cancel")

@@ -12,12 +12,9 @@ Public Class LandManagerTests
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
-        Feature_Impact_MaxMin_dictionary.Clear()
         modMain.start_up()
         central_data()
-        ' the start again, so its lookups hold the administrator's entries (this one lookup is
-        ' only ever filled, once per run of the program)
-        Feature_Impact_MaxMin_dictionary.Clear()
+        ' the start again, so its lookups hold the administrator's entries
         modMain.start_up()
         current_project = ""
         current_fmdb = ""
