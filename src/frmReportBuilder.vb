@@ -104,8 +104,7 @@ Public Class frmReportBuilder
         EGrid.Columns.Clear()
         Select Case ContID
             Case 2
-                Export_land_table(ID, EGrid)
-                html_grid_sortable(writer, EGrid, False, False)
+                land_table_html(writer, ID, 1)
             Case 4
                 feature_details_table(writer, ID)
             Case 5

@@ -724,6 +724,11 @@ INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-14, 'Gr
 INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-15, 'Slope length', 15);
 INSERT INTO [P03 Data Items] ([DID], [Data Item Name], [Order]) VALUES (-16, 'Rainfall erosivity', 16);
 
+-- The pasture base every new feature is given (add_default_values_to_land: PID 138, Value ID 700),
+-- stored as the admin screens store a new parameter.
+INSERT INTO [P01 Parameters] ([PID], [Parameter name], [Parameter FV], [Sorted], [Whole farm], [Parameter SEI], [Multi-select], [Class group], [Class source], [Order]) VALUES (138, 'Pasture base', 1, 1, 0, 1, 0, 'N', 'Core', 1);
+INSERT INTO [P02 Parameter classes] ([CID], [PID], [Class name]) VALUES (700, 138, 'Permanent pasture');
+
 -- The items of a biodiversity monitoring record: the fields of [BioMonData] in a .bmd file, in
 -- field order (the record editor takes DID 2 and 3 as latitude and longitude, 12 as the species
 -- group and 14 as the IUCN status); Tools names the look-up its help page offers.

@@ -34,10 +34,10 @@ Public Class LandManagerTests
 
     Private Sub central_data()
         Dim db = New DAO.DBEngine().OpenDatabase(efadb)
-        PID = add_row(db, "P01 Parameters", "Parameter name", "Hedge cutting", "Order", 1, "Parameter SEI", 1, "Whole farm", True)
-        ' the pasture base every new feature starts with
-        add_row(db, "P01 Parameters", "PID", 138, "Parameter name", "Pasture base", "Order", 2, "Parameter SEI", 1)
-        add_row(db, "P02 Parameter classes", "CID", 700, "PID", 138, "Class name", "Permanent pasture")
+        ' the next number after the shipped pasture base (138) would be 139, which the grid shows
+        ' only for a wild connectivity problem
+        PID = 1
+        add_row(db, "P01 Parameters", "PID", PID, "Parameter name", "Hedge cutting", "Order", 2, "Parameter SEI", 1, "Whole farm", True)
         add_row(db, "P02 Parameter classes", "PID", PID, "Class name", "Every year")
         add_row(db, "P02 Parameter classes", "PID", PID, "Class name", "Every third year")
         FID = add_row(db, "F01 Features", "Feature name", "Hedgerow", "Hidden", "N", "Include HabCon", True)

@@ -25,10 +25,10 @@ Public Class MapEditorTests
         SaveSetting(program_name, "Settings", "US_BackgroundMap", "0")
         SaveSetting(program_name, "Settings", "SelectShapeOnly", "False")
         ' What an administrator keeps in the central database: a feature type with its area, and a
-        ' parameter.
+        ' parameter after the shipped pasture base.
         central_row("F01 Features", "FID", 1, "Feature name", "Grassland", "Include HabCon", True)
         central_row("F03 Feature-Data Items", "FID", 1, "DID", -4)
-        central_row("P01 Parameters", "PID", 1, "Parameter name", "Grazing", "Order", 1, "Parameter SEI", 1)
+        central_row("P01 Parameters", "PID", 1, "Parameter name", "Grazing", "Order", 2, "Parameter SEI", 1)
         load_Feature_Type_Name_data_dictionary()
         box_timer = New Timer With {.Interval = 100}
         AddHandler box_timer.Tick, AddressOf answer_box

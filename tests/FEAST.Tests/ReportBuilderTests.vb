@@ -40,10 +40,28 @@ Public Class ReportBuilderTests
         Assert.Equal("Group name|Land table", contents)
         Dim report = IO.File.ReadAllText(LAD_path.Replace("\", "/") & "/report_builder.htm")
         Assert.Contains("<h2>New Group 1</h2>", report)
-        Assert.Contains("<td class=s1>New feature 1</td>", report)
-        Assert.Contains("<td class=s1>New feature 2</td>", report)
+        Assert.Contains("<td class=s1><a href=1.fea>New feature 1</a></td>", report)
+        Assert.Contains("<td class=s1><a href=2.fea>New feature 2</a></td>", report)
+        ' a feature with no size recorded: no markup written as text
+        Assert.Contains("<td class=s1>No data</td>", report)
+        Assert.DoesNotContain("&lt;", report)
         Assert.Contains("""2-1.csv""", report)
         Assert.Contains("""2-1.xls""", report)
+    End Sub
+
+    <Fact>
+    Public Sub Feature_report_of_a_new_feature_lists_its_parameters()
+        Dim rb As New frmReportBuilder
+        rb.Show()
+        pick(rb.ListBox1.Items, "Feature", Sub(i) rb.ListBox1.SelectedIndex = i)
+        pick(rb.ListBox3.Items, "New feature 2", Sub(i) rb.ListBox3.SelectedIndex = i)
+        rb.ToolStripButton1.PerformClick()
+
+        ' every new feature starts with the pasture base of the shipped central database
+        Dim report = IO.File.ReadAllText(LAD_path.Replace("\", "/") & "/report_builder.htm")
+        Assert.Contains("<h2>Feature parameters</h2>", report)
+        Assert.Contains("<td class=s1>Pasture base</td>", report)
+        Assert.Contains("<h2>Impacts of the feature</h2>", report)
     End Sub
 
     <Fact>
