@@ -14,8 +14,8 @@ Public Class LandManagerTests
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data_home)
         modMain.start_up()
         central_data()
-        ' the start again, so its lookups hold the administrator's entries
-        modMain.start_up()
+        ' the lookups read again, as the program does when the admin screens close
+        load_central_lookups()
         current_project = ""
         current_fmdb = ""
         current_feature = Nothing
