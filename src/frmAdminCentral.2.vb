@@ -509,6 +509,7 @@ jump1:
 
     Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton12.Click
         Dim i As Object
+        If ListBox5.SelectedIndex < 0 Then Exit Sub
         skipflag = 1
         i = ListBox5.SelectedIndex
         ListBox5.Items.RemoveAt(i)
