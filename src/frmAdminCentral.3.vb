@@ -14,6 +14,8 @@ Partial Public Class frmAdminCentral
         Dim IGID, IID, il, ngi As Object
         Dim rs As Recordset
 
+        If ListBox2.SelectedItem Is Nothing Then Exit Sub
+
         ''open database
         dbs = ds.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
