@@ -36,6 +36,15 @@ Partial Public Class frmAdminCentral
 
         sqlstring = "SELECT * from [" & "B01 Biblio" & "]"
         efa_Rec = efa_db.OpenRecordset(sqlstring)
+        If efa_Rec.EOF = True Then
+            efa_Rec.Close()
+            efa_Rec = Nothing
+            efa_db.Close()
+            efa_db = Nothing
+            Cursor.Current = Cursors.Default
+            Me.UseWaitCursor = False
+            Exit Sub
+        End If
         ' DAO only knows the full RecordCount after moving to the last record, and the loop below
         ' relies on that count to stop.
         efa_Rec.MoveLast()
@@ -310,6 +319,8 @@ Partial Public Class frmAdminCentral
         Dim efadb As DAO.Database
         Dim DBE As DAO.DBEngine
         Dim NoRecs, y, speciesKeyvalue As Object
+
+        If ListBox2.SelectedItem Is Nothing Then Exit Sub
 
         'Setting the database object equal to the open MDI Database.
         DBE = New DAO.DBEngine
