@@ -46,13 +46,14 @@ Public Class frmAdminFW
         Dim y As Integer
 
         sLine = Clipboard.GetText()
+        If sLine.EndsWith(System.Environment.NewLine) Then sLine = sLine.Substring(0, sLine.Length - System.Environment.NewLine.Length)
         sLines = sLine.Split(System.Environment.NewLine)
         Try
             row = dgv.SelectedCells(0).RowIndex
             col = dgv.SelectedCells(0).ColumnIndex
 
 
-            For x = 0 To sLines.Length
+            For x = 0 To sLines.Length - 1
                 cellArray = sLines(x).Split(vbTab)
                 cur_col = col
                 For y = 0 To cellArray.Length - 1
@@ -62,6 +63,7 @@ Public Class frmAdminFW
                 row = row + 1
             Next
         Catch ex As System.Exception
+            MsgBox("The paste could not be completed: " & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Paste")
         End Try
     End Sub
 
@@ -287,6 +289,7 @@ next_loop:
 
         DBE = New DBEngine
         efaDB = DBE.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
+        Try
 
         ' Any "]" is removed from the table name so it cannot end the bracketed name early.
         sql = "SELECT * from [" & Replace(CStr(ESList), "]", "") & "]"
@@ -331,11 +334,13 @@ nextrecord:
             rs.MoveNext()
         Loop
 
-        rs.Close()
+        Finally
+        If rs IsNot Nothing Then rs.Close()
         rs = Nothing
 
         efaDB.Close()
         efaDB = Nothing
+        End Try
 
         MsgBox("Complete")
 

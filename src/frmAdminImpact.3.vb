@@ -39,8 +39,8 @@ Partial Public Class frmAdminImpact
         Dim RowSplitter As Char() = New Char() {Environment.NewLine}
         Dim MyData As String() = MyClipboardText.Split(RowSplitter)
 
-        ' Any exception, including running past the last grid row or column, ends pasting without
-        ' a message. Cells already written keep their new values.
+        ' Any exception, including running past the last grid row or column, ends pasting with a
+        ' message. Cells already written keep their new values.
         Try
             ' Pasting starts at the first selected cell and overwrites cells to the right and
             ' below it.
@@ -60,7 +60,7 @@ Partial Public Class frmAdminImpact
                 CurrentRow += 1
             Next
         Catch ex As Exception
-            ' Do nothing
+            MsgBox("The paste could not be completed: " & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Paste")
         End Try
     End Sub
 

@@ -252,8 +252,9 @@ Partial Public Class frmDataSync
         If dgv.SelectedCells.Count > 1 Then
             onecell = True
         End If
-        ' Any exception ends the paste silently. This includes having no selected cell or writing
-        ' past the last row or column, and cells written before the error keep their new values.
+        ' Any exception ends the paste with a message. This includes having no selected cell or
+        ' writing past the last row or column, and cells written before the error keep their new
+        ' values.
         Try
             rowIndex = dgv.SelectedCells(0).RowIndex
             startCol = dgv.SelectedCells(0).ColumnIndex
@@ -283,7 +284,7 @@ Partial Public Class frmDataSync
                 rowIndex = rowIndex + 1
             Next i
         Catch ex As Exception
-            'do nothing
+            MsgBox("The paste could not be completed: " & ex.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Paste")
         End Try
 
     End Sub
