@@ -29,6 +29,7 @@ Partial Public Class frmAdminImpact
         'Read combo selections
         ElID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         IndicID = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        If ListBox1.SelectedIndex = -1 AndAlso ListBox1.Items.Count > 0 Then ListBox1.SelectedIndex = 0
         FactID = CType(ListBox1.SelectedItem, clsItemData).ItemData
 
         get_factor_details()
@@ -44,6 +45,13 @@ Partial Public Class frmAdminImpact
         EquationGrid.Columns.Add("Factor ID", "Factor ID")
         EquationGrid.Columns.Add("Handle", "Handle")
 
+        ' Longer handles are replaced first, so a handle is never replaced inside a longer one.
+        Dim HandleOrder As New System.Collections.Generic.List(Of Integer)
+        For r As Integer = 0 To EquationGrid.Rows.Count - 1
+            HandleOrder.Add(r)
+        Next
+        HandleOrder.Sort(Function(a As Integer, b As Integer) Convert.ToString(EquationGrid.Rows(b).Cells("Handle").Value).Length.CompareTo(Convert.ToString(EquationGrid.Rows(a).Cells("Handle").Value).Length))
+
         icount = -1
         ' The loop body runs before the count check, so the grid needs at least one row.
         Do
@@ -51,8 +59,8 @@ Partial Public Class frmAdminImpact
 
             icount = icount + 1
 
-            FactorHandle = EquationGrid.Rows(icount).Cells("Handle").Value
-            FactorName = EquationGrid.Rows(icount).Cells("Factor").Value
+            FactorHandle = EquationGrid.Rows(HandleOrder(icount)).Cells("Handle").Value
+            FactorName = EquationGrid.Rows(HandleOrder(icount)).Cells("Factor").Value
 
             ' Replaces every case-sensitive occurrence of the handle with the factor name, so
             ' "F1*F2" becomes "Rainfall*F2" once F1 is mapped to Rainfall.

@@ -59,6 +59,7 @@ Partial Public Class frmAdminImpact
 
         x = CInt(CType(Me.ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         y = CInt(CType(Me.ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        If ListBox1.SelectedIndex = -1 AndAlso ListBox1.Items.Count > 0 Then ListBox1.SelectedIndex = 0
         k = CType(ListBox1.SelectedItem, clsItemData).ItemData
 
         get_factor_details()
