@@ -49,6 +49,7 @@ Partial Public Class frmAdminImpact
         SaveSetting(Application.ProductName, "Settings", "lastpath_xlsx", lastpath_xlsx)
 
         Dim app As Excel.Application = CreateObject("Excel.Application")
+        Try
         Dim wb As Excel.Workbook = app.Workbooks.Add
         Dim ws As Excel.Worksheet = wb.Worksheets(1)
         ws.Name = "Equation"
@@ -79,7 +80,7 @@ Partial Public Class frmAdminImpact
             factor = Me.EquationGrid.Rows(curr).Cells("Factor").Value
 
             ' Handles are replaced by factor names in grid order to build the transposed equation.
-            equation_modf = Replace(equation_modf, handle, factor)
+            equation_modf = System.Text.RegularExpressions.Regex.Replace(CStr(equation_modf), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(handle)) & "\b", Function(m) CStr(factor))
 
             ' Sheet 1 is "Equation", so p follows the new sheet. With three factors, sheets 2 to 4
             ' are named after their handles.
@@ -251,8 +252,10 @@ Partial Public Class frmAdminImpact
         app.DisplayAlerts = False
         ' Saving from a sheet writes the whole workbook, in the format given by the .xlsx path.
         ws.SaveAs(lpath)
-        app.Quit()
-        Cursor.Current = Cursors.Default
+        Finally
+            app.Quit()
+            Cursor.Current = Cursors.Default
+        End Try
 
 skip:
 
