@@ -46,7 +46,8 @@ Partial Public Class frmAdminImpact
             ' below it.
             Dim CurrentRow As Integer = dgv.SelectedCells(0).RowIndex
             Dim CurrentColumn As Integer = dgv.SelectedCells(0).ColumnIndex
-            For Line As Integer = 0 To MyData.Length
+            For Line As Integer = 0 To MyData.Length - 1
+                If Line = MyData.Length - 1 AndAlso MyData(Line).Replace(vbLf, "") = "" Then Exit For
                 Dim ColumnSplitter As Char() = New Char() {vbTab}
                 Dim MyData1 As String() = MyData(Line).Split(ColumnSplitter)
                 Dim ColumnCounter As Integer = CurrentColumn
