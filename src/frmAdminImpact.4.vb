@@ -5,7 +5,7 @@ Partial Public Class frmAdminImpact
 
     ''' <summary>
     ''' Rebuilds ImpactGrid from the stored rows for one feature, impact and factor. Exactly one
-    ''' stored value row gives a single "Single value" cell. Any other count gives one column per
+    ''' stored value row with an empty ClassCode gives a single "Single value" cell. Otherwise one column per
     ''' parameter, a "Value" column and one row per stored value. With no value rows the grid stays
     ''' cleared.
     ''' </summary>
@@ -22,6 +22,7 @@ Partial Public Class frmAdminImpact
         dbengine = New DAO.DBEngine
         db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         Cursor.Current = Cursors.WaitCursor
+        Try
 
         sqlstring = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID
         rs = db.OpenRecordset(sqlstring)
@@ -32,7 +33,7 @@ Partial Public Class frmAdminImpact
             temp = rs.RecordCount
             rs.MoveFirst()
             ' j only records the layout choice here. It is reused below as the row index.
-            If temp = 1 Then
+            If temp = 1 AndAlso Convert.ToString(rs.Fields("ClassCode").Value) = "" Then
                 j = 2
             Else
                 j = 1
@@ -157,11 +158,19 @@ Partial Public Class frmAdminImpact
             rs = Nothing
         End If
 
+        Catch
+            Try
+                If rs IsNot Nothing Then rs.Close()
+            Catch
+            End Try
+            Throw
+        Finally
         ImpactGrid.Visible = True
 
         db.Close()
         db = Nothing
         Cursor.Current = Cursors.Default
+        End Try
     End Sub
 
     Private Sub save_feature_lookup_factor_data()
@@ -340,8 +349,8 @@ Partial Public Class frmAdminImpact
         If k = True Then add_normal_parameter_classes(pname, PID)
     End Sub
     ''' <summary>
-    ''' Returns True unless a column's name, parsed as an integer, equals PID. Only "Value" is
-    ''' skipped in the comparison.
+    ''' Returns True unless a column's name, parsed as an integer, equals PID. Only "Value" and
+    ''' "Single value" are skipped in the comparison.
     ''' </summary>
     Private Function add_parameter_to_meta_model_grid(ByVal PID) As Object
         'checks to see if PID has already been added
@@ -352,7 +361,7 @@ Partial Public Class frmAdminImpact
             'check to see if already added
             t = 0
             For k = t To (ImpactGrid.Columns.Count - 1)
-                If ImpactGrid.Columns(k).Name = "Value" Then
+                If ImpactGrid.Columns(k).Name = "Value" Or ImpactGrid.Columns(k).Name = "Single value" Then
                     'do nothing here, just bypass
                 ElseIf CInt(ImpactGrid.Columns(k).Name) = PID Then
                     add_parameter_to_meta_model_grid = False

@@ -124,7 +124,7 @@ Partial Public Class frmAdminImpact
                 Next
                 ' Each new parameter column is appended after Value. This keeps Value displayed at
                 ' the far right.
-                ImpactGrid.Columns("Value").DisplayIndex = ImpactGrid.Columns.Count - 1
+                If ImpactGrid.Columns.Contains("Value") Then ImpactGrid.Columns("Value").DisplayIndex = ImpactGrid.Columns.Count - 1
 
             End If
 
