@@ -221,8 +221,11 @@ Partial Public Class frmAdminImpact
         ' Suppresses Excel prompts, so an existing file of the same name is overwritten.
         appexcel.DisplayAlerts = False
         ' Saves the whole workbook. The export folder on the Desktop is not created here.
-        appworksheet.SaveAs(fn)
-        appexcel.Quit()
+        Try
+            appworksheet.SaveAs(fn)
+        Finally
+            appexcel.Quit()
+        End Try
 
 
         ' tp = 1 only saves; any other value also opens the file with its associated program.
@@ -266,6 +269,8 @@ Partial Public Class frmAdminImpact
     Private Sub ToolStripButton27_Click(sender As Object, e As EventArgs) Handles ToolStripButton27.Click
 
         'add the factor scores for this parameter
+        ' A grid already showing a variant has no Score column; No variant comes first.
+        If Not ClassScoreGrid.Columns.Contains("Score") Then Exit Sub
         ClassScoreGrid.Columns.Remove("Score")
 
         Dim PID = CInt(CType(ToolStripComboBox5.SelectedItem, clsItemData).ItemData)
