@@ -170,7 +170,9 @@ Partial Public Class frmAdminImpact
         oDB = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         '   This is the class score table: FID, IID, FactorID, ParamID, ClassID and Score.  Parameter PCI, ICI etc is not stored here
         Z = "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID & " and [PID] = " & PID
-        Dim oRec As Recordset
+        Dim oRec As Recordset = Nothing
+        oDBEngine.BeginTrans()
+        Try
         oRec = oDB.OpenRecordset(Z)
         ' Every stored score for this parameter is deleted before the grid is written back, so the
         ' grid replaces the whole set. An empty grid leaves the parameter with no scores.
@@ -227,6 +229,13 @@ Partial Public Class frmAdminImpact
                 Next
             End If
         End If
+        oDBEngine.CommitTrans()
+        Catch
+            oDBEngine.Rollback()
+            If oRec IsNot Nothing Then oRec.Close()
+            oDB.Close()
+            Throw
+        End Try
         oRec.Close()
         oRec = Nothing
         oDB.Close()

@@ -10,6 +10,10 @@ Namespace DAO
     <ComVisible(True)>
     Public Class DBEngine
 
+        ' The databases this engine opened; a transaction covers those still open, as the
+        ' default workspace's transaction covers its databases.
+        Private ReadOnly opened As New List(Of Database)
+
         ''' <summary>
         ''' Opens an existing data file. Options (exclusive) is accepted and has no effect;
         ''' ReadOnly opens the file read-only; a connect string such as "MS Access;PWD=..." is
@@ -28,8 +32,32 @@ Namespace DAO
             End If
             Dim file_path As String = Database.local_path(Name)
             If Not File.Exists(file_path) Then Throw New FileNotFoundException("Could not find file '" & Name & "'.", Name)
-            Return New Database(Name, file_path, read_only)
+            Dim db As New Database(Name, file_path, read_only)
+            opened.Add(db)
+            Return db
         End Function
+
+        Public Sub BeginTrans()
+            run_on_open("BEGIN")
+        End Sub
+
+        Public Sub CommitTrans(Optional ByVal Options As Integer = 0)
+            run_on_open("COMMIT")
+        End Sub
+
+        ''' <summary>Undoes what was written since BeginTrans in the databases still open.</summary>
+        Public Sub Rollback()
+            run_on_open("ROLLBACK")
+        End Sub
+
+        Private Sub run_on_open(ByVal sql As String)
+            opened.RemoveAll(Function(x) x.conn Is Nothing)
+            For Each db In opened
+                Using cmd = db.command(sql)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Sub
 
         ''' <summary>
         ''' Makes a new, empty data file. Locale and Options (the Jet format version) are accepted
