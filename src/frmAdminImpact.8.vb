@@ -153,6 +153,7 @@ Partial Public Class frmAdminImpact
         ' 7 is No and 2 is Cancel, so only Yes continues.
         If i = 7 Or i = 2 Then Exit Sub
         dbe = New DAO.DBEngine
+        Try
         db = dbe.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         SQL = "SELECT * from [I05 Impact Feature-Lookup-Factor-Parameters] where " & "[FID] = " & fid & " and [IID] = " & iid & " and [Factor ID] = " & factorid
         rs = db.OpenRecordset(SQL)
@@ -195,6 +196,9 @@ Partial Public Class frmAdminImpact
         rs = Nothing
         db.Close()
         db = Nothing
+        Finally
+            If db IsNot Nothing Then db.Close()
+        End Try
         ImpactGrid.Rows.Clear()
     End Sub
 
@@ -234,12 +238,13 @@ Partial Public Class frmAdminImpact
             Loop
             If j = ImpactGrid.Rows.Count - 1 Then Exit Do
         Loop
+        If ListBox2.Items.Count = 0 Then Exit Sub
         ImpactGrid.Rows.Clear()
         ImpactGrid.Columns.Clear()
         '---------------now fill in the parameter columns from what's in CopyGrid
         k = -1
         ' ListBox2 is never empty here because the grid had at least one column. With only one
-        ' column, though, it is empty and Items(0) fails.
+        ' column, though, it is empty and the sub exits before the grid is cleared.
         Do
             k = k + 1
             qj = ListBox2.Items(k).ToString
