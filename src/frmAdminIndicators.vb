@@ -187,6 +187,7 @@ Public Class frmAdminIndicators
     End Sub
 
     Private Sub indicator_info_display()
+        If Me.ListBox1.SelectedItem Is Nothing Then Exit Sub
         Dim IID = DirectCast(Me.ListBox1.SelectedItem, clsItemData).ItemData
 
         ' The group tab reloads the grid as well, because linking, clearing and highlighting read
@@ -237,6 +238,7 @@ Public Class frmAdminIndicators
         strsql = "SELECT * from [A01 Indicator List] where [IID] = " & IID
 
         Dim rs As DAO.Recordset = db.OpenRecordset(strsql)
+        Try
         rs.Edit()
 
         row_no = -1
@@ -265,10 +267,12 @@ skip_save_IID:
 
         rs.Update(1)
 
+        Finally
         rs.Close()
         rs = Nothing
         db.Close()
         db = Nothing
+        End Try
     End Sub
 
     Private Sub ShowActiveIndicatorsOnlyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowActiveIndicatorsOnlyToolStripMenuItem.Click
@@ -560,6 +564,7 @@ proceed_to_add:
                     ' Group node keys take the form "G" & level & "~" & ID, e.g. level 3 and ID 42
                     ' give "G3~42". If several nodes match, the last one found stays selected.
                     FoundNodes = TreeView1.Nodes.Find("G" & SGlevel & "~" & linknodeID, True)
+                    If FoundNodes.Length = 0 Then TreeView1.SelectedNode = Me.TreeView1.Nodes(0)
 
                     For intLoop As Integer = 0 To FoundNodes.Length - 1
                         TreeView1.SelectedNode = FoundNodes(intLoop)
