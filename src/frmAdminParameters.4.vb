@@ -74,6 +74,9 @@ Partial Public Class frmAdminParameters
         Dim PID, CropID, n As Object
         Dim result As Object
 
+        If ListBox6.SelectedIndex = -1 Or ListBox11.Items.Count = 0 Then
+            Exit Sub
+        End If
         result = MsgBox("Are you sure you want to add all the crops listed to the classes for this parameter?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Add all")
         If result = vbCancel Or result = vbNo Then
             Exit Sub
@@ -192,7 +195,7 @@ Partial Public Class frmAdminParameters
         rflag = False
         FIDlist2 = New ListBox
 
-        If rs.EOF = False Then
+        Do While rs.EOF = False
             testname = rs.Fields("ClassCode").Value
 
             Do
@@ -231,7 +234,8 @@ Partial Public Class frmAdminParameters
                     End If
                 Loop
             End If
-        End If
+            rs.MoveNext()
+        Loop
         rs.Close()
         If rflag = False Then
             ' A class is also treated as in use when it has scores in I08 under the same ID.
@@ -326,7 +330,7 @@ Partial Public Class frmAdminParameters
     End Sub
 
     Private Sub ToolStripButton34_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton34.Click
-        If ListBox12.Items.Count > 0 Then
+        If ListBox12.Items.Count > 0 And ListBox12.SelectedIndex >= 0 Then
             Dim n As Object
             n = ListBox12.SelectedIndex
             ListBox12.Items.RemoveAt(CInt(n))
