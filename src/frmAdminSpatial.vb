@@ -419,23 +419,28 @@ Public Class frmAdminSpatial
         ' Each grid row is written to the field named in its Item column. A missing record is
         ' created with its IID first, an existing one is edited; both paths then share this loop
         ' and the single Update.
-        i = -1
-        Do
-            i = i + 1
-            tmp_field = SM_settings_Grid.Rows(i).Cells("Item").Value
-            ds.Fields(tmp_field).Value = SM_settings_Grid.Rows(i).Cells("Value").Value
-            If i = SM_settings_Grid.Rows.Count - 1 Then Exit Do
-        Loop
+        Try
+            i = -1
+            Do
+                i = i + 1
+                tmp_field = SM_settings_Grid.Rows(i).Cells("Item").Value
+                ds.Fields(tmp_field).Value = SM_settings_Grid.Rows(i).Cells("Value").Value
+                If i = SM_settings_Grid.Rows.Count - 1 Then Exit Do
+            Loop
 
-        ds.Fields("Notes").Value = TextBox1.Text
+            ds.Fields("Notes").Value = TextBox1.Text
 
-        ds.Update(1)
+            ds.Update(1)
+        Catch
+            ds.CancelUpdate()
+            Throw
+        Finally
+            ds.Close()
 
-        ds.Close()
-
-        ds = Nothing
-        Db.Close()
-        Db = Nothing
+            ds = Nothing
+            Db.Close()
+            Db = Nothing
+        End Try
 
     End Sub
 
@@ -497,7 +502,9 @@ Public Class frmAdminSpatial
         'Remove
         Dim current_item As Object = ListBox5.SelectedIndex
         ' The link stays in the table until ToolStripButton3 saves the list.
-        ListBox5.Items.RemoveAt(current_item)
+        If current_item >= 0 Then
+            ListBox5.Items.RemoveAt(current_item)
+        End If
         skipflag = 0
     End Sub
 

@@ -260,6 +260,13 @@ Namespace DAO
             buffer = Nothing
         End Sub
 
+        ''' <summary>Drops the row AddNew or Edit began; the table keeps what it held.</summary>
+        Public Sub CancelUpdate(Optional ByVal UpdateType As Integer = 1)
+            If edit_mode = 0 Then Throw New InvalidOperationException("Update or CancelUpdate without AddNew or Edit.")
+            edit_mode = 0
+            buffer = Nothing
+        End Sub
+
         ' The row as the table now holds it (AutoNumber and defaults filled in).
         Private Function read_row(ByVal rowid As Long) As Object()
             Dim row(columns.Count - 1) As Object
