@@ -234,7 +234,7 @@ Partial Public Class frmBioMonData
             NavLinksGrid.Rows.Item(rc).Cells("Page").Value = page
             ' The first page starts at 0 and later pages start one past the previous Rowend.
             NavLinksGrid.Rows.Item(rc).Cells("Rowstart").Value = rs + 1
-            If rows < 1000 Then
+            If rows <= 1000 Then
                 NavLinksGrid.Rows.Item(rc).Cells("Rowend").Value = ((page - 1) * 1000) + rows
                 Exit Do
             Else
