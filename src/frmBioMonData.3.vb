@@ -260,10 +260,10 @@ Partial Public Class frmBioMonData
             'Parse the values from the current csv line and add to grid columns. Cells row coordinate ix is defined above
             '
             a = line.Split(separator)
-            ' The loop stops one short of the upper bound, so the last tab-separated field of
-            ' every line, header included, never reaches the grid. Headers and values stay matched
+            ' The loop runs to the upper bound, so every tab-separated field of every line,
+            ' header included, reaches the grid. Headers and values stay matched
             ' by index z.
-            For z = 0 To (a.GetUpperBound(0) - 1)
+            For z = 0 To a.GetUpperBound(0)
                 If rowindex = 1 Then
                     '
                     'Add the column in the grid
@@ -287,9 +287,8 @@ Partial Public Class frmBioMonData
         ImportGrid.Visible = True
         ToolStripProgressBar1.Visible = False
         ToolStripStatusLabel5.Visible = False
-        ' rowindex ends as the total line count of the file, header included, not the number of
-        ' rows on this page.
-        ToolStripStatusLabel4.Text = "No. of records: " & rowindex
+        ' The grid holds only the data rows of this page, without the header line.
+        ToolStripStatusLabel4.Text = "No. of records: " & ImportGrid.Rows.Count
         Cursor.Current = Cursors.Default
     End Sub
 
@@ -334,6 +333,7 @@ Partial Public Class frmBioMonData
         '
         Dim currentMouseOverColumn As Object
 
+        If ImportGrid.CurrentCell Is Nothing Then Exit Sub
         currentMouseOverColumn = ImportGrid.CurrentCell.ColumnIndex
         '
         'Hack for GBIF
