@@ -272,6 +272,7 @@ Partial Public Class frmBioMonData
 
         'cycle
         'get all data from datagrid and put in BioMon db
+        Try
         ToolStripProgressBar1.Maximum = ImportGrid.Rows.Count - 1
         Dim counter As Object = -1
         Do
@@ -381,9 +382,10 @@ skip:
                 Exit Do
             End If
         Loop
-
-        rs.Close()
-        daoDB.Close()
+        Finally
+            rs.Close()
+            daoDB.Close()
+        End Try
         rs = Nothing
         daoDB = Nothing
 
