@@ -577,6 +577,7 @@ Partial Public Class frmBioMonData
         End If
 
         Dim xlApp As Excel.Application = CreateObject("Excel.Application")
+        Try
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sfile)
 
         Dim LGE
@@ -617,12 +618,15 @@ Partial Public Class frmBioMonData
             End If
         Loop
 
-        xlApp.Quit()
+        Finally
+            xlApp.Quit()
+        End Try
 
     End Sub
     Private Sub temp_add_coordinates(sfile)
         Dim latit
         Dim xlApp As Excel.Application = CreateObject("Excel.Application")
+        Try
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sfile)
 
         Dim LGE
@@ -664,7 +668,9 @@ Partial Public Class frmBioMonData
 
         ' Saving writes the new coordinates back into the workbook the user picked.
         xlBook.Close(True)
-        xlApp.Quit()
+        Finally
+            xlApp.Quit()
+        End Try
     End Sub
 
     ''' <summary>
