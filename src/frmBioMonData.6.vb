@@ -14,6 +14,7 @@ Partial Public Class frmBioMonData
         Catch ex As Exception
             ' Show again on failure so this window is never left hidden.
             Me.Show()
+            System.Windows.Forms.MessageBox.Show(Me, ex.Message, Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
     End Sub
