@@ -244,7 +244,7 @@ Partial Public Class frmDataSync
         ' Get the text from clipboard
         Dim pastedData As String = Clipboard.GetText
         ' Split the text into rows
-        rows = pastedData.Split(New Char() {CChar(Environment.NewLine)})
+        rows = pastedData.TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(New String() {Environment.NewLine}, StringSplitOptions.None)
 
         Dim onecell = False
         ' When more than one cell is selected, each pasted value is written into every selected
@@ -259,7 +259,7 @@ Partial Public Class frmDataSync
             rowIndex = dgv.SelectedCells(0).RowIndex
             startCol = dgv.SelectedCells(0).ColumnIndex
 
-            For i As Integer = 0 To rows.Length
+            For i As Integer = 0 To rows.Length - 1
 
                 ' Split row into cell values
                 Dim cells() As String = rows(i).Split(New Char() {ControlChars.Tab})
