@@ -104,7 +104,7 @@ Partial Public Class frmDataSync
 
             ' The maximum is NumShapes - 1 so the zero-based shape index can be used directly as
             ' the progress value.
-            ToolStripProgressBar2.Maximum = .NumShapes - 1
+            ToolStripProgressBar2.Maximum = Math.Max(0, .NumShapes - 1)
             'Record data into applicable table
             If (.NumShapes > 0) Then
                 sindex = -1
@@ -171,7 +171,7 @@ Partial Public Class frmDataSync
             End If
         Else
             ' The tab-page "Monitor Data Table" is selected
-            If (IsNothing(MapDataImportGrid.CurrentCell)) Then
+            If (IsNothing(If(TabControl5.SelectedIndex = 0, MapDataSourceGrid, MapDataImportGrid).CurrentCell)) Then
                 Exit Sub
             Else
                 ' On AxMap2, linked source data sits on layer 1 and new import data on layer 2,
