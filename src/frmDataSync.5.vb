@@ -230,6 +230,7 @@ Partial Class frmDataSync
         grp = CInt(CType(ToolStripComboBox6.Items(idx), clsItemData).ItemData)
         Dim row As Object
         row = -1
+        If MapDataGrid.Rows.Count = 0 Then Exit Sub
         ' Each row is hidden first and then shown again if it passes the filter. Group 2 shows
         ' only rows whose LID is 0, and any other group shows every row.
         Do
@@ -531,6 +532,7 @@ gotnext:
     End Sub
 
     Private Sub import_get_FEAST_features()
+        If ImportSchemaGrid.Rows.Count = 0 Then Exit Sub
         Dim sql As String
         Dim dao_dbe As DAO.DBEngine = New DAO.DBEngine
         Dim dao_daodb As DAO.Database = dao_dbe.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
@@ -567,6 +569,7 @@ gotnext:
 
     End Sub
     Private Sub import_get_FEAST_feature_parameters()
+        If ImportSchemaGrid.Rows.Count = 0 Then Exit Sub
         Dim sql As String
         Dim dao_dbe As DAO.DBEngine = New DAO.DBEngine
         Dim dao_daodb As DAO.Database = dao_dbe.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")

@@ -9,10 +9,11 @@ Partial Public Class frmDataSync
 
     ''' <summary>
     ''' Each PID cell holds entries shaped like "&lt;12-3&gt;&lt;7-1&gt;". Each entry is turned into
-    ''' "parameter name: class" text, and entries are joined with "; ". Assumes the grid has at
-    ''' least one row, because the exit test is at the bottom of the loop.
+    ''' "parameter name: class" text, and entries are joined with "; ". An empty grid is left as it
+    ''' is.
     ''' </summary>
     Private Sub Import_translate_attributes()
+        If ImportSchemaGrid.Rows.Count = 0 Then Exit Sub
 
         Dim new_value, pos, old_value, old_length, new_length, delimiter_pos, parameter_name, value As Object
         Dim row_count, current_row As Object
