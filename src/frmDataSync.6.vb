@@ -282,6 +282,15 @@ Partial Public Class frmDataSync
                 ' OkCancel (1) Or AbortRetryIgnore (2) is 3, which is YesNoCancel. So 2 is Cancel,
                 ' 7 is No, and Yes (6) falls through to create a group.
                 current_row = MsgBox("No group has been selected. Do you want to create a new group?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Group for imported features")
+                If current_row = 2 OrElse current_row = 7 Then
+                    remove_layer_by_name("3035", AxMap2)
+                    MapDataImportGrid.Columns.Remove("FID")
+                    MapDataImportGrid.Columns.Remove("Feature name")
+                    MapDataImportGrid.Columns.Remove("GID")
+                    MapDataImportGrid.Columns.Remove("PID")
+                    MapDataImportGrid.Columns.Remove("CID")
+                    ImportSchemaGrid.Columns.Remove("GID")
+                End If
                 If current_row = 2 Then Exit Sub
                 If current_row = 7 Then
                     MsgBox("Please select a group for the import", MsgBoxStyle.Information, "Group for imported features")
