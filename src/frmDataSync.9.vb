@@ -48,8 +48,8 @@ Partial Public Class frmDataSync
         With AxMap2.get_Shapefile(current_layer)
             .StartEditingShapes(True)
             .StartEditingTable()
-            LIDfield = 0
-            LUfield = 0
+            LIDfield = -1
+            LUfield = -1
 
             'find the LID fields if they do not exist add them
             i = .NumFields
@@ -58,28 +58,32 @@ Partial Public Class frmDataSync
             Do
                 i = i - 1
                 If .Field(i).Name = "LID" Then
-                    LIDfield = 1
+                    LIDfield = i
                 End If
                 If .Field(i).Name = "Land name" Then
-                    LUfield = 1
+                    LUfield = i
                 End If
                 If i = 0 Then Exit Do
             Loop
 
-            ' Later writes use field indexes 0 and 1, so LID has to be inserted first and Land
-            ' name second.
-            If LIDfield = 0 Then
+            ' Missing fields are inserted with LID first and Land name second, and the noted
+            ' positions are moved to match.
+            If LIDfield = -1 Then
                 Dim column As New MapWinGIS.Field
                 column.Name = "LID"
                 column.Type = FieldType.INTEGER_FIELD
                 x = .EditInsertField(column, 0)
+                LIDfield = 0
+                If LUfield <> -1 Then LUfield = LUfield + 1
             End If
 
-            If LUfield = 0 Then
+            If LUfield = -1 Then
                 Dim column As New MapWinGIS.Field
                 column.Name = "Land name"
                 column.Type = FieldType.STRING_FIELD
                 x = .EditInsertField(column, 1)
+                LUfield = 1
+                If LIDfield >= 1 Then LIDfield = LIDfield + 1
             End If
             'now add the LID and land name columns to the grid
             Dim LIDcolumn As New DataGridViewTextBoxColumn
@@ -127,10 +131,10 @@ Partial Public Class frmDataSync
                 'get the shape number
                 LIDtest = MapDataImportGrid.Rows(i).Cells("SID").Value
                 'save the LID record and the land name to the shapefile
-                .EditCellValue(0, LIDtest, LID)
-                ' SID is the shape index for the edits, and 0 and 1 are the LID and Land name
-                ' fields.
-                .EditCellValue(1, LIDtest, p_LU_ID)
+                .EditCellValue(LIDfield, LIDtest, LID)
+                ' SID is the shape index for the edits, and LIDfield and LUfield are the LID and
+                ' Land name fields.
+                .EditCellValue(LUfield, LIDtest, p_LU_ID)
 
 
                 If i = MapDataImportGrid.Rows.Count - 1 Then Exit Do
@@ -143,6 +147,7 @@ Partial Public Class frmDataSync
         'save the data
         oEngine = New DAO.DBEngine
         db = oEngine.OpenDatabase(current_fmdb, False, False)
+        Try
         ToolStripProgressBar2.Value = 0
         ToolStripStatusLabel8.Text = "Saving data..."
         Application.DoEvents()
@@ -192,9 +197,11 @@ Partial Public Class frmDataSync
             If i = MapDataImportGrid.Rows.Count - 1 Then Exit Do
         Loop
 
+        Finally
         'close database
         db.Close()
         db = Nothing
+        End Try
         ToolStripProgressBar2.Visible = False
         ToolStripStatusLabel8.Visible = False
 
