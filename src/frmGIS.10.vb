@@ -138,8 +138,8 @@ exiting:
             Loop
             MemCatSettingsGrid.Rows(nextrow).Cells("Cat Field ID").Value = CLH
             MemCatSettingsGrid.Rows(nextrow).Cells("Cat Colour").Value = CID
-            MemCatSettingsGrid.Rows(nextrow).Cells("LH").Value = catname
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Number").Value = ""
+            MemCatSettingsGrid.Rows(nextrow).Cells("LH").Value = current_layer
+            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Number").Value = catname
             MemCatSettingsGrid.Rows(nextrow).Cells("Cat Exclude NA").Value = Csf
             ' When the settings are being cleared, Crange_type is Nothing, and CInt turns that
             ' into 0.
