@@ -47,26 +47,26 @@ Partial Public Class frmGIS
         gr.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         gr.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
         gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+        gr.Dispose()
         Dim s As Size = AxMap1.Size
         Dim g As Graphics = Me.CreateGraphics()
-        ' Scale from the 96 DPI baseline. For example, at 120 DPI an 800x600 map gives a 1000x750
-        ' bitmap.
+        ' Scale from the 96 DPI baseline. For example, at 120 DPI an 800x600 map gives 1000x750.
         Dim horiz! = g.DpiX / 96
         Dim verti! = g.DpiY / 96
         g.Dispose()
         Dim DpiWidth As Integer = CInt(s.Width * horiz)
         Dim DpiHeight As Integer = CInt(s.Height * verti)
-        Dim x As Integer = 0
+        Dim x As Integer = Me.PointToScreen(Point.Empty).X
         ' The origin is moved past the menu and tool strips above the map, and past the side panel
         ' and ToolStrip13 when they are shown.
-        Dim y As Integer = Me.ToolStrip1.Height + ToolStrip5.Height + MenuStrip1.Height
+        Dim y As Integer = Me.PointToScreen(Point.Empty).Y + Me.ToolStrip1.Height + ToolStrip5.Height + MenuStrip1.Height
         If SplitContainer1.Panel1Collapsed = False Then
             x = x + SplitContainer1.SplitterDistance
         End If
         If ToolStrip13.Visible Then
             x = x + ToolStrip13.Width
         End If
-        Dim ScreenShot As New Bitmap(DpiWidth, DpiHeight)
+        Dim ScreenShot As New Bitmap(s.Width, s.Height)
         Using Graph As Graphics = Graphics.FromImage(ScreenShot)
             Graph.CopyFromScreen(x, y, 0, 0, s, CopyPixelOperation.SourceCopy)
         End Using
@@ -84,6 +84,7 @@ Partial Public Class frmGIS
         ElseIf fformat = ".tif" Then
             ScreenShot.Save(sfile, Imaging.ImageFormat.Tiff)
         End If
+        ScreenShot.Dispose()
 
 ' Runs on every path, including cancel.
 CleanUpAndExit:
@@ -320,7 +321,7 @@ CleanUpAndExit:
             If shp.ShapeSelected(shape_file_list) = True Then
                 ListBox3.Items.Add(shape_file_list)
             End If
-            If shape_file_list = shp.NumShapes - 1 Then Exit Do
+            If shape_file_list >= shp.NumShapes - 1 Then Exit Do
 
         Loop
         If ListBox3.Items.Count = 0 Then

@@ -390,7 +390,7 @@ Partial Public Class frmGIS
                 ListBox3.Items.Add(loop_counter)
             End If
 
-            If loop_counter = sf_in.NumShapes - 1 Then
+            If loop_counter >= sf_in.NumShapes - 1 Then
                 Exit Do
             End If
         Loop
