@@ -25,7 +25,7 @@ Partial Public Class frmGIS
         ListBox3.Items.Clear()
         ' ListBox3 serves as the work list of selected shape indices for the buffering loop below.
         ShapeIndex = -1
-        Do
+        Do While ShapeIndex < hub_shapefile.NumShapes - 1
             ShapeIndex += 1
             If hub_shapefile.ShapeSelected(ShapeIndex) Then
                 ListBox3.Items.Add(ShapeIndex)
@@ -286,6 +286,7 @@ interesecting_part_end:
 
         Dim save_checkstate = False
         Dim counter_int = -1
+        If shape_file.NumShapes = 0 Then GoTo there_are_edits
 save_layer_checker:
         counter_int += 1
         ' Stops at the first modified shape. One edit is enough to ask the user.
