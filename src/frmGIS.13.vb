@@ -456,6 +456,7 @@ Partial Public Class frmGIS
         Label4.Visible = True
         Dim file_valid As Object = is_project_file_valid(sfile, False)
         If file_valid = False Then
+            Label4.Visible = False
             Exit Sub
         End If
         ' current_project is set before map_reset, so status_text inside it already shows the new
@@ -468,6 +469,7 @@ Partial Public Class frmGIS
         End If
         Dim file_check = open_project_map_files()
         If file_check = False Then
+            Label4.Visible = False
             Exit Sub
         End If
         Label4.Text = "Opening project files, please wait (2/4).."
