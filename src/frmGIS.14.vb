@@ -181,6 +181,7 @@ Partial Public Class frmGIS
                 strSQL = "SELECT * from [M02 Map details] where [MapID] = " & CLng(old_map_ID) & " and [FileID] = " & CLng(data.Fields("FileID").Value)
                 data2 = dataBase.OpenRecordset(strSQL)
 
+                If data2.EOF = False Then
                 data.Edit()
                 data.Fields("FillColour").Value = data2.Fields("FillColour").Value
                 data.Fields("Transparency").Value = data2.Fields("Transparency").Value
@@ -199,6 +200,7 @@ Partial Public Class frmGIS
 
 
                 data.Update()
+                End If
                 If number = count Then Exit Do
                 data.MoveNext()
             Loop
