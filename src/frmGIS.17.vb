@@ -177,6 +177,8 @@ Partial Public Class frmGIS
         Dim code As Object
         Dim txt_out As String
 
+        If CheckedListBox3.Items.Count = 0 Then Exit Sub
+
         i = -1
 
         Do
@@ -242,6 +244,7 @@ Partial Public Class frmGIS
 
         Dim i As Object = -1
 
+        If CheckedListBox3.Items.Count > 0 Then
         Do
             i = i + 1
 
@@ -249,6 +252,7 @@ Partial Public Class frmGIS
             CheckedListBox3.SetItemChecked(i, False)
 
         Loop Until i = CheckedListBox3.Items.Count - 1
+        End If
         If current_project <> "" Then label_save()
 
 
@@ -294,6 +298,7 @@ Partial Public Class frmGIS
     Private Sub merge_shapes(DBFName, HSI_threshold, join_distance)
         Dim sf As Shapefile
 
+        If current_layer = -1 Then Exit Sub
         sf = AxMap1.Shapefile(current_layer)
         sf.SelectNone()
 
@@ -323,7 +328,7 @@ Partial Public Class frmGIS
                 sf_new.ShapeSelected(i) = True
             End If
 
-        Loop Until i = sf.NumShapes - 1
+        Loop Until i >= sf.NumShapes - 1
 
         Dim sf_result As Shapefile
 
@@ -435,7 +440,7 @@ Partial Public Class frmGIS
                 End If
             End If
 
-        Loop Until i = sf.NumShapes - 1
+        Loop Until i >= sf.NumShapes - 1
 
         ' A message is shown unless two distinct shapes are selected.
         If start_index = -1 Or end_index = -1 Then
