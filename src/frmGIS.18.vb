@@ -35,7 +35,7 @@ Partial Public Class frmGIS
                 End If
             End If
 
-            If n = buffer_layer.NumShapes - 1 Then Exit Do
+            If n >= buffer_layer.NumShapes - 1 Then Exit Do
         Loop
 
         If first_shape = -1 Or second_shape = -1 Then
@@ -384,6 +384,7 @@ Partial Public Class frmGIS
         ' Both values are entered in degrees and assigned directly to the map.
         lat = InputBox("Latitude", "Latitude", "")
         lon = InputBox("Longitude", "Longitude", "")
+        If Not IsNumeric(lat) Or Not IsNumeric(lon) Then Exit Sub
 
         AxMap1.Latitude = lat
         AxMap1.Longitude = lon
@@ -442,6 +443,7 @@ Partial Public Class frmGIS
 
         lat = InputBox("Latitude", "Latitude", "")
         lon = InputBox("Longitude", "Longitude", "")
+        If Not IsNumeric(lat) Or Not IsNumeric(lon) Then Exit Sub
         ' Longitude is passed first, the reverse of the prompt order.
         create_circle_hub(lon, lat, AxMap1, 50)
 
