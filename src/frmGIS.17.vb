@@ -308,7 +308,7 @@ Partial Public Class frmGIS
         HSI_index = get_shape_index_from_name(sf, DBFName)
 
         Dim layer_handle As Object
-        layer_handle = AxMap1.LayerHandle(current_layer)
+        layer_handle = current_layer
         Dim sf_handle As Object
         'Reproject layer to 3035
         sf_handle = reproject_3857_to_3035(layer_handle, "3035 Features", False, AxMap1)
@@ -406,7 +406,7 @@ Partial Public Class frmGIS
         sf = AxMap1.Shapefile(current_layer)
 
         Dim layer_handle As Object
-        layer_handle = AxMap1.LayerHandle(current_layer)
+        layer_handle = current_layer
         Dim sf_handle As Object
         'Reproject layer to 3035
         sf_handle = reproject_3857_to_3035(layer_handle, "3035 Current", False, AxMap1)

@@ -57,7 +57,7 @@ Partial Public Class frmGIS
             Else
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Data allocation tool")
         End Try
 
     End Sub
@@ -197,6 +197,7 @@ Partial Public Class frmGIS
         my_cols = LayerGrid.CurrentCell.ColumnIndex
         my_layer = LayerGrid.Rows(my_rows).Cells("LH").Value
         If IsNothing(my_layer) Then
+            skipflag = 0
             Exit Sub
         End If
 
@@ -502,7 +503,7 @@ Partial Public Class frmGIS
         SF_orig = AxMap1.Shapefile(current_layer)
         ' Works on a reprojected copy named "3035 Features". The original layer is not modified by
         ' the search.
-        layer_3035 = reproject_3857_to_3035(AxMap1.LayerHandle(current_layer), "3035 Features", False, AxMap1)
+        layer_3035 = reproject_3857_to_3035(current_layer, "3035 Features", False, AxMap1)
         Dim SF_3035 As MapWinGIS.Shapefile = AxMap1.Shapefile(layer_3035)
         'Next, add the features and run the scan
 
@@ -545,10 +546,11 @@ Partial Public Class frmGIS
             ' removed by name below.
             return_value = reproject_3035_to_3857(sw_layer_orig, "3857 Merged", True, AxMap1)
 
-            remove_layer_by_name("3035 Features", AxMap1)
             remove_layer_by_name("3035 Merged", AxMap1)
 
         End If
+
+        remove_layer_by_name("3035 Features", AxMap1)
 
         LayerList(True)
         AxMap1.Redraw()
@@ -563,7 +565,7 @@ Partial Public Class frmGIS
 
         'Create a new layer with threshold DS-affected patches
         SF_orig = AxMap1.Shapefile(current_layer)
-        layer_3035 = reproject_3857_to_3035(AxMap1.LayerHandle(current_layer), "3035 Features", False, AxMap1)
+        layer_3035 = reproject_3857_to_3035(current_layer, "3035 Features", False, AxMap1)
         Dim SF_3035 As MapWinGIS.Shapefile = AxMap1.Shapefile(layer_3035)
         'Next, add the features and run the scan
 
@@ -601,6 +603,7 @@ Partial Public Class frmGIS
         ' are selected.
         If shape_1 = -1 Or shape_2 = -1 Then
             MsgBox("At least two shapes must be selected", MsgBoxStyle.Critical, "Cannot proceed")
+            remove_layer_by_name("3035 Features", AxMap1)
             Exit Sub
         End If
 
@@ -636,12 +639,13 @@ Partial Public Class frmGIS
 
             MsgBox(my_return)
 
-            'Next, delete the two copied layers from the map
+            'Next, delete the merged copy from the map
 
-            remove_layer_by_name("3035 Features", AxMap1)
             remove_layer_by_name("3035 Merged", AxMap1)
 
         End If
+
+        remove_layer_by_name("3035 Features", AxMap1)
 
         LayerList(True)
         AxMap1.Redraw()
