@@ -106,10 +106,10 @@ Partial Public Class frmGIS
         Dim I = -1
         ' Selects every shape from index 0 to NumShapes - 1 so the buffer covers the whole drawn
         ' line.
-        Do
+        Do While I < sf.NumShapes - 1
             I += 1
             sf.ShapeSelected(I) = True
-        Loop Until I = sf.NumShapes - 1
+        Loop
         ' The layer name given here must match the one removed below, or the temporary buffer
         ' layer stays in the map.
         Dim dummy = Buffer_hub(True, True, 5, 5 & "m buffer", True)
