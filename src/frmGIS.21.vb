@@ -274,7 +274,7 @@ Partial Public Class frmGIS
         'line 1
         ToolStrip13.Height = ToolStripContainer15.Height
         Dim perrow As Object = ToolStrip13.Height / 40
-        Dim rows As Object = System.Math.Ceiling(perrow)
+        Dim rows As Object = System.Math.Max(1, System.Math.Floor(perrow))
         Dim itemrows As Object = (ToolStrip13.Items.Count / rows)
         Dim Zrows As Object = System.Math.Ceiling(itemrows)
         ToolStrip13.Width = (Zrows * 40)
@@ -282,7 +282,7 @@ Partial Public Class frmGIS
         'line 2
         ToolStrip14.Height = ToolStripContainer15.Height
         perrow = ToolStrip14.Height / 40
-        rows = System.Math.Ceiling(perrow)
+        rows = System.Math.Max(1, System.Math.Floor(perrow))
         itemrows = (ToolStrip14.Items.Count / rows)
         Zrows = System.Math.Ceiling(itemrows)
         ToolStrip14.Width = (Zrows * 40)
@@ -358,7 +358,7 @@ Partial Public Class frmGIS
                         current_layer = current_layer_temp_store
                         remove_layer_by_name("3587 Connections", AxMap1)
                         save_layer_edits()
-                        Exit Sub
+                        GoTo reset_edit_state
                     End If
                 Else : lwidth = 0
                 End If
@@ -369,7 +369,7 @@ Partial Public Class frmGIS
                     current_layer = current_layer_temp_store
                     remove_layer_by_name("3587 Connections", AxMap1)
                     save_layer_edits()
-                    Exit Sub
+                    GoTo reset_edit_state
                 End If
                 ' The buffer distance applies on each side of the line, so halving gives the
                 ' requested total width: a 10 m width becomes a 5 m buffer.
@@ -423,8 +423,9 @@ Partial Public Class frmGIS
 
         End If
 
-        ' The edit state is reset and the tool buttons re-enabled only after a save; the early
-        ' exits above leave them as they are.
+        ' The edit state is reset and the tool buttons re-enabled only after a save, including
+        ' the saves that drop the drawn lines; the other early exits above leave them as they are.
+reset_edit_state:
         Shape_Started = False
         Draw_Line = False
         Shapes_Added = False
