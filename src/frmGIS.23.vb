@@ -69,6 +69,7 @@ Partial Public Class frmGIS
         AxMap1.MapCursor = MapWinGIS.tkCursor.crsrWait
 
         Dim OutFile As String
+        Dim report_shown As Boolean = False
 
         ' The embedded view and the full-text view write to separate files. Only the embedded file
         ' is navigated to below.
@@ -136,7 +137,7 @@ Partial Public Class frmGIS
             ' Stops at the first feature that both passes the HSI inclusion test and is flagged
             ' for recalculation. One such feature is enough to show the recalculation section.
             counter = -1
-            Do
+            Do While counter < shpfile.NumShapes - 1
                 counter = counter + 1
 
                 feasible_solution = conn_14_is_feature_included_based_on_HSI(shpfile, counter, IID)
@@ -167,7 +168,7 @@ Partial Public Class frmGIS
                     counter = -1
                     ' Counts the selected shapes only to word the message. For example, 1 selected
                     ' gives "only 1 is selected".
-                    Do
+                    Do While counter < shpfile.NumShapes - 1
                         counter = counter + 1
                         If shpfile.Shapeselected(counter) Then
                             ShapeSelectedcount = ShapeSelectedcount + 1
@@ -259,7 +260,7 @@ Partial Public Class frmGIS
                     If SelectedFeaturesOnlyforSM = True Then
                         'Set shape selected true for those which are selected in the original/3857 layer
                         ShapeIDTemp = -1
-                        Do
+                        Do While ShapeIDTemp < shpfile.NumShapes - 1
                             ShapeIDTemp = ShapeIDTemp + 1
                             ' Selection is copied by shape index, so the reprojected layer must
                             ' keep the same shape order and count as the original.
@@ -444,7 +445,7 @@ endpre:
                 Dim feature_s As Object
                 everything_ready = False
                 counter = -1
-                Do
+                Do While counter < shpfile.NumShapes - 1
                     counter = counter + 1
                     ' If no feature has a value above zero, every essential habitat is present but
                     ' they are out of range of each other.
@@ -458,7 +459,7 @@ endpre:
                     If counter = shpfile.NumShapes - 1 Then Exit Do
                 Loop
 
-                If everything_ready = False Then
+                If everything_ready = False And land_cover_column_shape_index <> -1 Then
                     f1.WriteLine("<h3>Range</h3>")
                     f1.WriteLine("<p>The spatial HSI is zero for all features. All essential habitats are present, but one or more are out of range of the others.</p>")
                 End If
@@ -495,6 +496,7 @@ endpre:
         ' The full-text file is only written here. Showing it is left to the caller.
         If display_fulltext = False Then
             WebBrowser4.Navigate(OutFile)
+            report_shown = True
         End If
 
         If run_assess = True Then
@@ -524,6 +526,7 @@ endpre:
 ' This point is reached both on normal completion and on early exits. It restores the browser,
 ' label and cursors.
 endreport:
+        If display_fulltext = False And report_shown = False Then WebBrowser4.Navigate(OutFile)
         WebBrowser4.Visible = True
         Label3.Visible = False
         AxMap1.MapCursor = s
