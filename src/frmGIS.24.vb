@@ -58,7 +58,7 @@ Partial Public Class frmGIS
             i = -1
             ' Starting i at -1 makes the first shape index 0. The loop ends after shape NumShapes
             ' - 1.
-            Do
+            Do While i < sf.NumShapes - 1
                 i += 1
                 imht = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
                 If imht = True Then ffflag += 1
@@ -235,6 +235,7 @@ Partial Public Class frmGIS
                 add_indicator_species_to_map(j)
                 e.Cancel = True
             ElseIf a = "add" Then
+                e.Cancel = True
                 ' Submetrics are added first, then the grid is rebuilt so it shows the new fields,
                 ' then the report is regenerated.
                 Cursor.Current = Cursors.WaitCursor
