@@ -50,6 +50,7 @@ Partial Public Class frmGIS
         tempshape2.Create(ShpfileType.SHP_POLYGON)
 
         ID = -1
+        If shapefile_Buffer.NumShapes = 0 Then Exit Sub
         ' Do ... Loop Until runs the body once before testing. The GoTo jumps to the test, so
         ' unselected shapes still move the loop on.
         Do
@@ -208,12 +209,12 @@ skip:
             i = i + 1
             aggregate_shapefile.ShapeSelected(i) = True 'select the feature
             'add the TempID to the feature attribute table
-            Shapefile_in.EditCellValue(Shapefile_in.NumFields - 1, i, 1)
+            aggregate_shapefile.EditCellValue(Shapefile_in.NumFields, i, 1)
 
         Loop Until i = Shapefile_in.NumShapes - 1
 
         'aggregate the selected polygons
-        aggregated = aggregate_shapefile.AggregateShapes(Shapefile_in.NumFields - 1, 0)
+        aggregated = aggregate_shapefile.AggregateShapes(True, Shapefile_in.NumFields)
         AxMap1.AddLayer(aggregated, False)
         ' The aggregated layer was just appended, so it is the last layer.
         LH = AxMap1.get_LayerHandle(AxMap1.NumLayers - 1)
