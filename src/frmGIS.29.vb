@@ -201,6 +201,7 @@ Partial Public Class frmGIS
     End Sub
     Private Sub ToolStripButton49_Click(sender As Object, e As EventArgs) Handles ToolStripButton49.Click
         Dim FieldName, Equation, TestEquation, RowNo, Answer, TestResult
+        If IsNothing(AxMap1.Shapefile(current_layer)) Then Exit Sub
         FieldName = ToolStripTextBox1.Text
 
         If FieldName = "" Then
@@ -221,13 +222,13 @@ Partial Public Class frmGIS
         TestEquation = TextBox5.Text
         'replace the selected field references with test values
         RowNo = -1
-        Do
+        Do While RowNo < MapFieldGrid.Rows.Count - 1
             RowNo += 1
             If MapFieldGrid.Rows(RowNo).Cells("Select").Value = "X" Then
                 ' Selected references are replaced with random numbers so the syntax can be
                 ' checked before any shape is written. References to unselected fields are left in
                 ' place, so the test fails and nothing is written.
-                TestEquation = Replace(TestEquation, "[F" & MapFieldGrid.Rows(RowNo).Cells("ID").Value & "]", Rnd(100S))
+                TestEquation = Replace(TestEquation, "[F" & MapFieldGrid.Rows(RowNo).Cells("ID").Value & "]", Convert.ToString(Rnd(100S), System.Globalization.CultureInfo.InvariantCulture))
             End If
 
             If RowNo = MapFieldGrid.Rows.Count - 1 Then Exit Do
@@ -313,7 +314,7 @@ Partial Public Class frmGIS
                     FieldNo += 1
 
                     GridRow = -1
-                    Do
+                    Do While GridRow < MapFieldGrid.Rows.Count - 1
 
                         GridRow += 1
 
@@ -321,7 +322,7 @@ Partial Public Class frmGIS
                             If MapFieldGrid.Rows(GridRow).Cells("Select").Value = "X" Then
                                 FieldKey = "[F" & FieldNo & "]"
                                 CellVal = .CellValue(FieldNo, ShapeNo)
-                                QE1 = Replace(QE1, FieldKey, CellVal)
+                                QE1 = Replace(QE1, FieldKey, Convert.ToString(CellVal, System.Globalization.CultureInfo.InvariantCulture))
                             End If
                         End If
                         If GridRow = MapFieldGrid.Rows.Count - 1 Then Exit Do
