@@ -37,9 +37,9 @@ Partial Public Class frmGIS
         AxMap1.Redraw3(tkRedrawType.RedrawSkipDataLayers, True)
 
         MsgBox(AxMap1.Tiles.Providers.Count)
-        id = AxMap1.Tiles.Providers.Add(tkTileProvider.ProviderCustom, "Azure Maps", tileUrl, tkTileProjection.SphericalMercator, 0, 18, "")
+        id = tkTileProvider.ProviderCustom
 
-        If id <> -1 Then
+        If AxMap1.Tiles.Providers.Add(id, "Azure Maps", tileUrl, tkTileProjection.SphericalMercator, 0, 18, "") Then
             AxMap1.Tiles.ProviderId = id
             AxMap1.Refresh()
         Else
@@ -288,7 +288,7 @@ Partial Public Class frmGIS
         ' Add MapTiler provider
         Dim id As Integer = 1000
         Dim key As String = "YOUR_MAPTILER_KEY"
-        Dim url = "https://tile.openstreetmap.org/{z}/{x}/{y}.png"
+        Dim url = "https://tile.openstreetmap.org/{zoom}/{x}/{y}.png"
 
         AxMap1.Tiles.Providers.Add(id, "MapTiler", url, tkTileProjection.SphericalMercator, 0, 18, "")
         Clipboard.SetText(url)
@@ -528,6 +528,7 @@ Partial Public Class frmGIS
     Private Sub MergeSelectedShapesByDistanceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MergeSelectedShapesByDistanceToolStripMenuItem.Click
         Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
 
+        If IsNothing(ShapeGrid.CurrentCell) Then Return
         Dim irowindex = ShapeGrid.CurrentCell.RowIndex
         Dim i_columnindex = ShapeGrid.CurrentCell.ColumnIndex
         ' The grid must have an "SID" column, and a current cell must be set.
