@@ -97,7 +97,7 @@ Partial Public Class frmGIS
 
 
         i = -1
-        Do
+        Do While i < SFholder.NumShapes - 1
             i = i + 1
             'add the shape to the table
             Dim my_shape As MapWinGIS.Shape
@@ -118,7 +118,7 @@ Partial Public Class frmGIS
         SFtomodify.StartEditingTable()
 
         i = -1
-        Do
+        Do While i < DGV_DataSplit.Rows.Count - 1
             i = i + 1
 
             'add the shape attributes
