@@ -435,7 +435,9 @@ DONTADD:
 
 
         ' The layer is opened visible and zoomed, not as part of a project load.
+        Dim layers_before As Object = AxMap1.NumLayers
         OpenShapeFile(sfile, True, True, False)
+        If AxMap1.NumLayers <= layers_before Then Exit Sub
 
         ' current_layer_SFT was just set by OpenShapeFile. Land layers get indicators and other
         ' types get the invalid-layer reports.
@@ -588,10 +590,28 @@ DONTADD:
 
                     current_layer = layerhandle4
 
+                    If project_load = False Then
+                        setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
+                        current_layer_SFT = get_shapefile_feast_type(sf2)
+                    End If
+
                     reset_shapefile_selectable()
+
+                    If project_load = False Then enable_disable_controls_by_layer_type()
 
                 End If
 
+            ElseIf ans = vbNo Then
+                If project_load = False Then
+                    If zoom_to_layer = True Then
+                        AxMap1.ZoomToLayer(layerHandle)
+                    End If
+                    current_layer = layerHandle
+                    setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
+                    current_layer_SFT = get_shapefile_feast_type(sf1)
+                    reset_shapefile_selectable()
+                    enable_disable_controls_by_layer_type()
+                End If
             End If
         End If
 
