@@ -125,7 +125,7 @@ Partial Public Class frmGIS
         Dim LID
         LID = AxMap1.NumLayers - 1 'new layer is this
         Dim LH_old
-        LH_old = AxMap1.LayerHandle(LID)
+        LH_old = LH
         AxMap1.RemoveLayer(LH_old)
         ' If no layers are left, the background map is reloaded.
         If AxMap1.NumLayers = 0 Then
