@@ -50,7 +50,7 @@ Partial Public Class frmGIS
                         aa = -1
                         ' Walks every shape index from 0 to NumShapes - 1 and recalculates the
                         ' area only for shapes the edit changed.
-                        Do 'add new shapes to the shape list
+                        Do While aa < shpfile.NumShapes - 1 'add new shapes to the shape list
                             aa += 1
                             results = shpfile.ShapeModified(aa)
                             If results = True Then
@@ -333,13 +333,15 @@ l2:
             ' Only break type 2 uses an explicit start and end value. Other types pass Nothing for
             ' both.
             If brks = 2 Then
-                startval = CDbl(CatSettingsGrid.Rows(5).Cells("Value").Value)
-                finishval = CDbl(CatSettingsGrid.Rows(6).Cells("Value").Value)
+                startval = CatSettingsGrid.Rows(5).Cells("Value").Value
+                finishval = CatSettingsGrid.Rows(6).Cells("Value").Value
                 If Not IsNumeric(startval) Or Not IsNumeric(finishval) Then
 
                     MsgBox("Please enter valid numbers for the value range", MsgBoxStyle.Exclamation, "Invalid settings")
                     Exit Sub
                 End If
+                startval = CDbl(startval)
+                finishval = CDbl(finishval)
 
             Else
                 startval = Nothing
