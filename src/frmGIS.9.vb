@@ -142,14 +142,15 @@ Partial Public Class frmGIS
         ' Without this check, the search below would index row 0 of an empty grid.
         If MemCatSettingsGrid.Rows.Count = 0 Then Exit Sub
 
-        ' If no row matches LH_OLD, the loop stops on the last row, and that row's settings are
-        ' used.
+        ' If no row matches LH_OLD, the loop stops on the last row, and the grid keeps the
+        ' defaults from setup.
         Dim x2 As Object = -1
         Do
             x2 = x2 + 1
             If MemCatSettingsGrid.Rows(x2).Cells("LH").Value = LH_OLD Then Exit Do
             If x2 = (MemCatSettingsGrid.Rows.Count - 1) Then Exit Do
         Loop
+        If Not (MemCatSettingsGrid.Rows(x2).Cells("LH").Value = LH_OLD) Then Exit Sub
 
         Dim cat_field_id As Object = MemCatSettingsGrid.Rows(x2).Cells("Cat Field ID").Value
         If IsNothing(cat_field_id) Then Exit Sub
@@ -363,7 +364,7 @@ Partial Public Class frmGIS
         Dim LS As Object = ""
         Dim x, pValue, pValueHidden, ind_value As Object
         x = -1
-        Do
+        Do While x < (CheckedListBox3.Items.Count - 1)
             x = x + 1
             pValue = CheckedListBox3.GetItemChecked(x)
             If pValue = True Then
