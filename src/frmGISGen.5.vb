@@ -523,6 +523,7 @@ Partial Public Class frmGISGen
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         map_cancel = True
+        selected_clicked = False
         ' -1000 lies outside every valid latitude (-90 to 90) and longitude (-180 to 180), so it
         ' marks that no location was chosen.
         selected_lat = -1000
