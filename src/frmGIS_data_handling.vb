@@ -168,9 +168,6 @@ Partial Public Class frmGIS
                                         maxv = get_min_value_for_impact_across_all_features(ftype)
                                     End If
 
-                                    'GET MAX/MIN VALUE FOR ALL MANAGEMENT UNITS
-                                    maxv = get_impact_maxmin_for_feature_impact(0, ftype, 1, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
-
                                     ' Example: value -30 with maxv -60 gives 50, stored as -50.
                                     ' Worst cases stay negative on a 0 to -100 scale against the
                                     ' extreme.
