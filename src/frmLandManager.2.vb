@@ -201,10 +201,10 @@ Partial Public Class frmLandManager
 
         ElseIf e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
 
-            ' The checks run only when the hovered node changes. Once a node passes, later
-            ' DragOver events over it go straight to Move. After a rejection SelectedNode is
-            ' cleared, so the next event runs the checks again.
-            If Not (myTree.SelectedNode Is target_node) Then
+            ' The checks run when the hovered node changes or is the dragged node itself. Once a
+            ' node passes, later DragOver events over it go straight to Move. After a rejection
+            ' SelectedNode is cleared, so the next event runs the checks again.
+            If Not (myTree.SelectedNode Is target_node) OrElse target_node Is e.Data.GetData("System.Windows.Forms.TreeNode") Then
 
                 myTree.SelectedNode = target_node 'only do this once
                 current_node = e.Data.GetData("System.Windows.Forms.TreeNode") 'which is dragged to this point
@@ -376,7 +376,10 @@ Partial Public Class frmLandManager
                 ' cancelled whether or not the dialog was cancelled.
                 e.Cancel = True
             Catch ex As Exception
-                ' Any failure in the dialog or in the save cancels the edit without a message.
+                ' Any failure in the dialog or in the save restores the previous value, reports
+                ' the error and cancels the edit.
+                DGV_Group.Rows(thisrow).Cells(us_cell).Value = current_value
+                MsgBox(ex.Message)
                 e.Cancel = True
                 Exit Sub
             End Try
