@@ -251,7 +251,7 @@ Partial Public Class frmLandManager
 
 2:      SQL = "SELECT * from [Data] where [LID] = " & LID & " and [PID] = 59"
         rstLanduse = db.OpenRecordset(SQL)
-        If rstLanduse.EOF = False Then
+        If rstLanduse.EOF = False And Not (tp = 1 AndAlso sPID <> 59) Then
             ' DAO's RecordCount only counts records already visited. Moving to the last record
             ' first makes n the full count before iterating from the start.
             rstLanduse.MoveLast()
