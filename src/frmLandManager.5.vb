@@ -36,7 +36,7 @@ Partial Public Class frmLandManager
         Me.DGV_Group_copied.Columns.Clear()
         Me.DGV_Group_copied.Rows.Clear()
         Me.DGV_Group_copied.Columns.Add("ID", "ID")
-        Me.DGV_Group_copied.Rows.Add(DGV_Group.Rows.Count)
+        If DGV_Group.Rows.Count > 0 Then Me.DGV_Group_copied.Rows.Add(DGV_Group.Rows.Count)
 
         For x = 0 To Me.DGV_Group.Rows.Count - 1
             If Me.DGV_Group.Rows(x).Selected = True Then
@@ -81,8 +81,8 @@ Partial Public Class frmLandManager
     End Sub
 
     Public Sub locate_all_selector()
-        AllSelect.Top = DGV_Group.Top + 1
-        AllSelect.Left = DGV_Group.Left + 1
+        AllSelect.Top = 1
+        AllSelect.Left = 1
         AllSelect.Text = ""
         AllSelect.Parent = DGV_Group
         ' A transparent label shows its parent's drawing, so it is parented to the grid.
