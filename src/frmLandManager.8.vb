@@ -161,26 +161,19 @@ noflag:
         myDB = myDBEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Groups]"
         RS = myDB.OpenRecordset(sSQL)
-        ' If the Groups table has no rows, the routine returns here without creating groups or
-        ' assigning land.
-        If RS.EOF = True Then
-            RS.Close()
-            myDB.Close()
-            RS = Nothing
-            myDB = Nothing
-            Exit Sub
-        End If
+        ' If the Groups table has no rows, there are no old groups to delete.
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         ' The tree and both grids stay hidden until NextStep shows them again. Every exit after
         ' this point must pass through NextStep.
         TreeView.Visible = False
         DGV_Group.Visible = False ' hide while processing
         DGV_Single.Visible = False ' hide while processing
+        Dim k As Object
+        k = 0
+        If RS.EOF = False Then
         RS.MoveLast(0)
         total_rows = RS.RecordCount
         RS.MoveFirst()
-        Dim k As Object
-        k = 0
         ' The first pass gives each GID to delete_group while its row still exists. The second
         ' pass, after rewinding, removes the rows themselves.
         Do
@@ -197,6 +190,7 @@ noflag:
             RS.MoveNext()
             If (k = total_rows) Then Exit Do
         Loop
+        End If
         ' New group rows go into the same emptied recordset. PriKey is fetched only after
         ' Update(1) has written the row.
         RS.AddNew()
