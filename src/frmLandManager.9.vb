@@ -51,6 +51,7 @@ Partial Public Class frmLandManager
 
         If DGV_Single.Visible = True Then
 
+            If IsNothing(DGV_Single.CurrentCell) Then Exit Sub
             column = DGV_Single.CurrentCell.ColumnIndex
             row = DGV_Single.CurrentCell.RowIndex
 
