@@ -115,7 +115,7 @@ Partial Public Class frmMain
                             Me.Hide()
                             lma.ShowDialog()
                             ' Cancel is set only once the screen has closed. In the Try branch, an
-                            ' exception from an earlier step leaves the navigation uncancelled.
+                            ' exception from an earlier step sets it in the Catch.
                             e.Cancel = True
                             AfterOtherScreens()
                         Else
@@ -134,6 +134,7 @@ Partial Public Class frmMain
                                 e.Cancel = True
                                 AfterOtherScreens()
                             Catch ex As Exception
+                                e.Cancel = True
                                 AfterOtherScreens()
                             End Try
                         End If
@@ -178,6 +179,7 @@ Partial Public Class frmMain
                                 e.Cancel = True
                                 AfterOtherScreens()
                             Catch ex As Exception
+                                e.Cancel = True
                                 AfterOtherScreens()
                             End Try
                         End If
