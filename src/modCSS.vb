@@ -559,7 +559,7 @@ Module modCSS
         writer.WriteLine("}")
 
         ' Data rows
-        writer.WriteLine("table.table1 body {")
+        writer.WriteLine("table.table1 tbody {")
         writer.WriteLine("font-family:Verdana;")
         writer.WriteLine("font-weight: normal;")
         writer.WriteLine("font-size:12px;")
@@ -629,7 +629,7 @@ Module modCSS
         writer.WriteLine("}")
 
         ' Data rows
-        writer.WriteLine("table.sortable body {")
+        writer.WriteLine("table.sortable tbody {")
         writer.WriteLine("font-family:Verdana;")
         writer.WriteLine("font-weight: normal;")
         writer.WriteLine("font-size:12px;")
