@@ -92,6 +92,7 @@ Module modCreateFile
 
 
         RstEmp.Close()
+        DB.Close()
 
     End Function
 
@@ -309,6 +310,7 @@ Module modCreateFile
             End Using
         Catch exc1 As Exception
             MsgBox(exc1.ToString)
+            Exit Function
         End Try
 
 
@@ -602,6 +604,7 @@ Module modCreateFile
                 'check whether there is an entry with a wrong filename in the map details
                 sql = "SELECT * from [M02 Map details]"
                 RstEmp = DB.OpenRecordset(sql)
+                If RstEmp.EOF = False Then
                 RstEmp.MoveLast()
                 RecordCount = RstEmp.RecordCount
                 RstEmp.MoveFirst()
@@ -625,6 +628,7 @@ Module modCreateFile
                     End If
                     RstEmp.MoveNext()
                 Loop
+                End If
                 RstEmp.Close()
 
                 ' Reloads again so the globals follow the bulk relink.
@@ -842,9 +846,9 @@ finish:
 
         'check whether settings need to be updated from file. only updated for data source files
         If tp = 1 Then
-            ' Only when a data file becomes Current are its settings replaced by those of the
-            ' previously loaded current_fmdb. This runs after the project database is closed.
-            If ftype = 1 Then
+            ' Only when another data file becomes Current are its settings replaced by those of
+            ' the previously loaded current_fmdb. This runs after the project database is closed.
+            If ftype = 1 And sfilename <> current_fmdb Then
                 'get settings from current data file
                 harmonise_settings_in_data_files(sfilename, current_fmdb)
             End If
