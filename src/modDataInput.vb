@@ -1122,6 +1122,9 @@ s3:
 
         Loop
 
+        db.Close()
+        db = Nothing
+
         dgv_input_single.Columns(0).Visible = False
 
     End Sub
@@ -1561,7 +1564,7 @@ skkk:
 
 
             ' An FID is skipped when the text "[FID] = n" already occurs in the filter string.
-            r = InStr(temp_FID_string, "[FID] = " & val_Data)
+            r = InStr(" OR " & temp_FID_string & " OR ", " OR [FID] = " & val_Data & " OR ")
 
             If r = 0 Then
                 If temp_FID_string = "" Then
