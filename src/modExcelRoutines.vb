@@ -117,6 +117,7 @@ Module modExcelRoutines
                     rs.Close()
                     GoTo exitloop
                 Else
+                    rs.Close()
                     PID = get_parameter_ID_from_name(parameter_name)
                     ' PID 105 uses the list written for PID 59.
                     If PID = 105 Then PID = 59
