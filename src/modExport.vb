@@ -167,7 +167,11 @@ Module modExport
                     ' lookup) and non-negative ones against IID_worstcase2 (mode 2). The sign is
                     ' restored after taking magnitudes, so value2 -3 with IID_worstcase 12 or -12
                     ' gives -25.
-                    EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                    If IID_worstcase = 0 Then
+                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                    Else
+                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                    End If
                 Else
                     ' A zero reference gives 0 for non-negative values instead of a division by
                     ' zero.
@@ -287,7 +291,9 @@ next_IID_A:
 
                 i = work_Rowset.Fields("IID").Value
                 'Collect Value
-                value2 = work_Rowset.Fields("Value").Value
+                If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
+                    value2 = work_Rowset.Fields("Value").Value
+                End If
 
                 'Convert Land cover to (1) Metres from edge of crop
                 If US_UseMgCoeff = 1 Then
@@ -382,7 +388,11 @@ next_IID_A:
 
                     ' Same sign rule as the indicator export: negatives use IID_worstcase, and the
                     ' sign is restored.
-                    EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                    If IID_worstcase = 0 Then
+                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                    Else
+                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                    End If
                 Else
                     If IID_worstcase2 = 0 Then
                         EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
@@ -549,14 +559,19 @@ next_feature_validB:
                     ' With area_factor = area * 100, the score works out to value2 / area: 50 over
                     ' 200 m² gives 50 / 20000 * 100 = 0.25.
                     area_factor = farm_tot_area * 100
-                    value2 = work_Rowset.Fields("Value").Value
+                    value2 = 0
+                    If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
+                        value2 = work_Rowset.Fields("Value").Value
+                    End If
                     EGrid.Rows.Item(fgid).Cells("Value").Value = value2
 
 
                     EGrid.Rows.Item(fgid).Cells("Area").Value = farm_tot_area
                     ''''''''''''''''''''''
                     'Calculate Score
-                    If value2 < 0 Then
+                    If area_factor = 0 Then
+                        EGrid.Rows.Item(fgid).Cells("Score").Value = 0
+                    ElseIf value2 < 0 Then
 
                         ' For a positive area this branch and the one below give the same signed
                         ' result.
