@@ -83,9 +83,9 @@ Partial Module modGISCore
                 poss = InStr(long_BB_string, """,", CompareMethod.Binary)
                 long_BB_stringB = long_BB_string.substring(0, poss - 1)
 
-                ' The text between the quotes is converted with the current culture's number
+                ' The text between the quotes is converted with the invariant number
                 ' format.
-                myLatLon = New clsLatLon(Convert.ToDouble(lat_BB_stringA), Convert.ToDouble(long_BB_stringB))
+                myLatLon = New clsLatLon(Convert.ToDouble(lat_BB_stringA, System.Globalization.CultureInfo.InvariantCulture), Convert.ToDouble(long_BB_stringB, System.Globalization.CultureInfo.InvariantCulture))
             End If
         End If
 
@@ -180,20 +180,20 @@ Partial Module modGISCore
 
             ' By the code, words(0) and words(1) are south and north, and words(2) and words(3)
             ' are west and east.
-            min_lat = CDbl(Replace(words(0), """", ""))
-            max_lat = CDbl(Replace(words(2), """", ""))
-            min_long = CDbl(Replace(words(1), """", ""))
-            max_long = CDbl(Replace(words(3), """", ""))
+            min_lat = Double.Parse(Replace(words(0), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            max_lat = Double.Parse(Replace(words(2), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            min_long = Double.Parse(Replace(words(1), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            max_long = Double.Parse(Replace(words(3), """", ""), System.Globalization.CultureInfo.InvariantCulture)
 
             '' open street maps gives bounding box = S, N, W, E.
 
-            If Math.Abs(min_lat) > Math.Abs(min_long) Then range = Math.Abs(min_lat) - Math.Abs(min_long) Else range = Math.Abs(min_long) - Math.Abs(min_lat)
+            range = min_long - min_lat
 
             ' Half the gap between the two latitudes. For example, S = 51.0 and N = 52.0 give
             ' range = 0.5 and latt = 51.5.
             range = range / 2
 
-            If Math.Abs(max_lat) > Math.Abs(max_long) Then pos_a = Math.Abs(max_lat) - Math.Abs(max_long) Else pos_a = Math.Abs(max_long) - Math.Abs(max_lat)
+            pos_a = max_long - max_lat
 
             ' Half the gap between the two longitudes. For example, W = -1.0 and E = -0.5 give
             ' pos_a = 0.25 and longg = -0.75.
@@ -240,9 +240,12 @@ Partial Module modGISCore
         Do
             agg = agg + 1
 
-            ' With selected_only, merging stops at the first unselected shape, so only the shapes
-            ' before it are added.
-            If selected_only = True Then If s_shp.ShapeSelected(agg) = False Then Exit Do 'has to be false for all shapes
+            ' With selected_only, unselected shapes are skipped, so only the selected shapes
+            ' are added.
+            If selected_only = True AndAlso s_shp.ShapeSelected(agg) = False Then 'has to be false for all shapes
+                If agg = s_shp.NumShapes - 1 Then Exit Do
+                Continue Do
+            End If
 
             shp = s_shp.Shape(agg)
 
@@ -366,7 +369,7 @@ Partial Module modGISCore
         spdS.StartEditingShapes(True)
 
         i = spdS.NumShapes
-        Do
+        Do While i > 0
 
             i = i - 1
             If spdS.ShapeSelected(i) = True Then spdS.EditDeleteShape(i)
