@@ -47,7 +47,7 @@ Partial Module modGISCore
                         shnew.InsertPoint(pt, shnew.numPoints)
                     Next n
 
-                    Dim moveto As Integer = sf.NumShapes
+                    Dim moveto As Integer = sf2.NumShapes
                     sf2.EditInsertShape(shnew, moveto)
                     dgvnewshapes.Rows.Add()
                     x = dgvnewshapes.Rows.Count - 1
@@ -128,7 +128,7 @@ Partial Module modGISCore
                         shnew.InsertPoint(pt, shnew.numPoints)
                     Next n
 
-                    Dim moveto As Integer = sf.NumShapes
+                    Dim moveto As Integer = sf2.NumShapes
                     sf2.EditInsertShape(shnew, moveto)
                     For i As Integer = 0 To sf.NumFields - 1
                         sf2.EditCellValue(i, moveto, sf.CellValue(i, s)) 'VALUE
@@ -184,7 +184,7 @@ next_s_point:
         For f As Integer = 0 To sf.NumFields - 1
             ' Fields are copied before any shape is inserted, so each field index in sf2 matches
             ' the source index used by EditCellValue below.
-            sf2.EditInsertField(sf.Field(f), sf2.NumFields)
+            sf2.EditInsertField(sf.Field(f), f)
 
         Next
 
@@ -211,7 +211,7 @@ next_s_point:
                         shnew.InsertPoint(pt, shnew.numPoints)
                     Next c
 
-                    Dim moveto As Integer = sf.NumShapes
+                    Dim moveto As Integer = sf2.NumShapes
                     sf2.EditInsertShape(shnew, moveto)
                     For i As Integer = 0 To sf.NumFields - 1
                         sf2.EditCellValue(i, moveto, sf.CellValue(i, s)) 'VALUE
@@ -252,7 +252,7 @@ next_s_point:
             Dim moveto As Integer = sf.NumShapes
             sf.EditInsertShape(shnew, moveto)
             For i As Integer = 0 To sf.NumFields - 1
-                MsgBox(sf2.CellValue(i, p)) 'VALUE
+                Debug.WriteLine(sf2.CellValue(i, p)) 'VALUE
                 sf.EditCellValue(i, moveto, sf2.CellValue(i, p)) 'VALUE
             Next
             If p = sf2.NumShapes - 1 Then 'SAVE now make it NEW SHAPES!
@@ -441,6 +441,7 @@ start_again:
 
         Loop
 
+        sf.StopEditingShapes(True, True)
         sf.Save()
 
     End Sub
