@@ -148,6 +148,7 @@ Partial Module modGISCore
         ' reads field 0 first.
         If MyShapeFile.NumFields = 0 Then
             get_shapefile_type_without_opening_file = -1
+            Call MyShapeFile.Close()
             Exit Function
         End If
 
@@ -326,7 +327,7 @@ Partial Module modGISCore
                 If zfield = 3 Then
 
                     ' it is a string
-                    newfield = MyShapeFile.Field(criteria_field).Name
+                    newfield = MyShapeFile.Field(Abs(criteria_field)).Name
                     afield = newfield
                     dbrader = afield
 
