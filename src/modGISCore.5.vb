@@ -164,10 +164,8 @@ Partial Module modGISCore
 
                         If (excl_vals = 1) Then 'exclude negative values
 
-                            ' CInt rounds to the nearest integer (halves to even) before the test,
-                            ' so -0.4 is tested as 0. A value outside the Integer range throws
-                            ' OverflowException.
-                            If (CInt(unique_vals(i)) >= 0) Then
+                            ' CDbl keeps the fraction for the test, so -0.4 is tested as negative.
+                            If (CDbl(unique_vals(i)) >= 0) Then
 
                                 KeyGrid.Rows.Add()
                                 sn = KeyGrid.Rows.Count - 1
@@ -177,7 +175,7 @@ Partial Module modGISCore
 
                         ElseIf (excl_vals = 2) Then 'exclude zero and negative values
 
-                            If (CInt(unique_vals(i)) > 0) Then
+                            If (CDbl(unique_vals(i)) > 0) Then
 
                                 KeyGrid.Rows.Add()
                                 sn = KeyGrid.Rows.Count - 1
@@ -187,7 +185,7 @@ Partial Module modGISCore
 
                         ElseIf (excl_vals = 4) Then 'exclude positive values
 
-                            If (CInt(unique_vals(i)) <= 0) Then
+                            If (CDbl(unique_vals(i)) <= 0) Then
 
                                 KeyGrid.Rows.Add()
                                 sn = KeyGrid.Rows.Count - 1
@@ -197,7 +195,7 @@ Partial Module modGISCore
 
                         ElseIf (excl_vals = 5) Then 'exclude positive values and zeros
 
-                            If (CInt(unique_vals(i)) < 0) Then
+                            If (CDbl(unique_vals(i)) < 0) Then
 
                                 KeyGrid.Rows.Add()
                                 sn = KeyGrid.Rows.Count - 1
@@ -223,27 +221,30 @@ Partial Module modGISCore
             ' legend rows in ascending value order, 9 before 10.
             KeyGrid.Sort(KeyGrid.Columns("CatVal"), System.ComponentModel.ListSortDirection.Ascending)
 
-            ' This count includes the "Not applicable" row, so catnum is one more than the number
-            ' of distinct values kept.
-            catnum = KeyGrid.Rows.Count
+            ' The "Not applicable" row, when present, is left out of this count, so catnum is the
+            ' number of distinct values kept.
+            Dim na_rows As Integer = If(excl_vals <> 3, 1, 0)
+            Dim ri As Integer
+            catnum = KeyGrid.Rows.Count - na_rows
 
             ToolStripProgressBar1.Maximum = catnum
             ToolStripProgressBar1.Value = 0
             ToolStripStatusLabel6.Text = "Categorising..."
             Application.DoEvents()
 
-            ' Row 0 is the "Not applicable" row added above, so category rows are read from index
-            ' 1 up to the last row.
+            ' When the "Not applicable" row was added above it is row 0, so category rows are read
+            ' from the row after it up to the last row.
             colindex = 0
             Do
                 colindex = colindex + 1
+                ri = colindex - 1 + na_rows
                 ToolStripProgressBar1.Value = colindex
-                n = KeyGrid.Rows(colindex).Cells("CatVal").Value
+                n = KeyGrid.Rows(ri).Cells("CatVal").Value
                 fld = sf.Categories.Add(CStr(n))
                 fld.ValueType = tkCategoryValue.cvRange
                 fld.Expression = "[" & fn & "] = " & n
 
-                KeyGrid.Rows(colindex).Cells("Value").Value = n
+                KeyGrid.Rows(ri).Cells("Value").Value = n
 
                 If (colindex = 1) Then
 
@@ -252,19 +253,19 @@ Partial Module modGISCore
                         ' The grid swatch gets the same colour from Color.FromArgb, so legend and
                         ' map agree.
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     ElseIf (tp = 2) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 3) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 4) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     Else
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     End If
 
                     sf.Categories.ApplyExpressions()
@@ -273,19 +274,19 @@ Partial Module modGISCore
 
                     If (tp = 1) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(50, 90, 50)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(50, 90, 50)
                     ElseIf (tp = 2) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 3) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 4) Then
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(0, 0, 90)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 0, 90)
                     Else
                         fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
-                        KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
+                        KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     End If
 
                     sf.Categories.ApplyExpressions()
@@ -338,12 +339,12 @@ Partial Module modGISCore
                     End If
 
                     fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(r, g, b))
-                    KeyGrid.Rows(colindex).Cells(0).Style.BackColor = Color.FromArgb(r, g, b)
+                    KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(r, g, b)
                     sf.Categories.ApplyExpressions()
 
                 End If
 
-                If (colindex = KeyGrid.Rows.Count - 1) Then
+                If (colindex = catnum) Then
                     Exit Do
                 End If
 
