@@ -10,7 +10,7 @@ Partial Module modGISCore
         Dim return_value = Nothing
 
             shpcount = -1
-            Do
+            Do While shpcount < sf.NumShapes - 1
             shpcount = shpcount + 1
             ' Every field of every row is compared by name, so a duplicated field name feeds both
             ' columns into the result.
@@ -50,7 +50,7 @@ Partial Module modGISCore
 skipme:
                 End If
             Next
-            Loop Until shpcount = sf.NumShapes - 1
+            Loop
             ' Returns Nothing when no field is named fn or every value was excluded; tp = 1 gives
             ' the maximum, any other tp the minimum.
             cat_get_max_and_min = return_value
