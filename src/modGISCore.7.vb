@@ -118,6 +118,8 @@ Partial Module modGISCore
         ' This check must come before the loop. With zero shapes the exit test i = NumShapes - 1
         ' would never match.
         If shp_result_buffered.NumShapes = 0 Then
+            temp.Close()
+            shp_result_buffered.Close()
             Exit Function
         End If
 
@@ -187,6 +189,8 @@ Partial Module modGISCore
 
 
         If shp_result_buffered.NumShapes = 0 Then
+            temp.Close()
+            shp_result_buffered.Close()
             Exit Function
         End If
 
@@ -216,7 +220,7 @@ Partial Module modGISCore
         Amap.LayerName(buff) = "Smaller field"
 
         ' paste_shape reads these two globals, so they must be set before the call.
-        copy_layer_handle = Amap.NumLayers - 1
+        copy_layer_handle = buff
         copy_shape_index = 0
 
         newshp = paste_shape(Amap)
@@ -327,7 +331,7 @@ Partial Module modGISCore
         ' The "holes" layer holds only the selected intersecting shapes and is added as the last
         ' layer.
         clone_layer("holes", Amap, current_layer)
-        sfnew = Amap.Shapefile(Amap.NumLayers - 1)
+        sfnew = Amap.Shapefile(Amap.LayerHandle(Amap.NumLayers - 1))
 
         'reselects hab shape to carry out difference
         sf.SelectNone()
@@ -340,7 +344,7 @@ Partial Module modGISCore
         newshape = Amap.LayerHandle(Amap.NumLayers - 1)
         Amap.LayerName(newshape) = "Shape with hole"
 
-        copy_layer_handle = Amap.NumLayers - 1
+        copy_layer_handle = newshape
         copy_shape_index = 0
 
         ' After this delete, shapes that followed current_shape move down one index. The pasted
@@ -442,7 +446,7 @@ Partial Module modGISCore
             i = i + 1
             j = 0
             int_list_dis = -1
-            Do
+            Do While int_list_dis < sf.NumShapes - 1
                 int_list_dis = int_list_dis + 1
                 ' The selection is rebuilt on each pass so that only shapes with count i are
                 ' dissolved and deleted.
@@ -473,9 +477,6 @@ Partial Module modGISCore
                     Loop
                 End If
 
-                sf.StopEditingShapes()
-                sf.Save()
-
                 If Not IsNothing(x) Then
                     Dim test As Shape
                     ' All selected shapes share the value i, so the dissolve is expected to
@@ -485,9 +486,12 @@ Partial Module modGISCore
 
                     sf.StartEditingTable()
                     sf.EditCellValue(hc_c, sf.NumShapes - 1, i)
-                    sf.StartEditingTable()
+                    sf.StopEditingTable()
                     sf.Save()
                 End If
+
+                sf.StopEditingShapes()
+                sf.Save()
             End If
 
             If i = maxval Then Exit Do
