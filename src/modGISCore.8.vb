@@ -242,6 +242,8 @@ Partial Module modGISCore
         ws = New DAO.DBEngine
         db = ws.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
+        Try
+
         re = db.OpenRecordset(strSQL)
 
         ' DAO reports RecordCount only for records already visited, so the cursor moves to the end
@@ -372,11 +374,15 @@ Partial Module modGISCore
 
         Loop
 
-        re.Close()
+        Finally
+
+        If re IsNot Nothing Then re.Close()
         re = Nothing
         re2 = Nothing
         db.Close()
         db = Nothing
+
+        End Try
 
         dgv.Sort(dgv.Columns("Item"), System.ComponentModel.ListSortDirection.Ascending)
 
@@ -417,6 +423,8 @@ Partial Module modGISCore
         Dim ws As DAO.DBEngine
         ws = New DAO.DBEngine
         db = ws.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+
+        Try
 
         re = db.OpenRecordset(strSQL)
 
@@ -592,14 +600,19 @@ Partial Module modGISCore
 
         Loop
 
+        Finally
+
         ' The selection copy is kept for the whole loop, because every map is compared against it.
+        remove_layer_by_name("3035 data", Amap)
         remove_layer_by_name("3035 selected", Amap)
 
-        re.Close()
+        If re IsNot Nothing Then re.Close()
         re = Nothing
         re2 = Nothing
         db.Close()
         db = Nothing
+
+        End Try
 
         ' Rows end up ordered by item name, not by map or feature.
         dgv.Sort(dgv.Columns("Item"), System.ComponentModel.ListSortDirection.Ascending)
