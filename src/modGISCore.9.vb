@@ -41,6 +41,7 @@ Partial Module modGISCore
         Dim rs As DAO.Recordset
         f = New DAO.DBEngine
         dbs = f.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
+        Try
 
         strSQL = "SELECT * from [G02 GeoData list]"
         rs = dbs.OpenRecordset(strSQL)
@@ -175,11 +176,13 @@ Partial Module modGISCore
             rs.MoveNext()
         Loop
 
-        rs.Close()
-        rs = Nothing
+        Finally
+            If rs IsNot Nothing Then rs.Close()
+            rs = Nothing
 
-        dbs.Close()
-        dbs = Nothing
+            dbs.Close()
+            dbs = Nothing
+        End Try
 
     End Sub
 
