@@ -18,9 +18,8 @@ Partial Module modGISCore
         Dim lat_BB_string, long_BB_string, lat_BB_stringA, long_BB_stringA As Object
 
         Dim key = "YOUR_LOCATIONIQ_API_KEY"
-        ' Rquery goes into the URL as given, so the caller supplies any escaping of spaces or
-        ' symbols.
-        query = US_WebService_LocationIQ + "search?key=" + key + "&q=" + Rquery + "&format=json"
+        ' Rquery is escaped, so symbols such as & or # stay part of the place name.
+        query = US_WebService_LocationIQ + "search?key=" + key + "&q=" + Uri.EscapeDataString(Rquery) + "&format=json"
 
         'get, read from web site data-----------------------------------------------------------------
 
@@ -127,7 +126,7 @@ Partial Module modGISCore
 
         ' limit holds 0 and goes to addressdetails, one goes to limit. Only one match is
         ' requested, so the first "boundingbox" is the only one.
-        Dim url = (String.Format("https://nominatim.openstreetmap.org/search?q=" & Rquery & "&format=" & format _
+        Dim url = (String.Format("https://nominatim.openstreetmap.org/search?q=" & Uri.EscapeDataString(Rquery) & "&format=" & format _
                                & "&addressdetails=" & limit & "&limit=" & one))
 
         System.Net.ServicePointManager.SecurityProtocol = 3072 'needed to get url to work.

@@ -429,7 +429,7 @@ okay:
         Dim n, p1, p2, a As Object
         Dim b() As String
 
-        Dim url As String = String.Format("http://dev.virtualearth.net/REST/v1/Locations?q={0}&key={1}", query, Bing_key)
+        Dim url As String = String.Format("http://dev.virtualearth.net/REST/v1/Locations?q={0}&key={1}", Uri.EscapeDataString(query), Bing_key)
         Dim request As WebRequest = WebRequest.Create(url)
         ' There is no Try here, so network and HTTP errors from GetResponse propagate to the
         ' caller instead of returning Nothing.
@@ -462,7 +462,7 @@ okay:
             b = p1.Split(",")
             ' The two numbers are passed to clsLatLon in the order they appear between the
             ' brackets in the response.
-            Return New clsLatLon(Convert.ToDouble(b(0)), Convert.ToDouble(b(1)))
+            Return New clsLatLon(Convert.ToDouble(b(0), System.Globalization.CultureInfo.InvariantCulture), Convert.ToDouble(b(1), System.Globalization.CultureInfo.InvariantCulture))
         Else
             Return Nothing
         End If
