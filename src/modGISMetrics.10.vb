@@ -20,6 +20,7 @@ Partial Module modGISMetrics
 
         Dim dbe As New DAO.DBEngine
         Dim db As DAO.Database = dbe.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")                 'FEAST data
+        Try
 
         'we need to check for the number of habs in the conditional matrix which also need to be within the area of interest
 
@@ -64,6 +65,7 @@ Partial Module modGISMetrics
         ' Min Area must be in m2, since it is compared with this value.
         Dim t_Area As Object = get_land_size(LID, -4)       'in m2
         Dim p As Object = 0
+        Dim hsi_met As New Dictionary(Of String, Boolean)
 
         Do
             p = p + 1
@@ -123,6 +125,7 @@ Partial Module modGISMetrics
                                     ' Records the neighbour's intersect area for the scoring pass;
                                     ' this happens for links of any setting.
                                     CalcDataGrid.Rows(tR).Cells(t_SID & "HSI area").Value = CalcDataGrid.Rows(tR).Cells(t_SID & "Intersect_Area").Value
+                                    hsi_met(p & "_" & tR) = True
                                 End If
                             End If
 
@@ -139,6 +142,7 @@ Partial Module modGISMetrics
                                         End If
 
                                         CalcDataGrid.Rows(tR).Cells(t_SID & "HSI area").Value = CalcDataGrid.Rows(tR).Cells(t_SID & "Intersect_Area").Value
+                                        hsi_met(p & "_" & tR) = True
                                     End If
                                 End If
                             End If
@@ -159,6 +163,7 @@ Partial Module modGISMetrics
                                         End If
 
                                         CalcDataGrid.Rows(tR).Cells(t_SID & "HSI area").Value = CalcDataGrid.Rows(tR).Cells(t_SID & "Intersect_Area").Value
+                                        hsi_met(p & "_" & tR) = True
 
                                     End If
 
@@ -241,11 +246,10 @@ SkipRecord2:
 
                 Loop
 
-                ' This is skipped when the grid is empty, so the total then stays zero even if the
-                ' cell itself qualified.
-                hsi_dist_Total = hsi_dist_Total + n_hab_cond_met  'This is the area of the CELL RASTER
-
             End If
+
+            ' This is added whether or not the grid has rows.
+            hsi_dist_Total = hsi_dist_Total + n_hab_cond_met  'This is the area of the CELL RASTER
 
             rs.MoveFirst()
 
@@ -258,6 +262,7 @@ SkipRecord2:
                 Dim t_hsi_dist_Total As Object = 0
                 Dim t_cell_sum_bestCell As Object = 0         'used for index 3 calc
                 c_IID = rs.Fields("Linked IID").Value           'this is the connecting iid
+                min_Area = rs.Fields("Min Area").Value
                 Dim c_Ind As Object = get_indicator_details(c_IID, 5)       'this is the layer to look up to get the score
                 ' Target proportion is entered as a percentage.
                 Dim cond_target = rs.Fields("Target proportion").Value / 100       'proportion of the total area as input by the user
@@ -305,7 +310,11 @@ SkipRecord2:
                             ' HSI area is written in the first pass only for neighbours that
                             ' passed the distance, barrier and size tests; the score is that area
                             ' times suitability.
-                            cell_score = CalcDataGrid.Rows(tR).Cells(t_SID & "HSI area").Value
+                            If hsi_met.ContainsKey(tp & "_" & tR) Then
+                                cell_score = CalcDataGrid.Rows(tR).Cells(t_SID & "HSI area").Value
+                            Else
+                                cell_score = 0
+                            End If
                             ' The full intersect area counts toward this habitat's proportion even
                             ' when the neighbour is then dropped as out of range.
                             t_hsi_dist_Total = t_hsi_dist_Total + CalcDataGrid.Rows(tR).Cells(t_SID & "Intersect_Area").Value
@@ -463,9 +472,11 @@ SkipRecord3:
         rs.Close()
         rs = Nothing
 
+        Finally
         'finally
         db.Close()
         db = Nothing
+        End Try
 
         Return score
 
