@@ -34,7 +34,7 @@ Partial Module modGISMetrics
 
         DrawLine(cX1, cY1, cX2, cY2, Con3035, AxMap1)
         Dim ic As Shape
-        ic = Con3035.Shape(0)
+        ic = Con3035.Shape(Con3035.NumShapes - 1)
         If ic.Intersects(o) = True Then
             Dim IC1 As MapWinGIS.Shape
             IC1 = ic.Clip(o, tkClipOperation.clIntersection)
@@ -42,7 +42,7 @@ Partial Module modGISMetrics
                 LCXMIN = IC1.Length
                 ' A clipped length equal to the full length means no part of the straight line
                 ' leaves the area.
-                If LCXMAX = LCXMIN Then
+                If ic.Length <= LCXMIN Then
                     MsgBox("Direct connection")
                     conn_XX_alternative_indirect_distance = LCXMAX
                     Exit Function
@@ -97,6 +97,7 @@ Partial Module modGISMetrics
             ipP = conn_alt_ind_perim_point
             ip1X = conn_alt_ind_distance_perim_X
             ip1Y = conn_alt_ind_distance_perim_Y
+            ip1 = AxMap1.GeodesicDistance(cX1, cY1, ip1X, ip1Y)
         End If
 
         DrawLine(cX1, cY1, ip1X, ip1Y, Con3035, AxMap1)
@@ -180,7 +181,7 @@ Partial Module modGISMetrics
                     LYTOT = IC2.Length
 
                     If L <= LYTOT Then
-                        xs = ip1 + LXTOT + L
+                        xs = ip1 + LXTOT - LX + L
                         ipm = ip : ipmX = iX1P : ipmY = iY1P
                         Exit Do
                     End If
@@ -200,7 +201,7 @@ Partial Module modGISMetrics
         LXTOT = 0
 
         ip = ipP + 1
-        Do
+        Do While ip > 1
             ip = ip - 1
 
             iX1P = o.Point(ip).x
