@@ -296,10 +296,11 @@ Partial Module modGISMetrics
                                         Else
                                             short_tex_part = max_guidance.substring(0, 100)
                                             position_holder = short_tex_part.LastIndexOf(" ")
+                                            If position_holder < 0 Then position_holder = short_tex_part.length
                                             colon_position = position_holder
                                             short_tex_part = short_tex_part.substring(0, colon_position)
                                             max_guidance = insert_guidance_hyperlinks(short_tex_part, max_guidance, opennewwindow, BiblioList)
-                                            objFile.WriteLine(short_tex_part & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
+                                            objFile.WriteLine(max_guidance & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
 
 
                                         End If
@@ -324,6 +325,7 @@ Partial Module modGISMetrics
                     objFile.WriteLine("</ul>")
 
                 End If
+                rs_feature.Close()
 
                 objFile.WriteLine("</td>")
 
@@ -401,7 +403,7 @@ Partial Module modGISMetrics
                 Exit While
             Else
                 ' The loop ends after the last shape index, NumShapes - 1.
-                If i = (sf_current.NumShapes - 1) Then
+                If i >= (sf_current.NumShapes - 1) Then
                     Exit While
                 End If
             End If

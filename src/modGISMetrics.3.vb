@@ -13,6 +13,9 @@ Partial Module modGISMetrics
                                ByVal ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar, ByVal ToolStripProgressBar2 As System.Windows.Forms.ToolStripProgressBar, ByVal AxMap1 As AxMapWinGIS.AxMap, IndirectStrings As DataGridView, RouteGrid As DataGridView, RouteGridRev As DataGridView, IndirectGrid As DataGridView, wb As WebBrowser, ByVal SelectedOnly As Boolean)
         Dim ShapefileX1 As MapWinGIS.Shapefile
         ShapefileX1 = AxMap1.Shapefile(current_layer)
+        ' A layer with no shapes has nothing to score; the shape loops below would never reach their
+        ' exit test.
+        If ShapefileX1.NumShapes = 0 Then Exit Sub
         conn_STOP = 0 ' setting that can be used to stop processing
         conn_MergeID_data_dictionary.Clear()
         conn_Merge_DataVal_data_dictionary.Clear()
