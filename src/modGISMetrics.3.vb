@@ -33,6 +33,8 @@ Partial Module modGISMetrics
         conn_set_calc_area_weight = False
         conn_set_calc_indirect_distances = False
         conn_set_calc_HSI_trans = False
+        conn_set_calc_use_target_prop = False
+        conn_set_calc_account_for_indirect_connections = False
         SM_must_be_connected = False
         ' Whatever was reset above, connectivity is always calculated and area weighting is always
         ' off.
@@ -346,11 +348,20 @@ end_loop2:
                 ' made, so the buffer layer holds that one shape grown by the maximum direct
                 ' distance; the temporary layer is removed once conn_02_calc_NEW has used it.
                 If US_SHSI_Index_Calc_Type = 2 Then
+                    Dim prev_sel As New System.Collections.Generic.List(Of Integer)
+                    Dim ps As Integer
+                    For ps = 0 To pt_shpfil.NumShapes - 1
+                        If pt_shpfil.ShapeSelected(ps) = True Then prev_sel.Add(ps)
+                    Next
+                    pt_shpfil.SelectNone()
 
                     pt_shpfil.ShapeSelected(n2) = True
 
                     shpFeat_lyr = add_poly_buffer(in_layer_proj_id, conn_maxDirectDistance, "Focal shape buffered 3035", False, 3035, AxMap1)
 
+                    For Each ps In prev_sel
+                        pt_shpfil.ShapeSelected(ps) = True
+                    Next
                     pt_shpfil.ShapeSelected(n2) = False
                 Else
                     shpFeat_lyr = Nothing
@@ -432,6 +443,7 @@ skip_next:
                 Do
                     n2 += 1
                     save_cell = CInt(pts.Items(n2).ToString)
+                    cov_val = pt_shpfil.CellValue(0, save_cell)
                     SID1_HSI_val = 0
                     ShapefileX1.StartEditingTable()
                     shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
