@@ -167,6 +167,7 @@ skip1_feature:
         shapeArea = (maxy - miny)
         distanceSq = maxminusmin * shapeArea
         distanceSq = distanceSq - shapeAreaSum
+        If distanceSq < 0 Then distanceSq = 0
         dist = System.Math.Sqrt(distanceSq)
         icount = 0
         If dist <= maxDistance Then
