@@ -260,8 +260,9 @@ Module modGISMetrics
         If line_count > 0 Then
             ' Barrier index is the sum of barrier magnitudes over the links within range. For
             ' example, 4 links with barriers summing to 1 give 0.25, so the score is later scaled
-            ' by 0.75. The score stays in 0..100 only while this index is at most 1.
+            ' by 0.75. The index is capped at 1 so the score stays in 0..100.
             conn_Barrier_Index = sum_connections / line_count
+            If conn_Barrier_Index > 1 Then conn_Barrier_Index = 1
         Else
             conn_Barrier_Index = 0
         End If
