@@ -7,6 +7,7 @@ Imports System.Data.OleDb
 Imports System.Reflection
 Imports Ionic.Zip
 Partial Module modGISMetrics
+    Private IDP_path As New System.Collections.Generic.List(Of Integer)
     Public Sub conn_07_IDP(ByVal sf As MapWinGIS.Shapefile, ByVal cs As Integer, ByVal ps As Integer, _
                            ByVal ts As Integer, ByVal IID As Integer, ByVal IndirectGrid As DataGridView)
 
@@ -25,9 +26,11 @@ Partial Module modGISMetrics
 
         Dim ShpCurr As Object
         ShpCurr = sf.Shape(cs)
+        IDP_path.Add(cs)
 
         Dim count As Object
         count = 0 '# of connections
+        Dim firstrow As Object = -1
 
         Dim i As Object = -1
         Do
@@ -46,9 +49,9 @@ Partial Module modGISMetrics
                 GoTo nxti
             End If
 
-            ' Only the current and previous shapes are excluded, so a route can come back to a
-            ' shape seen earlier. The call limit above is what ends such cycles.
-            If i <> cs And i <> ps Then '1) dont go over the one you came from and dont go back to source point 
+            ' Shapes already on the route to cs are excluded, so a route does not come back to a
+            ' shape seen earlier on it.
+            If i <> cs And i <> ps And Not IDP_path.Contains(CInt(i)) Then '1) dont go over the one you came from and dont go back to source point 
 
                 '2) distance under max
                 Dim ShpOther As Object
@@ -70,6 +73,7 @@ Partial Module modGISMetrics
 
                     Dim currentrow As Object
                     currentrow = IndirectGrid.Rows.Count - 1
+                    If firstrow = -1 Then firstrow = currentrow
 
                     IndirectGrid.Rows(currentrow).Cells("Source shape").Value = cs 'the startidng point always ends up as the source
                     IndirectGrid.Rows(currentrow).Cells("Destiny shape").Value = i 'the i point is the destiny
@@ -87,11 +91,11 @@ Partial Module modGISMetrics
 
                     End If
 
-                    ' This writes the running count to the first row in the whole grid whose
-                    ' source is cs. It is rewritten on every match, so after the last neighbour it
+                    ' This writes the running count to the first row this call added for
+                    ' source cs. It is rewritten on every match, so after the last neighbour it
                     ' holds the final count. The other rows for that source keep an empty cell.
                     Dim k As Object
-                    k = -1
+                    k = firstrow - 1
                     Do
                         k = k + 1
                         ' The row added above is always present, so k stays within the grid.
@@ -105,6 +109,7 @@ Partial Module modGISMetrics
             End If
 nxti:
         Loop While i <> sf.NumShapes - 1
+        IDP_path.RemoveAt(IDP_path.Count - 1)
 
         ' If this call added no rows, the last row is the one the caller added to reach cs, so
         ' that hop is marked as leading nowhere. A row already marked Yes keeps its mark.
@@ -193,10 +198,12 @@ nxti:
                     Dim q As Object
                     q = 0 '# repeats
                     Dim ii As Object
-                    ii = -1
+                    ii = i - 1
                     Do
                         ii = ii + 1
-                        ' Finds the w-th row with this row's source shape and moves rstart there.
+                        ' Finds the w-th row with this row's source shape, counting from this row,
+                        ' so a shape reached again by another branch uses its own rows, and moves
+                        ' rstart there.
                         ' Each pass then follows one branch. For example, with count 3, w = 2
                         ' picks the second such row.
                         If IndirectGrid.Rows(ii).Cells("Source shape").Value = IndirectGrid.Rows(i).Cells("Source shape").Value Then
@@ -242,7 +249,7 @@ nxti:
             Else 'no repeats.. straight loop along
 
                 Dim g As Object
-                g = InStr(rep, IndirectGrid.Rows(i).Cells("Source shape").Value)
+                g = InStr("-" & rep & "-", "-" & IndirectGrid.Rows(i).Cells("Source shape").Value & "-")
                 If g = 0 Then
                     If rep <> "" Then rep = rep & "-"
                     rep = rep & IndirectGrid.Rows(i).Cells("Source shape").Value
