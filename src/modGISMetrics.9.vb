@@ -129,7 +129,7 @@ Partial Module modGISMetrics
             End If
 
             DrawLine(xo, yo, sCenX2, sCenY2, Con3035, AxMap1)
-            Dist3 = AxMap1.GeodesicDistance(Dist1X, Dist1Y, sCenX2, sCenY2)
+            Dist3 = AxMap1.GeodesicDistance(xo, yo, sCenX2, sCenY2)
             i = i + Dist3
 
             ' index runs from 0 to Rows.Count - 2, so the last pass handles the pair ending at the
