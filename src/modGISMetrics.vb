@@ -172,7 +172,7 @@ Partial Module modGISMetrics
                         End If
                     End If
 found_the_link:
-                    If feature_ID = result.NumShapes - 1 Then
+                    If feature_ID >= result.NumShapes - 1 Then
 
                         Exit Do
                     End If
@@ -429,12 +429,13 @@ found_the_link:
                                             ' The cut falls at the last space within the first 100
                                             ' characters so no word is split. For example, a last
                                             ' space at index 94 keeps 94 characters. With no
-                                            ' space, LastIndexOf gives -1 and Substring throws.
+                                            ' space, all 100 characters are kept.
                                             bracket_location = text_temp_short.LastIndexOf(" ")
+                                            If bracket_location < 0 Then bracket_location = text_temp_short.Length
                                             tempstr2 = bracket_location
                                             text_temp_short = text_temp_short.substring(0, tempstr2)
                                             min_max_HSI_guidance = insert_guidance_hyperlinks(CStr(text_temp_short), CStr(min_max_HSI_guidance), opennewwindow, BiblioList)
-                                            writer.WriteLine(text_temp_short & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
+                                            writer.WriteLine(min_max_HSI_guidance & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
                                         End If
                                     End If
                                 End If
@@ -454,6 +455,7 @@ found_the_link:
 
                 End If
 
+                recset_actions.Close()
                 writer.WriteLine("</td>")
 
                 If gridrow_gone_thru = essential_total_result Then
