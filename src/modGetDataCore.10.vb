@@ -25,7 +25,7 @@ Partial Module modGetDataCore
         sql = "SELECT * from [F01 Features] where [Feature name] = '" & Replace(fname & "", "'", "''") & "'"
         rs = db.OpenRecordset(sql)
         'returns value
-        get_feature_ID_from_name = rs.Fields("FID").Value
+        If rs.EOF = False Then get_feature_ID_from_name = rs.Fields("FID").Value
         rs.Close()
         rs = Nothing
         db.Close()
@@ -350,7 +350,7 @@ Partial Module modGetDataCore
         sql = "SELECT * from [P01 Parameters] where [PID] = " & sql_num(PID)
         rs = db.OpenRecordset(sql)
         'returns parameter name
-        get_parameter_name_fromID = rs.Fields("Parameter name").Value
+        If rs.EOF = False Then get_parameter_name_fromID = rs.Fields("Parameter name").Value
         rs.Close()
         rs = Nothing
         db.Close()
@@ -395,7 +395,7 @@ Partial Module modGetDataCore
         ' Returns the PID that owns the class CID in the classes table.
         sql = "SELECT * from [P02 Parameter classes] where [CID] = " & sql_num(CID)
         rs = db.OpenRecordset(sql)
-        get_parameterID_from_classID = rs.Fields("PID").Value
+        If rs.EOF = False Then get_parameterID_from_classID = rs.Fields("PID").Value
         rs.Close()
         rs = Nothing
         db.Close()
@@ -416,7 +416,7 @@ Partial Module modGetDataCore
         sql = "SELECT * from [P02 Parameter classes] where [PID] = " & sql_num(PID)
         rs = db.OpenRecordset(sql)
         'returns record count
-        rs.MoveLast()
+        If rs.EOF = False Then rs.MoveLast()
         ccount = rs.RecordCount
         get_class_count = ccount
         rs.Close()
