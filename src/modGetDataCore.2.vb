@@ -203,7 +203,7 @@ Partial Module modGetDataCore
             End If
         End If
 
-        get_ppdb_data_interp_OLD_OLD = out
+        If out IsNot Nothing Then get_ppdb_data_interp_OLD_OLD = out
     End Function
 
 
@@ -230,7 +230,9 @@ Partial Module modGetDataCore
         ' the Text parameter.
         qdf.Parameters("pMetric").Value = "" & fname
         rs = qdf.OpenRecordset()
-        out = rs.Fields("PPDB ID").Value
+        If Not rs.EOF Then
+            out = rs.Fields("PPDB ID").Value
+        End If
         rs.Close()
         qdf.Close()
         dbs.Close()
