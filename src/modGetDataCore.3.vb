@@ -196,12 +196,12 @@ Partial Module modGetDataCore
 
         ' DAO's RecordCount only counts records visited so far, so MoveLast is needed before
         ' reading it. The loop then stops on that count rather than on EOF.
-        recset1.MoveLast()
+        If Not recset1.EOF Then recset1.MoveLast()
         item_count = recset1.RecordCount
-        recset1.MoveFirst()
+        If Not recset1.EOF Then recset1.MoveFirst()
         lst.Items.Add(New clsItemData("All", 0))
         thisitem = 0
-        Do
+        Do While thisitem < item_count
             thisitem = thisitem + 1
 
             lst.Items.Add(New clsItemData(recset1.Fields("SS Name").Value, recset1.Fields("SSID").Value))
@@ -242,12 +242,12 @@ Partial Module modGetDataCore
         recset1 = efadb_db.OpenRecordset(recset1_sql)
 
 
-        recset1.MoveLast()
+        If Not recset1.EOF Then recset1.MoveLast()
         item_count = recset1.RecordCount
-        recset1.MoveFirst()
+        If Not recset1.EOF Then recset1.MoveFirst()
         cbo.Items.Add("All")
         thisitem = 0
-        Do
+        Do While thisitem < item_count
             thisitem = thisitem + 1
 
             cbo.Items.Add(CStr(recset1.Fields("SS Name").Value))
