@@ -17,6 +17,7 @@ Partial Module modGetDataCore
 
         strSql = "SELECT * from [B01 Biblio] where [RID] = " & RID
         rsData = dbEfa.OpenRecordset(strSql)
+        If Not rsData.EOF Then
         If tp = 1 Then return_value = rsData.Fields("Title").Value
         If tp = 2 Then return_value = rsData.Fields("Main author").Value
         If tp = 3 Then return_value = rsData.Fields("Publication date").Value
@@ -25,6 +26,7 @@ Partial Module modGetDataCore
         ' A Null URL leaves Nothing rather than returning DBNull. A tp outside 1 to 6 also returns
         ' Nothing.
         If tp = 6 Then If Not IsDBNull(rsData.Fields("URL").Value) Then return_value = rsData.Fields("URL").Value
+        End If
 
         rsData.Close()
         rsData = Nothing
@@ -68,12 +70,14 @@ Partial Module modGetDataCore
 
         strSql = "SELECT * from [A10_BioMon_Data_Items] where [DID] = " & DID
         rsData = dbEfa.OpenRecordset(strSql)
+        If Not rsData.EOF Then
         ' tp 1 to 5 selects the field. Any other tp returns Nothing.
         If tp = 1 Then return_value = rsData.Fields("Data Item Name").Value
         If tp = 2 Then return_value = rsData.Fields("Data type").Value
         If tp = 3 Then return_value = rsData.Fields("Description").Value
         If tp = 4 Then return_value = rsData.Fields("Hidden").Value
         If tp = 5 Then return_value = rsData.Fields("Tools").Value
+        End If
 
 
         rsData.Close()
@@ -140,9 +144,11 @@ Partial Module modGetDataCore
 
         strSql = "SELECT * from [P03 Data Items] where [DID] = " & DID
         rsData = dbEfa.OpenRecordset(strSql)
+        If Not rsData.EOF Then
         If tp = 1 Then return_value = rsData.Fields("Data Item Name").Value
         If tp = 2 Then return_value = rsData.Fields("Guidance").Value
         If tp = 3 Then return_value = rsData.Fields("Data Handle").Value
+        End If
 
         rsData.Close()
         rsData = Nothing
