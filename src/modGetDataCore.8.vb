@@ -359,6 +359,7 @@ Partial Module modGetDataCore
 
             Else
 
+                DB_dao_FMDB.Close()
                 DB_dao_FMDB = DAO_DBEngine.OpenDatabase(current_fmdb, False, False)
 
                 SQLstring = "SELECT * from [Settings] where [Setting] = 'IIDS-" & IID & "'"
@@ -655,9 +656,9 @@ Partial Module modGetDataCore
 
         SQLstring = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & IID
         RS_daoS = DB_dao.OpenRecordset(SQLstring)
-        ' MoveLast fills RecordCount. An IID with no sub-metric rows makes MoveLast raise an error
-        ' rather than return 0.
-        RS_daoS.MoveLast()
+        ' MoveLast fills RecordCount. An IID with no sub-metric rows skips MoveLast and returns
+        ' 0.
+        If Not RS_daoS.EOF Then RS_daoS.MoveLast()
         R = RS_daoS.RecordCount
 
         RS_daoS.Close()
