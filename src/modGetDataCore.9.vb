@@ -121,7 +121,7 @@ Partial Module modGetDataCore
         rs = db.OpenRecordset(SQL)
 
         ' Only the exact value "Y" counts as hidden. Any other value leaves the result False.
-        If rs.Fields("Hidden").Value = "Y" Then is_feature_hidden = True
+        If rs.EOF = False AndAlso rs.Fields("Hidden").Value = "Y" Then is_feature_hidden = True
 
         rs.Close()
         rs = Nothing
