@@ -61,7 +61,7 @@ Module modGetDataGIS
                     multiplier = 0.41014333
                 End If
                 adjusted = 100 + lat1 * multiplier
-            ElseIf lat1 > 70 Then
+            ElseIf lat1 >= 70 Then
                 If lat1 >= 70 And lat1 < 75 Then
                     multiplier = 2.73635985
                 ElseIf lat1 >= 75 And lat1 < 80 Then
