@@ -40,10 +40,12 @@ Partial Module modGetDataUser
                 Dim xx As Object
                 xx = PPDB_Soil_DT50_data_dictionary(substanceID)
                 Dim aname As Object = Nothing
+                Dim usesMetabolite As Boolean = False
                 ' A DT50 of 1 or less switches to the metabolite. The mode 2 result is used as the
                 ' key for both the DT50 lookup and the mobility lookup. Its DT50 replaces xx only
                 ' when it is not null.
-                If xx <= 1 Then
+                If Not IsDBNull(xx) AndAlso xx <= 1 Then
+                    usesMetabolite = True
                     aname = get_metabolite_tox_data(IID, substanceID, tbn, 2)
                     Dim yy As Object
                     yy = PPDB_Soil_DT50_data_dictionary(aname)
@@ -63,7 +65,7 @@ Partial Module modGetDataUser
                 End If
                 Dim dt50In1Year As Object
                 If years > 1 Then
-                    If xx <= 1 Then
+                    If usesMetabolite Then
                         dt50In1Year = get_mobility_coefficient(aname, tbn)
                     Else
                         dt50In1Year = get_mobility_coefficient(substanceID, tbn)
@@ -77,7 +79,7 @@ Partial Module modGetDataUser
                 End If
                 'now for each month:
                 Dim month As Object
-                month = Month(CDate(rs.Fields("Activity date").Value))
+                month = DateAndTime.Month(CDate(rs.Fields("Activity date").Value))
                 Dim application_months As Object = "111111111111" 'used as a filter for the months we are interested in
                 ' Each of these indicators is limited to a single month. 465 to 470 map to March
                 ' through August in turn, and 475 to 480 repeat the same months. Every other IID
@@ -134,7 +136,7 @@ Partial Module modGetDataUser
                 ' against the crop's flowering pattern.
                 If uses_flowering_month = True Then
                     Dim toxvalue_month As Object
-                    If xx <= 1 Then
+                    If usesMetabolite Then
                         toxvalue_month = get_metabolite_tox_data(IID, substanceID, tbn, 1)
                         If toxvalue_month > activitymaxresult Then activitymaxresult = toxvalue_month
                     Else
