@@ -42,13 +42,13 @@ Partial Module modGetDataUser
             ImpactGrid.Rows(records).Cells("FID").Value = RS.Fields("FID").Value
             ' IType codes 1 to 4 are shown as E, B, Q and F. Any other code, including Null, shows
             ' as an empty cell.
-            If RS.Fields("IType").Value = "1" Then
+            If RS.Fields("IType").Value & "" = "1" Then
                 ImpactGrid.Rows(records).Cells("IType").Value = "E"
-            ElseIf RS.Fields("IType").Value = "2" Then
+            ElseIf RS.Fields("IType").Value & "" = "2" Then
                 ImpactGrid.Rows(records).Cells("IType").Value = "B"
-            ElseIf RS.Fields("IType").Value = "3" Then
+            ElseIf RS.Fields("IType").Value & "" = "3" Then
                 ImpactGrid.Rows(records).Cells("IType").Value = "Q"
-            ElseIf RS.Fields("IType").Value = "4" Then
+            ElseIf RS.Fields("IType").Value & "" = "4" Then
                 ImpactGrid.Rows(records).Cells("IType").Value = "F"
             Else
                 ImpactGrid.Rows(records).Cells("IType").Value = ""
@@ -510,7 +510,7 @@ cleanup:
         DB = DBE.OpenDatabase(current_BMDB, False, False) 'open biomon db
         retval = 0
         'count for blank record
-        SQL = "SELECT * from [BioMonData] where [" & fn & "] not like '*'"
+        SQL = "SELECT * from [BioMonData] where [" & fn & "] Is Null or [" & fn & "] = ''"
         RS = DB.OpenRecordset(SQL)
         ' Returns 0 when no row matches.
         If RS.EOF = False Then

@@ -68,7 +68,7 @@ Partial Module modHTML
 
                 itype = rs.Fields("IType").Value
                 ' Only types 1 and 2 get an icon. Records of other types are still stepped over.
-                If itype = 1 Or itype = 2 Then 'need an icon for this ecosystem service
+                If itype & "" = "1" Or itype & "" = "2" Then 'need an icon for this ecosystem service
 
                     'need to get the impact ID and the value
                     imptotal = rs.Fields("IID").Value
