@@ -490,8 +490,10 @@ Partial Module modGetDataUser
         sql = "SELECT * from [A01 Project files] where [Type] = 'Data'"
         rst = dtb.OpenRecordset(sql)
         If rst.EOF Then
-            ' With no existing row, a new record is added and only its File name is set here.
+            ' With no existing row, a new current 'Data' record is added.
             rst.AddNew()
+            rst.Fields("Type").Value = "Data"
+            rst.Fields("Current").Value = "Y"
         Else
             rst.Edit()
         End If
