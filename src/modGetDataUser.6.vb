@@ -219,14 +219,14 @@ nextI:
             End If
 
             ' With no usable history, estimation_time stays 0 and is reported as "Unknown". Exact
-            ' minutes and seconds are shown for a close match or when avg_feature_diff exceeds
-            ' 0.95; otherwise a rounded phrase is shown.
+            ' minutes and seconds are shown for a close match or when avg_feature_diff is below
+            ' 0.05; otherwise a rounded phrase is shown.
             If estimation_time = 0 Then
                 s_estimation_total_time = "Unknown"
             Else
                 If estimation_ind_av = True Then
                     s_estimation_total_time = ConvertSecondsToMinutesAndSeconds(estimation_time)
-                ElseIf avg_feature_diff > 0.95 Then
+                ElseIf avg_feature_diff < 0.05 Then
                     s_estimation_total_time = ConvertSecondsToMinutesAndSeconds(estimation_time)
                 ElseIf (estimation_time > 60) And (estimation_time <= 120) Then
                     s_estimation_total_time = "one or two minutes"
