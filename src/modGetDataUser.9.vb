@@ -28,7 +28,9 @@ Partial Module modGetDataUser
         ' GID is joined into the SQL unquoted, so it must be numeric.
         sSQL = "SELECT * from [Groups] where [GID] = " & GID
         rs = db.OpenRecordset(sSQL)
-        get_group_name = rs.Fields("Group name").Value
+        If rs.EOF = False Then
+            get_group_name = rs.Fields("Group name").Value
+        End If
 
         'Clean up the recordset object
         rs.Close()
@@ -120,7 +122,9 @@ Partial Module modGetDataUser
         ' match.
         sSQL = "SELECT * from [Land] where [Land name] = '" & Replace(Lname, "'", "''") & "'"
         rs = db.OpenRecordset(sSQL)
-        get_land_ID_from_name = rs.Fields("LID").Value
+        If rs.EOF = False Then
+            get_land_ID_from_name = rs.Fields("LID").Value
+        End If
 
         'Clean up the recordset object
         rs.Close()
