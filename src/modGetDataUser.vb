@@ -281,14 +281,14 @@ skipssi:
         Dim mobility_coefficient
 
         mobility_text = get_ppdb_data_interp(PID, 0, "Mobility (SW Drain flow)", tbn)
-        result = 1
+        mobility_coefficient = 1
         If mobility_text = "Very mobile" Then mobility_coefficient = 0.2
         If mobility_text = "Mobile" Then mobility_coefficient = 0.4
         If mobility_text = "Moderately mobile" Then mobility_coefficient = 0.6
         If mobility_text = "Slightly mobile" Then mobility_coefficient = 0.8
         If mobility_text = "Non-mobile" Then mobility_coefficient = 1
 
-        get_mobility_coefficient = result
+        get_mobility_coefficient = mobility_coefficient
 
     End Function
 
