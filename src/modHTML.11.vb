@@ -85,6 +85,7 @@ Partial Module modHTML
         db = appdbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         sql = "SELECT * from [D01 Definitions] where [DID] = " & DID
         rs = db.OpenRecordset(sql)
+        Try
         ' Start the writing. Filename = definition.htm
         thislink = LAD_path & "\definition.htm"
         Using writer As New StreamWriter(thislink)
@@ -99,11 +100,13 @@ Partial Module modHTML
             End If
             Call Endrep(writer)
         End Using
+        Finally
         ' The recordset and database are closed only after the Using block has closed the writer.
         rs.Close()
         rs = Nothing
         db.Close()
         db = Nothing
+        End Try
     End Sub
     ''' <summary>
     ''' The grid needs columns headed "nubKey" and "Species", because every row reads them by name.
@@ -182,6 +185,7 @@ Partial Module modHTML
                     writer.WriteLine("<td class=s1>" & thiscell & "</td>")
                     If d = dgv.Columns.Count - 1 Then Exit Do
                 Loop
+                writer.WriteLine("</tr>")
                 If p = i_numrows Then Exit Do
             Loop
         End If
