@@ -113,7 +113,6 @@ Partial Module modHTML
         '-------------------------------------------------------------------------------
 
         writer.WriteLine("<table class=table1>")
-        writer.WriteLine("<tbody>")
         writer.WriteLine("<thead>")
         writer.WriteLine("<tr>")
         Dim i As Object = -1
@@ -129,6 +128,7 @@ Partial Module modHTML
         End While
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
+        writer.WriteLine("<tbody>")
         Dim k As Object = 0
         Dim crow As Object
         Dim cspp As Object
