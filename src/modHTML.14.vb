@@ -242,6 +242,7 @@ Partial Module modHTML
 
         ' An empty table writes no list items.
         If rs.EOF = True Then
+            writer.WriteLine("</ul>")
             rs.Close()
         Else
 
