@@ -9,7 +9,7 @@ Partial Module modHTML
         chart_map_key_chartjs = ""
         ' chart_id must differ for each chart on a page, so that each new Chart call below finds
         ' its own canvas.
-        chart_map_key_chartjs &= "<canvas id=" & Chr(34) & "myChart" & chart_id & Chr(34) & " style=" & Chr(34) & "width:100%;max-width:" & c_width & "px, height:50%;max-height:" & c_height & "px" & Chr(34) & "></canvas>"
+        chart_map_key_chartjs &= "<canvas id=" & Chr(34) & "myChart" & chart_id & Chr(34) & " style=" & Chr(34) & "width:100%;max-width:" & c_width & "px; height:50%;max-height:" & c_height & "px" & Chr(34) & "></canvas>"
         chart_map_key_chartjs &= "<script>"
 
         Dim c As Object
@@ -84,11 +84,11 @@ Partial Module modHTML
         writer.WriteLine("<html>")
         writer.WriteLine("<head>")
         writer.WriteLine("<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">")
-        writer.WriteLine("<link rel=" & Chr(34) & "stylesheet" & Chr(34) & " href=" & Chr(34) & CSS_file_print & Chr(34) & " type=" & Chr(34) & "text/css" & Chr(34) & " media=" & Chr(34) & "print" & Chr(34) & " />")
-        writer.WriteLine("<link rel=" & Chr(34) & "stylesheet" & Chr(34) & " type=" & Chr(34) & "text/css" & Chr(34) & " href=" & Chr(34) & CSS_file_screen & Chr(34) & ">")
         ' Forces IE11 document mode when the page is shown by the IE engine, as in the Windows
         ' Forms WebBrowser control.
         writer.WriteLine("<meta http-equiv=" & Chr(34) & "X-UA-Compatible" & Chr(34) & " content=" & Chr(34) & "IE=11" & Chr(34) & " /> ")
+        writer.WriteLine("<link rel=" & Chr(34) & "stylesheet" & Chr(34) & " href=" & Chr(34) & CSS_file_print & Chr(34) & " type=" & Chr(34) & "text/css" & Chr(34) & " media=" & Chr(34) & "print" & Chr(34) & " />")
+        writer.WriteLine("<link rel=" & Chr(34) & "stylesheet" & Chr(34) & " type=" & Chr(34) & "text/css" & Chr(34) & " href=" & Chr(34) & CSS_file_screen & Chr(34) & ">")
         writer.WriteLine("</head>")
         writer.WriteLine("<script ")
         writer.WriteLine("src=" & Chr(34) & "javascript/chart.min.js" & Chr(34) & ">")
@@ -103,7 +103,7 @@ Partial Module modHTML
 
 
         'Add javascript code for live chart
-        writer.WriteLine("<canvas id=" & Chr(34) & "myChart" & chart_id & Chr(34) & " style=" & Chr(34) & "width:100%;max-width:" & c_width & "px, height:50%;max-height:" & c_height & "px" & Chr(34) & "></canvas>")
+        writer.WriteLine("<canvas id=" & Chr(34) & "myChart" & chart_id & Chr(34) & " style=" & Chr(34) & "width:100%;max-width:" & c_width & "px; height:50%;max-height:" & c_height & "px" & Chr(34) & "></canvas>")
         writer.WriteLine("<script>")
 
 
@@ -207,10 +207,10 @@ Partial Module modHTML
         writer.WriteLine("},")
         writer.WriteLine("title: {")
         ' Title, subtitle and categories sit inside single quotes in the script.
-        writer.WriteLine("text: '" & c_title & "'")
+        writer.WriteLine("text: '" & c_title.Replace("'", "\'") & "'")
         writer.WriteLine("},")
         writer.WriteLine("subtitle: {")
-        writer.WriteLine("text: '" & c_subtitle & "'")
+        writer.WriteLine("text: '" & c_subtitle.Replace("'", "\'") & "'")
         writer.WriteLine("},")
         writer.WriteLine("xAxis: {")
         Dim c As Object
