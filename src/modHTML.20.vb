@@ -74,7 +74,7 @@ Partial Module modHTML
         writer.WriteLine("<small>Use this tool to create reports using the data you have entered and to also view further analysis on the potential impact of the features.</small></td>")
         writer.WriteLine("</tr>")
         writer.WriteLine("<tr>")
-        writer.WriteLine("<td class=img48><a href=""#""><img title=""Open the Map Viewer"" style=""border: 0px; width: 48px; height: 48px;"" src=""graphics/MapViewer48.png""></a></td>")
+        writer.WriteLine("<td class=img48><a href=""mvw""><img title=""Open the Map Viewer"" style=""border: 0px; width: 48px; height: 48px;"" src=""graphics/MapViewer48.png""></a></td>")
         writer.WriteLine("<td class=txtspaced>Open the Map Viewer tool<br>")
         writer.WriteLine("<small>This tool can be used for spatial data visualisation and selection.</small></td>")
         writer.WriteLine("</tr>")
