@@ -294,14 +294,13 @@ Partial Module modHTML
                         If I = NR Then Exit Do
                         RSK.MoveNext()
                     Loop
-                    RSK.Close()
                 End If
+                RSK.Close()
                 If K = 3 Then Exit Do
             Loop
+            writer.WriteLine("</tbody>")
+            writer.WriteLine("</table>")
         End If
-
-        writer.WriteLine("</tbody>")
-        writer.WriteLine("</table>")
 
         'Now the map files
         writer.WriteLine("<h2>Maps</h2>") 'show files by category
