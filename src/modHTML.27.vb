@@ -90,12 +90,12 @@ Partial Module modHTML
                     Exit While
                 End If
             End While
+            writer.WriteLine("</tbody>")
+            writer.WriteLine("</table>")
         End If
         rs = Nothing
         dbs.Close()
         dbs = Nothing
-        writer.WriteLine("</tbody>")
-        writer.WriteLine("</table>")
     End Sub
 
     Public Sub user_map_properties_report(ByVal writer As Object, ByVal display_header As Object, ByVal display_close As Object, ByVal MapID As Object)
