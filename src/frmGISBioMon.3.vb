@@ -14,7 +14,7 @@ Partial Public Class frmGISBioMon
         Dim file2 As String = LAD_path & "\html_chart.htm"
         Dim report As Object = "report2"
         Using writer As StreamWriter = New StreamWriter(file2)
-            writer.WriteLine("<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01//EN""http://www.w3.org/TR/html4/strict.dtd>")
+            writer.WriteLine("<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01//EN"" ""http://www.w3.org/TR/html4/strict.dtd"">")
             writer.WriteLine("<html>")
             writer.WriteLine("<head>")
             writer.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; charset=UTF-8"">")

@@ -80,7 +80,7 @@ Partial Module modHTML
     ''' </summary>
     Sub chart_header_chartjs(ByVal writer As IO.StreamWriter)
 
-        writer.WriteLine("<!DOCTYPE HTML PUBLIC " & Chr(34) & "-//W3C//DTD HTML 4.01//EN" & Chr(34) & "http://www.w3.org/TR/html4/strict.dtd>")
+        writer.WriteLine("<!DOCTYPE HTML PUBLIC " & Chr(34) & "-//W3C//DTD HTML 4.01//EN" & Chr(34) & " " & Chr(34) & "http://www.w3.org/TR/html4/strict.dtd" & Chr(34) & ">")
         writer.WriteLine("<html>")
         writer.WriteLine("<head>")
         writer.WriteLine("<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">")
@@ -187,7 +187,7 @@ Partial Module modHTML
                                         ByVal c_title As String, _
                                         ByVal c_subtitle As String)
 
-        writer.WriteLine("<!DOCTYPE HTML PUBLIC " & Chr(34) & "-//W3C//DTD HTML 4.01//EN" & Chr(34) & "http://www.w3.org/TR/html4/strict.dtd>")
+        writer.WriteLine("<!DOCTYPE HTML PUBLIC " & Chr(34) & "-//W3C//DTD HTML 4.01//EN" & Chr(34) & " " & Chr(34) & "http://www.w3.org/TR/html4/strict.dtd" & Chr(34) & ">")
         writer.WriteLine("<html>")
         writer.WriteLine("<head>")
         writer.WriteLine("<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">")

@@ -226,7 +226,7 @@ Partial Module modHTML
     ''' </summary>
     Public Sub General_header(ByVal writer, ByVal bodyclass)
         writer.WriteLine("<!DOCTYPE HTML PUBLIC " & QU & "-//W3C//DTD HTML 4.01//EN" & QU & _
-            "http://www.w3.org/TR/html4/strict.dtd>")
+            " " & QU & "http://www.w3.org/TR/html4/strict.dtd" & QU & ">")
         writer.WriteLine("<html>")
         writer.WriteLine("<head>")
         writer.WriteLine("<meta http-equiv=" & QU & "Content-Type" & QU & " content=" & QU & "text/html; charset=UTF-8" & QU & ">")
