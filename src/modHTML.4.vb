@@ -31,11 +31,11 @@ Partial Module modHTML
         Dim adj As Object
 
         dbs = dbe.OpenDatabase(current_fmdb, False, False)
+        Try
         SQL = "SELECT * from [Impact] where [IID] = " & IID
         rst = dbs.OpenRecordset(SQL)
 
         If rst.EOF Then
-            rst.Close()
             GoTo CleanUp
         End If
 
@@ -160,7 +160,11 @@ Partial Module modHTML
                 ' Negative values are scaled against the size of the minimum, so the minimum
                 ' itself gives -100. For example, -5 with a minimum of -20 gives -25.
                 If (value < 0) Then
-                    EGrid.Rows(r).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value) / Math.Abs(Min_feature_impact_value)) * 100, 2)
+                    If Min_feature_impact_value = 0 Then
+                        EGrid.Rows(r).Cells("Normalised").Value = 0
+                    Else
+                        EGrid.Rows(r).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value) / Math.Abs(Min_feature_impact_value)) * 100, 2)
+                    End If
                 Else
                     If Max_feature_impact_value = 0 Then
                         EGrid.Rows(r).Cells("Normalised").Value = 0
@@ -191,14 +195,16 @@ Partial Module modHTML
             rst.MoveNext()
 
         Loop
-        rst.Close()
 
 CleanUp:
-        ' The empty-recordset path also reaches here, after rst has already been closed.
+        Finally
+        ' Every path reaches here, including the empty-recordset one, and rst is closed here.
+        If rst IsNot Nothing Then rst.Close()
         rst = Nothing
 
         dbs.Close()
         dbs = Nothing
+        End Try
     End Sub
     Public Function definition_link(ByVal text, ByVal DID)
         Dim link As Object = ""
