@@ -20,6 +20,7 @@ Partial Module modHTML
         Dim biblio_rid
         Dim rs As DAO.Recordset
         i = -1
+        Try
         ' The body runs before the end check, so lst must hold at least one item.
         Do
             i = i + 1
@@ -58,7 +59,7 @@ Partial Module modHTML
             End If
 
             ' A missing document type is formatted as a journal article.
-            If IsDBNull(rs.Fields("Document type").value) Or (rs.Fields("Document type").value = "Journal Article") Then
+            If IsDBNull(rs.Fields("Document type").value) OrElse (rs.Fields("Document type").value = "Journal Article") Then
                 If Not (IsDBNull(rs.Fields("Title").value)) Then
                     If authors <> "" Then
                         authors = authors & " "
@@ -202,15 +203,19 @@ Partial Module modHTML
             End If
             writer.WriteLine("<p class=s2>" & authors & "</p>")
             rs.Close()
+            rs = Nothing
             ' The loop ends after the last index of lst.
             If i = lst.Items.Count - 1 Then
                 Exit Do
             End If
         Loop
+        Finally
+        If rs IsNot Nothing Then rs.Close()
         ' The database stays open for the whole list and is closed once, after the loop.
         db.Close()
         db = Nothing
         rs = Nothing
+        End Try
     End Sub
 
 End Module
