@@ -40,9 +40,9 @@ Partial Module modHTML
                         Else
                             insert_param_link = "<a href=" & Chr(34) & cit_text & Chr(34) & ">" & Rs.Fields("Term").Value & "</a>"
                         End If
-                        ' Replace links every occurrence of the term in the display text, not just
-                        ' the first.
-                        st_temp = Replace(st_temp, Rs.Fields("Term").Value, insert_param_link)
+                        ' Links every occurrence of the term in the display text that is not already
+                        ' inside a link, not just the first.
+                        st_temp = replace_outside_links(st_temp, Rs.Fields("Term").Value, insert_param_link)
                     End If
                 End If
                 ' A citation is listed whenever its term is found, even if no link was embedded; a
@@ -95,6 +95,25 @@ skip:
         efaDatabase.Close()
         efaDatabase = Nothing
         Return st_display_final
+    End Function
+    Private Function replace_outside_links(ByVal txt As String, ByVal term As String, ByVal link As String) As String
+        Dim result As String = ""
+        Dim pos As Integer = 0
+        Dim a_start As Integer, a_end As Integer
+        If (txt Is Nothing) Then Return txt
+        Do
+            a_start = txt.IndexOf("<a ", pos, StringComparison.OrdinalIgnoreCase)
+            If (a_start < 0) Then
+                Return result & Replace(txt.Substring(pos), term, link)
+            End If
+            a_end = txt.IndexOf("</a>", a_start, StringComparison.OrdinalIgnoreCase)
+            If (a_end < 0) Then
+                Return result & Replace(txt.Substring(pos, a_start - pos), term, link) & txt.Substring(a_start)
+            End If
+            a_end = a_end + 4
+            result = result & Replace(txt.Substring(pos, a_start - pos), term, link) & txt.Substring(a_start, a_end - a_start)
+            pos = a_end
+        Loop
     End Function
     ''' <summary>
     ''' Lists rows marked "X" in column 1, with the column 3 cell's colours and text as a swatch and
