@@ -144,6 +144,7 @@ rmi2:
 
                         ' Skips to the next impact without writing anything for this one.
                         If count_include = 0 Then
+                            srs_pgs.Close()
                             GoTo rmi3
                         End If
 
