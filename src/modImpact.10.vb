@@ -183,6 +183,9 @@ Partial Module modImpact
                                         Else
                                             new_val_add = dgv_impact.Rows(row_cell_v).Cells("Scaled").Value
                                         End If
+                                        If IsDBNull(new_val_add) = True Then
+                                            new_val_add = 0
+                                        End If
 
                                         Dim change_perc As Object
                                         If Add_unit = 1 Then
