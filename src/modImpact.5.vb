@@ -95,6 +95,7 @@ Partial Module modImpact
         ap = New DAO.DBEngine
         ' DB supplies the impact tables (I01 and I04) and DB2 the farm's [Data] rows for this LID.
         ' Both are closed at the end of the routine.
+        Try
         DB = ap.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         DB2 = ap.OpenDatabase(current_fmdb, False, False)
 
@@ -943,10 +944,13 @@ SKIP_INDI:
         table = Nothing
         table2 = Nothing
 
-        DB.Close()
+        Finally
+        ' Closing a database also closes any of its recordsets still open.
+        If Not IsNothing(DB) Then DB.Close()
         DB = Nothing
-        DB2.Close()
+        If Not IsNothing(DB2) Then DB2.Close()
         DB2 = Nothing
+        End Try
 
         finished = Date.Now
 
