@@ -18,6 +18,7 @@ Partial Module modImpact
         ' Opened shared (not exclusive) and writable, because rows are deleted, added and edited
         ' below.
         current_project_db = db.OpenDatabase(current_fmdb, False, False)
+        Try
 
         Dim Spatial_IID As Object
         Dim Spatial_Selection As Object
@@ -104,9 +105,6 @@ Partial Module modImpact
                 Else
                     Dim exists1 = Nothing
                     exists1 = keep_data_for_LID_IID((LID), IID)
-                    If IsNothing(exists1) Then
-                        GoTo line1
-                    End If
                     If exists1 = "Keep" Then
                         GoTo line1
                     End If
@@ -204,6 +202,7 @@ line1:
                                         rst_user.Update()
                                     End If
                                     rst_user.Close()
+                                rst_user = Nothing
                                 End If
 
                             End If
@@ -222,6 +221,7 @@ line1:
 
 
             rst.Close()
+            rst = Nothing
         End If
 
         '----Reset the DB version
@@ -244,6 +244,11 @@ line1:
         rst = Nothing
         current_project_db.Close()
         current_project_db = Nothing
+        Finally
+            If rst_user IsNot Nothing Then rst_user.Close()
+            If rst IsNot Nothing Then rst.Close()
+            If current_project_db IsNot Nothing Then current_project_db.Close()
+        End Try
 
     End Sub
 
