@@ -322,14 +322,14 @@ Partial Module modImpact
                             PID = ts10.Fields.Item("IID").Value
 
 
-                            SQL = "SELECT * from [Settings] where [Setting] = " & "'IIDS-" & PID & "' and [Value] = 1"
+                            SQL = "SELECT * from [Settings] where [Setting] = " & "'IIDS-" & PID & "'"
 
                             ts11 = dbsCurrent.OpenRecordset(SQL)
-                            If ts11.EOF Then
+                            If ts11.EOF OrElse IsDBNull(ts11.Fields.Item("Value").Value) OrElse ts11.Fields.Item("Value").Value <> 1 Then
                                 ' Logging happens before the setting is written, and only for
                                 ' indicators not already on.
                                 log_features_impacted_by_user_indicator_selection_changed_single_IID(PID, 1)
-                                ts11.AddNew()
+                                If ts11.EOF Then ts11.AddNew() Else ts11.Edit()
                                 ts11.Fields.Item("Setting").Value = "IIDS-" & PID
                                 ts11.Fields.Item("Value").Value = 1
                                 ts11.Update()
