@@ -320,7 +320,7 @@ next_pppgrid:
 
         ' This database is opened without a password, unlike the ones read through efadb.
         db = DBE.OpenDatabase(current_fmdb, False, False)
-        SQL = "SELECT * from [Field activity list] where [Activity name]"
+        SQL = "SELECT * from [Field activity list] where [Activity name] Is Not Null"
         rec = db.OpenRecordset(SQL)
         If Not rec.EOF Then
             rec.MoveLast()
@@ -350,9 +350,12 @@ next_UT:
         db = DBE.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         SQL = "SELECT * from [O2 Option items] where [OPID] = " & OPID
         rec = db.OpenRecordset(SQL)
-        rec.MoveLast()
-        k = rec.RecordCount()
-        rec.MoveFirst()
+        k = 0
+        If Not rec.EOF Then
+            rec.MoveLast()
+            k = rec.RecordCount()
+            rec.MoveFirst()
+        End If
         ' Items keep the recordset order for this OPID and are appended to any already in the
         ' cell.
         For i = 1 To k
