@@ -418,10 +418,10 @@ Partial Module modLists
             ' Parent ID 0 marks a top-level group, which has no parent to add.
             If SGpID <> 0 Then
                 SG_text = modGetDataCore.get_species_group_info(SGpID, 1)
-                ' FindString finds the first item whose text starts with SG_text. On a hit,
+                ' FindStringExact finds the first item whose text equals SG_text. On a hit,
                 ' neither this parent nor its ancestors are added again, since they were added
                 ' when it was.
-                IsItem = lst.FindString(SG_text)
+                IsItem = lst.FindStringExact(SG_text)
                 If IsItem = -1 Then
                     lst.Items.Add(New clsItemData(SG_text, SGpID))
                     Call add_parent_species_groups_recursive(db, SGpID, lst)
