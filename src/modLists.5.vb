@@ -358,7 +358,7 @@ Partial Module modLists
                     rst.Close()
                     rst = Nothing
                 End If
-                If j = MaxLevel Then Exit Do
+                If j >= MaxLevel Then Exit Do
             Loop
         End If
 
