@@ -643,11 +643,14 @@ continue_loop:
         End If
 
         rs = qdf.OpenRecordset(sqry)
-        rs.MoveLast()
+        jc = 0
+        If Not rs.EOF Then
+            rs.MoveLast()
 
-        jc = rs.RecordCount
+            jc = rs.RecordCount
 
-        rs.MoveFirst()
+            rs.MoveFirst()
+        End If
 
         For i = 1 To jc
             j = rs.Fields("Feature name").Value
