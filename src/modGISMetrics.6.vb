@@ -306,6 +306,7 @@ Partial Module modGISMetrics
 
                                         final_indirect_distance = conn_XX_alternative_indirect_distance_hub(rasted, shpfile_3035, AxMap1, current_shape, shp2aIndex, False)
 
+                                        CalcDataGrid.Rows(row_index).Cells("Indirect Distance").Value = final_indirect_distance
                                         CalcDataGrid.Rows(row_index).Cells("Notes").Value = "Alternative indirect distance used"
 
                                         GoTo OtherClolumns2
