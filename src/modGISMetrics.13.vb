@@ -62,7 +62,7 @@ Partial Module modGISMetrics
                 dist_test_line = shp_tempClip.Length 'way easier
                 ' An exact match means the whole direct line lies inside the merged area, so its
                 ' length is returned and the outline search is skipped.
-                If line_XP_dist_desired = dist_test_line Then
+                If p_test.Length = dist_test_line Then
 
                     conn_XX_draw_perimeter_lines = line_XP_dist_desired
                     Exit Function 'simpler
@@ -91,10 +91,10 @@ Partial Module modGISMetrics
             pt_A_len1 = AxMap1.GeodesicDistance(X_start, Y_start, X_dt_1, Y_dt_1)
             DrawLine(X_start, Y_start, X_dt_1, Y_dt_1, Con3035, AxMap1)
 
-            ' This sum restarts at zero for each start vertex and always runs from point 0 up to
+            ' This sum restarts at zero for each start vertex and runs from that vertex up to
             ' point ii. For example, A=3, outline so far=5 and B=4 give line_dist=12.
             dist_temp = 0
-            ii = -1
+            ii = iii - 1
             Do
                 ii = ii + 1
 
