@@ -172,6 +172,7 @@ End Function
         lDAO = New DAO.DBEngine()
 
         lefaDB = lDAO.OpenDatabase(efadb, False, False, "MS Access;PWD=" & "PLACEHOLDER_PASSWORD")
+        Try
         fmDB = lDAO.OpenDatabase(current_fmdb)
 
         'get total N uptake - loop through diversity values
@@ -232,10 +233,14 @@ End Function
         ' The return value is set before the databases close. Closing them does not change it.
         get_Crop_N_uptake = lN_uptake
 
+        Finally
         lefaDB.Close()
         lefaDB = Nothing
-        fmDB.Close()
-        fmDB = Nothing
+        If fmDB IsNot Nothing Then
+            fmDB.Close()
+            fmDB = Nothing
+        End If
+        End Try
 
 
     End Function
