@@ -176,7 +176,7 @@ Partial Public Class frmLandManager
                 ImpactLIDGrid.Sort(ImpactLIDGrid.Columns("SNeg"), ListSortDirection.Descending)
             End If
 
-        ElseIf ImpactLIDGrid_SortFlag = 2 Then  '2 - sneg ha
+        ElseIf ImpactLIDGrid_SortFlag = 2 AndAlso tp2 = 1 Then  '2 - sneg ha
 
             Dim SPosFlag As Object
             SPosFlag = 0 'if there are no positive impacts in the grid, then sort by sneg values, otherwise, sort by spos values
@@ -193,10 +193,10 @@ Partial Public Class frmLandManager
                 ImpactLIDGrid.Sort(ImpactLIDGrid.Columns("SNegha"), ListSortDirection.Descending)
             End If
 
-        ElseIf ImpactLIDGrid_SortFlag = 3 Then  '3 - unit size descending
+        ElseIf ImpactLIDGrid_SortFlag = 3 AndAlso tp2 = 1 Then  '3 - unit size descending
 
             ImpactLIDGrid.Sort(ImpactLIDGrid.Columns("USize"), ListSortDirection.Descending)
-        ElseIf ImpactLIDGrid_SortFlag = 4 Then  '4 - feature type ascending
+        ElseIf ImpactLIDGrid_SortFlag = 4 AndAlso tp2 = 1 Then  '4 - feature type ascending
 
             ImpactLIDGrid.Sort(ImpactLIDGrid.Columns("Ftype"), ListSortDirection.Ascending)
         End If
