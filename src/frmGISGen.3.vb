@@ -123,6 +123,7 @@ Partial Public Class frmGISGen
         Dim dbEngine As DAO.DBEngine
         dbEngine = New DAO.DBEngine
         dbSIT2000 = dbEngine.OpenDatabase(efadb, Options:=False, ReadOnly:=False, Connect:="MS Access;PWD=YOUR_DB_PASSWORD")
+        Try
 
         Dim sf
         Dim newCategory
@@ -142,10 +143,13 @@ Partial Public Class frmGISGen
 
         ' DAO reports the full RecordCount only after moving to the last record, so MoveLast runs
         ' before the count is read and MoveFirst rewinds before the loop.
-        rsSIT2000.MoveLast(0)
-        Dim nofrecsit2000 = rsSIT2000.RecordCount
+        Dim nofrecsit2000 = 0
+        If Not rsSIT2000.EOF Then
+            rsSIT2000.MoveLast(0)
+            nofrecsit2000 = rsSIT2000.RecordCount
 
-        rsSIT2000.MoveFirst()
+            rsSIT2000.MoveFirst()
+        End If
 
         ToolStripProgressBar1.Maximum = nofrecsit2000
         ToolStripProgressBar1.Value = 0
@@ -157,7 +161,7 @@ Partial Public Class frmGISGen
         Dim lll    'loop ll (for class list)
         lll = 0
 
-        Do
+        Do While lll < nofrecsit2000
             lll = lll + 1
 
             KeyGrid.Rows.Add()
@@ -211,10 +215,14 @@ Partial Public Class frmGISGen
 
         AxMap1.Redraw()
 
-        rsSIT2000.Close()  'close the connection to the access table
-        rsSIT2000 = Nothing
-        dbSIT2000.Close()
-        dbSIT2000 = Nothing
+        Finally
+            If rsSIT2000 IsNot Nothing Then
+                rsSIT2000.Close()  'close the connection to the access table
+            End If
+            rsSIT2000 = Nothing
+            dbSIT2000.Close()
+            dbSIT2000 = Nothing
+        End Try
 
         ToolStripStatusLabel4.Text = "Status"
         ToolStripProgressBar1.Value = 0
