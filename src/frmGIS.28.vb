@@ -282,7 +282,7 @@ Partial Public Class frmGIS
             Dim subject_parts As New List(Of MapWinGIS.Shape)
 
             If subjectShape.NumParts > 1 Then 'only need to process separate parts if there are more than 1 part
-                For p As Integer = 0 To subjectShape.NumParts - 1
+                For p As Integer = subjectShape.NumParts - 1 To 0 Step -1
 
                     ' Create a new shape that contains only the points of the part we want to end up with
                     Dim new_part = New MapWinGIS.Shape()
