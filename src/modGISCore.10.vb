@@ -42,7 +42,7 @@ Partial Module modGISCore
                     If long_str <> "" Then
                         long_str = long_str & ", "
                     End If
-                    long_str = long_str & deg_x & " " & deg_y
+                    long_str = long_str & Convert.ToString(deg_x, System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(deg_y, System.Globalization.CultureInfo.InvariantCulture)
 
                 Loop
                 ' Only the first polygon comes without a leading "&". Later ones repeat the
@@ -88,7 +88,7 @@ Partial Module modGISCore
                 If long_str <> "" Then
                     long_str = long_str & ", "
                 End If
-                long_str = long_str & deg_x & " " & deg_y
+                long_str = long_str & Convert.ToString(deg_x, System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(deg_y, System.Globalization.CultureInfo.InvariantCulture)
             Loop
 
             Dim part1 As String = "https://www.gbif.org/occurrence/download?geometry=POLYGON(("
