@@ -186,6 +186,24 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub Class_scores_kept_when_a_score_is_not_a_number()
+        add_parameter("Margin width", "Narrow", "Wide")
+        Dim PID = rows("P01 Parameters", "Parameter name", "Margin width").Single()("PID")
+        Dim fm = impact_screen("Grass strip", "Beetle richness", "Shelter")
+        fm.TabControl1.SelectedIndex = 3
+        pick(fm.ToolStripComboBox5.Items, "Margin width", Sub(i) fm.ToolStripComboBox5.SelectedIndex = i)
+        fm.ToolStripButton26.PerformClick()
+        fm.ClassScoreGrid.Rows(0).Cells("Score").Value = 0.2
+        fm.ClassScoreGrid.Rows(1).Cells("Score").Value = 0.8
+        fm.ToolStripButton21.PerformClick()
+
+        ' A save that fails on a score leaves the stored scores as they were.
+        fm.ClassScoreGrid.Rows(1).Cells("Score").Value = "high"
+        Assert.ThrowsAny(Of InvalidCastException)(Sub() fm.ToolStripButton21.PerformClick())
+        Assert.Equal({0.2, 0.8}, rows("I08 Impact Feature-RF-Factor-Parameter-Class-Scores", "PID", PID).Select(Function(r) CDbl(r("Score"))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Generic_data_table_row_edited()
         Dim bmd = LAD_path & "\records.bmd"
         CreateNewMDB_BMDB(bmd, 64, 0)
@@ -235,6 +253,30 @@ Public Class AdminTests
             Assert.Equal("Single value", wb.Worksheet(1).Cell(1, 1).GetString())
             Assert.Equal(0.75, wb.Worksheet(1).Cell(2, 1).GetDouble())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Lookup_value_of_a_one_class_parameter_kept_through_a_reload()
+        add_parameter("Soil type", "Clay")
+        Dim PID = rows("P01 Parameters", "Parameter name", "Soil type").Single()("PID")
+        Dim CID = rows("P02 Parameter classes", "PID", PID).Single()("CID")
+        Dim fm = impact_screen("Pond", "Amphibian habitat", "Water quality")
+        Dim FID = rows("F01 Features", "Feature name", "Pond").Single()("FID")
+        fm.TabControl1.SelectedIndex = 2
+        pick(fm.ToolStripComboBox10.Items, "Soil type", Sub(i) fm.ToolStripComboBox10.SelectedIndex = i)
+        fm.ToolStripButton3.PerformClick()
+        fm.ImpactGrid.Rows(0).Cells("Value").Value = 0.4
+        fm.ToolStripButton8.PerformClick()
+
+        ' Shown again from the database and saved again unchanged.
+        fm.TabControl1.SelectedIndex = 0
+        fm.TabControl1.SelectedIndex = 2
+        fm.ToolStripButton8.PerformClick()
+
+        Assert.Single(rows("I05 Impact Feature-Lookup-Factor-Parameters", "FID", FID).Where(Function(r) r("PID") = PID))
+        Dim saved = rows("I06 Impact Feature-Lookup-Factor-Values", "FID", FID).Single()
+        Assert.Equal(CStr(CID), CStr(saved("ClassCode")))
+        Assert.Equal(0.4, CDbl(saved("Value")))
     End Sub
 
     <Fact>

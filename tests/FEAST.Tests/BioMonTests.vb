@@ -157,6 +157,18 @@ Public Class BioMonTests
     End Sub
 
     <Fact>
+    Public Sub Data_summary_counts_the_records_missing_a_common_name()
+        Dim f = open_new_file()
+        import_pan_traps_and_pollinators(f)
+        f.Close()
+        ' The hoverfly and the butterfly have no common name in the species database.
+        Dim f2 As New frmBioMonData
+        f2.Show()
+        Assert.Contains("Number of records missing common name: 2<br>", File.ReadAllText(LAD_path & "\bmdfile.htm"))
+        f2.Close()
+    End Sub
+
+    <Fact>
     Public Sub Records_are_filtered_by_year_and_shown_by_species_group_in_the_tree()
         Dim f = open_new_file()
         import_pan_traps_and_pollinators(f)
@@ -275,6 +287,26 @@ Public Class BioMonTests
         Assert.Equal(1, CType(ctl(g, "LayerGrid"), DataGridView).Rows.Count)
         g.Close()
         current_project = ""
+    End Sub
+
+    <Fact>
+    Public Sub Map_viewer_cancelled_after_asking_for_a_location_is_not_taken_as_a_choice()
+        ' The land manager's map: Select with no location picked asks whether to pick one, the
+        ' answer Yes keeps the map open, and the map is then cancelled.
+        MapViewer_Mode = PageItems.biodiversity_map_assessment
+        Dim g As New frmGISGen
+        g.Show()
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dlg = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
+                               If dlg IsNot Nothing Then dlg.DialogResult = DialogResult.Yes
+                           End Sub
+        t.Start()
+        click(g, "ToolStripButton2_Click")
+        t.Dispose()
+        Assert.True(g.Visible)
+        click(g, "ToolStripButton1_Click")
+        Assert.True(map_cancel)
     End Sub
 
     <Fact>

@@ -36,8 +36,9 @@ Public Class DataSyncTests
         MyBase.Dispose()
     End Sub
 
-    ' Three 100 m squares in EPSG:3857 with a land use and a code each.
-    Private Function make_shapefile() As String
+    ' Three 100 m squares in EPSG:3857 with a land use and a code each, starting x_step apart, and
+    ' with lids an LID field of their own after those.
+    Private Function make_shapefile(Optional uses As String() = Nothing, Optional x_step As Double = 200, Optional lids() As Integer = Nothing) As String
         Dim sf As New MapWinGIS.Shapefile
         sf.CreateNew("", MapWinGIS.ShpfileType.SHP_POLYGON)
         sf.StartEditingShapes(True)
@@ -45,16 +46,18 @@ Public Class DataSyncTests
         sf.EditInsertField(fld, 0)
         fld = New MapWinGIS.Field With {.Name = "Code", .Type = MapWinGIS.FieldType.INTEGER_FIELD, .Width = 5}
         sf.EditInsertField(fld, 1)
-        Dim uses = {"Wheat", "Hedge", "Wheat"}
+        If lids IsNot Nothing Then sf.EditInsertField(New MapWinGIS.Field With {.Name = "LID", .Type = MapWinGIS.FieldType.INTEGER_FIELD, .Width = 5}, 2)
+        If uses Is Nothing Then uses = {"Wheat", "Hedge", "Wheat"}
         For s = 0 To 2
             Dim shp As New MapWinGIS.Shape
             shp.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
             For Each xy In {({0, 0}), ({0, 100}), ({100, 100}), ({100, 0}), ({0, 0})}
-                shp.InsertPoint(New MapWinGIS.Point With {.x = s * 200 + xy(0), .y = 6700000 + xy(1)}, shp.numPoints)
+                shp.InsertPoint(New MapWinGIS.Point With {.x = s * x_step + xy(0), .y = 6700000 + xy(1)}, shp.numPoints)
             Next
             sf.EditInsertShape(shp, s)
             sf.EditCellValue(0, s, uses(s))
             sf.EditCellValue(1, s, s + 1)
+            If lids IsNot Nothing Then sf.EditCellValue(2, s, lids(s))
         Next
         Dim gp As New MapWinGIS.GeoProjection
         gp.SetGoogleMercator()
@@ -68,11 +71,11 @@ Public Class DataSyncTests
 
     ' The tool opened on the project, its shapefile loaded and (with_schema) its schema set up:
     ' "Hedge" made the feature type Hedgerow in the grid, as a user picks it from the list.
-    Private Function open_tool(with_shapefile As Boolean, with_schema As Boolean) As frmDataSync
+    Private Function open_tool(with_shapefile As Boolean, with_schema As Boolean, Optional shapefile As String = Nothing) As frmDataSync
         Dim f As New frmDataSync
         f.Show()
         If with_shapefile Then
-            Using New DialogAnswers(make_shapefile())
+            Using New DialogAnswers(If(shapefile, make_shapefile()))
                 f.ToolStripButton32.PerformClick()
             End Using
         End If
@@ -176,6 +179,49 @@ Public Class DataSyncTests
         shapes.CurrentCell = shapes(1, 0)
         f.ToolStripButton11.PerformClick()
         Assert.Equal(features(0, 2).Value, f.AxMap1.get_Shapefile(0).CellValue(0, 0))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Import_into_a_shapefile_with_an_LID_field_of_its_own_keeps_its_other_fields()
+        Dim f = open_tool(True, True, make_shapefile(lids:={0, 0, 0}))
+        f.ToolStripButton15.PerformClick()
+        Dim layer As MapWinGIS.Shapefile = f.AxMap2.get_Shapefile(1)
+        Dim lid = layer.Table.FieldIndexByName("LID"), land_use = layer.Table.FieldIndexByName("LandUse")
+        Assert.Equal({"Wheat", "Hedge", "Wheat"}, Enumerable.Range(0, 3).Select(Function(s) CStr(layer.CellValue(land_use, s))).ToArray())
+        For s = 0 To 2
+            Assert.Equal(1, land_rows("SELECT * from [Land] where [LID] = " & layer.CellValue(lid, s) & " and [Land name] = '" & layer.CellValue(layer.Table.FieldIndexByName("Land name"), s) & "'"))
+        Next
+        Using New DialogAnswers(MsgBoxResult.Yes)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Neighbouring_polygons_set_to_Merge_are_imported_as_one_polygon()
+        ' The two Hedge squares lie half a metre apart, within the distance that joins them; the
+        ' Wheat square before them is not merged.
+        Dim f = open_tool(True, True, make_shapefile({"Wheat", "Hedge", "Hedge"}, 100.5))
+        f.ImportSchemaGrid.Rows(0).Cells("Action").Value = "Merge"
+        f.ToolStripButton15.PerformClick()
+
+        Assert.Equal(2, land_rows("SELECT * from [Land]"))
+        ' The merged polygon has the area of both squares.
+        Assert.Equal(1, land_rows("SELECT * from [Data] where [PID] = -4 and [Value] > 7000 and [Value] < 9000"))
+        Using New DialogAnswers(MsgBoxResult.Yes)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_schema_of_a_shapefile_whose_polygons_are_all_linked_is_empty()
+        Dim f = open_tool(True, False, make_shapefile(lids:={1, 2, 3}))
+        f.TabControl5.SelectedIndex = 2
+        f.ToolStripComboBox7.SelectedItem = "LandUse"
+        f.ToolStripButton5.PerformClick()
+        Assert.Equal(0, f.ImportSchemaGrid.Rows.Count)
+        Assert.True(f.ImportSchemaGrid.Visible)
+        Assert.False(f.UseWaitCursor)
         f.Close()
     End Sub
 

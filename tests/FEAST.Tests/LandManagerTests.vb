@@ -134,6 +134,29 @@ Public Class LandManagerTests
     End Sub
 
     <Fact>
+    Public Sub Data_file_set_current_again_keeps_its_settings()
+        Dim efa = Path.Combine(data_home, "farm.efa")
+        current_fmdb = efa
+        CreateNewMDB(efa, 64, 2)
+        farm_area = 12
+        store_file_settings(efa)
+        Dim pfile = Path.Combine(data_home, "farm.feast")
+        CreateNewMDB_FEAST(pfile, 64, 2)
+        current_project = pfile
+        Assert.True(add_file_to_FEAST_project(1, efa))
+
+        ' the project explorer's Set as current on the file that is current already
+        set_data_file_status(get_layer_dbid_from_filename(efa), 1, 1)
+
+        Dim db = New DAO.DBEngine().OpenDatabase(efa)
+        Dim rs = db.OpenRecordset("SELECT * from [Settings] where [Setting] = 'Farm Size'")
+        Dim farm_size = If(rs.EOF, Nothing, rs.Fields("Value").Value)
+        rs.Close()
+        db.Close()
+        Assert.Equal(12.0, CDbl(farm_size))
+    End Sub
+
+    <Fact>
     Public Sub New_data_file_made_on_the_home_screen_opens_in_the_land_manager()
         US_ShowSplash = False
         Dim home As New frmMain
@@ -193,6 +216,21 @@ Public Class LandManagerTests
     End Sub
 
     <Fact>
+    Public Sub Feature_type_list_is_empty_when_every_feature_is_hidden()
+        Dim lm = with_feature()
+        ' the administrator hides the only landscape feature
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        db.Execute("UPDATE [F01 Features] SET [Hidden] = 'Y'")
+        db.Close()
+
+        lm.DGV_Single.CurrentCell = row_of(lm.DGV_Single, -3).Cells(2)
+        lm.DGV_Single.BeginEdit(False)
+        Application.DoEvents()
+        Dim pick As ComboBox = lm.DGV_Single.EditingControl
+        Assert.Empty(pick.Items)
+    End Sub
+
+    <Fact>
     Public Sub Parameters_saved_run_the_impact_assessment_and_write_the_report()
         Dim lm = with_feature()
         lm.AutoSaveToolStripMenuItem.PerformClick()
@@ -212,6 +250,35 @@ Public Class LandManagerTests
         Assert.Contains("<h1>New feature 1</h1>", icons)
         Assert.Contains("Pollinators", data)
         Assert.Contains("<td class=s1>5</td>", data)
+    End Sub
+
+    <Fact>
+    Public Sub Group_grid_save_of_one_column_keeps_the_stored_vehicles()
+        ' the vehicle parameter, which keeps one record per vehicle
+        Dim cdb = New DAO.DBEngine().OpenDatabase(efadb)
+        add_row(cdb, "P01 Parameters", "PID", 59, "Parameter name", "Vehicle", "Order", 3, "Parameter SEI", 1)
+        add_row(cdb, "P02 Parameter classes", "PID", 59, "Class name", "Tractor")
+        cdb.Close()
+        load_central_lookups()
+        Dim lm = with_feature()
+        row_of(lm.DGV_Single, -3).Cells(2).Value = "Hedgerow"
+        lm.manual_save()
+        ' a vehicle the feature has stored
+        Dim db = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        db.Execute("INSERT INTO [Data] ([LID], [PID], [Parameter name], [Value ID], [Value]) VALUES (1, 59, 'Vehicle', 5, 'Tractor')")
+        db.Close()
+
+        ' the area is entered for the feature in its group's grid
+        lm.TreeView.SelectedNode = lm.TreeView.Nodes(0).Nodes(0)
+        Assert.True(lm.DGV_Group.Visible)
+        Dim area_col = lm.DGV_Group.Columns("-4").Index
+        lm.DGV_Group.CurrentCell = lm.DGV_Group.Rows(0).Cells(area_col)
+        lm.DGV_Group.BeginEdit(False)
+        lm.DGV_Group.EditingControl.Text = "300"
+        lm.DGV_Group.EndEdit()
+
+        Assert.Equal("300", data_value(1, -4, "Value"))
+        Assert.Equal("Tractor", data_value(1, 59, "Value"))
     End Sub
 
     <Fact>
@@ -260,6 +327,34 @@ Public Class LandManagerTests
         Assert.Equal(5.0, CDbl(impact_value(1)))
         answering(Sub(f) click(f, "Yes"), Sub() lm.RecalculateImpactsForAllFeaturesToolStripMenuItem.PerformClick())
         Assert.Equal(7.5, CDbl(impact_value(1)))
+    End Sub
+
+    <Fact>
+    Public Sub Indicator_switched_on_with_its_group_keeps_a_single_setting()
+        ' a second pollination indicator, which the user then switches off in the data file
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        Dim IID2 = add_row(db, "A01 Indicator List", "Indicator name", "Bumblebees", "Type", "M", "Category 01", "B", "Impact direction", "P", "Scaling", "Y", "Active", "Y")
+        add_row(db, "A04 Indicator Groups IGID-IID Links", "IGID", IID_IGID_data_dictionary(IID), "IID", IID2)
+        db.Close()
+        load_central_lookups()
+        Dim lm = opened_on_new_file()
+        Dim fm = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        fm.Execute("UPDATE [Settings] SET [Value] = 0 WHERE [Setting] = 'IIDS-" & IID2 & "'")
+        fm.Close()
+
+        ' opening the file switches on every indicator of a group that has one on
+        lm.open_efa_file(current_fmdb)
+
+        Dim values As New List(Of Integer)
+        fm = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        Dim rs = fm.OpenRecordset("SELECT * from [Settings] where [Setting] = 'IIDS-" & IID2 & "'")
+        Do Until rs.EOF
+            values.Add(CInt(rs.Fields("Value").Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        fm.Close()
+        Assert.Equal({1}, values)
     End Sub
 
     <Fact>

@@ -236,6 +236,30 @@ Public Class MapEditorTests
     End Sub
 
     <Fact>
+    Public Sub A_layer_saved_under_a_new_name_takes_its_own_place_on_the_map()
+        Dim f = open_editor()
+        Dim hedges As Integer = Enumerable.Range(0, f.AxMap1.NumLayers).Select(Function(i) f.AxMap1.get_LayerHandle(i)).First(Function(h) f.AxMap1.get_LayerName(h) = "hedges")
+        ' The hedges, below the fields, are saved as hedges2, not made a FEAST layer when it is
+        ' opened and listed, with no project to keep the map and its categories in.
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(o) o.Modal AndAlso o.Text = "Save Shapefile as...")
+                               If d Is Nothing Then Exit Sub
+                               t.Stop()
+                               all_controls(d).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path.Combine(folder, "hedges2.shp")
+                               all_controls(d).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                           End Sub
+        t.Start()
+        For Each r In {"Cancel", "No", "OK", "Cancel"}
+            replies.Enqueue(r)
+        Next
+        run(f, "save_shp_file_as", hedges)
+        Assert.Equal({"fields", "hedges2"}, Enumerable.Range(0, f.AxMap1.NumLayers).Select(Function(i) f.AxMap1.get_LayerName(f.AxMap1.get_LayerHandle(i))).OrderBy(Function(n) n))
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub Shapes_are_selected_on_the_map()
         Dim f = open_editor()
         click(f, "ToolStripButton7_Click")
@@ -302,6 +326,34 @@ Public Class MapEditorTests
     End Sub
 
     <Fact>
+    Public Sub A_polygon_is_cut_where_another_overlaps_it()
+        Dim f = open_editor()
+        ' The hedges, the first layer opened, are removed: the fields keep their handle, which is
+        ' now not their position.
+        f.Remove_Layer(0)
+        ' The south field is moved 150 west, over the east 50 of the north field.
+        click(f, "ToolStripButton7_Click")
+        map_click(f.AxMap1, X0 + 400, Y0 + 100)
+        click(f, "ToolStripButton56_Click")
+        click(f, "ToolStripButton64_Click")
+        map_mouse(f.AxMap1, "OnMouseDown", X0 + 400, Y0 + 100)
+        map_mouse(f.AxMap1, "OnMouseMove", X0 + 250, Y0 + 100)
+        map_mouse(f.AxMap1, "OnMouseUp", X0 + 250, Y0 + 100)
+        click(f, "ToolStripButton57_Click")
+        ' The north field is selected and cut.
+        click(f, "ToolStripButton7_Click")
+        map_click(f.AxMap1, X0 + 50, Y0 + 100)
+        replies.Enqueue("Yes")
+        click(f, "ToolStripButton66_Click")
+        Dim sf = saved_layer()
+        Assert.Equal(2, sf.NumShapes)
+        Dim north = Enumerable.Range(0, 2).First(Function(s) CInt(sf.CellValue(0, s)) = 1)
+        Assert.InRange(sf.Shape(north).Area, 150 * 200 - 4 * 200 * pixel(f.AxMap1), 150 * 200 + 4 * 200 * pixel(f.AxMap1))
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub Area_of_the_selected_shape_is_its_area_on_the_ground()
         Dim f = open_editor()
         click(f, "ToolStripButton7_Click")
@@ -349,6 +401,68 @@ Public Class MapEditorTests
         Dim sf = saved_layer()
         Assert.Equal(2, sf.NumShapes)
         Assert.Equal({1, 2}, {CInt(sf.CellValue(0, 0)), CInt(sf.CellValue(0, 1))})
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Map_calculator_writes_its_field_where_decimals_are_written_with_a_comma()
+        Dim f = open_editor()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            ' Twice the grassland score, in a new field.
+            Dim habitat = f.MapFieldGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Field").Value) = "HabA")
+            habitat.Cells("Select").Value = "X"
+            f.TextBox5.Text = "[F" & CStr(habitat.Cells("ID").Value) & "]*2"
+            f.ToolStripTextBox1.Text = "Double"
+            replies.Enqueue("No")
+            click(f, "ToolStripButton49_Click")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim sf = f.AxMap1.get_Shapefile(current_layer)
+        Dim field = get_shape_index_from_name(sf, "Double")
+        Assert.Equal(1.6, CDbl(sf.CellValue(field, 0)), 6)
+        Assert.Equal(1.2, CDbl(sf.CellValue(field, 1)), 6)
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A_map_saved_as_a_new_map_after_a_layer_was_added_holds_all_its_layers()
+        Dim polys = make_layers()
+        Dim f As New frmGIS
+        f.Show()
+        Dim project As String = Path.Combine(folder, "farm.feast")
+        CreateNewMDB_FEAST(project, 64, 2)
+        current_project = project
+        current_user_map = create_new_map("Farm map")
+        run(f, "OpenShapeFile", polys, True, True, False)
+        run(f, "save_map")
+        ' The hedges are added to the saved map (not as a FEAST layer, as they are offered again
+        ' whenever the layer list is rebuilt), and the map is saved under a new name.
+        For i = 1 To 3
+            replies.Enqueue("Cancel")
+        Next
+        run(f, "OpenShapeFile", Path.Combine(folder, "hedges.shp"), True, True, False)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.Visible AndAlso o.Text = "Map name")
+                               If box Is Nothing Then Exit Sub
+                               t.Stop()
+                               box.Controls.OfType(Of TextBox)().First().Text = "Second map"
+                               box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                           End Sub
+        t.Start()
+        click(f, "SaveMapAsToolStripMenuItem_Click")
+        Assert.Equal("Map name: Second map", f.ToolStripLabel7.Text)
+        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(project)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [M02 Map details] where [MapID] = " & current_user_map)
+        rs.MoveLast()
+        Assert.Equal(2, rs.RecordCount)
+        rs.Close()
+        db.Close()
+        Assert.Empty(unexpected)
         f.Close()
     End Sub
 
@@ -450,6 +564,39 @@ Public Class MapEditorTests
         Assert.Equal(CDbl(sf.CellValue(score, 0)), CDbl(table_value("Impact", 1, "IID", 100)))
         Assert.DoesNotContain("zero for all features", File.ReadAllText(LAD_path & "\SM_results.htm"))
         Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Each_linked_habitat_is_held_to_its_own_minimum_area()
+        ' The hedgehog metric above with a second, desirable habitat listed after the grassland: a
+        ' pond (IID 102, field HabB) of at least 10 ha, which the layer does not have.
+        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
+        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
+        central_row("A01 Indicator List", "IID", 102, "Indicator name", "Pond habitat", "Type", "B", "Category 01", "B", "DBF name", "HabB", "Active", "Y")
+        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
+                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
+        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
+        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 102, "Setting", "D", "Number habs required", 1, "Direct distance", 500, "Min Area", 100000, "Target proportion", 1)
+        load_IID_data_dictionaries()
+        make_data_file()
+        indicator_select(100, 1)
+        ' The index type "HSI feature total area weighted".
+        US_SHSI_Index_Calc_Type = 1
+        US_DisplayImpactsLFM = False
+        Dim f = open_editor()
+        take_area(f, X0 + 100, Y0 + 100)
+        take_area(f, X0 + 400, Y0 + 100)
+        Dim sf = f.AxMap1.get_Shapefile(current_layer)
+        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 0, 0.8)
+        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 1, 0.6)
+        replies.Enqueue("No")
+        nav(f, "100.run")
+        ' The grassland is held to its own minimum area, none, not to the pond's: each feature's
+        ' score is its own grassland, its area times its grassland score.
+        Dim score = get_shape_index_from_name(sf, "SHedge")
+        Assert.Equal(CDbl(table_value("Data", 1, "PID", -4)) * 0.8, CDbl(sf.CellValue(score, 0)), 2)
+        Assert.Equal(CDbl(table_value("Data", 2, "PID", -4)) * 0.6, CDbl(sf.CellValue(score, 1)), 2)
         f.Close()
     End Sub
 
