@@ -158,12 +158,6 @@ Partial Public Class frmAdminImpact
             rs = Nothing
         End If
 
-        Catch
-            Try
-                If rs IsNot Nothing Then rs.Close()
-            Catch
-            End Try
-            Throw
         Finally
         ImpactGrid.Visible = True
 

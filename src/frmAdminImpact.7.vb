@@ -170,7 +170,7 @@ Partial Public Class frmAdminImpact
         oDB = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
         '   This is the class score table: FID, IID, FactorID, ParamID, ClassID and Score.  Parameter PCI, ICI etc is not stored here
         Z = "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID & " and [PID] = " & PID
-        Dim oRec As Recordset = Nothing
+        Dim oRec As Recordset
         oDBEngine.BeginTrans()
         Try
         oRec = oDB.OpenRecordset(Z)
@@ -232,7 +232,6 @@ Partial Public Class frmAdminImpact
         oDBEngine.CommitTrans()
         Catch
             oDBEngine.Rollback()
-            If oRec IsNot Nothing Then oRec.Close()
             oDB.Close()
             Throw
         End Try

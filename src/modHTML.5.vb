@@ -203,14 +203,12 @@ Partial Module modHTML
             End If
             writer.WriteLine("<p class=s2>" & authors & "</p>")
             rs.Close()
-            rs = Nothing
             ' The loop ends after the last index of lst.
             If i = lst.Items.Count - 1 Then
                 Exit Do
             End If
         Loop
         Finally
-        If rs IsNot Nothing Then rs.Close()
         ' The database stays open for the whole list and is closed once, after the loop.
         db.Close()
         db = Nothing

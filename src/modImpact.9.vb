@@ -202,7 +202,6 @@ line1:
                                         rst_user.Update()
                                     End If
                                     rst_user.Close()
-                                rst_user = Nothing
                                 End If
 
                             End If
@@ -221,7 +220,6 @@ line1:
 
 
             rst.Close()
-            rst = Nothing
         End If
 
         '----Reset the DB version
@@ -245,8 +243,6 @@ line1:
         current_project_db.Close()
         current_project_db = Nothing
         Finally
-            If rst_user IsNot Nothing Then rst_user.Close()
-            If rst IsNot Nothing Then rst.Close()
             If current_project_db IsNot Nothing Then current_project_db.Close()
         End Try
 
