@@ -36,15 +36,8 @@ Partial Public Class frmAdminCentral
 
         sqlstring = "SELECT * from [" & "B01 Biblio" & "]"
         efa_Rec = efa_db.OpenRecordset(sqlstring)
-        If efa_Rec.EOF = True Then
-            efa_Rec.Close()
-            efa_Rec = Nothing
-            efa_db.Close()
-            efa_db = Nothing
-            Cursor.Current = Cursors.Default
-            Me.UseWaitCursor = False
-            Exit Sub
-        End If
+        ' An empty table has no URLs to check.
+        If efa_Rec.EOF = True Then GoTo close_biblio
         ' DAO only knows the full RecordCount after moving to the last record, and the loop below
         ' relies on that count to stop.
         efa_Rec.MoveLast()
@@ -99,6 +92,7 @@ Partial Public Class frmAdminCentral
 
         Loop
 
+close_biblio:
         efa_Rec.Close()
         efa_Rec = Nothing
 
