@@ -45,13 +45,6 @@ Partial Public Class frmAdminImpact
         EquationGrid.Columns.Add("Factor ID", "Factor ID")
         EquationGrid.Columns.Add("Handle", "Handle")
 
-        ' Longer handles are replaced first, so a handle is never replaced inside a longer one.
-        Dim HandleOrder As New System.Collections.Generic.List(Of Integer)
-        For r As Integer = 0 To EquationGrid.Rows.Count - 1
-            HandleOrder.Add(r)
-        Next
-        HandleOrder.Sort(Function(a As Integer, b As Integer) Convert.ToString(EquationGrid.Rows(b).Cells("Handle").Value).Length.CompareTo(Convert.ToString(EquationGrid.Rows(a).Cells("Handle").Value).Length))
-
         icount = -1
         ' The loop body runs before the count check, so the grid needs at least one row.
         Do
@@ -59,12 +52,13 @@ Partial Public Class frmAdminImpact
 
             icount = icount + 1
 
-            FactorHandle = EquationGrid.Rows(HandleOrder(icount)).Cells("Handle").Value
-            FactorName = EquationGrid.Rows(HandleOrder(icount)).Cells("Factor").Value
+            FactorHandle = EquationGrid.Rows(icount).Cells("Handle").Value
+            FactorName = EquationGrid.Rows(icount).Cells("Factor").Value
 
-            ' Replaces every case-sensitive occurrence of the handle with the factor name, so
-            ' "F1*F2" becomes "Rainfall*F2" once F1 is mapped to Rainfall.
-            tmpstr = Replace(tmpstr, FactorHandle, FactorName, 1, -1, CompareMethod.Binary)
+            ' Replaces every case-sensitive occurrence of the whole handle with the factor name, so
+            ' "F1*F2" becomes "Rainfall*F2" once F1 is mapped to Rainfall, and F10 is left for its
+            ' own row.
+            tmpstr = System.Text.RegularExpressions.Regex.Replace(CStr(tmpstr), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(FactorHandle)) & "\b", Function(m) CStr(FactorName))
 
             If icount = EquationGrid.Rows.Count - 1 Then Exit Do
 
