@@ -482,29 +482,8 @@ DONTADD:
 
         cat_setup_CatSettingsGrid()
 
-        If Proj_Mismatch = False Then
-            If project_load = False Then
-                If zoom_to_layer = True Then
-                    AxMap1.ZoomToLayer(layerHandle)
-                End If
-                ' check if FEAST 
-                current_layer = layerHandle  ' storage variable
-
-                setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
-
-                current_layer_SFT = get_shapefile_feast_type(sf1)
-
-
-                reset_shapefile_selectable()
-
-
-                enable_disable_controls_by_layer_type()
-
-            End If
-        End If
-
+        Dim ans As Object = Nothing
         If Proj_Mismatch = True Then
-            Dim ans As Object
             ' The same YesNoCancel set as above. No keeps the layer in its own projection without
             ' reprojecting.
             ans = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & sf1.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Information, "Projection mismatch")
@@ -601,17 +580,28 @@ DONTADD:
 
                 End If
 
-            ElseIf ans = vbNo Then
-                If project_load = False Then
-                    If zoom_to_layer = True Then
-                        AxMap1.ZoomToLayer(layerHandle)
-                    End If
-                    current_layer = layerHandle
-                    setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
-                    current_layer_SFT = get_shapefile_feast_type(sf1)
-                    reset_shapefile_selectable()
-                    enable_disable_controls_by_layer_type()
+            End If
+        End If
+
+        ' A layer in the map's projection, or one the user keeps in its own (No), is set up here.
+        If Proj_Mismatch = False OrElse ans = vbNo Then
+            If project_load = False Then
+                If zoom_to_layer = True Then
+                    AxMap1.ZoomToLayer(layerHandle)
                 End If
+                ' check if FEAST 
+                current_layer = layerHandle  ' storage variable
+
+                setup_display_data_grid_horizontal(current_layer, MapDataGrid, False)
+
+                current_layer_SFT = get_shapefile_feast_type(sf1)
+
+
+                reset_shapefile_selectable()
+
+
+                enable_disable_controls_by_layer_type()
+
             End If
         End If
 
