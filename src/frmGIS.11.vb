@@ -49,13 +49,6 @@ Partial Public Class frmGIS
         gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         gr.Dispose()
         Dim s As Size = AxMap1.Size
-        Dim g As Graphics = Me.CreateGraphics()
-        ' Scale from the 96 DPI baseline. For example, at 120 DPI an 800x600 map gives 1000x750.
-        Dim horiz! = g.DpiX / 96
-        Dim verti! = g.DpiY / 96
-        g.Dispose()
-        Dim DpiWidth As Integer = CInt(s.Width * horiz)
-        Dim DpiHeight As Integer = CInt(s.Height * verti)
         Dim x As Integer = Me.PointToScreen(Point.Empty).X
         ' The origin is moved past the menu and tool strips above the map, and past the side panel
         ' and ToolStrip13 when they are shown.
