@@ -85,7 +85,7 @@ Module modProcessingTime
             ' With every slot filled, the run with the smallest time is replaced. The inserted
             ' reference time of 30.5563537 is at most 31, so the next check finds a short run.
             For xx = 1 To 10
-                If recent_indicator_processing_time_seconds(xx) < short_cutoff_new Then
+                If keep = 0 OrElse recent_indicator_processing_time_seconds(xx) < short_cutoff_new Then
                     short_cutoff_new = recent_indicator_processing_time_seconds(xx)
                     keep = xx
                 End If
@@ -176,51 +176,12 @@ jump2:
             Dim calculated As Double = combinations(xx).Item3
             Dim t As Double = times(xx)
 
-            A(0, 0) += 1
-            A(1, 0) += featues
-            A(1, 1) += 1
-            A(2, 0) += selected
-            A(2, 1) += featues
-            A(2, 2) += 1
-            A(3, 0) += calculated
-            A(3, 1) += featues
-            A(3, 2) += selected
-            A(3, 3) += 1
-            A(4, 0) += featues * featues
-            A(4, 1) += featues
-            A(4, 2) += selected
-            A(4, 3) += calculated
-            A(4, 4) += 1
-            A(5, 0) += selected * selected
-            A(5, 1) += selected
-            A(5, 2) += featues
-            A(5, 3) += calculated
-            A(5, 5) += 1
-            A(6, 0) += calculated * calculated
-            A(6, 1) += calculated
-            A(6, 2) += featues
-            A(6, 3) += selected
-            A(6, 6) += 1
-            A(7, 0) += featues * selected
-            A(7, 1) += selected
-            A(7, 2) += featues
-            A(7, 3) += calculated
-            A(7, 7) += 1
-            A(8, 0) += featues * calculated
-            A(8, 1) += calculated
-            A(8, 2) += featues
-            A(8, 3) += selected
-            A(8, 8) += 1
-            A(9, 0) += selected * calculated
-            A(9, 1) += selected
-            A(9, 2) += calculated
-            A(9, 3) += featues
-            A(9, 9) += 1
-            A(10, 0) += featues * selected * calculated
-            A(10, 1) += selected
-            A(10, 2) += calculated
-            A(10, 3) += featues
-            A(10, 10) += 1
+            Dim phi() As Double = {1, featues, selected, calculated, featues * featues, selected * selected, calculated * calculated, featues * selected, featues * calculated, selected * calculated, featues * selected * calculated}
+            For r As Integer = 0 To 10
+                For k As Integer = 0 To 10
+                    A(r, k) += phi(r) * phi(k)
+                Next
+            Next
 
             B(0) += t
             B(1) += t * featues
@@ -342,10 +303,10 @@ jump2:
         Dim times As New List(Of Double)
 
         For zz = 1 To 10
-            Dim aprec_a As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Settings", "Indicator Processing Features" & zz, 0))
-            Dim aprec_b As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Settings", "Indicator Processing Selected" & zz, 0))
-            Dim aprec_c As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Settings", "Indicator Processing Calculated" & zz, 0))
-            Dim aprec_t As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Settings", "Indicator Processing Time" & zz, 0))
+            Dim aprec_a As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Processing", "Indicator Processing Features" & zz, 0))
+            Dim aprec_b As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Processing", "Indicator Processing Selected" & zz, 0))
+            Dim aprec_c As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Processing", "Indicator Processing Calculated" & zz, 0))
+            Dim aprec_t As Double = Convert.ToDouble(GetSetting(Application.ProductName, "Processing", "Indicator Processing Time" & zz, 0))
 
             combinations.Add(Tuple.Create(aprec_a, aprec_b, aprec_c))
             times.Add(aprec_t)
@@ -355,7 +316,7 @@ jump2:
             Throw New InvalidOperationException("Not enough data points to perform polynomial fitting.")
         End If
         Dim coefficients() As Double = FitQuadraticPolynomial(combinations, times)
-        Dim estProcTime As Double = coefficients(0) + coefficients(1) * newFeatures + coefficients(2) * newIndicatorsSelected + coefficients(3) * newIndicatorsCalculation + coefficients(4) * newFeatures ^ 2 + coefficients(5) * newIndicatorsSelected ^ 2 + coefficients(6) * newIndicatorsCalculation ^ 2 + coefficients(7) * newFeatures * newIndicatorsSelected + coefficients(8) * newFeatures * newIndicatorsCalculation + coefficients(9) * newIndicatorsSelected * newIndicatorsCalculation + coefficients(10) * newFeatures * newIndicatorsSelected * newIndicatorsCalculation
+        Dim estProcTime As Double = coefficients(0) + coefficients(1) * newFeatures + coefficients(2) * newIndicatorsSelected + coefficients(3) * newIndicatorsCalculation
 
         esttime = estProcTime
 
@@ -587,7 +548,7 @@ jump1:
             ' long reference run is never overwritten by the short one.
             For xx = 1 To 10
                 If recent_processing_combos(tp, xx) <> 2415 Then
-                    If recent_processing_combos(tp, xx) < keep Then
+                    If keepstop = 0 OrElse recent_processing_combos(tp, xx) < keep Then
                         keep = recent_processing_combos(tp, xx)
                         keepstop = xx
                     End If
