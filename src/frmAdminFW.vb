@@ -522,7 +522,7 @@ nextrecord:
     End Sub
 
     ''' <summary>
-    ''' Writes the whole grid to a new workbook named after fname.
+    ''' Writes the whole grid to a new workbook in the report folder, named after fname.
     ''' </summary>
     Private Sub DW_excel_export(ByVal fname)
 
@@ -532,7 +532,7 @@ nextrecord:
         fname = Replace(fname, "/", "-")
 
         Dim excelFilename As Object
-        excelFilename = "C:\Users\ExampleUser\Desktop\FEAST excel export\" & fname & ".xlsx"
+        excelFilename = LAD_path & "\" & fname & ".xlsx"
 
 
         Dim xlApp As Excel.Application = CreateObject("Excel.Application")

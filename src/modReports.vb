@@ -62,6 +62,8 @@ Module modReports
             ' listed.
             sss = "SELECT * from [O1 Options and settings] where [Category] = '" & LayerGroupX & "'" & " and [Active] = 'Y'"
 
+            RSetX = Nothing
+            Try
             RSetX = DBaseX.OpenRecordset(sss)
             If RSetX.EOF = False Then
                 ' MoveLast is done before reading RecordCount, because a DAO dynaset only counts
@@ -119,7 +121,7 @@ Module modReports
                                 ' Options 12 and 13 hold HTML colour strings. The parsed Color is
                                 ' written through its string form, and a string that cannot be
                                 ' parsed as a colour raises an exception here.
-                                DateString = ColorTranslator.FromHtml(sss)
+                                DateString = ColorTranslator.ToHtml(ColorTranslator.FromHtml(sss))
                             Else
                                 DateString = StoredValue
                             End If
@@ -140,12 +142,14 @@ Module modReports
                     RSetX.MoveNext()
                 Loop
             End If
+            Finally
             ' The recordset is closed whether or not any rows were found.
-            RSetX.Close()
+            If RSetX IsNot Nothing Then RSetX.Close()
             RSetX = Nothing
 
             DBaseX.Close()
             DBaseX = Nothing
+            End Try
 
             REPfile.WriteLine("</tbody>")
             REPfile.WriteLine("</table>")
@@ -199,9 +203,9 @@ Module modReports
             If FlyingDistance < 1000 Then
                 Num_Pairs = conn_0X_number_of_combinations(layer_3035_int, AxMap1, IID, SelectedOnly)
             Else
-                ' CInt rounds to the nearest integer, with halves going to the even neighbour. It
-                ' raises an OverflowException when the product is above 2,147,483,647.
-                Num_Pairs = CInt(FlyingDistance)
+                ' CLng rounds to the nearest integer, with halves going to the even neighbour. It
+                ' holds products well above 2,147,483,647.
+                Num_Pairs = CLng(FlyingDistance)
             End If
 
 
@@ -467,7 +471,7 @@ Module modReports
             If FlyingDistance < 1000 Then
                 Num_Pairs = conn_0X_number_of_combinations(layer_3035_int, AxMap1, IID, SelectedOnly)
             Else
-                Num_Pairs = CInt(FlyingDistance)
+                Num_Pairs = CLng(FlyingDistance)
             End If
 
 
@@ -1571,15 +1575,14 @@ Module modReports
     End Sub
 
     ''' <summary>
-    ''' Writes a grid to an .htm file named after fname and opens it with the generic file opener.
-    ''' fname is both the file name and the heading, and the folder must already exist or
-    ''' StreamWriter raises DirectoryNotFoundException.
+    ''' Writes a grid to an .htm file in the report folder, named after fname, and opens it with the
+    ''' generic file opener. fname is both the file name and the heading.
     ''' </summary>
     Public Sub PrintGrid(ByVal fname As String, ByVal dgv As DataGridView)
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim lfile As String = "C:\Users\ReportUser\Desktop\temp_reports\" & fname & ".htm"   ' name of file
+        Dim lfile As String = LAD_path & "\" & fname & ".htm"   ' name of file
 
         Using REPfile = New StreamWriter(lfile)
 
