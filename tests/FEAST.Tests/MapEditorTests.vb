@@ -24,6 +24,7 @@ Public Class MapEditorTests
         current_project = "" : current_fmdb = "" : current_BMDB = "" : current_user_map = 0
         SaveSetting(program_name, "Settings", "US_BackgroundMap", "0")
         SaveSetting(program_name, "Settings", "SelectShapeOnly", "False")
+        SaveSetting(program_name, "Settings", "Display_Diagnostics", "False")
         ' What an administrator keeps in the central database: a feature type with its area, and a
         ' parameter after the shipped pasture base.
         central_row("F01 Features", "FID", 1, "Feature name", "Grassland", "Include HabCon", True)
@@ -564,6 +565,30 @@ Public Class MapEditorTests
         Assert.Equal(CDbl(sf.CellValue(score, 0)), CDbl(table_value("Impact", 1, "IID", 100)))
         Assert.DoesNotContain("zero for all features", File.ReadAllText(LAD_path & "\SM_results.htm"))
         Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Grids_of_an_indirect_path_are_written_as_pages_when_diagnostic_info_is_on()
+        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
+        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
+        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
+                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
+        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
+        load_IID_data_dictionaries()
+        make_data_file()
+        indicator_select(100, 1)
+        US_DisplayImpactsLFM = False
+        Dim f = open_editor()
+        click(f, "DisplayDiagnosticInfoToolStripMenuItem_Click")
+        Dim sf = f.AxMap1.get_Shapefile(current_layer)
+        sf.ShapeSelected(0) = True
+        sf.ShapeSelected(1) = True
+        ' The pages are then opened by the desktop's shell, which Mono here does not have.
+        Dim err = Record.Exception(Sub() click(f, "IndirectPathToolStripMenuItem_Click"))
+        If err IsNot Nothing Then Assert.IsType(Of ComponentModel.Win32Exception)(err.InnerException)
+        Assert.Contains("<h1>indirect1</h1>", File.ReadAllText(LAD_path & "\indirect1.htm"))
+        click(f, "DisplayDiagnosticInfoToolStripMenuItem_Click")
         f.Close()
     End Sub
 
