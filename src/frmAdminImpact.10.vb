@@ -58,7 +58,7 @@ Partial Public Class frmAdminImpact
             ' Replaces every case-sensitive occurrence of the whole handle with the factor name, so
             ' "F1*F2" becomes "Rainfall*F2" once F1 is mapped to Rainfall, and F10 is left for its
             ' own row.
-            tmpstr = System.Text.RegularExpressions.Regex.Replace(CStr(tmpstr), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(FactorHandle)) & "\b", Function(m) CStr(FactorName))
+            tmpstr = replace_handle(tmpstr, FactorHandle, FactorName)
 
             If icount = EquationGrid.Rows.Count - 1 Then Exit Do
 

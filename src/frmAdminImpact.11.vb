@@ -80,7 +80,7 @@ Partial Public Class frmAdminImpact
             factor = Me.EquationGrid.Rows(curr).Cells("Factor").Value
 
             ' Handles are replaced by factor names in grid order to build the transposed equation.
-            equation_modf = System.Text.RegularExpressions.Regex.Replace(CStr(equation_modf), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(handle)) & "\b", Function(m) CStr(factor))
+            equation_modf = replace_handle(equation_modf, handle, factor)
 
             ' Sheet 1 is "Equation", so p follows the new sheet. With three factors, sheets 2 to 4
             ' are named after their handles.

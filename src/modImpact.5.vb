@@ -692,7 +692,7 @@ Partial Module modImpact
                             Else
                                 F1 = 0
                             End If
-                            Macro_dictionary_REV = System.Text.RegularExpressions.Regex.Replace(CStr(Macro_dictionary_REV), "\bF1\b", LocaleRep(F1) & "")
+                            Macro_dictionary_REV = replace_handle(Macro_dictionary_REV, "F1", LocaleRep(F1))
                         End If
 
                         generic_result = 0
@@ -772,7 +772,7 @@ Partial Module modImpact
                                     End If
 
                                     'replace the factor handle in the macro
-                                    Macro_dictionary_REV = System.Text.RegularExpressions.Regex.Replace(CStr(Macro_dictionary_REV), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(F_handle)) & "\b", LocaleRep(impact_factor_value) & "")
+                                    Macro_dictionary_REV = replace_handle(Macro_dictionary_REV, F_handle, LocaleRep(impact_factor_value))
 
                                 End If
 

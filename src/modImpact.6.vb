@@ -154,6 +154,14 @@ End Function
 
     End Function
 
+    ''' <summary>
+    ''' Replaces each whole occurrence of an equation handle with value, so that replacing F1
+    ''' leaves F10 for its own handle, and "F1*F2" becomes "Rainfall*F2" once F1 is Rainfall.
+    ''' </summary>
+    Public Function replace_handle(ByVal equation, ByVal handle, ByVal value) As String
+        Return System.Text.RegularExpressions.Regex.Replace(CStr(equation), "\b" & System.Text.RegularExpressions.Regex.Escape(CStr(handle)) & "\b", Function(m) CStr(value))
+    End Function
+
     Public Function [get_Crop_N_uptake](ByVal LID)
         Dim SQL As String
         Dim lSQL As String
