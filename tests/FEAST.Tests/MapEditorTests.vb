@@ -182,6 +182,18 @@ Public Class MapEditorTests
         Return v
     End Function
 
+    ''' <summary>The shape at (x, y) selected, moved to (x2, y) with the editing tools' move tool, and the layer saved.</summary>
+    Private Shared Sub move_shape(f As frmGIS, x As Double, y As Double, x2 As Double)
+        click(f, "ToolStripButton7_Click")
+        map_click(f.AxMap1, x, y)
+        click(f, "ToolStripButton56_Click")
+        click(f, "ToolStripButton64_Click")
+        map_mouse(f.AxMap1, "OnMouseDown", x, y)
+        map_mouse(f.AxMap1, "OnMouseMove", x2, y)
+        map_mouse(f.AxMap1, "OnMouseUp", x2, y)
+        click(f, "ToolStripButton57_Click")
+    End Sub
+
     ''' <summary>The shape at (x, y) selected on the map and its area taken into its feature, then saved.</summary>
     Private Shared Sub take_area(f As frmGIS, x As Double, y As Double)
         click(f, "ToolStripButton7_Click")
@@ -193,6 +205,18 @@ Public Class MapEditorTests
     ''' <summary>A link of the metrics panel's report followed.</summary>
     Private Shared Sub nav(f As frmGIS, link As String)
         run(f, "WebBrowser4_Navigating", f.WebBrowser4, New WebBrowserNavigatingEventArgs(New Uri(LAD_path & "\" & link), ""))
+    End Sub
+
+    ''' <summary>
+    ''' The administrator's spatial metric: hedgehog habitat (IID 100, field SHedge) needs one
+    ''' feature of the grassland habitat score (IID 101, field HabA) of at least 0.5 within 500 m.
+    ''' </summary>
+    Private Shared Sub hedgehog_metric()
+        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
+        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
+        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
+                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
+        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
     End Sub
 
     ''' <summary>A new map editor with the test's layers opened as the Open layer command opens them.</summary>
@@ -297,14 +321,7 @@ Public Class MapEditorTests
     <Fact>
     Public Sub A_selected_shape_is_moved_and_saved()
         Dim f = open_editor()
-        click(f, "ToolStripButton7_Click")
-        map_click(f.AxMap1, X0 + 100, Y0 + 100)
-        click(f, "ToolStripButton56_Click")
-        click(f, "ToolStripButton64_Click")
-        map_mouse(f.AxMap1, "OnMouseDown", X0 + 100, Y0 + 100)
-        map_mouse(f.AxMap1, "OnMouseMove", X0 + 150, Y0 + 100)
-        map_mouse(f.AxMap1, "OnMouseUp", X0 + 150, Y0 + 100)
-        click(f, "ToolStripButton57_Click")
+        move_shape(f, X0 + 100, Y0 + 100, X0 + 150)
         Assert.InRange(saved_layer().Shape(0).Extents.xMin, X0 + 50 - 2 * pixel(f.AxMap1), X0 + 50 + 2 * pixel(f.AxMap1))
         Assert.Empty(unexpected)
         f.Close()
@@ -333,14 +350,7 @@ Public Class MapEditorTests
         ' now not their position.
         f.Remove_Layer(0)
         ' The south field is moved 150 west, over the east 50 of the north field.
-        click(f, "ToolStripButton7_Click")
-        map_click(f.AxMap1, X0 + 400, Y0 + 100)
-        click(f, "ToolStripButton56_Click")
-        click(f, "ToolStripButton64_Click")
-        map_mouse(f.AxMap1, "OnMouseDown", X0 + 400, Y0 + 100)
-        map_mouse(f.AxMap1, "OnMouseMove", X0 + 250, Y0 + 100)
-        map_mouse(f.AxMap1, "OnMouseUp", X0 + 250, Y0 + 100)
-        click(f, "ToolStripButton57_Click")
+        move_shape(f, X0 + 400, Y0 + 100, X0 + 250)
         ' The north field is selected and cut.
         click(f, "ToolStripButton7_Click")
         map_click(f.AxMap1, X0 + 50, Y0 + 100)
@@ -532,13 +542,7 @@ Public Class MapEditorTests
 
     <Fact>
     Public Sub Spatial_metric_calculator_runs_on_the_layer_and_writes_its_results()
-        ' The administrator's spatial metric: hedgehog habitat (IID 100, field SHedge) needs one
-        ' feature of the grassland habitat score (IID 101, field HabA) of at least 0.5 within 500 m.
-        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
-        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
-        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
-                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
-        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
+        hedgehog_metric()
         load_IID_data_dictionaries()
         make_data_file()
         ' The user's choices: the metric in the data file, the index type "HSI feature total area
@@ -570,11 +574,7 @@ Public Class MapEditorTests
 
     <Fact>
     Public Sub Grids_of_an_indirect_path_are_written_as_pages_when_diagnostic_info_is_on()
-        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
-        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
-        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
-                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
-        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
+        hedgehog_metric()
         load_IID_data_dictionaries()
         make_data_file()
         indicator_select(100, 1)
@@ -596,12 +596,8 @@ Public Class MapEditorTests
     Public Sub Each_linked_habitat_is_held_to_its_own_minimum_area()
         ' The hedgehog metric above with a second, desirable habitat listed after the grassland: a
         ' pond (IID 102, field HabB) of at least 10 ha, which the layer does not have.
-        central_row("A01 Indicator List", "IID", 100, "Indicator name", "Hedgehog habitat", "Type", "S", "Category 01", "B", "DBF name", "SHedge", "Active", "Y")
-        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
+        hedgehog_metric()
         central_row("A01 Indicator List", "IID", 102, "Indicator name", "Pond habitat", "Type", "B", "Category 01", "B", "DBF name", "HabB", "Active", "Y")
-        central_row("S02 Spatial Metrics Settings", "IID", 100, "Direct distance", 500, "Indirect distance", 1000, "HSI exclusion threshold", 0.5,
-                    "Features Directly Connected", "N", "Account for indirect connections", "N", "Calculate Indirect Distances", "N", "Calculate HSI transects", "N", "Use proportion coeff", "N")
-        central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 101, "Setting", "E", "Number habs required", 1, "Direct distance", 500, "Min Area", 0, "Target proportion", 1)
         central_row("S03 Spatial Metrics IID Links", "IID", 100, "Linked IID", 102, "Setting", "D", "Number habs required", 1, "Direct distance", 500, "Min Area", 100000, "Target proportion", 1)
         load_IID_data_dictionaries()
         make_data_file()
