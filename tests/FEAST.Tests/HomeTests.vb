@@ -1,6 +1,6 @@
 Imports FEAST
 
-' The home screen (issue 9, part 1) as a new user drives it: the start, the File menu's projects,
+' The home screen as a new user drives it: the start, the File menu's projects,
 ' feature data and monitoring files, the recent files, zipping and extracting a project, and the
 ' toolbar's screens. Each test starts the program afresh in its own data folder; a timer answers
 ' the dialogs the home screen opens.

@@ -1,6 +1,6 @@
 Imports FEAST
 
-' The Options page of the settings screen (issue 16) as a new user drives it, in a fresh data
+' The Options page of the settings screen as a new user drives it, in a fresh data
 ' folder: the options the shipped central database lists, one changed through the option box.
 Public Class SettingsTests
     Inherits ProgramTest
