@@ -380,7 +380,7 @@ Partial Public Class frmAdminCentral
                     End If
                 End If
                 ' This commits the edit that was opened above before the recordset is closed.
-                datPrimaryRS_tmp.Update(1, False)
+                datPrimaryRS_tmp.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
             End If
             datPrimaryRS_tmp.Close()
 

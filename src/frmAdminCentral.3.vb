@@ -255,9 +255,7 @@ Partial Public Class frmAdminCentral
         Dim FID, IID, il, ngi, mx As Object
         Dim rs As Recordset
 
-        ' The button flags add up to 3, the same as YesNoCancel, so the dialog shows Yes, No and
-        ' Cancel. Only Yes continues.
-        Dim answer As Object = MsgBox("This will create the text for guidance on features, parameters and classes that result in a high/maximum value for an indicator. It will take a few mins to run. Do you want to proceed?", MsgBoxStyle.Question + vbAbortRetryIgnore + MsgBoxStyle.OkCancel, "Update Guidance")
+        Dim answer As Object = MsgBox("This will create the text for guidance on features, parameters and classes that result in a high/maximum value for an indicator. It will take a few mins to run. Do you want to proceed?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Update Guidance")
         If answer = vbCancel Or answer = vbNo Then Exit Sub
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor

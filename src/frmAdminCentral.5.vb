@@ -8,7 +8,7 @@ Partial Public Class frmAdminCentral
 
     Private Sub Button6_Click(sender As System.Object, e As System.EventArgs) Handles Button6.Click
         Dim ans As Object
-        ans = MsgBox("This will check all the URLs in the database. Do you want to proceed?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, "Update Guidance")
+        ans = MsgBox("This will check all the URLs in the database. Do you want to proceed?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Update Guidance")
         If ans = MsgBoxResult.Cancel Or ans = MsgBoxResult.No Then Exit Sub
 
         Dim sqlstring As String

@@ -30,11 +30,9 @@ Partial Public Class frmAdminCentral
         Dim FullURL As Object
         Dim r As Object
 
-        r = MsgBox("This will add PPDB URLs to the database. Do you want to proceed?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.AbortRetryIgnore, "Update Guidance")
+        r = MsgBox("This will add PPDB URLs to the database. Do you want to proceed?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Update Guidance")
 
-        ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, which shows Yes/No/Cancel buttons, so 7 is
-        ' the No answer.
-        If r = vbCancel Or r = 7 Then Exit Sub
+        If r = vbCancel Or r = vbNo Then Exit Sub
 
         Dbtable = "P10 PPDB Data Full"
 
@@ -84,7 +82,7 @@ Partial Public Class frmAdminCentral
                 URL = "Valid URL"
                 rs.Edit()
                 rs.Fields("URL").Value = FullURL
-                rs.Update(1)
+                rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             Else
                 'Try BPDB URL
                 FullURL = "https://sitem.herts.ac.uk/aeru/bpdb/Reports/" & ID & ".htm"
@@ -93,7 +91,7 @@ Partial Public Class frmAdminCentral
                     URL = "Valid URL"
                     rs.Edit()
                     rs.Fields("URL").Value = FullURL
-                    rs.Update(1)
+                    rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 Else
                 End If
             End If

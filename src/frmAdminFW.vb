@@ -324,8 +324,7 @@ next_loop:
 
             rs.Edit()
 
-            ' 1 is dbUpdateRegular.
-            rs.Update(1, 0)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
 nextrecord:
             ' The loop stops on the count rather than on EOF, so it runs exactly RecordNo times.
@@ -397,7 +396,7 @@ nextrecord:
         ' A new group sits one level below the selected node.
         rs.Fields("SG Level").Value = CInt(SG_level) + 1
         rs.Fields("Icon ID").Value = 0
-        rs.Update(1, 0)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
         rs.Close()
         rs = Nothing
@@ -442,7 +441,7 @@ nextrecord:
             ' "Feature 3".
             rs.Fields("Land name").Value = "Feature " & i
 
-            rs.Update(1, 0)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
             rs.MoveNext()
 
@@ -827,8 +826,7 @@ loopend:
         Const XL_file = "\dbases\DW_XL_data_HF.xlsx"
 
         Dim multicolumn As Object
-        ' MsgBox returns 6 for Yes and 7 for No. No gives one Value column, and Yes reads the
-        ' selected column and the three to its right.
+        ' No gives one Value column, and Yes reads the selected column and the three to its right.
         multicolumn = MsgBox("Get 4 columns?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Multicolumn")
 
         Dim filepath As Object
@@ -841,7 +839,7 @@ loopend:
         Me.DWXLGrid.Columns.Clear()
         Me.DWXLGrid.Columns.Add("Feature", "Feature") 'add feature column
 
-        If multicolumn = 7 Then
+        If multicolumn = MsgBoxResult.No Then
             Me.DWXLGrid.Columns.Add("Value", "Value") 'add data column
         Else
             Me.DWXLGrid.Columns.Add("FNP", "FNP") 'add data column
@@ -881,7 +879,7 @@ loopend:
                 End If
             End If
 
-            If multicolumn = 7 Then
+            If multicolumn = MsgBoxResult.No Then
                 xlcurrent_row = xlSheet.Cells(i, col_number_val).value
 
                 If IsNumeric(xlcurrent_row) Then

@@ -240,7 +240,7 @@ Public Class frmAdminFeatures
         Else
             newfeat.AddNew()
             newfeat.Fields("Feature name").Value = fname
-            newfeat.Update(1, False)
+            newfeat.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
             add_feature = True
         End If
@@ -282,7 +282,7 @@ Public Class frmAdminFeatures
             If rowindex = Me.FeatureGrid.Rows.Count - 1 Then Exit Do
         Loop
 
-        FD.Update(1, False)
+        FD.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
 
         FD.Close()
@@ -421,7 +421,7 @@ add:
             GD.AddNew()
             GD.Fields("FID").Value = CInt(FID)
             GD.Fields("IID").Value = CInt(CType(Me.ListBox2.Items.Item(i), clsItemData).ItemData)
-            GD.Update(1, False)
+            GD.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
             If i = Me.ListBox2.Items.Count - 1 Then Exit Do
         Loop
 complete:
@@ -522,7 +522,7 @@ add:
             PID = CInt(CType(Me.ListBox5.Items.Item(i), clsItemData).ItemData)
             GD.Fields("FID").Value = INDID
             GD.Fields("RID").Value = PID
-            GD.Update(1, False)
+            GD.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
             If i = Me.ListBox5.Items.Count - 1 Then Exit Do
         Loop
 complete:

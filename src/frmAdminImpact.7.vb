@@ -21,8 +21,7 @@ Partial Public Class frmAdminImpact
         If IID = Nothing Then
         Else
             z1 = MsgBox("Are you sure you want to delete " & ListBox1.SelectedItem.ToString & " from " & ToolStripComboBox2.SelectedItem.ToString & " for " & ToolStripComboBox1.SelectedItem.ToString & "?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Critical, "Delete")
-            ' MsgBox returns 7 for No and 2 for Cancel, so only Yes carries on.
-            If z1 = 7 Or z1 = 2 Then Exit Sub
+            If z1 = vbNo Or z1 = vbCancel Then Exit Sub
             Dim oDBEngine As New DBEngine
             ' Opened shared (not exclusive) and writable, since records are deleted.
             oDB = oDBEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")

@@ -150,8 +150,7 @@ Partial Public Class frmAdminImpact
         ' An IID of 0 compares equal to Nothing and stops here, before the confirmation.
         If iid = CType(Nothing, Object) Then Exit Sub 'must have iid to proceed
         i = MsgBox("Are you sure you want to delete " & ListBox1.SelectedItem.ToString & " from " & ToolStripComboBox2.SelectedItem.ToString & " for " & ToolStripComboBox1.SelectedItem.ToString & "?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Critical, "Delete")
-        ' 7 is No and 2 is Cancel, so only Yes continues.
-        If i = 7 Or i = 2 Then Exit Sub
+        If i = MsgBoxResult.No Or i = MsgBoxResult.Cancel Then Exit Sub
         dbe = New DAO.DBEngine
         Try
         db = dbe.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")

@@ -265,7 +265,7 @@ skip_save_IID:
             If row_no = Me.IndiDetailsGrid.Rows.Count - 1 Then Exit Do
         Loop
 
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         Finally
         rs.Close()
@@ -330,7 +330,7 @@ skip_save_IID:
             rs.Fields("Active").Value = "Y"
             rs.Fields("Impact direction").Value = "P"
             rs.Fields("Scaling").Value = "A"
-            rs.Update(1)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             add_indicator = True
         End If
 
@@ -398,7 +398,7 @@ skip_save_IID:
             rs.Fields("IID").Value = IID
 
             rs.Fields("RID").Value = refID
-            rs.Update(1)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             If row_no = Me.ListBox5.Items.Count - 1 Then Exit Do
         Loop
 
@@ -773,7 +773,7 @@ proceed_to_add:
         rs.Fields("Species group name").Value = Gname
         rs.Fields("SG Level").Value = CInt(Level_txt) + 1
         rs.Fields("Icon ID").Value = 0
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         rs.Close()
         rs = Nothing
@@ -802,7 +802,7 @@ proceed_to_add:
         rs.Fields("ES name plain english").Value = Gname
         rs.Fields("ES Level").Value = CInt(Level_txt) + 1
         rs.Fields("Icon ID").Value = 0
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         rs.Close()
         rs = Nothing

@@ -119,7 +119,7 @@ Partial Public Class frmAdminParameters
 
         rs.Fields("PID grouped").Value = ParamDetailsGrid.Rows(13).Cells("Value").Value
 
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         rs.Close()
 
 theend:
@@ -176,7 +176,7 @@ theend:
             If xrow = CropDetailsGrid.Rows.Count - 1 Then Exit Do
         Loop
 
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         rs.Close()
 
         rs = Nothing
@@ -283,7 +283,7 @@ theend:
                 rs.Fields("Extended data 1").Value = SciName
                 rs.Fields("Extended data 2").Value = CommonName
 
-                rs.Update(1)
+                rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 rs.Close()
 
 
@@ -456,7 +456,7 @@ theend:
         rs.Fields("Class group").Value = "N"
         rs.Fields("Class source").Value = "Core"
         rs.Fields("Order").Value = count + 1
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         rs.Close()
         rs = Nothing
@@ -620,7 +620,7 @@ theend:
             rs = qdf.OpenRecordset()
             rs.Edit()
             rs.Fields("Order").Value = ParamGrid.Rows(i).Cells("Order").Value
-            rs.Update(1)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             rs.Close()
         Next
 
@@ -756,7 +756,7 @@ theend:
             rs.Fields("CID").Value = CType(MapClassConvertGrid.Rows(xrow).Cells("CID").Value, Integer)
             rs.Fields("Class name").Value = MapClassConvertGrid.Rows(xrow).Cells("Name").Value
 
-            rs.Update(1)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             rs.Close()
 
             If xrow = MapClassConvertGrid.Rows.Count - 1 Then Exit Do
@@ -777,7 +777,7 @@ theend:
         rs.Fields("PID").Value = CType(PID, Integer)
         rs.Fields("GeoDataID").Value = GeoDataID
         rs.Fields("Parameter name").Value = Me.ListBox6.SelectedItem.ToString
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         rs.Close()
         rs = Nothing
 
@@ -878,7 +878,7 @@ theend:
             rs.Fields(ClassDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value = ClassDetailsGrid.Rows(xrow).Cells("Value").Value
             If xrow = ClassDetailsGrid.Rows.Count - 1 Then Exit Do
         Loop
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         rs.Close()
         rs = Nothing
@@ -922,7 +922,7 @@ theend:
         rs.AddNew()
         rs.Fields("PID").Value = PID
         rs.Fields("Class name").Value = cname
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         ' The new row is the last one; its AutoNumber CID is read from there.
         rs.MoveLast()
         Dim CID As Object = rs.Fields("CID").Value

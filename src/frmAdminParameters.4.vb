@@ -506,7 +506,7 @@ Partial Public Class frmAdminParameters
             rs.Fields(EqFactorsDetailsGrid.Rows(xrow).Cells("Parameter").Value).Value = EqFactorsDetailsGrid.Rows(xrow).Cells("Value").Value
             If xrow = EqFactorsDetailsGrid.Rows.Count - 1 Then Exit Do
         Loop
-        rs.Update(1)
+        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         rs.Close()
         rs = Nothing

@@ -374,8 +374,8 @@ Public Class frmAdminSpatial
                 ds.Fields("Indirect distance").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Indirect distance").Value
                 ds.Fields("Number habs required").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Number habs required").Value
 
-                ' 1 is dbUpdateRegular, which writes the new record straight away.
-                ds.Update(1)
+                ' dbUpdateRegular writes the new record straight away.
+                ds.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 If no_recs = Linked_Indicators_Grid.Rows.Count - 1 Then Exit Do
             Loop
         End If
@@ -430,7 +430,7 @@ Public Class frmAdminSpatial
 
             ds.Fields("Notes").Value = TextBox1.Text
 
-            ds.Update(1)
+            ds.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         Catch
             ds.CancelUpdate()
             Throw
@@ -555,7 +555,7 @@ Public Class frmAdminSpatial
                     ds.Fields("Indirect distance").Value = Nothing
                     'new field
                     ds.Fields("Number habs required").Value = 1
-                    ds.Update(1)
+                    ds.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
                 End If
 
                 ds.Close()

@@ -311,7 +311,7 @@ Partial Public Class frmBioMonData
                 rs.Fields("Year").Value = ImportGrid.Rows(counter).Cells("year").Value
                 rs.Fields("nubKey").Value = ImportGrid.Rows(counter).Cells("speciesKey").Value
 
-                rs.Update(1)
+                rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
             ElseIf import_source = "NBNA" Then
                 If IsNothing(ImportGrid.Rows(counter).Cells("Scientific name").Value) Then
@@ -342,7 +342,7 @@ Partial Public Class frmBioMonData
                 rs.Fields("Common name").Value = ImportGrid.Rows(counter).Cells("Common name").Value
                 rs.Fields("Year").Value = ImportGrid.Rows(counter).Cells("Start date year").Value
 
-                rs.Update(1)
+                rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
             ElseIf import_source = "Framework_poll" Or import_source = "Framework_pantrap" Or import_source = "Framework_generic" Then
 
@@ -372,7 +372,7 @@ Partial Public Class frmBioMonData
                 rs.Fields("nubKey").Value = ImportGrid.Rows(counter).Cells("nubKey").Value
                 rs.Fields("IUCN Status").Value = ImportGrid.Rows(counter).Cells("IUCN Status").Value
 
-                rs.Update(1)
+                rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
             End If
 

@@ -259,10 +259,9 @@ Partial Public Class frmDataSync
         save_imported_data()
     End Sub
     Private Sub save_imported_data()
-        ' AbortRetryIgnore (2) Or OkCancel (1) gives 3, the value of YesNoCancel, so the box shows
-        ' Yes, No and Cancel. Cancel aborts, Yes creates a new file, and every other answer
-        ' appends to an existing one.
-        Dim yesno As Object = MsgBox("Do you want to save the polygons to a new shapefile (Yes) or add then to an existing shapefile (No)?", MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Save polygons")
+        ' Cancel aborts, Yes creates a new file, and every other answer appends to an existing
+        ' one.
+        Dim yesno As Object = MsgBox("Do you want to save the polygons to a new shapefile (Yes) or add then to an existing shapefile (No)?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Save polygons")
         If yesno = MsgBoxResult.Cancel Then
             Exit Sub
         ElseIf yesno = MsgBoxResult.Yes Then
@@ -348,9 +347,8 @@ Partial Public Class frmDataSync
     End Sub
     Private Sub ToolStripButton32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton32.Click
         If Import_file_Save_Status = 1 Then
-            ' The same combined style (2 Or 1 = 3) shows Yes, No and Cancel here. Both No and
-            ' Cancel keep the unsaved import, and only Yes goes on.
-            Dim userchoice = MsgBox("The data for the previous import has not been saved yet. Do you want to proceed with opening a new file to import?", MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Open file to import")
+            ' Both No and Cancel keep the unsaved import, and only Yes goes on.
+            Dim userchoice = MsgBox("The data for the previous import has not been saved yet. Do you want to proceed with opening a new file to import?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Open file to import")
             If userchoice = MsgBoxResult.Cancel Or userchoice = MsgBoxResult.No Then Exit Sub
         End If
         Dim OpenFileDialog1 As OpenFileDialog = New OpenFileDialog()

@@ -41,13 +41,10 @@ Partial Public Class frmDataSync
 
         If Import_file_Save_Status = 1 Then
 
-            ' The flags add up to 35 (32 + 1 + 2), and 1 + 2 = 3 is the Yes/No/Cancel button set,
-            ' so this box shows Yes, No and Cancel with a question icon.
-            Dim a = MsgBox("The imported data has not been saved yet. Do you want to proceed with closing import screen?", vbQuestion + vbOKCancel + vbAbortRetryIgnore, "Shapefile import")
+            Dim a = MsgBox("The imported data has not been saved yet. Do you want to proceed with closing import screen?", vbQuestion + vbYesNoCancel, "Shapefile import")
 
-            ' A return of 2 is Cancel and 7 is No; both keep the form open. Only Yes (6) goes on
-            ' to close.
-            If a = 2 Or a = 7 Then
+            ' Cancel and No both keep the form open. Only Yes goes on to close.
+            If a = vbCancel Or a = vbNo Then
                 e.Cancel = True
                 Exit Sub
             End If

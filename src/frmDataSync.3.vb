@@ -507,10 +507,8 @@ line11:
 
         If Proj_Mismatch = True Then
 
-            ' The button flags add up to vbYesNoCancel (vbOKCancel 1 + vbAbortRetryIgnore 2 = 3),
-            ' so the box shows Yes, No and Cancel. Only Yes leads to reprojection, and No or
-            ' Cancel both drop the layer.
-            ix = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & ShpY.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", vbInformation + vbOKCancel + +vbAbortRetryIgnore, "Projection mismatch")
+            ' Only Yes leads to reprojection, and No or Cancel both drop the layer.
+            ix = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & ShpY.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", vbInformation + vbYesNoCancel, "Projection mismatch")
 
             If ix = vbYes Then
                 Dim exists As Object

@@ -210,7 +210,7 @@ Partial Public Class frmDataSync
         End If
 
         reply = CStr(MsgBox("This will create links between feature data and map shapes " & linkprocname & "." & vbNewLine _
-                         & vbNewLine & "Do you want to proceed?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Allocate feature data to map shapes"))
+                         & vbNewLine & "Do you want to proceed?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Allocate feature data to map shapes"))
         If (reply = vbCancel Or reply = vbNo) Then Exit Sub
         With AxMap1.Shapefile(0)
 

@@ -279,10 +279,9 @@ Partial Public Class frmDataSync
             gid = CInt(CType(ToolStripComboBox3.Items(current_row), clsItemData).ItemData)
             ' An ItemData of 0 means no group was chosen.
             If gid = 0 Then
-                ' OkCancel (1) Or AbortRetryIgnore (2) is 3, which is YesNoCancel. So 2 is Cancel,
-                ' 7 is No, and Yes (6) falls through to create a group.
-                current_row = MsgBox("No group has been selected. Do you want to create a new group?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Group for imported features")
-                If current_row = 2 OrElse current_row = 7 Then
+                ' Yes falls through to create a group.
+                current_row = MsgBox("No group has been selected. Do you want to create a new group?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Group for imported features")
+                If current_row = MsgBoxResult.Cancel OrElse current_row = MsgBoxResult.No Then
                     remove_layer_by_name("3035", AxMap2)
                     MapDataImportGrid.Columns.Remove("FID")
                     MapDataImportGrid.Columns.Remove("Feature name")
@@ -291,8 +290,8 @@ Partial Public Class frmDataSync
                     MapDataImportGrid.Columns.Remove("CID")
                     ImportSchemaGrid.Columns.Remove("GID")
                 End If
-                If current_row = 2 Then Exit Sub
-                If current_row = 7 Then
+                If current_row = MsgBoxResult.Cancel Then Exit Sub
+                If current_row = MsgBoxResult.No Then
                     MsgBox("Please select a group for the import", MsgBoxStyle.Information, "Group for imported features")
                     Exit Sub
                 End If

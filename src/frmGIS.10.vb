@@ -48,7 +48,7 @@ Partial Public Class frmGIS
         rs.Close()
         If exists = True Then
             Dim ans As Object
-            ans = MsgBox("The map layer you are editing is used in one or more other maps. Changing the data will affect those maps as well. Do you want to proceed?", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.OkCancel, "Map layer used in other maps")
+            ans = MsgBox("The map layer you are editing is used in one or more other maps. Changing the data will affect those maps as well. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Map layer used in other maps")
             ' Only a No or Cancel answer stops the save and makes the function return False; any
             ' other answer carries on with the save.
             If ans = vbNo Or ans = vbCancel Then

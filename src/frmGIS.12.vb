@@ -276,9 +276,9 @@ interesecting_part_end:
         Dim save_change_state As Object = 0
 
         If current_layer = -1 Then
-            ' 7 is the value of vbNo, so a missing current layer looks the same to callers as a No
-            ' answer. When there are no edits the result stays 0.
-            save_change_state = 7
+            ' A missing current layer looks the same to callers as a No answer. When there are no
+            ' edits the result stays 0.
+            save_change_state = vbNo
             set_edit_mode_off()
             GoTo skip_save_check
         End If
@@ -301,7 +301,7 @@ there_are_edits:
         'show some sort of form
         If save_checkstate = True Then
             save_layers = MsgBox("Do you want to save changes that have been made the current layer?",
-                                 vbAbortRetryIgnore + vbQuestion + vbOKCancel, "Save edits")
+                                 vbYesNoCancel + vbQuestion, "Save edits")
             If save_layers = vbYes Then
                 save_change_state = save_layers
                 save_layer_edits()

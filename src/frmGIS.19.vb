@@ -204,9 +204,9 @@ Partial Public Class frmGIS
         If EditMode = True Then
             layer_yes_no = save_layer_edits_check()
 
-            ' A result of 2 from the edit check restores the layer list and keeps the current
-            ' layer unchanged.
-            If layer_yes_no = 2 Then
+            ' A Cancel from the edit check restores the layer list and keeps the current layer
+            ' unchanged.
+            If layer_yes_no = MsgBoxResult.Cancel Then
                 LayerList(True)
                 skipflag = 0
                 Exit Sub
@@ -404,7 +404,7 @@ Partial Public Class frmGIS
         'Check whether the user wishes to proceed
         Dim message As Object
 
-        message = MsgBox("This will create a " & dist & "m margin for the polygon selected. This will result in two shapes: (1) the margin; and (2) the selected polygon minus the margin. This will be automatically saved and cannot be undone. Do you want to proceed?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore, "Create margin for selected polygon")
+        message = MsgBox("This will create a " & dist & "m margin for the polygon selected. This will result in two shapes: (1) the margin; and (2) the selected polygon minus the margin. This will be automatically saved and cannot be undone. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Create margin for selected polygon")
 
         ' Only No or Cancel stop the routine. Any other result proceeds.
         If message = MsgBoxResult.No Or message = MsgBoxResult.Cancel Then

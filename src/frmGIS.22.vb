@@ -33,9 +33,8 @@ Partial Public Class frmGIS
         shapes_selected = (ListBox3.Items.Count = 0)
         If shapes_selected = True Then MsgBox("No shapes selected", MsgBoxStyle.Critical, "Cannot proceed") : Exit Sub
         Dim result As Object = MsgBox("This will cut the polygon selected using an intersecting polygons. This will be automatically saved and cannot be undone. Do you want to proceed?", vbQuestion + vbYesNoCancel, "Cut polygon")
-        ' The values 7 and 2 are the standard No and Cancel message box results, so only Yes
-        ' continues.
-        shapes_selected = (result = 7 Or result = 2)
+        ' Only Yes continues.
+        shapes_selected = (result = vbNo Or result = vbCancel)
         If shapes_selected = True Then Exit Sub
         ' The cut is saved straight away, and the layer list is rebuilt after the save so it shows
         ' the saved layer.

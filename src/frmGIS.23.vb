@@ -392,17 +392,16 @@ Partial Public Class frmGIS
                     If everything_ready = False Then
                         f1.WriteLine("<p>The spatial HSI is zero for all features. All essential habitats are present but are not within range of each other.</p>")
                     End If
-                    ' m = 6 equals MsgBoxResult.Yes. Auto-categorise sets it so that it takes the
-                    ' same path as a Yes answer.
+                    ' Auto-categorise sets m to Yes so that it takes the same path as a Yes answer.
                     AddtoMap = False
                     If CatSettingsGrid.Rows(0).Cells("Value hidden").Value <> IID Then
                         If US_AutoCatsHSIResults = 1 Then
                             AddtoMap = True
-                            m = 6
+                            m = MsgBoxResult.Yes
                         Else
                             m = MsgBox("Do you want to display the results of the spatial metric categorised on the map?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Display results on map")
                         End If
-                        If m = 6 Then
+                        If m = MsgBoxResult.Yes Then
                             ' Storing the name and IID marks this metric as categorised, which the
                             ' checks on row 0 read.
                             CatSettingsGrid.Rows(0).Cells("Value").Value = ToolStripComboBox15.SelectedItem.ToString

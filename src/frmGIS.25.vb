@@ -22,7 +22,7 @@ Partial Public Class frmGIS
 			' Setting 3 asks the user, 1 always uses the maximum range, and any other value uses
 			' the minimum range.
 			If US_Opt_Zone_ID_Distance = 3 Then
-				Dim msgbox_result As MsgBoxResult = MsgBox("Do you want to use the minimum range distance for this species?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, "Habitat complimentation")
+				Dim msgbox_result As MsgBoxResult = MsgBox("Do you want to use the minimum range distance for this species?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Habitat complimentation")
 				If msgbox_result = MsgBoxResult.Cancel Then
 					Exit Sub
 				ElseIf msgbox_result = MsgBoxResult.Yes Then
@@ -42,7 +42,7 @@ Partial Public Class frmGIS
 			' Setting 1 asks the user and 3 ignores barriers; any other value keeps the barrier
 			' distance.
 			If US_Opt_Zone_ID_Barriers = 1 Then 'Ask the user whether to include barriers, otherwise exclude them
-				Dim msgbox_result As MsgBoxResult = MsgBox("Do you want to account for barriers for this species?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, "Habitat complimentation")
+				Dim msgbox_result As MsgBoxResult = MsgBox("Do you want to account for barriers for this species?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Habitat complimentation")
 				If msgbox_result = MsgBoxResult.Cancel Then Exit Sub
 				If msgbox_result = MsgBoxResult.No Then barrier_stop_dist = 0
 			ElseIf US_Opt_Zone_ID_Barriers = 3 Then

@@ -81,7 +81,7 @@ Partial Public Class frmGIS
             ' Scaled is the value times LArea/10000, e.g. value 2 with LArea 50000 gives 10. S
             ' rows skip this, so an edited S row keeps its previous Scaled value.
             If l_Type <> "S" Then l_rs.Fields("Scaled").Value = l_value * (LArea / 10000)
-            l_rs.Update(1)
+            l_rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             l_rs.Close()
             ' Exit after the last column has been written, not before it.
             If l_field = (DGV_DataMerge.Columns.Count - 1) Then Exit Do

@@ -562,7 +562,7 @@ Partial Public Class frmGIS
 
         IID = get_IID_from_DBFname(DBFName)
         If IsNothing(IID) = False Then
-            Answer = MsgBox("This field contains indicator data, deleting it may result in the inability to calculate other metrics. Do you want to proceed?.", vbCritical + vbOKCancel + vbAbortRetryIgnore, "Delete field")
+            Answer = MsgBox("This field contains indicator data, deleting it may result in the inability to calculate other metrics. Do you want to proceed?.", vbCritical + vbYesNoCancel, "Delete field")
             If Answer = vbNo Or Answer = vbCancel Then
                 Exit Sub
             End If

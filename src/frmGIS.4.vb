@@ -379,7 +379,7 @@ blong1:
         'Prompt the user if there is a project open
         If current_project = "" Then
         Else
-            Response = MsgBox("You want to save changes to the map?", MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question, "Save map")
+            Response = MsgBox("You want to save changes to the map?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Save map")
             If Response = MsgBoxResult.Cancel Then
                 Return Response
             ElseIf Response = MsgBoxResult.Yes Then

@@ -206,10 +206,8 @@ Partial Public Class frmGIS
                 ' shapefile is not FEAST shapefile
 
                 Dim ans As Object
-                ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the YesNoCancel button set, so the
-                ' answer is vbYes, vbNo or vbCancel. Yes converts to a feature layer, No moves on
-                ' to the biodiversity question.
-                ans = MsgBox("Unrecognised shapefile type." & vbNewLine & vbNewLine & "Would like to convert this shapefile to a FEAST feature layer?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Open map layer")
+                ' Yes converts to a feature layer, No moves on to the biodiversity question.
+                ans = MsgBox("Unrecognised shapefile type." & vbNewLine & vbNewLine & "Would like to convert this shapefile to a FEAST feature layer?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Open map layer")
 
                 If ans = vbCancel Then
                     Exit Sub
@@ -222,7 +220,7 @@ Partial Public Class frmGIS
                     reset_shapefile_selectable()
                     enable_disable_controls_by_layer_type()
                 ElseIf ans = vbNo Then
-                    Dim ans2 = MsgBox("Would like to convert this shapefile to a FEAST biodiversity monitoring layer?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Open map layer")
+                    Dim ans2 = MsgBox("Would like to convert this shapefile to a FEAST biodiversity monitoring layer?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Open map layer")
                     If ans2 = vbCancel Then
                         Exit Sub
                     ElseIf ans2 = vbYes Then
@@ -484,9 +482,8 @@ DONTADD:
 
         Dim ans As Object = Nothing
         If Proj_Mismatch = True Then
-            ' The same YesNoCancel set as above. No keeps the layer in its own projection without
-            ' reprojecting.
-            ans = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & sf1.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Information, "Projection mismatch")
+            ' No keeps the layer in its own projection without reprojecting.
+            ans = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & sf1.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, "Projection mismatch")
 
             If ans = vbCancel Then
                 AxMap1.RemoveLayer(layerHandle)

@@ -275,8 +275,8 @@ Partial Public Class frmGIS
         If EditMode = True Then
             Dim temp_save
             temp_save = save_layer_edits_check()
-            ' A result of 2 cancels creating the layer.
-            If temp_save = 2 Then
+            ' Cancel stops creating the layer.
+            If temp_save = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
 

@@ -276,9 +276,9 @@ l2:
         If LH = -1 Then
         Else
             If EditMode = True Then
-                ' An answer of 2 stops the removal and leaves the layer and its edits in place.
+                ' Cancel stops the removal and leaves the layer and its edits in place.
                 Dim ans = save_layer_edits_check()
-                If ans = 2 Then
+                If ans = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
             End If

@@ -236,12 +236,10 @@ Partial Public Class frmLandManager
             Exit Sub
         End If
 
-        ' vbOKCancel (1) plus vbAbortRetryIgnore (2) adds up to the value of vbYesNoCancel (3), so
-        ' the box shows Yes, No and Cancel buttons.
-        x = MsgBox("This will automatically sort features into a single group. This will delete any existing groups and create new groups. Are you sure you want to proceed?", MsgBoxStyle.Question + vbOKCancel + vbAbortRetryIgnore, "Automatically Group Features")
+        x = MsgBox("This will automatically sort features into a single group. This will delete any existing groups and create new groups. Are you sure you want to proceed?", MsgBoxStyle.Question + vbYesNoCancel, "Automatically Group Features")
 
-        ' MsgBox returns 2 for Cancel and 7 for No; only Yes (6) carries on to the deletion.
-        If x = 2 Or x = 7 Then Exit Sub
+        ' Only Yes carries on to the deletion.
+        If x = MsgBoxResult.Cancel Or x = MsgBoxResult.No Then Exit Sub
 
         dbw = New DAO.DBEngine
         db = dbw.OpenDatabase(current_fmdb, False, False)
@@ -298,7 +296,7 @@ Partial Public Class frmLandManager
 
             rs.Fields("Group name").Value = new_group_name
 
-            rs.Update(1, False)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
 
             ' The new group's id is looked up after rs.Update, so the row must already be saved
@@ -327,7 +325,7 @@ Partial Public Class frmLandManager
                     rs.Edit()
                     ' Every Land row gets the new group's id, whatever group it was in before.
                     rs.Fields("GID").Value = new_group_id ' assign it to the new group
-                    rs.Update(1, False)
+                    rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                     rs.MoveNext()
                     If i = cnt Then Exit Do
                 Loop

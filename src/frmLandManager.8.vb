@@ -192,16 +192,16 @@ noflag:
         Loop
         End If
         ' New group rows go into the same emptied recordset. PriKey is fetched only after
-        ' Update(1) has written the row.
+        ' Update has written the row.
         RS.AddNew()
         RS.Fields("Group name").Value = "Existing"
-        RS.Update(1)
+        RS.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         PriKey = get_new_group_details(1)
         ' save the default group level 1 data
         save_group_level(PriKey, 1, 0)
         RS.AddNew()
         RS.Fields("Group name").Value = "New"
-        RS.Update(1)
+        RS.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         PriKey = get_new_group_details(1)
         ' save the default group level 1 data
         save_group_level(PriKey, 1, 0)
@@ -236,7 +236,7 @@ IamUnKnown:
         ' create a new unknown group
         RS.AddNew()
         RS.Fields("Group name").Value = "Unknown"
-        RS.Update(1)
+        RS.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         PriKey = get_new_group_details(1)
         ' save the default group level 1 data
         save_group_level(PriKey, 1, 0) ' 2.0.15
@@ -270,7 +270,7 @@ Assign:
             PriKey = get_group_ID_from_name(answer)
             RS.Edit()
             RS.Fields("GID").Value = PriKey
-            RS.Update(1)
+            RS.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
             RS.MoveNext()
             If (k = total_rows) Then Exit Do
         Loop

@@ -18,9 +18,8 @@ Partial Public Class frmLandManager
 
         Dim response As Object = MsgBox(("This will require recalculating the impact values for all features. " & time_est & vbCrLf & vbCrLf & "Do you want to proceed?"), MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Recalculate impacts")
 
-        ' 7 is No and 2 is Cancel; either one puts the combo back on the stored baseline instead
-        ' of recalculating.
-        If response = 7 Or response = 2 Then
+        ' No or Cancel puts the combo back on the stored baseline instead of recalculating.
+        If response = MsgBoxResult.No Or response = MsgBoxResult.Cancel Then
             skipflag = 1
             QuESSA_erosion_baseline_toolstrip_combolist(ToolStripComboBox4, QuESSA_SE_Baseline)
             skipflag = 0
@@ -81,7 +80,7 @@ Partial Public Class frmLandManager
         map_cancel = False
 
         Try
-            MapViewer_Mode = 3
+            MapViewer_Mode = PageItems.biodiversity_map_assessment
             MapViewer_Source = 2
             Dim Data_Map As frmGISGen = New frmGISGen
             Data_Map.Location = Me.Location
@@ -269,7 +268,7 @@ Partial Public Class frmLandManager
     Private Sub ClearRecalculateFlagsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearRecalculateFlagsToolStripMenuItem.Click
 
         Dim response As Object = MsgBox("This will clear all the flags for features that need to be recalculated (it cannot be undone)" & vbCrLf & vbCrLf & "Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Critical, "Clear recalculate flags")
-        If response = 2 Or response = 7 Then Exit Sub
+        If response = MsgBoxResult.Cancel Or response = MsgBoxResult.No Then Exit Sub
 
         Dim fmdb As DAO.Database
         Dim sql As String

@@ -190,8 +190,7 @@ Partial Public Class frmMain
             If Not IsNothing(extracted_project) Then
                 open_project_q = MsgBox("Open project file?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Open extracted project")
 
-                ' 6 is the Yes reply.
-                If open_project_q = 6 Then
+                If open_project_q = MsgBoxResult.Yes Then
                     current_project = extracted_project
                     lastpath_project = System.IO.Path.GetDirectoryName(extracted_project)
                     SaveSetting(Application.ProductName, "Settings", "lastpath_project", lastpath_project)
@@ -470,10 +469,9 @@ outahere:
         End If
     End Sub
     Private Sub software_update()
-        ' AbortRetryIgnore (2) Or OkCancel (1) gives style 3, which is Yes/No/Cancel. The reply is
-        ' 6 for Yes, 7 for No and 2 for Cancel, so only Yes starts the download.
-        Dim m_q As Object = MsgBox("The software will now download the update, close the FEAST software, and then run the installer. Do you want to proceed?", MsgBoxStyle.Question Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel, "Install update")
-        If m_q = 2 Or m_q = 7 Then
+        ' Only Yes starts the download.
+        Dim m_q As Object = MsgBox("The software will now download the update, close the FEAST software, and then run the installer. Do you want to proceed?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Install update")
+        If m_q = MsgBoxResult.Cancel Or m_q = MsgBoxResult.No Then
 
         Else
             installer_download()

@@ -129,7 +129,7 @@ Partial Module modGISCore
         Dim url = (String.Format("https://nominatim.openstreetmap.org/search?q=" & Uri.EscapeDataString(Rquery) & "&format=" & format _
                                & "&addressdetails=" & limit & "&limit=" & one))
 
-        System.Net.ServicePointManager.SecurityProtocol = 3072 'needed to get url to work.
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 'needed to get url to work.
 
         Dim req As System.Net.WebRequest = System.Net.WebRequest.Create(url)
 

@@ -205,8 +205,7 @@ Partial Module modGISCore
         Dim col
 
         yn = MsgBox("Do you want to add spatial data for all relevant parameters (Yes) or just the parameter selected (No)?", MsgBoxStyle.YesNoCancel, "Get spatial data")
-        ' MsgBoxResult.Cancel and DialogResult.Cancel share the value 2.
-        If yn = DialogResult.Cancel Then Exit Sub
+        If yn = MsgBoxResult.Cancel Then Exit Sub
 
         f = New DAO.DBEngine
         dbs = f.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
@@ -217,8 +216,8 @@ Partial Module modGISCore
             Do
                 i = i + 1
                 col = CType(dgv_single.Rows(i).Cells(0).Value, Integer)
-                ' 7 is MsgBoxResult.No, so only the selected parameter sPID is filled.
-                If yn = 7 Then
+                ' Answering No fills only the selected parameter sPID.
+                If yn = MsgBoxResult.No Then
                     If sPID <> col Then GoTo Cont_I
                 End If
 
@@ -278,7 +277,7 @@ Cont_I:
                 row = dgv_group.CurrentCell.RowIndex
                 ' Column names must be integer PIDs, and the same name addresses the cell below.
                 col = CType(dgv_group.Columns(j).Name, Integer)
-                If yn = 7 Then
+                If yn = MsgBoxResult.No Then
                     If sPID <> col Then GoTo Cont_J
                 End If
 

@@ -141,8 +141,8 @@ skip:
 
         If conn_STOP > 0 Then
             reply = MsgBox("You have pressed the stop processing button. This will halt the current calculation. Do you want to proceed?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Stop processing")
-            ' 6 is the Yes reply. No clears the stop request and the walk goes on.
-            If reply = 6 Then
+            ' No clears the stop request and the walk goes on.
+            If reply = MsgBoxResult.Yes Then
                 conn_STOP = 2
                 Exit Sub
             Else

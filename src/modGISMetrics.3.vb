@@ -182,8 +182,7 @@ end_loop:
 
         If result1 > 1000 Then
             Dim result As Object = MsgBox("There are over 1000 combinations of features to process for this species. The spatial habitat suitability assessment may take a long time to run. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Spatial habitat suitability assessment")
-            ' 2 is Cancel and 7 is No; only Yes carries on.
-            If result = 2 Or result = 7 Then
+            If result = MsgBoxResult.Cancel Or result = MsgBoxResult.No Then
                 GoTo end_now
             End If
         End If

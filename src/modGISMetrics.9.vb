@@ -309,9 +309,9 @@ Partial Module modGISMetrics
                 If propmt_to_add_submetrics = True Then
                     x = MsgBox("The data required for this spatial metric are not in the map layer. Would you like to add them?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Missing data in map layer")
                 Else
-                    ' Without a prompt, 2 (Cancel) is assumed. An HTML list of every linked metric
+                    ' Without a prompt, Cancel is assumed. An HTML list of every linked metric
                     ' is written, with a link formed from IID plus ".add".
-                    x = 2
+                    x = MsgBoxResult.Cancel
                     writer.WriteLine("<p>Please add the required sub-metrics to the map to calculate this spatial metric.</p>")
                     writer.WriteLine("<ul>")
                     ' Rewinds so the list covers all links, including those already checked.
@@ -334,8 +334,7 @@ Partial Module modGISMetrics
                 End If
 
 
-                ' 2 is Cancel and 7 is No in MsgBoxResult, so only Yes reaches Add_FIELD.
-                If x = 2 Or x = 7 Then
+                If x = MsgBoxResult.Cancel Or x = MsgBoxResult.No Then
                     GoTo exit_and_false
                 Else
                     'Add Field To DBF Routine

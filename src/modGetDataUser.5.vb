@@ -498,9 +498,8 @@ Partial Module modGetDataUser
             rst.Edit()
         End If
         rst.Fields("File name").Value = newfile
-        ' 1 is DAO's regular update type, and False means changes are not forced over other users'
-        ' edits.
-        rst.Update(1, False)
+        ' False means changes are not forced over other users' edits.
+        rst.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
         rst.Close()
         rst = Nothing
         dtb.Close()
