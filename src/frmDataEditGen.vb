@@ -950,14 +950,14 @@ skiprep:
             Dim locationIcon As Object
             Dim counter As Object, lat_flag As Object, long_flag As Object
             map_cancel = False
-            ' Whole-farm mode opens the map in mode 3 without a starting point. Monitoring mode
-            ' opens it in mode 1, starting from the record's latitude and longitude when both rows
-            ' hold numbers.
+            ' Whole-farm mode opens the map for assessment without a starting point. Monitoring
+            ' mode opens it to place the record, starting from the record's latitude and longitude
+            ' when both rows hold numbers.
             If DataEditFlag = 1 Then
-                MapViewer_Mode = 3
+                MapViewer_Mode = PageItems.biodiversity_map_assessment
                 GoTo skipinitialise
             Else
-                MapViewer_Mode = 1
+                MapViewer_Mode = PageItems.select_target_sites_on_biodiversity_map
                 lat_flag = False
                 long_flag = False
                 counter = -1
