@@ -1,6 +1,0 @@
-Imports MapWinGIS
-
-Partial Public Class frmAdminImpact
-    Inherits System.Windows.Forms.Form
-
-End Class
