@@ -148,7 +148,7 @@ Partial Public Class frmAdminImpact
         iid = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
         factorid = CType(ListBox1.SelectedItem, clsItemData).ItemData
         ' An IID of 0 compares equal to Nothing and stops here, before the confirmation.
-        If iid = CType(Nothing, Object) Then Exit Sub 'must have iid to proceed
+        If iid = Nothing Then Exit Sub 'must have iid to proceed
         i = MsgBox("Are you sure you want to delete " & ListBox1.SelectedItem.ToString & " from " & ToolStripComboBox2.SelectedItem.ToString & " for " & ToolStripComboBox1.SelectedItem.ToString & "?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Critical, "Delete")
         If i = MsgBoxResult.No Or i = MsgBoxResult.Cancel Then Exit Sub
         dbe = New DAO.DBEngine

@@ -207,12 +207,12 @@ Partial Public Class frmDataSync
                 Dim i = .NumLayers()
                 While i > 0
                     i = i - 1
-                    layerhandle = .LayerHandle(CInt(i))
+                    layerhandle = .LayerHandle(i)
 
-                    For h = 0 To CInt(.IdentifiedShapes.Count - 1)
+                    For h = 0 To .IdentifiedShapes.Count - 1
 
                         If .IdentifiedShapes.LayerHandle(h) = layerhandle Then
-                            sIndex = CInt(.IdentifiedShapes.ShapeIndex(h))
+                            sIndex = .IdentifiedShapes.ShapeIndex(h)
                             Dim s As MapWinGIS.Shapefile = .Shapefile(layerhandle)
                             If s.ShapeSelected(sIndex) = True Then
                                 s.ShapeSelected(sIndex) = False

@@ -182,13 +182,13 @@ Partial Public Class frmGIS
 
             ' A part runs from its start index to one before the next part's start, or to the last
             ' point for the final part.
-            Dim p As Integer = CInt(jt_shape.Part(l_i))
+            Dim p As Integer = jt_shape.Part(l_i)
             Dim p_last As Integer
 
             If (l_i + 1) >= jt_shape.NumParts Then
                 p_last = jt_shape.numPoints - 1
             Else
-                p_last = CInt(jt_shape.Part(l_i + 1)) - 1
+                p_last = jt_shape.Part(l_i + 1) - 1
             End If
 
             For p = p To p_last
@@ -224,7 +224,7 @@ Partial Public Class frmGIS
         Dim i_p As Object = -1
         Dim i As Object
         ' Parts are checked from 0 up to ic, and the loop stops at the first hit.
-        Dim ic As Object = CInt(bufshape.NumParts - 1) 'when i equals ic, the loop is complete
+        Dim ic As Object = bufshape.NumParts - 1 'when i equals ic, the loop is complete
         If bufshape.NumParts > 1 Then
             i = -1
             Do
@@ -234,13 +234,13 @@ Partial Public Class frmGIS
                 Dim new_shape = New MapWinGIS.Shape()
                 new_shape.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
 
-                Dim p As Integer = CInt(bufshape.Part(l_i))
+                Dim p As Integer = bufshape.Part(l_i)
                 Dim p_last As Integer
 
                 If (l_i + 1) >= bufshape.NumParts Then
                     p_last = bufshape.numPoints - 1
                 Else
-                    p_last = CInt(bufshape.Part(l_i + 1)) - 1
+                    p_last = bufshape.Part(l_i + 1) - 1
                 End If
 
                 For p = p To p_last
@@ -288,7 +288,7 @@ Partial Public Class frmGIS
                     Dim new_part = New MapWinGIS.Shape()
                     new_part.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
 
-                    Dim i_p As Integer = CInt(subjectShape.Part(p))
+                    Dim i_p As Integer = subjectShape.Part(p)
                     Dim p_last As Integer
 
                     If (p + 1) < subjectShape.NumParts Then

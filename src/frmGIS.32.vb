@@ -158,7 +158,7 @@ Partial Public Class frmGIS
         Dim apiKey As String = "https://tiles.maps.eox.at/wmts/1.0.0/s2cloudless-2024_3857/default/GoogleMapsCompatible/{zoom}/{y}/{x}.png"
         Dim rc As Integer = AxMap1.Tiles.Providers.Add(1027, "EOX Sentinel-2", apiKey, tkTileProjection.SphericalMercator, 0, 17, "© EOX IT Services GmbH")
         Dim EOXSentinel As Integer = 1027
-        AxMap1.Tiles.ProviderId = CType(EOXSentinel, Integer)
+        AxMap1.Tiles.ProviderId = EOXSentinel
         AxMap1.Redraw3(tkRedrawType.RedrawSkipDataLayers)
 
     End Sub

@@ -255,7 +255,7 @@ Partial Public Class frmLandManager
             ' DAO's RecordCount only counts records already visited. Moving to the last record
             ' first makes n the full count before iterating from the start.
             rstLanduse.MoveLast()
-            n = CInt(rstLanduse.RecordCount)
+            n = rstLanduse.RecordCount
             rstLanduse.MoveFirst()
             a = 0
             'Loop around to see if there are records in the database which shouldn't be
@@ -263,7 +263,7 @@ Partial Public Class frmLandManager
             If list_DC.Items.Count > 0 Then
                 ' This is a linear search of the collected IDs. It jumps to 6 on a match and to 8
                 ' once the last entry has failed.
-                j = CInt(-1)
+                j = -1
 5:              j = j + 1
                 If rstLanduse.Fields("Value ID").Value = CInt(CType(list_DC.Items(j), clsItemData).ItemData) Then
                     GoTo 6

@@ -426,7 +426,7 @@ error_handler:
             Do
                 i += 1
                 previous_i = i
-                LID = DGV_Group.Rows(CInt(i)).Cells(0).Value
+                LID = DGV_Group.Rows(i).Cells(0).Value
                 save_land_data_group(LID, previous_i, 0, 0)
                 If i = (DGV_Group.Rows.Count - 1) Then Exit Do
                 ToolStripProgressBar1.Value = i

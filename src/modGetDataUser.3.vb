@@ -382,8 +382,8 @@ cleanup:
         RS.Fields("Map name").Value = mapname
         RS.Fields("Current").Value = "Y"
         ' Both dates take today's date with no time part.
-        RS.Fields("Date created").Value = CDate(Date.Today)
-        RS.Fields("Date modified").Value = CDate(Date.Today)
+        RS.Fields("Date created").Value = Date.Today
+        RS.Fields("Date modified").Value = Date.Today
         RS.Update()
         ' After Update, DAO leaves the cursor on the row that was current before AddNew, so
         ' MoveLast is needed to reach the new row and read its MapID.

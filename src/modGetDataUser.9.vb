@@ -288,7 +288,7 @@ Partial Module modGetDataUser
     Public Sub save_land_name_in_map_layer(ByVal LID As Integer, ByVal newname As String, ByVal sfile As String)
         Dim shapefile As New MapWinGIS.Shapefile
         shapefile.Open(sfile)
-        Dim index_of_feature = get_shape_index_by_LID(CInt(LID), sfile)
+        Dim index_of_feature = get_shape_index_by_LID(LID, sfile)
         Dim fieldname = "Land name"
         shapefile.StartEditingTable()
         Dim indexOfField = get_shape_index_from_name(shapefile, fieldname)
