@@ -47,7 +47,7 @@ Partial Public Class frmGIS
         Dim shapefile1 As MapWinGIS.Shapefile
         shapefile1 = AxMap1.get_Shapefile(current_layer)
 
-        Dim j, i, r, c, area, total_area, land_name, hsi, name As Object
+        Dim i, r, c, area, total_area, LID, name As Object
         Dim shape1 As New MapWinGIS.Shape
         shape1.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
 
@@ -80,14 +80,14 @@ Partial Public Class frmGIS
                 DGV_DataMerge.Rows.Add()
                 c = DGV_DataMerge.Rows.Count - 1
 
-                land_name = shapefile1.CellValue(0, r)
-                DGV_DataMerge.Rows(c).Cells("LID").Value = land_name
+                LID = shapefile1.CellValue(0, r)
+                DGV_DataMerge.Rows(c).Cells("LID").Value = LID
 
                 name = shapefile1.CellValue(1, r)
                 DGV_DataMerge.Rows(c).Cells("Land name").Value = name
 
                 ' Area is looked up by the LID from field 0.
-                area = Land_Area_data_dictionary.Item(land_name)
+                area = Land_Area_data_dictionary.Item(LID)
                 total_area = total_area + area
                 DGV_DataMerge.Rows(c).Cells("Area").Value = area
 
@@ -149,33 +149,33 @@ Partial Public Class frmGIS
 
             ' Sort highest score first so the cutoff below takes the best-scoring parcels before
             ' the weaker ones.
-            Dim ascending = ComponentModel.ListSortDirection.Descending
-            sortgrid.Sort(sortgrid.Columns("HSI"), ascending)
+            Dim direction = ComponentModel.ListSortDirection.Descending
+            sortgrid.Sort(sortgrid.Columns("HSI"), direction)
 
             '''''''''''' now we have a sorted list that we can work with
             Dim Field_Name As Object
             Field_Name = DGV_DataMerge.Columns.Item(i).Name()
 
-            Dim LID As Object
-            LID = get_IID_from_DBFname(Field_Name)
+            Dim IID As Object
+            IID = get_IID_from_DBFname(Field_Name)
 
-            Dim LID_Level As Object
-            LID_Level = IID_Area_Importance_data_dictionary.Item(LID)
+            Dim IID_level As Object
+            IID_level = IID_Area_Importance_data_dictionary.Item(IID)
 
             Dim cutoff As Object
             ' L, M and other levels average over the top 10, 50 or 100 percent of the merged area.
-            If LID_Level = "L" Then
+            If IID_level = "L" Then
                 cutoff = 10
-            ElseIf LID_Level = "M" Then
+            ElseIf IID_level = "M" Then
                 cutoff = 50
             Else
                 cutoff = 100
             End If
 
-            Dim area_used, percent, total_percent As Object
+            Dim area_used, weighted_hsi, weighted_sum As Object
             area_used = 0
-            total_percent = 0
-            percent = 0
+            weighted_sum = 0
+            weighted_hsi = 0
             c = -1
             ' Adds parcels in score order until their share of the area exceeds the cutoff. With
             ' 0.9 on 40%, 0.5 on 30% and 0.1 on 30% at level M, it stops at 70% and gives (36 +
@@ -183,24 +183,24 @@ Partial Public Class frmGIS
             Do
                 c = c + 1
 
-                total_percent = total_percent + sortgrid.Rows(c).Cells("HSI").Value * sortgrid.Rows(c).Cells("Percent").Value
+                weighted_sum = weighted_sum + sortgrid.Rows(c).Cells("HSI").Value * sortgrid.Rows(c).Cells("Percent").Value
                 area_used = area_used + sortgrid.Rows(c).Cells("Percent").Value
 
                 If cutoff = 100 Then
-                    percent = total_percent / area_used
+                    weighted_hsi = weighted_sum / area_used
                 ElseIf area_used > cutoff Then
-                    percent = total_percent / area_used
+                    weighted_hsi = weighted_sum / area_used
                     Exit Do
                 End If
 
                 If c = sortgrid.Rows.Count - 1 Then Exit Do
             Loop
 
-            ' If the cutoff was never passed, percent is still 0, so the average falls back to all
+            ' If the cutoff was never passed, weighted_hsi is still 0, so the average falls back to all
             ' parcels.
-            If percent = 0 Then percent = total_percent / area_used
+            If weighted_hsi = 0 Then weighted_hsi = weighted_sum / area_used
 
-            DGV_DataMerge.Rows(DGV_DataMerge.Rows.Count - 1).Cells.Item(i).Value = Math.Round(percent, 2)
+            DGV_DataMerge.Rows(DGV_DataMerge.Rows.Count - 1).Cells.Item(i).Value = Math.Round(weighted_hsi, 2)
 
             If i = DGV_DataMerge.Columns.Count - 1 Then Exit Do
         Loop
@@ -216,9 +216,9 @@ Partial Public Class frmGIS
     ''' </summary>
     Private Function Aggregate_Features_03_add_data_to_shape(ByVal SID As Integer, ByVal shapefile2 As MapWinGIS.Shapefile, ByVal FID As Integer)
 
-        Dim LTID As Object
+        Dim GID As Object
         ' Needs an item selected in ToolStripComboBox1.
-        LTID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        GID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
 
         Dim fname As Object
         fname = Feature_Type_Name_data_dictionary.Item(FID) ' the name
@@ -226,25 +226,25 @@ Partial Public Class frmGIS
         Dim fname_new As Object
         fname_new = get_new_feature_name(fname)
 
-        add_new_land_withname(LTID, fname_new, FID, 1) ' updates ELA_uncertainties, land_data, and Shape_Land_Area_data_dictionary
+        add_new_land_withname(GID, fname_new, FID, 1) ' updates ELA_uncertainties, land_data, and Shape_Land_Area_data_dictionary
         Dim LID As Object
         LID = get_new_land_details(1) ' updates ELA_uncertainties, land_data, and Shape_Land_Area_data_dictionary
 
         ' skipflag is 1 only while the new land's data loads. It is reset to 0 before returning.
         skipflag = 1
         load_feature_data_local(LID) ' skips the tree and flag updates
-        Dim temp_LID As Object
-        Dim temp_name As Object
+        Dim LID_index As Object
+        Dim name_index As Object
 
-        temp_LID = get_shape_index_from_name(shapefile2, "LID")
-        temp_name = get_shape_index_from_name(shapefile2, "Land name")
+        LID_index = get_shape_index_from_name(shapefile2, "LID")
+        name_index = get_shape_index_from_name(shapefile2, "Land name")
 
 
         ' Cell edits come between StartEditingTable and StopEditingTable. Save then writes them to
         ' the shapefile.
         shapefile2.StartEditingTable()
-        shapefile2.EditCellValue(temp_LID, SID, LID)
-        shapefile2.EditCellValue(temp_name, SID, fname_new)
+        shapefile2.EditCellValue(LID_index, SID, LID)
+        shapefile2.EditCellValue(name_index, SID, fname_new)
 
         ' Add the HSI values
         Dim i As Object
@@ -284,7 +284,7 @@ Partial Public Class frmGIS
         Dim shapefile1 As MapWinGIS.Shapefile
         shapefile1 = AxMap1.get_Shapefile(current_layer)
 
-        Dim j, i, hsi, r, c, area, total_area, land_name, name As Object
+        Dim i, hsi, r, c, area, total_area, LID, name As Object
         Dim shape1 As New MapWinGIS.Shape
         shape1.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
 
@@ -315,13 +315,13 @@ Partial Public Class frmGIS
                 c = DGV_DataMerge.Rows.Count - 1
 
 
-                land_name = shapefile1.CellValue(0, r)
-                DGV_DataMerge.Rows(c).Cells("LID").Value = land_name
+                LID = shapefile1.CellValue(0, r)
+                DGV_DataMerge.Rows(c).Cells("LID").Value = LID
 
                 name = shapefile1.CellValue(1, r)
                 DGV_DataMerge.Rows(c).Cells("Land name").Value = name
 
-                area = Land_Area_data_dictionary.Item(land_name)
+                area = Land_Area_data_dictionary.Item(LID)
                 total_area = total_area + area
                 DGV_DataMerge.Rows(c).Cells("Area").Value = area
 

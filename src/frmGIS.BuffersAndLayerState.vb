@@ -8,14 +8,14 @@ Partial Public Class frmGIS
         Dim layerhandle_addbuffer As Object = Nothing
 
         Dim Crop_layer_handle, barriers_selected_boolean, different_shape_buffer
-        Dim add_to_buffer_handle, cropped_buffer_shape_index, barrier_DBF_name, index_of_barrier, reproject_hub_handle
+        Dim add_to_buffer_shape, cropped_buffer_shape_index, barrier_DBF_name, index_of_barrier, reproject_hub_handle
         Dim ShapeIndex, reproject_layer_handle, reproject_back_handle, cropped_buffer_shape_handle, hub_sf_fname
         Dim part_index, buffer_handle, intersection_part_index, second_different_shape
         Dim hub_shapefile As MapWinGIS.Shapefile = AxMap1.get_Shapefile(current_layer)
         hub_sf_fname = hub_shapefile.Filename
 
         Dim reproject_sf, crop_sf, different_shape_buffer_sf As MapWinGIS.Shapefile
-        Dim feature_shape, counter, different_shape
+        Dim cropped_buffer_shape, counter, different_shape
         Dim barrier_shape As MapWinGIS.Shape
         Dim buffer_sf, reprojected_cropped_sf, cropped_buffer_shape_sf As MapWinGIS.Shapefile
         Dim new_shape As MapWinGIS.Shape
@@ -76,7 +76,7 @@ Partial Public Class frmGIS
                 GoTo skip_barrier_intersection
             End If
             second_different_shape = -1
-distance_counter:
+barrier_scan:
             second_different_shape += 1
             different_shape = second_different_shape
             ' A shape counts as a barrier when its barrier field value is -0.5 or less, for
@@ -92,7 +92,7 @@ distance_counter:
             If second_different_shape = reproject_sf.NumShapes - 1 Then
                 GoTo skip_barrier_intersection
             Else
-                GoTo distance_counter
+                GoTo barrier_scan
             End If
             'end of not selecting outside hub
 skip_barrier_intersection:
@@ -129,15 +129,15 @@ creating_buffer:
             If intersection_part_index >= 0 Then
 
                 cropped_buffer_shape_sf.StartEditingShapes()
-                feature_shape = cropped_buffer_shape_sf.Shape(cropped_buffer_shape_index)
+                cropped_buffer_shape = cropped_buffer_shape_sf.Shape(cropped_buffer_shape_index)
                 part_index = intersection_part_index
                 new_shape = New MapWinGIS.Shape
                 new_shape.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
                 ' Part range runs from this part's first point to the point before the next part,
                 ' or to the last point. Example: part starts 0, 5 and 12 with 20 points give part
                 ' 1 = points 5..11 and part 2 = points 12..19.
-                For j As Integer = feature_shape.Part(part_index) To If(part_index + 1 < feature_shape.NumParts, feature_shape.Part(part_index + 1) - 1, feature_shape.numPoints - 1)
-                    new_shape.InsertPoint(feature_shape.Point(j), new_shape.numPoints)
+                For j As Integer = cropped_buffer_shape.Part(part_index) To If(part_index + 1 < cropped_buffer_shape.NumParts, cropped_buffer_shape.Part(part_index + 1) - 1, cropped_buffer_shape.numPoints - 1)
+                    new_shape.InsertPoint(cropped_buffer_shape.Point(j), new_shape.numPoints)
                 Next
                 new_shape.InsertPart(new_shape.numPoints, 0)
                 ' Insert the single-part copy before deleting index 0. The copy then moves to
@@ -156,11 +156,11 @@ creating_buffer:
             reproject_back_handle = reproject_3035_to_3857(cropped_buffer_shape_handle, lname, layervisible, AxMap1)
             reprojected_cropped_sf = AxMap1.get_Shapefile(reproject_back_handle)
             ' Only the first shape of the reprojected result is taken into the output layer.
-            add_to_buffer_handle = reprojected_cropped_sf.Shape(0)
+            add_to_buffer_shape = reprojected_cropped_sf.Shape(0)
 
             'add reproject buffer to shapefile
             different_shape_buffer_sf.StartEditingShapes()
-            different_shape_buffer_sf.EditInsertShape(add_to_buffer_handle, different_shape_buffer_sf.NumShapes)
+            different_shape_buffer_sf.EditInsertShape(add_to_buffer_shape, different_shape_buffer_sf.NumShapes)
             different_shape_buffer_sf.StopEditingShapes(True, True)
 
             ' Temporary layers are removed on every pass so that layers do not pile up with each
@@ -172,11 +172,11 @@ creating_buffer:
 
 
             reprojected_buffer_sf = AxMap1.get_Shapefile(reproject_back_handle)
-            add_to_buffer_handle = reprojected_buffer_sf.Shape(0)
+            add_to_buffer_shape = reprojected_buffer_sf.Shape(0)
 
             'add reproject buffer to shapefile
             different_shape_buffer_sf.StartEditingShapes()
-            different_shape_buffer_sf.EditInsertShape(add_to_buffer_handle, different_shape_buffer_sf.NumShapes)
+            different_shape_buffer_sf.EditInsertShape(add_to_buffer_shape, different_shape_buffer_sf.NumShapes)
             different_shape_buffer_sf.StopEditingShapes(True, True)
 
             'remove reprojected buffer
@@ -211,7 +211,7 @@ creating_buffer:
     End Function
     Private Function create_cropped_shape_using_barriers(ByVal msf As MapWinGIS.Shapefile, ByVal LH As Integer, ByVal clsf As MapWinGIS.Shapefile)
         Dim cropped_layer_handle
-        Dim cropped_IID = Nothing
+        Dim cropped_LH = Nothing
         msf.SelectNone()
         msf.ShapeSelected(0) = True
 
@@ -222,9 +222,9 @@ creating_buffer:
         AxMap1.AddLayer(cropped_shapefile, True)
 
         cropped_layer_handle = AxMap1.get_LayerHandle(AxMap1.NumLayers - 1)
-        cropped_IID = cropped_layer_handle
+        cropped_LH = cropped_layer_handle
         remove_layer_by_name("holes", AxMap1)
-        Return cropped_IID
+        Return cropped_LH
     End Function
     Private Function Intersecting_parts(ByVal buffer_sf As MapWinGIS.Shapefile, ByVal bufshape_sindex As Integer, ByVal feature_sf As MapWinGIS.Shapefile, ByVal featureshape_sindex As Integer)
         'need to find which part of shape intersects with feature shape
@@ -237,8 +237,8 @@ creating_buffer:
         ' return -1.
         bufferoutside = buffer_sf.Shape(bufshape_sindex)
         Dim ii = -1
-        Dim start_part = bufferoutside.NumParts - 1
-        Dim end_part = 0
+        Dim last_part = bufferoutside.NumParts - 1
+        Dim hit_count = 0
         If bufferoutside.NumParts > 1 Then
 interesecting_part_start:
             ii += 1
@@ -256,9 +256,9 @@ interesecting_part_start:
             different_shape.InsertPart(different_shape.numPoints, 0)
             If different_shape.Intersects(feature_sf.Shape(featureshape_sindex)) Then
                 part = partnumber
-                end_part += 1
+                hit_count += 1
             End If
-            If ii = start_part Then
+            If ii = last_part Then
                 GoTo interesecting_part_end
             Else
                 GoTo interesecting_part_start
@@ -266,7 +266,7 @@ interesecting_part_start:
 
 interesecting_part_end:
         End If
-        If end_part > 1 Then
+        If hit_count > 1 Then
         End If
         Return part
     End Function
@@ -286,18 +286,18 @@ interesecting_part_end:
 
         Dim save_checkstate = False
         Dim counter_int = -1
-        If shape_file.NumShapes = 0 Then GoTo there_are_edits
+        If shape_file.NumShapes = 0 Then GoTo check_done
 save_layer_checker:
         counter_int += 1
         ' Stops at the first modified shape. One edit is enough to ask the user.
         If shape_file.ShapeModified(counter_int) = True Then
             save_checkstate = True
-            GoTo there_are_edits
+            GoTo check_done
         End If
-        If counter_int = shape_file.NumShapes - 1 Then GoTo there_are_edits
+        If counter_int = shape_file.NumShapes - 1 Then GoTo check_done
         GoTo save_layer_checker
 
-there_are_edits:
+check_done:
         'show some sort of form
         If save_checkstate = True Then
             save_layers = MsgBox("Do you want to save changes that have been made the current layer?",

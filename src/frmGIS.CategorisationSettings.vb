@@ -52,8 +52,8 @@ Partial Public Class frmGIS
 
         ' This detail is read with Nothing as the map argument, unlike the other settings, which
         ' use current_user_map.
-        Dim mds As Object = get_layer_details_from_db(Nothing, dbid, 17)
-        If mds = 1 Then
+        Dim layer_SFT As Object = get_layer_details_from_db(Nothing, dbid, 17)
+        If layer_SFT = 1 Then
             If cat_field_id < 0 Then
                 CatSettingsGrid.Rows(0).Cells("Value").Value = cat_field_name
                 ' A shapefile field has no indicator ID, so the hidden cell is cleared.
@@ -63,7 +63,7 @@ Partial Public Class frmGIS
                 CatSettingsGrid.Rows(0).Cells("Value hidden").Value = cat_field_id
             End If
         Else
-            ' When mds is not 1, the stored ID is used directly as the shapefile field index.
+            ' When layer_SFT is not 1, the stored ID is used directly as the shapefile field index.
             Dim fname As String = pLayer.Field(cat_field_id).Name
             CatSettingsGrid.Rows(0).Cells("Value").Value = fname
             CatSettingsGrid.Rows(0).Cells("Value hidden").Value = cat_field_id
@@ -294,48 +294,48 @@ Partial Public Class frmGIS
         ' The hidden column carries the numeric codes the rest of the form reads.
         CatSettingsGrid.Columns(2).Visible = False
 
-        Dim rowcount As Object
+        Dim new_row As Object
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Metric:")
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Metric:")
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Scale:")
-        CatSettingsGrid.Rows(rowcount).Cells("Value").Value = "Auto scale"
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Scale:")
+        CatSettingsGrid.Rows(new_row).Cells("Value").Value = "Auto scale"
         ' The default codes match the loaders' mappings: scale 1 is "Auto scale", exclusion 3 is
         ' "NA", and colour 1 is "Greens".
-        CatSettingsGrid.Rows(rowcount).Cells("Value hidden").Value = 1
+        CatSettingsGrid.Rows(new_row).Cells("Value hidden").Value = 1
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Exclusion values:")
-        CatSettingsGrid.Rows(rowcount).Cells("Value").Value = "NA"
-        CatSettingsGrid.Rows(rowcount).Cells("Value hidden").Value = 3
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Exclusion values:")
+        CatSettingsGrid.Rows(new_row).Cells("Value").Value = "NA"
+        CatSettingsGrid.Rows(new_row).Cells("Value hidden").Value = 3
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Colour scheme:")
-        CatSettingsGrid.Rows(rowcount).Cells("Value").Value = "Greens"
-        CatSettingsGrid.Rows(rowcount).Cells("Value hidden").Value = 1
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Colour scheme:")
+        CatSettingsGrid.Rows(new_row).Cells("Value").Value = "Greens"
+        CatSettingsGrid.Rows(new_row).Cells("Value hidden").Value = 1
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Number of categories:")
-        CatSettingsGrid.Rows(rowcount).Cells("Value").Value = 10
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Number of categories:")
+        CatSettingsGrid.Rows(new_row).Cells("Value").Value = 10
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Fixed range min:")
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Fixed range min:")
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Fixed range max:")
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Fixed range max:")
 
         CatSettingsGrid.Rows.Add()
-        rowcount = CatSettingsGrid.Rows.Count - 1
-        CatSettingsGrid.Rows(rowcount).Cells("Parameter").Value = ("Transparency (%):")
+        new_row = CatSettingsGrid.Rows.Count - 1
+        CatSettingsGrid.Rows(new_row).Cells("Parameter").Value = ("Transparency (%):")
     End Sub
 
     ''' <summary>
@@ -362,7 +362,7 @@ Partial Public Class frmGIS
         End If
 
         Dim LS As Object = ""
-        Dim x, pValue, pValueHidden, ind_value As Object
+        Dim x, pValue, pValueHidden, field_name As Object
         x = -1
         Do While x < (CheckedListBox3.Items.Count - 1)
             x = x + 1
@@ -376,17 +376,17 @@ Partial Public Class frmGIS
                 ' value is an indicator ID, and its field name comes from get_indicator_details(…,
                 ' 5).
                 If pValueHidden = 0 Then
-                    ind_value = CheckedListBox3.Items.Item(x).ToString
+                    field_name = CheckedListBox3.Items.Item(x).ToString
                 Else
-                    ind_value = get_indicator_details(pValueHidden, 5)
+                    field_name = get_indicator_details(pValueHidden, 5)
                 End If
                 If pValueHidden = 0 Then
-                    LS = LS & "[" & ind_value & "]"
+                    LS = LS & "[" & field_name & "]"
                 Else
                     ' Indicators get their list text as a prefix. For example, a checked field
                     ' "Name" followed by indicator item "Yield" gives [Name] + "<CRLF>" + "Yield:
                     ' " + [field].
-                    LS = LS & """" & CheckedListBox3.Items.Item(x).ToString & ": """ & " + [" & ind_value & "]"
+                    LS = LS & """" & CheckedListBox3.Items.Item(x).ToString & ": """ & " + [" & field_name & "]"
                 End If
             End If
             If x = (CheckedListBox3.Items.Count - 1) Then Exit Do

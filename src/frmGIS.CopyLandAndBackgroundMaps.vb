@@ -155,8 +155,8 @@ Partial Public Class frmGIS
     End Sub
 
     Private Sub EOXToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EOXToolStripMenuItem.Click
-        Dim apiKey As String = "https://tiles.maps.eox.at/wmts/1.0.0/s2cloudless-2024_3857/default/GoogleMapsCompatible/{zoom}/{y}/{x}.png"
-        Dim rc As Integer = AxMap1.Tiles.Providers.Add(1027, "EOX Sentinel-2", apiKey, tkTileProjection.SphericalMercator, 0, 17, "© EOX IT Services GmbH")
+        Dim tileUrl As String = "https://tiles.maps.eox.at/wmts/1.0.0/s2cloudless-2024_3857/default/GoogleMapsCompatible/{zoom}/{y}/{x}.png"
+        Dim rc As Integer = AxMap1.Tiles.Providers.Add(1027, "EOX Sentinel-2", tileUrl, tkTileProjection.SphericalMercator, 0, 17, "© EOX IT Services GmbH")
         Dim EOXSentinel As Integer = 1027
         AxMap1.Tiles.ProviderId = EOXSentinel
         AxMap1.Redraw3(tkRedrawType.RedrawSkipDataLayers)

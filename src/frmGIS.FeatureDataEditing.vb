@@ -9,55 +9,55 @@ Partial Public Class frmGIS
     Private Sub FeatureDataGrid_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles FeatureDataGrid.CellEndEdit
         Dim i As Object
         Dim LID As Object
-        Dim newvalueS As Object
+        Dim rowindex As Object
         Dim newvalue As Object
-        Dim updateflag As Object
-        Dim Landname As Object
+        Dim rowcode As Object
+        Dim nameresult As Object
         Dim landoldname As Object
-        Dim LIDtemp As Object
+        Dim lindex As Object
 
         If ToolStrip4.Visible = True Then
-            LIDtemp = ToolStripComboBox3.SelectedIndex
-            LID = CInt(CType(ToolStripComboBox3.Items(LIDtemp), clsItemData).ItemData)
+            lindex = ToolStripComboBox3.SelectedIndex
+            LID = CInt(CType(ToolStripComboBox3.Items(lindex), clsItemData).ItemData)
         Else
             LID = current_LID
         End If
 
         i = Me.FeatureDataGrid.CurrentCell.ColumnIndex
-        newvalueS = Me.FeatureDataGrid.CurrentCell.RowIndex
-        newvalue = Me.FeatureDataGrid.Rows(newvalueS).Cells(i).Value
+        rowindex = Me.FeatureDataGrid.CurrentCell.RowIndex
+        newvalue = Me.FeatureDataGrid.Rows(rowindex).Cells(i).Value
         ' Column 0 holds a row code: -1 is the land name row, -3 reloads the parameter list, and
         ' -4 or below are numeric parameters.
-        updateflag = CInt(Me.FeatureDataGrid.Rows(newvalueS).Cells(0).Value)
-        If updateflag = -1 Then 'edit landuse
+        rowcode = CInt(Me.FeatureDataGrid.Rows(rowindex).Cells(0).Value)
+        If rowcode = -1 Then 'edit landuse
             i = Me.FeatureDataGrid.CurrentCell.ColumnIndex
-            newvalueS = Me.FeatureDataGrid.CurrentCell.RowIndex
-            newvalue = Me.FeatureDataGrid.Rows(newvalueS).Cells(i).Value
+            rowindex = Me.FeatureDataGrid.CurrentCell.RowIndex
+            newvalue = Me.FeatureDataGrid.Rows(rowindex).Cells(i).Value
 
             landoldname = get_land_name(LID)
-            Landname = check_and_save_landname_local(LID, newvalue, landoldname)
+            nameresult = check_and_save_landname_local(LID, newvalue, landoldname)
             ' A result of -1 means the name was rejected, so the old name is put back in the cell.
-            If Landname = -1 Then
+            If nameresult = -1 Then
 
-                Me.FeatureDataGrid.Rows(newvalueS).Cells(i).Value = landoldname
-                Me.FeatureDataGrid.Rows(newvalueS).Cells(i).Selected = True
+                Me.FeatureDataGrid.Rows(rowindex).Cells(i).Value = landoldname
+                Me.FeatureDataGrid.Rows(rowindex).Cells(i).Selected = True
             Else
                 refresh_ShapeList_Grid(LID)
             End If
         Else
 
             If US_AutoSave = True Then
-                save_land_data_single_local(LID, updateflag, 1, False, False, False, False) 'auto save 
+                save_land_data_single_local(LID, rowcode, 1, False, False, False, False) 'auto save 
             End If
         End If
 
         ' For a -3 row, the value is saved first and the grid is then rebuilt for the feature
         ' named in the edited cell.
-        If updateflag = -3 Then
+        If rowcode = -3 Then
 
             modDataInput.reset_dgv_input_single(Me.FeatureDataGrid, 0)
             ' i is reused here to hold the cell's text rather than a column index.
-            i = Me.FeatureDataGrid.Rows(newvalueS).Cells(i).Value
+            i = Me.FeatureDataGrid.Rows(rowindex).Cells(i).Value
             newvalue = get_feature_ID_from_name(i, 2)
             modDataInput.setup_dgv_input_single_parameters(Me.FeatureDataGrid, CInt(newvalue), True, True, True)
         End If
@@ -206,18 +206,18 @@ Partial Public Class frmGIS
     End Sub
     Private Sub FeatureDataGrid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles FeatureDataGrid.EditingControlShowing
         Dim tmp As Object
-        Dim srclID As Object
+        Dim rowcode As Object
 
         Dim Oldvalue As Object
         Dim i As Object
         i = Me.FeatureDataGrid.CurrentCell.ColumnIndex
         tmp = Me.FeatureDataGrid.CurrentCell.RowIndex
         Oldvalue = Me.FeatureDataGrid.Rows(tmp).Cells(i).Value
-        srclID = CInt(Me.FeatureDataGrid.Rows(tmp).Cells(0).Value)
+        rowcode = CInt(Me.FeatureDataGrid.Rows(tmp).Cells(0).Value)
         ' Only parameter rows, with codes of -4 or below, get the key filter. The grid reuses its
         ' editing TextBox, so the handler is removed before being added to keep it attached only
         ' once.
-        If srclID <= -4 Then
+        If rowcode <= -4 Then
             Dim tb2 As TextBox = CType(e.Control, TextBox)
             RemoveHandler tb2.KeyPress, AddressOf txtEdit2_Keypress
             AddHandler tb2.KeyPress, AddressOf txtEdit2_Keypress

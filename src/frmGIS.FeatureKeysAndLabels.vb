@@ -56,11 +56,11 @@ Partial Public Class frmGIS
 
                 Dim old_name = get_land_name(LID)
 
-                Dim filtered_name = check_and_save_landname_local(LID, current_land_name, old_name)
+                Dim name_result = check_and_save_landname_local(LID, current_land_name, old_name)
 
                 ' A result of -1 means the name was rejected. The cell is put back to the stored
                 ' name and reselected.
-                If filtered_name = -1 Then
+                If name_result = -1 Then
                     'Name error and original name not changed
                     FeatureDataGrid.Rows(row_index).Cells.Item(column_index).Value = old_name
 
@@ -170,11 +170,11 @@ Partial Public Class frmGIS
         Dim sf As Shapefile
         sf = AxMap1.Shapefile(current_layer)
 
-        Dim item As String = ""
+        Dim expression As String = ""
         Dim i As Object
 
 
-        Dim code As Object
+        Dim is_checked As Object
         Dim txt_out As String
 
         If CheckedListBox3.Items.Count = 0 Then Exit Sub
@@ -185,33 +185,33 @@ Partial Public Class frmGIS
             i = i + 1
 
 
-            code = CheckedListBox3.GetItemChecked(i)
+            is_checked = CheckedListBox3.GetItemChecked(i)
 
-            If code = True Then
+            If is_checked = True Then
 
 
                 ' Between checked entries the expression gets + "<new line>" +, so each indicator
                 ' shows on its own label line. For example, a plain field A and an indicator B
                 ' with field F give [A] + "<new line>" + "B: " + [F].
-                If item <> "" Then item = item + " + " + """" + vbNewLine + """ + " 'new line
-                'itemindex
-                Dim itemindex As Object = CInt(CType(CheckedListBox3.Items(i), clsItemData).ItemData)
+                If expression <> "" Then expression = expression + " + " + """" + vbNewLine + """ + " 'new line
+                'item_data
+                Dim item_data As Object = CInt(CType(CheckedListBox3.Items(i), clsItemData).ItemData)
 
 
                 ' ItemData 0 means the list text is itself the field name. Any other value is
                 ' looked up to get the field name.
-                If itemindex = 0 Then
+                If item_data = 0 Then
                     txt_out = CheckedListBox3.Items(i).ToString
                 Else
-                    txt_out = get_indicator_details(itemindex, 5)
+                    txt_out = get_indicator_details(item_data, 5)
                 End If
 
-                If itemindex = 0 Then
+                If item_data = 0 Then
                     'Syntax cannot have colons
-                    item = item + "[" + txt_out + "]"
+                    expression = expression + "[" + txt_out + "]"
                 Else
                     'Syntax has colons
-                    item = item + """" + (CheckedListBox3.Items(i).ToString) + ": " + """" + " + [" + txt_out + "]"
+                    expression = expression + """" + (CheckedListBox3.Items(i).ToString) + ": " + """" + " + [" + txt_out + "]"
 
                 End If
 
@@ -222,7 +222,7 @@ Partial Public Class frmGIS
         'For some reason, wsn is not shown in the legend unless decimal places are specified.
         sf.Labels.FloatNumberFormat = "%.2f"
 
-        sf.Labels.Generate(item, tkLabelPositioning.lpCentroid, False)
+        sf.Labels.Generate(expression, tkLabelPositioning.lpCentroid, False)
 
         AxMap1.Redraw()
         ' Labels are stored only when a project is open.

@@ -130,17 +130,17 @@ Partial Public Class frmGIS
         ToolStripSeletedIndex_land = ToolStripComboBox3.SelectedIndex
         ' ItemData holds the LID that is matched against the grid.
         ItemData_land = CInt(CType(ToolStripComboBox3.Items(ToolStripSeletedIndex_land), clsItemData).ItemData)
-        Dim i_points As Object
+        Dim grid_row As Object
 
         ' Searches the shape grid for the row whose LID matches. If no row matches, the loop stops
         ' at the last row without moving the current cell.
-        i_points = -1
+        grid_row = -1
         Do
-            i_points = i_points + 1
-            If ShapeGrid.Rows(i_points).Cells("LID").Value = ItemData_land Then
-                ShapeGrid.CurrentCell = ShapeGrid.Rows(i_points).Cells("Land name")
+            grid_row = grid_row + 1
+            If ShapeGrid.Rows(grid_row).Cells("LID").Value = ItemData_land Then
+                ShapeGrid.CurrentCell = ShapeGrid.Rows(grid_row).Cells("Land name")
                 Exit Do
-            ElseIf i_points = ShapeGrid.Rows.Count - 1 Then
+            ElseIf grid_row = ShapeGrid.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
@@ -188,7 +188,7 @@ Partial Public Class frmGIS
             Exit Sub
         End If
 
-        Dim layer_yes_no, my_rows, my_cols, my_layer, fdbid, cat, layertoview As Object
+        Dim layer_yes_no, my_rows, my_cols, my_layer, fdbid, label_expression, layertoview As Object
 
         ' Set to 1 before anything else so that grid and combo box events raised while the layer
         ' reloads return early. It is only reset to 0 on the exits below and at the end.
@@ -273,12 +273,12 @@ Partial Public Class frmGIS
                 'Load cats
                 If current_project <> "" Then
                     cat_load_CatSettingsGrid(current_layer, fdbid)
-                    cat = get_layer_details_from_db(current_user_map, fdbid, 16)
+                    label_expression = get_layer_details_from_db(current_user_map, fdbid, 16)
 
                     'Set the shapefile labels
                     sf.Labels.FloatNumberFormat = "%.2f"
-                    sf.Labels.Generate(cat, MapWinGIS.tkLabelPositioning.lpCenter, False)
-                    label_load(cat, CheckedListBox3)
+                    sf.Labels.Generate(label_expression, MapWinGIS.tkLabelPositioning.lpCenter, False)
+                    label_load(label_expression, CheckedListBox3)
 
                     load_map_data_type(fdbid)
 
@@ -402,12 +402,12 @@ Partial Public Class frmGIS
         End If
 
         'Check whether the user wishes to proceed
-        Dim message As Object
+        Dim response As Object
 
-        message = MsgBox("This will create a " & dist & "m margin for the polygon selected. This will result in two shapes: (1) the margin; and (2) the selected polygon minus the margin. This will be automatically saved and cannot be undone. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Create margin for selected polygon")
+        response = MsgBox("This will create a " & dist & "m margin for the polygon selected. This will result in two shapes: (1) the margin; and (2) the selected polygon minus the margin. This will be automatically saved and cannot be undone. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Create margin for selected polygon")
 
         ' Only No or Cancel stop the routine. Any other result proceeds.
-        If message = MsgBoxResult.No Or message = MsgBoxResult.Cancel Then
+        If response = MsgBoxResult.No Or response = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
@@ -427,17 +427,17 @@ Partial Public Class frmGIS
         Land_name_original = sf_original.CellValue(orig_Land_name_index, current_shape)
 
         'First export the shape to be buffered to WGS84 metric (3035), then convert it to polygon 999
-        Dim sf_in_3035, polly_in As Object
+        Dim LH_3035, polly_in As Object
 
         ' Creates a temporary reprojected layer named "3035", which is removed once the margin has
         ' been added.
-        sf_in_3035 = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
+        LH_3035 = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
 
         'Export this shape to the buffer sf
-        Dim sf_buffer As Object = AxMap1.Shapefile(sf_in_3035)
-        polly_in = sf_in_3035
+        Dim sf_buffer As Object = AxMap1.Shapefile(LH_3035)
+        polly_in = LH_3035
 
-        Dim layer_test
+        Dim pasted_index
 
         AxMap1.Redraw()
         'Buffer it
@@ -456,7 +456,7 @@ Partial Public Class frmGIS
 
         AxMap1.Redraw()
 
-        layer_test = add_poly_margin(polly_in, dist, AxMap1)
+        pasted_index = add_poly_margin(polly_in, dist, AxMap1)
 
         remove_layer_by_name("3035", AxMap1)
 
@@ -466,8 +466,8 @@ Partial Public Class frmGIS
         sf_original.StartEditingTable()
 
         'Labels
-        sf_original.EditCellValue(orig_LID_index, layer_test, LID_original)
-        sf_original.EditCellValue(orig_Land_name_index, layer_test, Land_name_original)
+        sf_original.EditCellValue(orig_LID_index, pasted_index, LID_original)
+        sf_original.EditCellValue(orig_Land_name_index, pasted_index, Land_name_original)
         sf_original.EditCellValue(orig_LID_index, current_shape, 0)
         sf_original.EditCellValue(orig_Land_name_index, current_shape, "")
 
@@ -493,7 +493,7 @@ Partial Public Class frmGIS
 
     Private Sub SelectShapesRecursiveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectShapesRecursiveToolStripMenuItem.Click
         'Selects and merges connected shapes on the map using a recursive approach
-        Dim sw_layer_orig, layer_3035, merged, locking, return_value As Object
+        Dim merged_LH, layer_3035, merged, buffered_sf, return_value As Object
         Dim SF_orig As MapWinGIS.Shapefile
         Dim DI_index As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
         ' The threshold must be set before the recursive search runs.
@@ -534,17 +534,17 @@ Partial Public Class frmGIS
         If shapes_selected > 0 Then
             ' Buffers only the selected shapes and merges the results into one shapefile, using 30
             ' segments for curved parts.
-            locking = SF_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
-            AxMap1.AddLayer(locking, False)
+            buffered_sf = SF_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
+            AxMap1.AddLayer(buffered_sf, False)
 
             ' The added layer is the last one, so its handle is found by position NumLayers - 1.
-            sw_layer_orig = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
-            AxMap1.LayerName(sw_layer_orig) = "3035 Merged"
-            sw_layer_orig = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
-            merged = AxMap1.Shapefile(sw_layer_orig)
+            merged_LH = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+            AxMap1.LayerName(merged_LH) = "3035 Merged"
+            merged_LH = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+            merged = AxMap1.Shapefile(merged_LH)
             ' Only the reprojected "3857 Merged" layer is kept. Both temporary 3035 layers are
             ' removed by name below.
-            return_value = reproject_3035_to_3857(sw_layer_orig, "3857 Merged", True, AxMap1)
+            return_value = reproject_3035_to_3857(merged_LH, "3857 Merged", True, AxMap1)
 
             remove_layer_by_name("3035 Merged", AxMap1)
 
@@ -558,7 +558,7 @@ Partial Public Class frmGIS
     End Sub
 
     Private Sub AlternativeIndirectPathToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlternativeIndirectPathToolStripMenuItem.Click
-        Dim sw_layer_orig, layer_3035, merged, locking, return_value As Object
+        Dim merged_LH, layer_3035, merged, buffered_sf, return_value As Object
         Dim SF_orig As MapWinGIS.Shapefile
         Dim DI_index As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
         conn_set_calc_HSI_threshold = 0.5
@@ -624,14 +624,14 @@ Partial Public Class frmGIS
         Loop
 
         If shapes_selected > 0 Then
-            locking = SF_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
-            AxMap1.AddLayer(locking, False)
+            buffered_sf = SF_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
+            AxMap1.AddLayer(buffered_sf, False)
 
-            sw_layer_orig = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
-            AxMap1.LayerName(sw_layer_orig) = "3035 Merged"
-            sw_layer_orig = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
-            merged = AxMap1.Shapefile(sw_layer_orig)
-            return_value = reproject_3035_to_3857(sw_layer_orig, "3857 Merged", True, AxMap1)
+            merged_LH = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+            AxMap1.LayerName(merged_LH) = "3035 Merged"
+            merged_LH = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+            merged = AxMap1.Shapefile(merged_LH)
+            return_value = reproject_3035_to_3857(merged_LH, "3857 Merged", True, AxMap1)
 
             ' Uses the merged buffer together with the 3035 features and the two shape indices.
             ' The result is shown as is in a message box.

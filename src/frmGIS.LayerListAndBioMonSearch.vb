@@ -183,7 +183,7 @@ Partial Public Class frmGIS
         Dim fileShape As MapWinGIS.Shapefile
         Dim fileShpTypeI
         Dim r
-        Dim temp_l
+        Dim layer_DBID
 
         ' Rebuilds the layer list from the map. Columns are later addressed both by name and by
         ' index 0 to 4, so the order of these Adds must stay as it is.
@@ -257,10 +257,10 @@ Partial Public Class frmGIS
                 Do
                     r = r + 1
                     LH = LayerGrid.Rows(r).Cells("LH").Value
-                    temp_l = LayerGrid.Rows(r).Cells("DBID").Value
+                    layer_DBID = LayerGrid.Rows(r).Cells("DBID").Value
                     If LH = current_layer Then
                         LayerGrid.CurrentCell = LayerGrid.Rows(r).Cells("Layer")
-                        current_layer_SFT = get_layer_details_from_db(Nothing, temp_l, 17)
+                        current_layer_SFT = get_layer_details_from_db(Nothing, layer_DBID, 17)
                         Exit Do
                     End If
                     If r = AxMap1.NumLayers - 1 Then Exit Do

@@ -241,7 +241,7 @@ CleanUpAndExit:
     End Sub
 
     Private Sub reset_impact_data()
-        Dim rowIndex, lid, existingData, ans As Object
+        Dim rowIndex, dbid, used_elsewhere, ans As Object
 
         ' A value of -1 means no layer is selected.
         If current_layer = -1 Then
@@ -254,10 +254,10 @@ CleanUpAndExit:
 
         rowIndex = LayerGrid.CurrentCell.RowIndex 'row
         ' "DBID" is the layer's id, used to check whether other maps share this layer.
-        lid = LayerGrid.Rows.Item(rowIndex).Cells("DBID").Value
+        dbid = LayerGrid.Rows.Item(rowIndex).Cells("DBID").Value
 
-        existingData = is_map_layer_used_in_other_maps(current_user_map, lid)
-        If existingData = True Then
+        used_elsewhere = is_map_layer_used_in_other_maps(current_user_map, dbid)
+        If used_elsewhere = True Then
             ans = MsgBox("This map layer is used in other maps, so deleting may affect these maps. Are you still sure you want to reset the data fields (and delete the data)?", MsgBoxStyle.Critical + vbYesNoCancel, "Reset data fields")
             If ans = vbNo Or ans = vbCancel Then Exit Sub
         End If
@@ -298,7 +298,7 @@ CleanUpAndExit:
     Private Function Buffer_hub(ByVal update_ShapeList, ByVal update_LayerList, ByVal buffer_distance, ByVal lname, ByVal layervisible)
 
         Buffer_hub = Nothing
-        Dim del_id, shape_file_list, index, reproj_id, linetype, newmap As Object
+        Dim del_id, i, index, reproj_id, buffer_LH, newmap As Object
 
         Dim shp As MapWinGIS.Shapefile
         shp = AxMap1.Shapefile(current_layer)
@@ -307,14 +307,14 @@ CleanUpAndExit:
         ' ListBox3 records the selected shape indices because the selection is copied by index
         ' onto the reprojected copy.
         ListBox3.Items.Clear()
-        shape_file_list = -1
+        i = -1
         Do
-            shape_file_list += 1
+            i += 1
 
-            If shp.ShapeSelected(shape_file_list) = True Then
-                ListBox3.Items.Add(shape_file_list)
+            If shp.ShapeSelected(i) = True Then
+                ListBox3.Items.Add(i)
             End If
-            If shape_file_list >= shp.NumShapes - 1 Then Exit Do
+            If i >= shp.NumShapes - 1 Then Exit Do
 
         Loop
         If ListBox3.Items.Count = 0 Then
@@ -324,25 +324,25 @@ CleanUpAndExit:
         ' The buffer is built on an EPSG:3035 copy of the layer. That copy is removed by its name
         ' "3035" once the buffer exists.
         reproj_id = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
-        Dim shpnme = AxMap1.Shapefile(reproj_id)
+        Dim reproj_sf = AxMap1.Shapefile(reproj_id)
 
         del_id = reproj_id
         AxMap1.Redraw()
 
-        shape_file_list = -1
+        i = -1
         Do
-            shape_file_list += 1
-            index = CInt(ListBox3.Items.Item(shape_file_list).ToString())
-            shpnme.ShapeSelected(index) = True
-            If shape_file_list = ListBox3.Items.Count - 1 Then Exit Do
+            i += 1
+            index = CInt(ListBox3.Items.Item(i).ToString())
+            reproj_sf.ShapeSelected(index) = True
+            If i = ListBox3.Items.Count - 1 Then Exit Do
         Loop
 
         AxMap1.Redraw()
 
 
-        linetype = add_poly_buffer(del_id, buffer_distance, lname, layervisible, 3857, AxMap1)
-        Buffer_hub = linetype
-        Add_Memory_Layer_Field(AxMap1, linetype)
+        buffer_LH = add_poly_buffer(del_id, buffer_distance, lname, layervisible, 3857, AxMap1)
+        Buffer_hub = buffer_LH
+        Add_Memory_Layer_Field(AxMap1, buffer_LH)
 
         remove_layer_by_name("3035", AxMap1)
         AxMap1.Redraw()

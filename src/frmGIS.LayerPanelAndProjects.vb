@@ -177,9 +177,9 @@ Partial Public Class frmGIS
                 ' The dialog is preset to the current colour. If it is cancelled, the same colour
                 ' is simply applied again.
                 MyColorPicker.ShowDialog()
-                Dim LH = ColorTranslator.ToHtml(MyColorPicker.Color)
-                Dim LH1 = ColorTranslator.FromHtml(LH)
-                LayerColGrid.Rows(selectedrowindex).Cells("Value").Style.BackColor = LH1
+                Dim html_colour = ColorTranslator.ToHtml(MyColorPicker.Color)
+                Dim picked_colour = ColorTranslator.FromHtml(html_colour)
+                LayerColGrid.Rows(selectedrowindex).Cells("Value").Style.BackColor = picked_colour
                 colours_set_Layer_colours(current_layer)
 
             End If
@@ -188,9 +188,9 @@ Partial Public Class frmGIS
                 MyColorPicker.FullOpen = True
                 MyColorPicker.Color = LayerColGrid.Rows(selectedrowindex).Cells("Value").Style.BackColor
                 MyColorPicker.ShowDialog()
-                Dim LH = ColorTranslator.ToHtml(MyColorPicker.Color)
-                Dim LH1 = ColorTranslator.FromHtml(LH)
-                LayerColGrid.Rows(selectedrowindex).Cells("Value").Style.BackColor = LH1
+                Dim html_colour = ColorTranslator.ToHtml(MyColorPicker.Color)
+                Dim picked_colour = ColorTranslator.FromHtml(html_colour)
+                LayerColGrid.Rows(selectedrowindex).Cells("Value").Style.BackColor = picked_colour
                 colours_set_Layer_colours(current_layer)
             End If
 
@@ -214,8 +214,6 @@ Partial Public Class frmGIS
             End If
             Dim BGC_trans = LayerColGrid.Rows(selectedrowindex).Cells("Value").Value
             BGC_trans = BGC_trans / 100
-            Dim BGC_change
-            BGC_change = 1 - BGC_trans
 
 
             Call colours_set_Layer_colours(current_layer)

@@ -54,16 +54,16 @@ Partial Public Class frmGIS
         copy_shape_index = -1
 
         'check size of cache
-        Dim p_max As Object = 20
+        Dim max_cache_mb As Object = 20
         Dim fi As New FileInfo(tile_cache_file)
         ' Dividing by 1,000,000 gives decimal megabytes, and assigning to a Long rounds to the
         ' nearest whole number, so 19,600,000 bytes shows as 20 MB and already triggers the prompt
         ' below.
         Dim fsize As Long = fi.Length / 1000000
         ClearCachedMapsToolStripMenuItem.Text = "Clear cached maps (" & fsize & " MB)"
-        If fsize >= p_max Then
+        If fsize >= max_cache_mb Then
             Dim response_fs As Object
-            response_fs = MsgBox("The size of the background maps stored in the cache is now over " & p_max & " MB. Would you like to clear the cache?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Background maps")
+            response_fs = MsgBox("The size of the background maps stored in the cache is now over " & max_cache_mb & " MB. Would you like to clear the cache?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Background maps")
             If response_fs = MsgBoxResult.Yes Then
                 ClearTileCache(AxMap1)
             Else
@@ -137,21 +137,21 @@ Partial Public Class frmGIS
         tab_select = GetSetting(Application.ProductName, "Settings", "GISTB5Tab", 0)
         TabControl5.SelectedIndex = tab_select
 
-        Dim xdf1, ysdf1, ysdf2, xtdf1 As Object
-        xdf1 = 0.25
-        ysdf1 = 0.5
-        ysdf2 = 0.5
-        xtdf1 = 0.75
-        xdf1 = GetSetting(Application.ProductName, "Settings", "GIS_SP1", xdf1)
-        ysdf1 = GetSetting(Application.ProductName, "Settings", "GIS_SP2", ysdf1)
-        ysdf2 = GetSetting(Application.ProductName, "Settings", "GIS_SP3", ysdf2)
-        xtdf1 = GetSetting(Application.ProductName, "Settings", "GIS_SP4", xtdf1)
+        Dim x1, y1, y2, x2 As Object
+        x1 = 0.25
+        y1 = 0.5
+        y2 = 0.5
+        x2 = 0.75
+        x1 = GetSetting(Application.ProductName, "Settings", "GIS_SP1", x1)
+        y1 = GetSetting(Application.ProductName, "Settings", "GIS_SP2", y1)
+        y2 = GetSetting(Application.ProductName, "Settings", "GIS_SP3", y2)
+        x2 = GetSetting(Application.ProductName, "Settings", "GIS_SP4", x2)
         ' Splitter positions are stored as fractions of the container size so they rescale with
         ' the window, for example 0.25 of a 1200 pixel width gives 300.
-        SplitContainer1.SplitterDistance = SplitContainer1.Width * xdf1
-        SplitContainer2.SplitterDistance = ysdf1 * SplitContainer2.Height
-        SplitContainer3.SplitterDistance = ysdf2 * SplitContainer3.Height
-        SplitContainer5.SplitterDistance = xtdf1 * SplitContainer5.Width
+        SplitContainer1.SplitterDistance = SplitContainer1.Width * x1
+        SplitContainer2.SplitterDistance = y1 * SplitContainer2.Height
+        SplitContainer3.SplitterDistance = y2 * SplitContainer3.Height
+        SplitContainer5.SplitterDistance = x2 * SplitContainer5.Width
         ' The value stored under this key is the collapsed state, so True means the metrics panel
         ' is hidden, and it starts hidden by default.
         SplitContainer5.Panel2Collapsed = GetSetting(Application.ProductName, "Settings", "GISMetricsPanelShow", True)
@@ -305,7 +305,7 @@ Partial Public Class frmGIS
     End Sub
 
     Private Sub BackgroundMapMenuHub(ByVal tp)
-blong1:
+set_ticks:
         NoneToolStripMenuItem.Checked = False
 
         OpenStreetMapToolStripMenuItem.Checked = False
@@ -363,7 +363,7 @@ blong1:
             ' Background_Map can return a different map than the one asked for. The menu ticks are
             ' then redone for the returned value, and the loop only ends once it returns the value
             ' it was given.
-            GoTo blong1
+            GoTo set_ticks
         End If
 
         SaveSetting(Application.ProductName, "Settings", "US_BackgroundMap", tp)

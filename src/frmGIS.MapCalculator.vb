@@ -7,15 +7,15 @@ Partial Public Class frmGIS
     ''' ("run", "set", "rem"), and its file name carries an integer ID.
     ''' </summary>
     Private Sub WebBrowser6_Navigating(sender As Object, e As WebBrowserNavigatingEventArgs) Handles WebBrowser6.Navigating
-        Dim SheetID, filter, sf, browsername
+        Dim IID, prefix, suffix, link_name
         Dim Layerhandle
         Dim ItemData
-        Dim sf2 As String
+        Dim link As String
         With AxMap1.Shapefile(current_layer)
 
-            sf2 = e.Url.ToString
-            filter = sf2.Substring(0, 4)
-            Select Case filter
+            link = e.Url.ToString
+            prefix = link.Substring(0, 4)
+            Select Case prefix
 
                 Case "http"
 
@@ -23,7 +23,7 @@ Partial Public Class frmGIS
                     ' address in the default browser.
                     e.Cancel = True
                     Dim myProcess As New Process()
-                    Dim myProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(sf2)
+                    Dim myProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(link)
                     myProcessStartInfo.UseShellExecute = True
                     myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
                     myProcess.StartInfo = myProcessStartInfo
@@ -32,24 +32,24 @@ Partial Public Class frmGIS
 
                 Case Else
 
-                    sf = sf2.Substring(sf2.Length - 3)
+                    suffix = link.Substring(link.Length - 3)
 
-                    Select Case sf
+                    Select Case suffix
                         Case "run"
-                            browsername = System.IO.Path.GetFileNameWithoutExtension(sf2)
+                            link_name = System.IO.Path.GetFileNameWithoutExtension(link)
                             ' The file name must be a whole number. For example, a link ending
                             ' "12.run" runs assessment 12.
-                            SheetID = CInt(browsername)
+                            IID = CInt(link_name)
 
                             TabControl9.SelectedIndex = 0
                             'will always display on current screen
-                            SMA_00_Spatial_Metric_Assessment_Hub(SheetID, False, True)
+                            SMA_00_Spatial_Metric_Assessment_Hub(IID, False, True)
 
                             e.Cancel = True
 
                         Case "set"
-                            browsername = System.IO.Path.GetFileNameWithoutExtension(sf2)
-                            current_OPID = CInt(browsername)
+                            link_name = System.IO.Path.GetFileNameWithoutExtension(link)
+                            current_OPID = CInt(link_name)
 
                             myinputbox_Type = 5
                             Dim InputBoxForm As New frmMyInputBox
@@ -66,8 +66,8 @@ Partial Public Class frmGIS
                             End If
 
                         Case "rem"
-                            browsername = System.IO.Path.GetFileNameWithoutExtension(sf2)
-                            Layerhandle = CInt(browsername)
+                            link_name = System.IO.Path.GetFileNameWithoutExtension(link)
+                            Layerhandle = CInt(link_name)
                             Remove_Layer(Layerhandle)
                             e.Cancel = True
                         Case Else
@@ -274,13 +274,13 @@ Partial Public Class frmGIS
     End Sub
 
     ''' <summary>
-    ''' Writes the result of QE2 for every shape into the field DBFName, adding it as a double field
+    ''' Writes the result of Equation for every shape into the field DBFName, adding it as a double field
     ''' if it does not exist. A grid row's ID must equal the field's index in the shapefile, because
     ''' "[F&lt;ID&gt;]" is replaced with the value of field index ID.
     ''' </summary>
-    Sub calculate_map_equation(QE2, DBFName)
+    Sub calculate_map_equation(Equation, DBFName)
 
-        Dim FieldKey, Counter, CellVal, FieldIndex, GridRow, FieldNo, ShapeNo, QE1, ExitLoop
+        Dim FieldKey, CellVal, FieldIndex, GridRow, FieldNo, ShapeNo, ShapeEquation, FieldAdded
         Dim CalcResult As Double
         Dim TargetShapefile As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
 
@@ -288,13 +288,13 @@ Partial Public Class frmGIS
 
             FieldIndex = get_shape_index_from_name(TargetShapefile, DBFName)
 
-            ' Despite its name, ExitLoop is True only when the field was newly added. The field
+            ' FieldAdded is True only when the field was newly added. The field
             ' lists are rebuilt only in that case.
-            ExitLoop = True
+            FieldAdded = True
 
             If FieldIndex <> -1 Then
                 'field exists, need to edit values
-                ExitLoop = False
+                FieldAdded = False
             Else
                 Add_Field_to_DBF(DBFName, MapWinGIS.FieldType.DOUBLE_FIELD, current_layer, AxMap1)
             End If
@@ -304,9 +304,8 @@ Partial Public Class frmGIS
             Do
 
                 ShapeNo += 1
-                Counter = 0
                 'replace each field reference with the actual value
-                QE1 = QE2
+                ShapeEquation = Equation
 
                 FieldNo = -1
                 Do
@@ -322,7 +321,7 @@ Partial Public Class frmGIS
                             If MapFieldGrid.Rows(GridRow).Cells("Select").Value = "X" Then
                                 FieldKey = "[F" & FieldNo & "]"
                                 CellVal = .CellValue(FieldNo, ShapeNo)
-                                QE1 = Replace(QE1, FieldKey, Convert.ToString(CellVal, System.Globalization.CultureInfo.InvariantCulture))
+                                ShapeEquation = Replace(ShapeEquation, FieldKey, Convert.ToString(CellVal, System.Globalization.CultureInfo.InvariantCulture))
                             End If
                         End If
                         If GridRow = MapFieldGrid.Rows.Count - 1 Then Exit Do
@@ -333,7 +332,7 @@ Partial Public Class frmGIS
                     If FieldNo = .NumFields - 1 Then Exit Do
                 Loop
 
-                CalcResult = New DataTable().Compute(QE1, Nothing)
+                CalcResult = New DataTable().Compute(ShapeEquation, Nothing)
 
 
                 .StartEditingTable()
@@ -350,7 +349,7 @@ Partial Public Class frmGIS
 
             Loop
 
-            If ExitLoop = True Then
+            If FieldAdded = True Then
 
                 ' The new field must appear in the field grid and checklist so it can be used in
                 ' later equations.

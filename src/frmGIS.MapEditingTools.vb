@@ -157,8 +157,8 @@ Partial Public Class frmGIS
 
     Private Sub SaveFEASTProjectAsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SaveFEASTProjectAsToolStripMenuItem.Click
 
-        Dim response As Object = save_User_file_dialog(SaveFileDialog1, 2, True, True)
-        current_project = response
+        Dim new_project As Object = save_User_file_dialog(SaveFileDialog1, 2, True, True)
+        current_project = new_project
         open_file(current_project)
 
     End Sub
@@ -187,7 +187,7 @@ Partial Public Class frmGIS
         Dim combo As New DataGridViewComboBoxCell
         pop_grid_combo_map_data_types(combo)
         Dim Sortoption As Object = False
-        Dim SelectType As Integer
+        Dim item_index As Integer
 
         combo.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
         MetSetGrid.Item(dc, dg) = combo
@@ -196,9 +196,9 @@ Partial Public Class frmGIS
 
         cboCell.Sorted = Sortoption
 
-        For SelectType = 0 To (cboCell.Items.Count - 1)
-            If cboCell.Items.Item(SelectType).ToString() = val Then
-                cboCell.Value = cboCell.Items.Item(SelectType).ToString()
+        For item_index = 0 To (cboCell.Items.Count - 1)
+            If cboCell.Items.Item(item_index).ToString() = val Then
+                cboCell.Value = cboCell.Items.Item(item_index).ToString()
                 Exit Sub
             End If
         Next
@@ -275,17 +275,17 @@ Partial Public Class frmGIS
         ToolStrip13.Height = ToolStripContainer15.Height
         Dim perrow As Object = ToolStrip13.Height / 40
         Dim rows As Object = System.Math.Max(1, System.Math.Floor(perrow))
-        Dim itemrows As Object = (ToolStrip13.Items.Count / rows)
-        Dim Zrows As Object = System.Math.Ceiling(itemrows)
-        ToolStrip13.Width = (Zrows * 40)
+        Dim itemcols As Object = (ToolStrip13.Items.Count / rows)
+        Dim cols As Object = System.Math.Ceiling(itemcols)
+        ToolStrip13.Width = (cols * 40)
 
         'line 2
         ToolStrip14.Height = ToolStripContainer15.Height
         perrow = ToolStrip14.Height / 40
         rows = System.Math.Max(1, System.Math.Floor(perrow))
-        itemrows = (ToolStrip14.Items.Count / rows)
-        Zrows = System.Math.Ceiling(itemrows)
-        ToolStrip14.Width = (Zrows * 40)
+        itemcols = (ToolStrip14.Items.Count / rows)
+        cols = System.Math.Ceiling(itemcols)
+        ToolStrip14.Width = (cols * 40)
 
     End Sub
 
@@ -496,8 +496,8 @@ reset_edit_state:
             ' A new line layer is created only when not already drawing, so pressing again keeps
             ' the same layer and the stored original layer index.
             current_layer_temp_store = current_layer
-            Dim response As Object = conn_03_Create_Connections_Shapefile(True, AxMap1)
-            current_layer = response
+            Dim connections_LH As Object = conn_03_Create_Connections_Shapefile(True, AxMap1)
+            current_layer = connections_LH
         End If
 
         current_edit_tool = 11
@@ -536,26 +536,26 @@ reset_edit_state:
 
 ' Deleting a shape shifts the indices of the ones after it, so the scan starts again from the
 ' first shape after each deletion until no selected shape is left.
-LL:
+rescan:
         If iSf.NumShapes = 0 Then Exit Sub
         Dim z As Object = iSf.NumShapes - 1
-        Dim Mc As Object = -1
+        Dim s As Object = -1
         Dim del_lid As Object
         Do
-            Mc += 1
-            If iSf.ShapeSelected(Mc) = True Then
+            s += 1
+            If iSf.ShapeSelected(s) = True Then
                 If lid_index <> -1 Then
-                    del_lid = iSf.CellValue(lid_index, Mc)
+                    del_lid = iSf.CellValue(lid_index, s)
                     ' The LID is queued for deletion only when the layer has that field and the
                     ' value is not 0.
                     If del_lid <> 0 Then DeleteList.Items.Add(del_lid)
                 End If
-                iSf.EditDeleteShape(Mc)
-                iSf.Table.EditDeleteRow(Mc)
+                iSf.EditDeleteShape(s)
+                iSf.Table.EditDeleteRow(s)
 
-                GoTo LL
+                GoTo rescan
             End If
-            If Mc = z Then Exit Do
+            If s = z Then Exit Do
         Loop
         Exit Sub
 

@@ -12,30 +12,30 @@ Partial Public Class frmGIS
         ' checked after the first index is read, so index 0 is always queried.
         Dim sf As Shapefile = AxMap1.Shapefile(current_layer)
         Dim i As Object
-        Dim shapes_selected As Boolean
+        Dim condition As Boolean
 
         ListBox3.Items.Clear()
         i = -1
 
         While True
             i = i + 1
-            shapes_selected = sf.ShapeSelected(i)
-            If shapes_selected = True Then
+            condition = sf.ShapeSelected(i)
+            If condition = True Then
                 ListBox3.Items.Add(i)
             End If
-            shapes_selected = (i >= sf.NumShapes - 1)
-            If shapes_selected = True Then
+            condition = (i >= sf.NumShapes - 1)
+            If condition = True Then
                 Exit While
             End If
         End While
         ' Stops if nothing is selected, because create_holes needs at least one selected polygon
         ' to cut.
-        shapes_selected = (ListBox3.Items.Count = 0)
-        If shapes_selected = True Then MsgBox("No shapes selected", MsgBoxStyle.Critical, "Cannot proceed") : Exit Sub
+        condition = (ListBox3.Items.Count = 0)
+        If condition = True Then MsgBox("No shapes selected", MsgBoxStyle.Critical, "Cannot proceed") : Exit Sub
         Dim result As Object = MsgBox("This will cut the polygon selected using an intersecting polygons. This will be automatically saved and cannot be undone. Do you want to proceed?", vbQuestion + vbYesNoCancel, "Cut polygon")
         ' Only Yes continues.
-        shapes_selected = (result = vbNo Or result = vbCancel)
-        If shapes_selected = True Then Exit Sub
+        condition = (result = vbNo Or result = vbCancel)
+        If condition = True Then Exit Sub
         ' The cut is saved straight away, and the layer list is rebuilt after the save so it shows
         ' the saved layer.
         create_holes(AxMap1)
@@ -62,15 +62,15 @@ Partial Public Class frmGIS
     ''' to cursor mode 10.
     ''' </summary>
     Private Sub AxMap1_DblClick(sender As Object, e As EventArgs) Handles AxMap1.DblClick
-        Dim shapes_started As Boolean
+        Dim condition As Boolean
 
-        shapes_started = Shape_Started
+        condition = Shape_Started
 
-        If shapes_started = True Then
+        If condition = True Then
             FinishAddingShapeToolStripMenuItem_Click(sender, New System.EventArgs)
         End If
-        shapes_started = Selection_Box_Started
-        If shapes_started = True Then
+        condition = Selection_Box_Started
+        If condition = True Then
             current_cursor = 10
             set_map_cursor(True)
             Exit Sub
@@ -82,13 +82,13 @@ Partial Public Class frmGIS
         Dim sfe As Shapefile
         Dim x_pos As Object
         Dim y_pos As Object
-        Dim z_pos As Object
-        Dim shape_started As Boolean
+        Dim new_shape_index As Object
+        Dim condition As Boolean
         Dim result As Object
         ' Button 2 is the right mouse button. It opens a context menu instead of editing.
         If e.button = 2 Then
-            shape_started = Me.Shape_Started
-            If shape_started = True Then
+            condition = Me.Shape_Started
+            If condition = True Then
                 ' Map panning and zooming are turned off while the menu is open, so the right
                 ' click does not change the view.
                 AxMap1.CursorMode = tkCursorMode.cmNone
@@ -102,8 +102,8 @@ Partial Public Class frmGIS
                 ContextMenuStrip2.Top = Cursor.Position.Y
             Else
                 ' A right click during a selection box ends it, the same as a double click.
-                shape_started = Selection_Box_Started
-                If shape_started = True Then
+                condition = Selection_Box_Started
+                If condition = True Then
                     current_cursor = 10
                     set_map_cursor(True)
                 Else
@@ -116,8 +116,8 @@ Partial Public Class frmGIS
         Else
             ' Starts a drag of the current shape. The press point is stored in map units as the
             ' origin for the first move step.
-            shape_started = Move_Shape
-            If shape_started = True Then
+            condition = Move_Shape
+            If condition = True Then
                 sf = AxMap1.Shapefile(current_layer)
                 Mouse_Moving = True
                 ' The map raises MouseMove and MouseUp events only while these are on. MouseUp
@@ -132,15 +132,15 @@ Partial Public Class frmGIS
             End If
             ' Freehand drawing. The first click creates and registers a new shape, and every
             ' click, including the first, adds one vertex at the pressed point.
-            shape_started = Add_Shape_Dynamic
-            If shape_started = True Then
+            condition = Add_Shape_Dynamic
+            If condition = True Then
                 x_pos = 0
                 y_pos = 0
                 AxMap1.PixelToProj(e.x, e.y, x_pos, y_pos)
                 ' Shape_Started is set on the first click only, so later clicks extend the same
                 ' shape instead of creating a new one.
-                shape_started = (Me.Shape_Started = False)
-                If shape_started = True Then
+                condition = (Me.Shape_Started = False)
+                If condition = True Then
                     Me.Shape_Started = True
                     sf_add = AxMap1.Shapefile(current_layer)
                     sf_add.StartEditingShapes()
@@ -149,14 +149,14 @@ Partial Public Class frmGIS
                     result = sf_add.ShapefileType
                     ' The new shape takes the layer's geometry: polygon on a polygon layer,
                     ' otherwise polyline.
-                    shape_started = (result = ShpfileType.SHP_POLYGON)
+                    condition = (result = ShpfileType.SHP_POLYGON)
                     shp_add = New Shape
-                    If shape_started = True Then
+                    If condition = True Then
                         shp_add.Create(ShpfileType.SHP_POLYGON)
                     Else
                         shp_add.Create(ShpfileType.SHP_POLYLINE)
                     End If
-                    z_pos = sf_add.EditAddShape(shp_add)
+                    new_shape_index = sf_add.EditAddShape(shp_add)
                 Else
                     ' Marks that at least one vertex has been added after the shape was created.
                     Shapes_Added = True
@@ -166,8 +166,8 @@ Partial Public Class frmGIS
             Else
                 ' Point-by-point and square drawing are checked only when freehand drawing is off.
                 ' A drag is checked on its own, so it can run together with either.
-                shape_started = Add_Shape
-                If shape_started = True Then
+                condition = Add_Shape
+                If condition = True Then
                     set_map_cursor(True)
                     sfe = AxMap1.Shapefile(current_layer)
                     x_pos = 0
@@ -180,8 +180,8 @@ Partial Public Class frmGIS
                         add_line(x_pos, y_pos, AxMap1)
                     End If
                 End If
-                shape_started = Add_Square
-                If shape_started = True Then
+                condition = Add_Square
+                If condition = True Then
                     set_map_cursor(True)
                     x_pos = 0
                     y_pos = 0
@@ -231,10 +231,10 @@ Partial Public Class frmGIS
     ''' moved shape is no longer shown selected.
     ''' </summary>
     Private Sub AxMap1_MouseUpEvent(sender As Object, e As AxMapWinGIS._DMapEvents_MouseUpEvent) Handles AxMap1.MouseUpEvent
-        Dim shape_started As Boolean
-        shape_started = Move_Shape
+        Dim condition As Boolean
+        condition = Move_Shape
 
-        If shape_started = True Then
+        If condition = True Then
             Mouse_Moving = False
             AxMap1.SendMouseUp = False
             AxMap1.SendMouseMove = False
@@ -334,15 +334,15 @@ Partial Public Class frmGIS
         If dgv.Columns.Count = 0 Then Exit Sub
         If shp_id < 0 Or shp_id > sf.NumShapes - 1 Then Exit Sub
         dgv.Rows.Add()
-        Dim Count = dgv.Rows.Count - 1
+        Dim new_row = dgv.Rows.Count - 1
 
         For f As Integer = 0 To sf.NumFields - 1
             If IsNumeric(sf.CellValue(f, shp_id)) Then
                 ' Numeric values of -999 leave the cell empty. Other values are copied as they
                 ' are.
-                If sf.CellValue(f, shp_id) <> -999 Then dgv.Rows(Count).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
+                If sf.CellValue(f, shp_id) <> -999 Then dgv.Rows(new_row).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
             Else
-                dgv.Rows(Count).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
+                dgv.Rows(new_row).Cells(sf.Table.Field(f).Name).Value = sf.CellValue(f, shp_id)
             End If
         Next
 
@@ -379,7 +379,6 @@ Partial Public Class frmGIS
         Dim i As Object
         Dim t As Object
         Dim z As Object
-        Dim k As Object
         Dim sf As Shapefile
         Dim shp As Shape
         Dim feast_type As Object
@@ -441,7 +440,7 @@ Partial Public Class frmGIS
     ''' than one is checked, the one tested last wins.
     ''' </summary>
     Private Function get_FID_from_selected_button()
-        Dim row As Object = 0
+        Dim selected_FID As Object = 0
         Dim FID As Object = 0
 
         If ToolStripButtonAFSA.Checked = True Then
@@ -536,8 +535,8 @@ Partial Public Class frmGIS
             FID = 41
         End If
         ' These codes must match those in feature_button_select and the button click handlers.
-        row = FID
-        Return row
+        selected_FID = FID
+        Return selected_FID
     End Function
     ''' <summary>
     ''' Makes the feature buttons work as a single choice: all are cleared, then the one matching

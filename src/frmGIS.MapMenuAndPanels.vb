@@ -90,8 +90,8 @@ Partial Public Class frmGIS
         If Draw_Line = False Then
             ' A connections layer is created only when no line is being drawn; it becomes the
             ' current layer.
-            Dim dummy = conn_03_Create_Connections_Shapefile(True, AxMap1)
-            current_layer = dummy
+            Dim connections_LH = conn_03_Create_Connections_Shapefile(True, AxMap1)
+            current_layer = connections_LH
         End If
         start_editing()
         current_cursor = 7 'line
@@ -115,8 +115,8 @@ Partial Public Class frmGIS
         Dim dummy = Buffer_hub(True, True, 5, 5 & "m buffer", True)
         ' The buffer is taken to be the newest layer, and its last shape is the one copied.
         copy_layer_handle = AxMap1.get_LayerHandle(AxMap1.NumLayers - 1)
-        Dim x2 = AxMap1.get_Shapefile(copy_layer_handle)
-        copy_shape_index = x2.NumShapes - 1
+        Dim buffer_sf = AxMap1.get_Shapefile(copy_layer_handle)
+        copy_shape_index = buffer_sf.NumShapes - 1
         ' The buffered shape is pasted into layer 0, not into the layer just drawn on.
         current_layer = 0
         start_editing()
@@ -243,8 +243,8 @@ Partial Public Class frmGIS
             ' an item is selected.
             If MetricsPanelToolStripMenuItem.Checked = True Then
                 If Not IsNothing(ToolStripComboBox15.SelectedItem) Then
-                    Dim dummy = CInt(DirectCast(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
-                    SMA_00_Spatial_Metric_Assessment_Hub(dummy, False, False)
+                    Dim IID = CInt(DirectCast(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
+                    SMA_00_Spatial_Metric_Assessment_Hub(IID, False, False)
                 End If
             End If
         End If
@@ -278,10 +278,10 @@ Partial Public Class frmGIS
             If LayerGrid.Rows.Count > 0 Then map_print_layers(sw, LayerGrid)
 
             'print the categorisations here
-            Dim dummy = cat_generate_keys(LayerGrid, KeyGrid, ChartData, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6, AxMap1)
+            Dim key_text = cat_generate_keys(LayerGrid, KeyGrid, ChartData, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6, AxMap1)
             ' The categorisation section is written only when key text was produced.
-            If dummy <> "" Then
-                sw.WriteLine(dummy)
+            If key_text <> "" Then
+                sw.WriteLine(key_text)
             End If
 
             Dim dc = get_current_user_map_properties(current_user_map, 2)
@@ -306,7 +306,7 @@ Partial Public Class frmGIS
         Else
             Dim row_index = 1 : row_index = CatSettingsGrid.CurrentCell.RowIndex
             ' The old value is read before the cell is replaced so it can be selected again below.
-            Dim dummy = CatSettingsGrid.Rows(row_index).Cells.Item(column_index).Value
+            Dim old_value = CatSettingsGrid.Rows(row_index).Cells.Item(column_index).Value
             Dim lst As DataGridViewComboBoxCell
             ' Rows above 3 keep their plain text cell; rows 0 to 3 get a new combo cell each time
             ' an edit begins.
@@ -328,7 +328,7 @@ Partial Public Class frmGIS
             edit_cell = CatSettingsGrid.Rows(row_index).Cells.Item(column_index)
             edit_cell.Sorted = Sorted
             For i As Integer = 0 To edit_cell.Items.Count - 1
-                If edit_cell.Items(i).ToString = dummy Then
+                If edit_cell.Items(i).ToString = old_value Then
                     edit_cell.Value = edit_cell.Items(i).ToString()
                     Exit Sub
                 End If

@@ -15,7 +15,7 @@ Partial Public Class frmGIS
     Inherits System.Windows.Forms.Form
 
     Private Sub MergeSelectedBufferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MergeSelectedBufferToolStripMenuItem.Click
-        Dim buffer_lh, merged_data_LID, merged_LH As Object
+        Dim buffer_lh, layer_position, merged_LH As Object
 
         ' The layer is added before the prompt, so it stays on the map even when the prompt is
         ' cancelled. A cancelled InputBox returns an empty string, which fails IsNumeric.
@@ -24,8 +24,8 @@ Partial Public Class frmGIS
         AxMap1.AddLayer(tempmap3, True)
         ' AddLayer appends, so the new layer sits at position NumLayers - 1. Its handle is looked
         ' up from that position because the two can differ.
-        merged_data_LID = AxMap1.NumLayers - 1
-        merged_LH = AxMap1.get_LayerHandle(merged_data_LID)
+        layer_position = AxMap1.NumLayers - 1
+        merged_LH = AxMap1.get_LayerHandle(layer_position)
         AxMap1.set_LayerName(merged_LH, "Merged buffer")
         LayerList(False)
 
@@ -86,7 +86,7 @@ skip:
 
 
         'put all the polygons into a single multi shape in the merge layer
-        Dim LID, num, x, value, feature_type_name, PID, Value1, Value2, Count, feature_type_ID, Area As Object
+        Dim field_index, num, x, LID_field, feature_type_name, GID, column_name, cell_value, column, feature_type_ID, Area As Object
         Dim TempID As Integer
 
 
@@ -96,13 +96,13 @@ skip:
         TempID = Shapefile_Merged.EditAddShape(tempshape2)
 
         feature_type_ID = 42 'default feature type
-        PID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        GID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         feature_type_name = Feature_Type_Name_data_dictionary.Item(feature_type_ID)
 
         'create a feature 
         Dim New_land_name As Object = get_new_feature_name(feature_type_name)
 
-        add_new_land_withname(PID, New_land_name, feature_type_ID, 1)
+        add_new_land_withname(GID, New_land_name, feature_type_ID, 1)
 
         'load new features data into datagrid
         x = get_new_land_details(1)
@@ -112,25 +112,25 @@ skip:
         load_feature_data_local(x)
 
         num = TempID
-        value = get_shape_index_from_name(Shapefile_Merged, "LID")
-        Dim value3 = get_shape_index_from_name(Shapefile_Merged, "Land name")
+        LID_field = get_shape_index_from_name(Shapefile_Merged, "LID")
+        Dim land_name_field = get_shape_index_from_name(Shapefile_Merged, "Land name")
         Shapefile_Merged.StartEditingTable() '( Optional eventHandler As ICallback) 
-        Shapefile_Merged.EditCellValue(value, num, x)
-        Shapefile_Merged.EditCellValue(value3, num, New_land_name)
+        Shapefile_Merged.EditCellValue(LID_field, num, x)
+        Shapefile_Merged.EditCellValue(land_name_field, num, New_land_name)
 
-        Count = 2
-        ' Count starts at 3, so the first three grid columns are never copied. Each later column
+        column = 2
+        ' column starts at 3, so the first three grid columns are never copied. Each later column
         ' is matched to a shapefile field by its column name. Values come from the grid's last
         ' row.
         Do
-            Count = Count + 1
-            Value1 = Me.DGV_DataMerge.Columns.Item(Count).name
-            Value2 = Me.DGV_DataMerge.Rows.Item(Me.DGV_DataMerge.Rows.Count - 1).Cells.Item(Count).Value
+            column = column + 1
+            column_name = Me.DGV_DataMerge.Columns.Item(column).name
+            cell_value = Me.DGV_DataMerge.Rows.Item(Me.DGV_DataMerge.Rows.Count - 1).Cells.Item(column).Value
 
-            LID = get_shape_index_from_name(Shapefile_Merged, Value1)
+            field_index = get_shape_index_from_name(Shapefile_Merged, column_name)
 
-            Shapefile_Merged.EditCellValue(LID, TempID, Value2)
-        Loop Until Count = Me.DGV_DataMerge.Columns.Count - 1
+            Shapefile_Merged.EditCellValue(field_index, TempID, cell_value)
+        Loop Until column = Me.DGV_DataMerge.Columns.Count - 1
         Shapefile_Merged.StopEditingTable()
 
         Shapefile_Merged.Save()
@@ -243,20 +243,20 @@ skip:
         'Each shape in the shapefile has an LID and a land name that link it to its data.
 
 
-        Dim SID, FID As Object
-        Dim area_copy, Area, LID, ID, i, counter, plandataname, land_name, land_name_value As Object
+        Dim LID, FID As Object
+        Dim copy_LID, Area, LID_field, ID, i, counter, plandataname, land_name_field, land_name_value As Object
         Dim oldFID, newFID As Object
         Dim Shapefile1 As Shapefile = AxMap1.get_Shapefile(current_layer)
-        Dim state, op4, op2 As Object
+        Dim state, answer, type_answer As Object
         Dim myinputbox As frmMyInputBox
         ' The selection scans below run their body at least once, so they depend on this check
         ' that the layer is not empty.
         If Shapefile1.NumShapes = 0 Then MsgBox("The current map layer has no features to aggregate.", MsgBoxStyle.Critical, "Cannot aggregate selected features into one polygon") : Exit Sub
 
-        area_copy = 0
+        copy_LID = 0
         FID = 0
-        LID = get_shape_index_from_name(Shapefile1, "LID")
-        land_name = get_shape_index_from_name(Shapefile1, "Land name")
+        LID_field = get_shape_index_from_name(Shapefile1, "LID")
+        land_name_field = get_shape_index_from_name(Shapefile1, "Land name")
 
         'check to see if all of the features selected are the same feature type 
         oldFID = 0
@@ -269,8 +269,8 @@ skip:
             If Shapefile1.ShapeSelected(ID) = True Then
                 counter = counter + 1
                 If state = True Then
-                    SID = Shapefile1.CellValue(LID, ID)
-                    newFID = Land_Feature_data_dictionary.Item(SID)
+                    LID = Shapefile1.CellValue(LID_field, ID)
+                    newFID = Land_Feature_data_dictionary.Item(LID)
 
                     If oldFID = 0 Then
                         '1st pass
@@ -295,20 +295,20 @@ skip:
 
 
         ' This is the last point to back out before anything is changed. Only Yes continues.
-        op4 = MsgBox("This will merge the polygons and data for the features selected. It is recommended that you have a backup copy of the map layer before proceeding as the selected polygons will be deleted after they are merged." & vbCrLf & vbCrLf & "Do you want to proceed with merging the selected features?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNoCancel, "Merge selected features into one feature (polygon)")
-        If op4 = vbCancel Or op4 = vbNo Then Exit Sub
+        answer = MsgBox("This will merge the polygons and data for the features selected. It is recommended that you have a backup copy of the map layer before proceeding as the selected polygons will be deleted after they are merged." & vbCrLf & vbCrLf & "Do you want to proceed with merging the selected features?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNoCancel, "Merge selected features into one feature (polygon)")
+        If answer = vbCancel Or answer = vbNo Then Exit Sub
 
 
         If state = False Then
-            op4 = MsgBox("The polygons selected are different feature types. Do you want to merge these into an aggregated feature type?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Merge polygons")
-            If op4 = vbCancel Then Exit Sub
+            answer = MsgBox("The polygons selected are different feature types. Do you want to merge these into an aggregated feature type?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Merge polygons")
+            If answer = vbCancel Then Exit Sub
             ' Answering Yes to the aggregated-type question leaves state False. All selected
             ' shapes are then merged under the default type, and no source feature is offered for
             ' copying.
-            If op4 = vbNo Then
-                op2 = MsgBox("Do you want to only merge a specific feature type?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Merge polygons")
-                If op2 = vbCancel Then Exit Sub
-                If op2 = vbYes Then
+            If answer = vbNo Then
+                type_answer = MsgBox("Do you want to only merge a specific feature type?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Merge polygons")
+                If type_answer = vbCancel Then Exit Sub
+                If type_answer = vbYes Then
                     myinputbox_Type = 6
                     myinputbox = New frmMyInputBox
                     myinputbox.Location = Location
@@ -319,8 +319,8 @@ skip:
                     Do
                         ID = ID + 1
                         If Shapefile1.ShapeSelected(ID) = True Then
-                            SID = Shapefile1.CellValue(LID, ID)
-                            newFID = Land_Feature_data_dictionary.Item(SID)
+                            LID = Shapefile1.CellValue(LID_field, ID)
+                            newFID = Land_Feature_data_dictionary.Item(LID)
                             plandataname = Feature_Type_Name_data_dictionary.Item(newFID)
 
                             ' This is a linear search by name, so each feature type appears in the
@@ -347,7 +347,7 @@ skip1:
                     If myinputbox_Cancel = False Then
                         FID = myinputbox_ID
 
-                        Aggregate_Features_01b_deselect_by_feature_type(FID, LID)
+                        Aggregate_Features_01b_deselect_by_feature_type(FID, LID_field)
                         state = True
                     End If
                 End If
@@ -355,7 +355,7 @@ skip1:
         End If
 
 
-        ' Each list item carries the shape's LID. The chosen one is stored in area_copy, and 0
+        ' Each list item carries the shape's LID. The chosen one is stored in copy_LID, and 0
         ' means no data is copied.
         If state = True Then
             'present data entities for selected feature type and get the ID to be copied to the new aggregated multi shape
@@ -370,24 +370,24 @@ skip1:
             Do
                 ID = ID + 1
                 If Shapefile1.ShapeSelected(ID) = True Then
-                    SID = Shapefile1.CellValue(LID, ID)
-                    land_name_value = Shapefile1.CellValue(land_name, ID)
+                    LID = Shapefile1.CellValue(LID_field, ID)
+                    land_name_value = Shapefile1.CellValue(land_name_field, ID)
 
-                    myinputbox.ListBox3.Items.Add(New clsItemData(CStr(land_name_value), CLng(SID)))
+                    myinputbox.ListBox3.Items.Add(New clsItemData(CStr(land_name_value), CLng(LID)))
                 End If
 
                 If ID = Shapefile1.NumShapes - 1 Then Exit Do
             Loop
 
             myinputbox.ShowDialog()
-            If myinputbox_Cancel = False Then area_copy = myinputbox_ID
+            If myinputbox_Cancel = False Then copy_LID = myinputbox_ID
 
         End If
 
         ' Cancel here still aborts before any merge.
-        op4 = MsgBox("Deselect features with zero habitat suitability", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Only suitable habitats")
-        If op4 = vbCancel Then Exit Sub
-        If op4 = vbYes Then
+        answer = MsgBox("Deselect features with zero habitat suitability", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel, "Only suitable habitats")
+        If answer = vbCancel Then Exit Sub
+        If answer = vbYes Then
             ' This runs before the merge and shape-creation calls, so any deselection is in place
             ' when they run.
             Aggregate_Features_01_deselect_zero_HSI_features()
@@ -395,11 +395,11 @@ skip1:
 
         Aggregate_Features_02_MergeData()
 
-        Dim TShapefile1 = Aggregate_Features_central_01_create_aggregate_shape(current_layer, current_layer, True, AxMap1)
+        Dim new_SID = Aggregate_Features_central_01_create_aggregate_shape(current_layer, current_layer, True, AxMap1)
 
         If FID = 0 Then FID = 42  'default feature type = 42
 
-        SID = Aggregate_Features_03_add_data_to_shape(TShapefile1, Shapefile1, FID)
+        LID = Aggregate_Features_03_add_data_to_shape(new_SID, Shapefile1, FID)
 
         'delete the selected origin polygons
         Aggregate_Features_central_02_delete_selected(AxMap1)
@@ -412,7 +412,7 @@ skip1:
         i = -1
         Do
             i = i + 1
-            If ShapeGrid.Rows.Item(i).Cells("LID").Value = SID Then
+            If ShapeGrid.Rows.Item(i).Cells("LID").Value = LID Then
                 ID = ShapeGrid.Rows.Item(i).Cells("SID").Value
                 Exit Do
             End If
@@ -423,24 +423,24 @@ skip1:
         skipflag = 1
 
         'load the new feature's data into the datagrid
-        load_feature_data_local(SID)
+        load_feature_data_local(LID)
         FeatureDataGrid.Visible = True
         WebBrowser5.Visible = True
         ToolStrip16.Visible = True
         skipflag = 0
 
         'recalculate feature area
-        Area = GetArea(SID, True)
+        Area = GetArea(LID, True)
 
-        'if area_copy <> 0 then copy data from the selected original feature to the new feature
-        If area_copy <> 0 Then
+        'if copy_LID <> 0 then copy data from the selected original feature to the new feature
+        If copy_LID <> 0 Then
             ' Copying runs after the area is recalculated so the new area can be passed along. The
             ' grid is then reloaded to show the copied data.
-            copy_land(area_copy, SID, Area)
-            load_feature_data_local(SID)
+            copy_land(copy_LID, LID, Area)
+            load_feature_data_local(LID)
         End If
 
-        Aggregate_Features_05_save_aggregated_impact_values_to_data_file(SID, 42, Area)
+        Aggregate_Features_05_save_aggregated_impact_values_to_data_file(LID, 42, Area)
 
         AxMap1.Redraw()
     End Sub
@@ -448,21 +448,21 @@ skip1:
 
     ''' <summary>
     ''' Lindex is the field index of the LID column. Inside the loop, LID holds the shape's LID
-    ''' value and SID the feature type looked up from it. Unselected shapes are never touched.
+    ''' value and land_FID the feature type looked up from it. Unselected shapes are never touched.
     ''' </summary>
     Public Sub Aggregate_Features_01b_deselect_by_feature_type(ByVal FID As Object, ByVal Lindex As Object)
 
         'deselect all features except FID for selected layer
 
         Dim tempShapefile As Shapefile = AxMap1.get_Shapefile(current_layer)
-        Dim ID, LID, SID As Object
+        Dim ID, LID, land_FID As Object
         ID = -1
         Do
             ID = ID + 1
             If tempShapefile.ShapeSelected(ID) = True Then
                 LID = tempShapefile.CellValue(Lindex, ID)
-                SID = Land_Feature_data_dictionary.Item(LID)
-                If SID <> FID Then tempShapefile.ShapeSelected(ID) = False
+                land_FID = Land_Feature_data_dictionary.Item(LID)
+                If land_FID <> FID Then tempShapefile.ShapeSelected(ID) = False
             End If
             If ID = tempShapefile.NumShapes - 1 Then Exit Do
         Loop

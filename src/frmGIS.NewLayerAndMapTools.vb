@@ -94,7 +94,7 @@ Partial Public Class frmGIS
         End If
 
         Dim ltype As Object = 0
-        Dim moved_col As Object = -1
+        Dim memory_LH As Object = -1
         Dim newCat As Object = -1 'DBID of the category to be moved to the new layer
         ' ltype 0 is used when there is no project, or for an unsaved layer of feast type 2. ltype
         ' 1 is an unsaved layer whose categories sit in MemCatSettingsGrid under its handle. ltype
@@ -105,7 +105,7 @@ Partial Public Class frmGIS
                 If get_shapefile_feast_type(shp) = 2 Then
                     ltype = 0
                 Else
-                    moved_col = LH
+                    memory_LH = LH
                     ltype = 1
                 End If
             Else
@@ -122,8 +122,8 @@ Partial Public Class frmGIS
 
         shp.SaveAs(newfile)
 
-        Dim LID
-        LID = AxMap1.NumLayers - 1 'new layer is this
+        Dim layer_position
+        layer_position = AxMap1.NumLayers - 1 'new layer is this
         Dim LH_old
         LH_old = LH
         AxMap1.RemoveLayer(LH_old)
@@ -179,9 +179,9 @@ Partial Public Class frmGIS
 
             ' Categories are copied to the new handle before the memory entry is deleted, because
             ' the copy reads that entry.
-            cat_load_CatSettingsGrid_Memory_Layer(moved_col, new_LH)
+            cat_load_CatSettingsGrid_Memory_Layer(memory_LH, new_LH)
 
-            delete_memlayer_from_CatSettingsGrid_Memory_Layer(moved_col)
+            delete_memlayer_from_CatSettingsGrid_Memory_Layer(memory_LH)
 
 
         Else
@@ -221,19 +221,19 @@ Partial Public Class frmGIS
     ''' </summary>
     Public Sub delete_memlayer_from_CatSettingsGrid_Memory_Layer(ByVal LH)
 
-        Dim LID = -1
+        Dim r = -1
         Do While 1 = 1
-            LID = LID + 1
+            r = r + 1
 
-            If MemCatSettingsGrid.Rows(LID).Cells("LH").Value = LH Then
+            If MemCatSettingsGrid.Rows(r).Cells("LH").Value = LH Then
                 If MemCatSettingsGrid.Rows.Count = 1 Then
                     MemCatSettingsGrid.Rows.Clear()
                 Else
-                    MemCatSettingsGrid.Rows.RemoveAt(LID)
+                    MemCatSettingsGrid.Rows.RemoveAt(r)
                 End If
                 Exit Do
             End If
-            If LID = MemCatSettingsGrid.Rows.Count - 1 Then
+            If r = MemCatSettingsGrid.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
@@ -289,8 +289,8 @@ Partial Public Class frmGIS
         If LayerGrid.Rows.Count > 0 Then
             ' Any layer open from the chosen path is removed from the map before its files are
             ' deleted. Files of a layer that is not open are left alone.
-            Dim shapef As Object = check_layers_being_overwritten(x)
-            If shapef <> "" Then
+            Dim removed_layer As Object = check_layers_being_overwritten(x)
+            If removed_layer <> "" Then
                 delete_shapefile_files(x)
             End If
         End If
@@ -324,10 +324,10 @@ Partial Public Class frmGIS
 
         AxMap1.AddLayer(shp, True)
 
-        Dim LID
-        LID = AxMap1.NumLayers - 1 'new layer is this
+        Dim layer_position
+        layer_position = AxMap1.NumLayers - 1 'new layer is this
         Dim LH
-        LH = AxMap1.LayerHandle(LID)
+        LH = AxMap1.LayerHandle(layer_position)
         current_layer = LH
 
         reset_shapefile_selectable()

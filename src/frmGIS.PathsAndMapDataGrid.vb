@@ -7,16 +7,16 @@ Partial Public Class frmGIS
 
     Private Sub DirectPathsBetweenShapesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DirectPathsBetweenShapesToolStripMenuItem.Click
 
-        Dim buffer_layer As Shapefile
+        Dim current_sf As Shapefile
         Dim mindex As Object
-        Dim template_index As Object
+        Dim path_sf As Object
         Dim pathlayer_index As Object
 
 
         Dim f_shape As Object
         Dim t_shape As Object
 
-        buffer_layer = AxMap1.Shapefile(current_layer)
+        current_sf = AxMap1.Shapefile(current_layer)
         mindex = AxMap1.LayerHandle(current_layer)
 
         Dim first_shape As Object = -1, second_shape As Object = -1, n As Object = -1
@@ -26,7 +26,7 @@ Partial Public Class frmGIS
         Do
             n += 1
 
-            If buffer_layer.ShapeSelected(n) = True Then
+            If current_sf.ShapeSelected(n) = True Then
                 If first_shape = -1 Then
                     first_shape = n
                 Else
@@ -35,7 +35,7 @@ Partial Public Class frmGIS
                 End If
             End If
 
-            If n >= buffer_layer.NumShapes - 1 Then Exit Do
+            If n >= current_sf.NumShapes - 1 Then Exit Do
         Loop
 
         If first_shape = -1 Or second_shape = -1 Then
@@ -43,15 +43,15 @@ Partial Public Class frmGIS
             Exit Sub
         End If
 
-        f_shape = buffer_layer.Shape(first_shape)
-        t_shape = buffer_layer.Shape(second_shape)
+        f_shape = current_sf.Shape(first_shape)
+        t_shape = current_sf.Shape(second_shape)
         ' The connections layer must exist before drawing. Its index is used to get the shapefile
         ' that receives the lines.
         pathlayer_index = conn_03_Create_Connections_Shapefile(True, AxMap1)
-        template_index = AxMap1.Shapefile(pathlayer_index)
+        path_sf = AxMap1.Shapefile(pathlayer_index)
 
         Dim oo As Object
-        oo = conn_04_draw_lines_between_shapes(f_shape, t_shape, template_index, AxMap1)
+        oo = conn_04_draw_lines_between_shapes(f_shape, t_shape, path_sf, AxMap1)
 
         LayerList(True)
 
@@ -129,15 +129,15 @@ Partial Public Class frmGIS
         Dim a As Object
         a = influence_zones_test(templ_sf, sf_features, feature_label_index, hsi_index)
 
-        Dim t_shape As Object
-        Dim f_shape As Object
-        Dim z2 As Object
+        Dim feature_shape As Object
+        Dim buffer_shape As Object
+        Dim zone_area As Object
 
-        t_shape = sf_features.Shape(current_shape)
-        f_shape = templ_sf.Shape(0)
+        feature_shape = sf_features.Shape(current_shape)
+        buffer_shape = templ_sf.Shape(0)
         ' The zone is the buffer minus the selected feature itself. Example: buffer 12,000 and
-        ' feature 2,000 give z2 = 10,000, so an intersect area of 2,500 shows as 25 percent.
-        z2 = f_shape.area - t_shape.area
+        ' feature 2,000 give zone_area = 10,000, so an intersect area of 2,500 shows as 25 percent.
+        zone_area = buffer_shape.area - feature_shape.area
 
         Dim current_feature
 
@@ -150,7 +150,7 @@ Partial Public Class frmGIS
             Do
                 k += 1
 
-                CalcDataGrid.Rows(k).Cells("%").Value = CalcDataGrid.Rows(k).Cells("Intersect area").Value / z2 * 100
+                CalcDataGrid.Rows(k).Cells("%").Value = CalcDataGrid.Rows(k).Cells("Intersect area").Value / zone_area * 100
                 CalcDataGrid.Rows(k).Cells("%").Value = Math.Round(CalcDataGrid.Rows(k).Cells("%").Value, 2)
 
                 If k = CalcDataGrid.Rows.Count - 1 Then
@@ -169,24 +169,23 @@ Partial Public Class frmGIS
 
     Public Function influence_zones_test(sf_buffer As Shapefile, sf_features As Shapefile, findex As Integer, hindex As Integer)
 
-        Dim a As Object, s_area, b, c, i_area, p_object As Object
+        Dim s_length, c, i_area, new_row As Object
 
         Dim n As Object = 0
 
         Dim sp_as_shape As MapWinGIS.Shape, f_as_shape As MapWinGIS.Shape
         Dim cshp As Object
-        Dim z2 As Object
         Dim i As Object
 
         i = -1
-        Dim n2 As Object, n3 As Object
+        Dim n2 As Object
 
         n2 = sf_buffer.NumShapes - 1
 
         Do
             i += 1
             sp_as_shape = sf_buffer.Shape(i)
-            s_area = sp_as_shape.Length
+            s_length = sp_as_shape.Length
 
             c = -1
             Do
@@ -208,13 +207,13 @@ Partial Public Class frmGIS
 
                             i_area = cshp.area
                             CalcDataGrid.Rows.Add()
-                            p_object = CalcDataGrid.Rows.Count - 1
+                            new_row = CalcDataGrid.Rows.Count - 1
 
-                            CalcDataGrid.Rows(p_object).Cells("Feature").Value = sf_features.CellValue(findex, c)
-                            CalcDataGrid.Rows(p_object).Cells("Intersect area").Value = Math.Round(i_area, 0)
+                            CalcDataGrid.Rows(new_row).Cells("Feature").Value = sf_features.CellValue(findex, c)
+                            CalcDataGrid.Rows(new_row).Cells("Intersect area").Value = Math.Round(i_area, 0)
                             ' Intersect area is rounded to whole units and HSI to one decimal. The
                             ' percent column is filled later by the caller.
-                            CalcDataGrid.Rows(p_object).Cells("HSI").Value = Math.Round(sf_features.CellValue(hindex, c), 1)
+                            CalcDataGrid.Rows(new_row).Cells("HSI").Value = Math.Round(sf_features.CellValue(hindex, c), 1)
                         End If
                     End If
                 End If
@@ -337,16 +336,15 @@ Partial Public Class frmGIS
 
         Dim shapefile1 As MapWinGIS.Shapefile
         Dim shapefile2 As MapWinGIS.Shapefile
-        Dim template_path As MapWinGIS.Shapefile
-        Dim pathlayer_index As Object
+        Dim hole_sf As MapWinGIS.Shapefile
 
         shapefile1 = AxMap1.Shapefile(0)
         shapefile2 = AxMap1.Shapefile(1)
 
         ' Layer 0 minus layer 1. The result is added as the last layer, so its handle is read from
         ' position NumLayers - 1.
-        template_path = shapefile1.Difference(False, shapefile2, False)
-        AxMap1.AddLayer(template_path, True)
+        hole_sf = shapefile1.Difference(False, shapefile2, False)
+        AxMap1.AddLayer(hole_sf, True)
 
         n = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
         AxMap1.LayerName(n) = "Shape with hole"
@@ -394,9 +392,6 @@ Partial Public Class frmGIS
     End Sub
 
     Public Sub temp_create_circle_on_layer(maplong, maplat)
-
-        Dim i As Object
-        Dim n As Object
 
         Dim x_proj As Object
         Dim y_proj As Object
@@ -461,21 +456,19 @@ Partial Public Class frmGIS
         'different cases arise
 
         Dim mapdatavalue As Object
-        Dim adren As Object
-        Dim newlandname As Object
-        Dim config_index As Object
+        Dim row_index As Object
         Dim keyvalue As Object
         Dim lid As Object, i As Object
-        Dim mindex As Object, n As Object
-        Dim ll As Object, land_name As Object
+        Dim n As Object
+        Dim old_name As Object, name_result As Object
 
         Dim thisshapefile As MapWinGIS.Shapefile
 
         n = MapDataGrid.CurrentCell.ColumnIndex
-        adren = MapDataGrid.CurrentCell.RowIndex
+        row_index = MapDataGrid.CurrentCell.RowIndex
 
-        mapdatavalue = MapDataGrid.Rows(adren).Cells.Item(n).value
-        lid = MapDataGrid.Rows(adren).Cells("LID").Value
+        mapdatavalue = MapDataGrid.Rows(row_index).Cells.Item(n).value
+        lid = MapDataGrid.Rows(row_index).Cells("LID").Value
 
         ' With a LID and an open database, the name goes through check_and_save_landname_local. A
         ' result of -1 means it was rejected, and the previous name is put back in the cell.
@@ -483,16 +476,16 @@ Partial Public Class frmGIS
             'first get the current column name
 
             n = MapDataGrid.CurrentCell.ColumnIndex
-            adren = MapDataGrid.CurrentCell.RowIndex
+            row_index = MapDataGrid.CurrentCell.RowIndex
 
-            i = MapDataGrid.Rows(adren).Cells("Land name").Value
-            ll = get_land_name(lid)
+            i = MapDataGrid.Rows(row_index).Cells("Land name").Value
+            old_name = get_land_name(lid)
 
-            land_name = check_and_save_landname_local(lid, i, ll)
+            name_result = check_and_save_landname_local(lid, i, old_name)
 
-            If land_name = -1 Then
-                MapDataGrid.Rows(adren).Cells.Item(n).value = ll
-                MapDataGrid.Rows(adren).Cells.Item(n).Selected = True
+            If name_result = -1 Then
+                MapDataGrid.Rows(row_index).Cells.Item(n).value = old_name
+                MapDataGrid.Rows(row_index).Cells.Item(n).Selected = True
 
             Else
                 Call refresh_ShapeList_Grid(lid)
@@ -502,8 +495,6 @@ Partial Public Class frmGIS
 
             'now do the standard process
 
-            Dim target_flag
-            Dim target_field
             Dim targ_field_index
 
             ' The target shape is the SID of the current ShapeGrid row, not the edited MapDataGrid
@@ -512,7 +503,7 @@ Partial Public Class frmGIS
 
             keyvalue = ShapeGrid.Rows(n).Cells("SID").Value
 
-            i = MapDataGrid.Rows(adren).Cells("Land name").Value
+            i = MapDataGrid.Rows(row_index).Cells("Land name").Value
 
             thisshapefile = AxMap1.Shapefile(current_layer)
             targ_field_index = get_shape_index_from_name(thisshapefile, "Land name")
@@ -533,12 +524,12 @@ Partial Public Class frmGIS
     Private Sub MapDataGrid_DoubleClick(sender As Object, e As EventArgs) Handles MapDataGrid.DoubleClick
         'when the Map grid field is a species open its GBIF page in a browser
         Dim searchstring
-        Dim adren As Object, n As Object, taxon As Object, url As Object
+        Dim row_index As Object, n As Object, taxon As Object, url As Object
 
         n = MapDataGrid.CurrentCell.ColumnIndex
-        adren = MapDataGrid.CurrentCell.RowIndex
+        row_index = MapDataGrid.CurrentCell.RowIndex
 
-        searchstring = MapDataGrid.Rows(adren).Cells.Item(n).value
+        searchstring = MapDataGrid.Rows(row_index).Cells.Item(n).value
 
         ' Only cells in the Species column open a page. A numeric lookup result goes to the
         ' species path, and anything else goes to the taxon path.

@@ -26,10 +26,10 @@ Partial Public Class frmGIS
         Dim fillcolour As Object
         Dim lineColour As Object
         Dim LH As Object
-        Dim shp_fields As Object
-        Dim fillcol As Object
+        Dim layer_current As Object
+        Dim col As Object
         Dim Fill_Trans, line_width As Object
-        Dim line_col As Object
+        Dim win_col As Object
         Dim dbid As Object
 
         ChartCounter = 0
@@ -59,9 +59,9 @@ Partial Public Class frmGIS
                     AxMap1.LayerVisible(LH) = True
                 End If
 
-                shp_fields = get_layer_details_from_db(current_user_map, dbid, 4)
-                If IsNothing(shp_fields) = False Then
-                    If shp_fields = "Y" Then
+                layer_current = get_layer_details_from_db(current_user_map, dbid, 4)
+                If IsNothing(layer_current) = False Then
+                    If layer_current = "Y" Then
                         ' current_layer and the selected LayerGrid cell move to this layer before
                         ' its category settings load. Because the loop runs downward, the
                         ' lowest-indexed such layer stays current afterwards.
@@ -77,12 +77,12 @@ Partial Public Class frmGIS
 
                 If IsNothing(fillcolour) = False Then
 
-                    fillcol = ColorTranslator.FromHtml(fillcolour)
+                    col = ColorTranslator.FromHtml(fillcolour)
                     ' Colours are saved as HTML strings and handed to MapWinGIS as Win32 integers,
                     ' which put red in the low byte: "#FF0000" becomes 255, not 16711680.
-                    line_col = ColorTranslator.ToWin32(fillcol)
+                    win_col = ColorTranslator.ToWin32(col)
 
-                    AxMap1.ShapeLayerFillColor(LH) = line_col
+                    AxMap1.ShapeLayerFillColor(LH) = win_col
 
                 End If
 
@@ -96,10 +96,10 @@ Partial Public Class frmGIS
                 lineColour = get_layer_details_from_db(current_user_map, dbid, 7)
 
                 If IsNothing(lineColour) = False Then
-                    fillcol = ColorTranslator.FromHtml(lineColour)
-                    line_col = ColorTranslator.ToWin32(fillcol)
+                    col = ColorTranslator.FromHtml(lineColour)
+                    win_col = ColorTranslator.ToWin32(col)
 
-                    AxMap1.ShapeLayerLineColor(LH) = line_col
+                    AxMap1.ShapeLayerLineColor(LH) = win_col
 
                 End If
 
@@ -183,9 +183,9 @@ Partial Public Class frmGIS
             'make sure layer exists
             If IsNothing(dbid) = True Then Exit Sub
 
-            Dim CatCol As Object
+            Dim ExclVals As Object
             Dim LabelCol As Object
-            Dim PIDcol, Lowcol, Highcol As Object
+            Dim CatColour, CatNumber, CatExclude As Object
             Dim Lowval, Highval As Object
             Dim thisShapefile As MapWinGIS.Shapefile
             thisShapefile = AxMap1.Shapefile(LH)
@@ -219,12 +219,12 @@ Partial Public Class frmGIS
                 colid_field = (get_indicator_details(colid, 1))
             End If
 
-            PIDcol = get_layer_details_from_db(current_user_map, dbid, 10)
-            Lowcol = get_layer_details_from_db(current_user_map, dbid, 11)
-            Highcol = get_layer_details_from_db(current_user_map, dbid, 12)
+            CatColour = get_layer_details_from_db(current_user_map, dbid, 10)
+            CatNumber = get_layer_details_from_db(current_user_map, dbid, 11)
+            CatExclude = get_layer_details_from_db(current_user_map, dbid, 12)
             Lowval = get_layer_details_from_db(current_user_map, dbid, 14)
             Highval = get_layer_details_from_db(current_user_map, dbid, 15)
-            CatCol = Highcol
+            ExclVals = CatExclude
             LabelCol = colid
 
             ty = get_layer_details_from_db(Nothing, dbid, 17)
@@ -245,7 +245,7 @@ Partial Public Class frmGIS
                 colid_field = lyr_field_name
             End If
 
-            cat_categorise(lyr_field_name, PIDcol, CatCol, LH, CatType, Lowval, Highval, Lowcol, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
+            cat_categorise(lyr_field_name, CatColour, ExclVals, LH, CatType, Lowval, Highval, CatNumber, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
 
             ' For type 3 layers the legend's first column is blanked and the second is numbered 1,
             ' 2, 3 down the rows.
@@ -288,8 +288,7 @@ Partial Public Class frmGIS
 
         'need to figure out whether this can be edited
 
-        Dim CO As Object
-        Dim CV As Object = 0
+        Dim lindex As Object
         Dim current_TREAT_col As Object
         current_TREAT_col = FeatureDataGrid.CurrentCell.ColumnIndex
         ' Only column 2 holds editable values. An edit started in any other column is cancelled.
@@ -312,14 +311,12 @@ Partial Public Class frmGIS
             End If
         End If
 
-        Dim sort_col As Integer = 100
-
         Dim LID As Object
         ' When the toolbar is hidden, the land id comes from current_LID instead of the combo
         ' selection.
         If ToolStrip4.Visible = True Then
-            CO = ToolStripComboBox3.SelectedIndex
-            LID = CInt(DirectCast(ToolStripComboBox3.Items(CO), clsItemData).ItemData)
+            lindex = ToolStripComboBox3.SelectedIndex
+            LID = CInt(DirectCast(ToolStripComboBox3.Items(lindex), clsItemData).ItemData)
         Else
             LID = current_LID
         End If

@@ -13,8 +13,8 @@ Partial Public Class frmGIS
         Dim sqlg As String
         Dim MyDBg As Database
         Dim myWSg As DBEngine
-        Dim FIDg, FIDname, totalnumber, include, ishidden, NN, imht, postoutput As Object
-        Dim X03sg As Object
+        Dim feature_FID, totalnumber, include, ishidden, NN, included, postoutput As Object
+        Dim list_html As Object
         Dim i As Object
         Dim sf As MapWinGIS.Shapefile
         sf = AxMap1.Shapefile(current_layer)
@@ -24,7 +24,7 @@ Partial Public Class frmGIS
         rsg = MyDBg.OpenRecordset(sqlg)
         If rsg.EOF Then
         Else
-            X03sg = "<ul>"
+            list_html = "<ul>"
             writer.WriteLine("<h3>Relevant features</h3>")
             ' A DAO RecordCount is only complete after MoveLast, so the count is taken there
             ' before returning to the first row.
@@ -38,20 +38,20 @@ Partial Public Class frmGIS
                 i += 1
 
                 postoutput = ""
-                FIDname = rsg.Fields("FID").Value
-                ishidden = is_feature_hidden(FIDname)
-                totalnumber = number_of_features_on_map(FIDname)
+                feature_FID = rsg.Fields("FID").Value
+                ishidden = is_feature_hidden(feature_FID)
+                totalnumber = number_of_features_on_map(feature_FID)
                 include += totalnumber
                 ' Hidden features still add to include, but they are left out of the listed items.
-                If ishidden = False Then X03sg = X03sg & "<li>" & Feature_Type_Name_data_dictionary(FIDname) & " (" & totalnumber & ")</li>"
+                If ishidden = False Then list_html = list_html & "<li>" & Feature_Type_Name_data_dictionary(feature_FID) & " (" & totalnumber & ")</li>"
                 If i = NN Then Exit Do
                 rsg.MoveNext()
             Loop
-            X03sg = X03sg & "</ul>"
-            writer.WriteLine(X03sg)
+            list_html = list_html & "</ul>"
+            writer.WriteLine(list_html)
 
-            Dim ffflag As Object
-            ffflag = 0
+            Dim included_count As Object
+            included_count = 0
             ' The threshold and the index are set up before the per-shape checks below run.
             conn_set_calc_HSI_threshold = get_spatial_metric_setting(IID, 3)
             setup_dindex(IID, sf)
@@ -60,8 +60,8 @@ Partial Public Class frmGIS
             ' - 1.
             Do While i < sf.NumShapes - 1
                 i += 1
-                imht = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
-                If imht = True Then ffflag += 1
+                included = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
+                If included = True Then included_count += 1
 
                 If i = sf.NumShapes - 1 Then Exit Do
             Loop
@@ -86,10 +86,8 @@ Partial Public Class frmGIS
         Dim sqlg As String
         Dim MyDBg As Database
         Dim myWSg As DBEngine
-        Dim LIDg, myint, NN, ii As Object
+        Dim record_count, NN, ii As Object
         Dim nfound As Object
-        Dim X03sg As String
-        Dim i, a As Integer
         myWSg = New DAO.DBEngine
         MyDBg = myWSg.OpenDatabase(current_fmdb, False, False)
         sqlg = "SELECT * from [Data] where [PID] = -3 and [Value ID] = " & FID
@@ -98,7 +96,7 @@ Partial Public Class frmGIS
         If rsg.EOF Then
         Else
             rsg.MoveLast()
-            myint = rsg.RecordCount
+            record_count = rsg.RecordCount
             rsg.MoveFirst()
             NN = 0
             Do
@@ -112,7 +110,7 @@ Partial Public Class frmGIS
                     End If
                     If ii = ShapeGrid.Rows.Count - 1 Then Exit Do
                 Loop
-                If NN = myint Then Exit Do
+                If NN = record_count Then Exit Do
                 rsg.MoveNext()
             Loop
         End If
@@ -167,17 +165,17 @@ Partial Public Class frmGIS
     ''' assessment for id 12.
     ''' </summary>
     Private Sub WebBrowser4_Navigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser4.Navigating
-        Dim ans, current_species_value, j, a, scorings, sff, i, LIDname As Object
+        Dim ans, j, a, scorings, LH, i, recalc_LID As Object
         Dim sf As MapWinGIS.Shapefile
-        Dim lid As String
+        Dim report_file As String
         Dim myURL As String
-        Dim myextension As Object
+        Dim myprefix As Object
         sf = AxMap1.Shapefile(current_layer)
         myURL = e.Url.ToString
 
         ' A 4-character prefix test also matches https links.
-        myextension = myURL.Substring(0, 4)
-        If myextension = "http" Then
+        myprefix = myURL.Substring(0, 4)
+        If myprefix = "http" Then
             ' The page stays put while the link opens in the shell's default handler.
             e.Cancel = True
             Dim myProcess As New Process
@@ -252,10 +250,10 @@ Partial Public Class frmGIS
             ElseIf a = "nbw" Then
                 e.Cancel = True
                 ' The report is regenerated before SM_results_browser.htm is opened.
-                lid = LAD_path & "\SM_results_browser.htm"
+                report_file = LAD_path & "\SM_results_browser.htm"
                 j = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
                 SMA_00_Spatial_Metric_Assessment_Hub(j, True, False)
-                Open_File_Generic(lid)
+                Open_File_Generic(report_file)
             End If
 
             ' This chain is separate from the one above. Its codes differ from those, so at most
@@ -284,13 +282,13 @@ Partial Public Class frmGIS
 
             ElseIf a = "sav" Then
                 ans = Path.GetFileNameWithoutExtension(myURL)
-                sff = CInt(ans)
-                save_shp_file_as(sff)
+                LH = CInt(ans)
+                save_shp_file_as(LH)
                 e.Cancel = True
             ElseIf a = "rem" Then
                 ans = Path.GetFileNameWithoutExtension(myURL)
-                sff = CInt(ans)
-                Remove_Layer(sff)
+                LH = CInt(ans)
+                Remove_Layer(LH)
                 e.Cancel = True
             ElseIf a = "rcf" Then
                 e.Cancel = True
@@ -320,15 +318,15 @@ Partial Public Class frmGIS
 
                     i += 1
 
-                    LIDname = CInt(CType(LIDList.Items(i), clsItemData).ItemData)
+                    recalc_LID = CInt(CType(LIDList.Items(i), clsItemData).ItemData)
 
-                    load_feature_data_local(LIDname)
+                    load_feature_data_local(recalc_LID)
                     ' Only the last LID is saved with False as the fifth argument. Every earlier
                     ' one passes True.
                     If i = LIDList.Items.Count - 1 Then
-                        save_land_data_single_local(LIDname, 0, 0, True, False, True, True)
+                        save_land_data_single_local(recalc_LID, 0, 0, True, False, True, True)
                     Else
-                        save_land_data_single_local(LIDname, 0, 0, True, True, True, True)
+                        save_land_data_single_local(recalc_LID, 0, 0, True, True, True, True)
                     End If
 
                     ToolStripProgressBar1.Value = i + 1
@@ -364,7 +362,7 @@ Partial Public Class frmGIS
     ''' </summary>
     Private Sub Method_report_browser(ByVal MethID As Object)
         Cursor.Current = Cursors.WaitCursor
-        Dim fname, OPID As String
+        Dim fname As String
 
         fname = LAD_path & "\method_rep_" & MethID & ".htm"
 
@@ -497,19 +495,19 @@ Partial Public Class frmGIS
     ''' this menu. The extension comparison is case-sensitive.
     ''' </summary>
     Private Sub open_recent_file(ByVal sfile As Object)
-        Dim aa As Object
+        Dim ext As Object
         Dim result As Object
 
 
         ' The flag is reset before any file is opened.
         file_already_opened_flag = False
-        aa = sfile.Substring(sfile.Length - 4)
-        If aa = ".efa" Then
+        ext = sfile.Substring(sfile.Length - 4)
+        If ext = ".efa" Then
             result = 1
             lastpath_efa = Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_efa", lastpath_efa)
 
-        ElseIf aa = ".bmd" Then
+        ElseIf ext = ".bmd" Then
             result = 2
             lastpath_bmd = Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)

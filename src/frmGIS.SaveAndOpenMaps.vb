@@ -43,18 +43,18 @@ Partial Public Class frmGIS
             ' Both counters start at -1 so that the first increment gives 0.
             Dim ordercount As Object = -1
             Dim Layercount As Object = -1
-            Dim map_fn, Type, c_layer, temp, str, fileID_tmp As Object
+            Dim map_fn, Type, c_layer, temp, layer_name, fileID_tmp As Object
             Dim F_colour_c As Object
             Do
                 Layercount = Layercount + 1
                 c_layer = LayerGrid.Rows(Layercount).Cells("LH").Value
-                str = LayerGrid.Rows(Layercount).Cells("Layer").Value  '' Layer name
+                layer_name = LayerGrid.Rows(Layercount).Cells("Layer").Value  '' Layer name
                 map_fn = AxMap1.LayerFilename(c_layer)
                 ' Layers with no file name are skipped and use up no order number, so saved Order
                 ' values stay contiguous from 0. For example, with grid rows A (file), B (no file)
                 ' and C (file), A gets Order 0 and C gets Order 1.
                 If IsNothing(map_fn) Or map_fn = "" Then
-                    MsgBox("The map layer: " & str & " needs to be saved as a shapefile for it to be saved within the map.", MsgBoxStyle.Exclamation, "Save map")
+                    MsgBox("The map layer: " & layer_name & " needs to be saved as a shapefile for it to be saved within the map.", MsgBoxStyle.Exclamation, "Save map")
                 Else
                     ordercount = ordercount + 1
                     Type = get_shapefile_type_without_opening_file(map_fn)
@@ -132,22 +132,22 @@ Partial Public Class frmGIS
                 Dim count As Object = data.RecordCount
                 data.MoveFirst()
                 Dim number = 0
-                Dim temp3 As Object
+                Dim in_grid As Object
                 Do
                     number = number + 1
-                    temp3 = False
+                    in_grid = False
                     fileID_tmp = data.Fields("FileID").Value
                     If LayerGrid.Rows.Count > 0 Then
                         Layercount = -1
                         Do
                             Layercount = Layercount + 1
-                            If LayerGrid.Rows(Layercount).Cells("DBID").Value = fileID_tmp Then temp3 = True
+                            If LayerGrid.Rows(Layercount).Cells("DBID").Value = fileID_tmp Then in_grid = True
                             If Layercount = LayerGrid.Rows.Count - 1 Then Exit Do
                         Loop
                     End If
                     ' Any stored row for this map whose FileID no longer matches a DBID in the
                     ' grid is deleted.
-                    If temp3 = False Then data.Delete()
+                    If in_grid = False Then data.Delete()
                     If number = count Then Exit Do
                     data.MoveNext()
                 Loop
@@ -215,7 +215,6 @@ Partial Public Class frmGIS
         ' The map stays hidden while layers load and is shown again at the end.
         AxMap1.Visible = False
         Dim strSQL As String
-        Dim tempstr As Object = -1
         Dim fn As Object
         Dim dbe As New DBEngine
         Dim dataBase As Database = dbe.OpenDatabase(current_project)
@@ -288,7 +287,6 @@ Partial Public Class frmGIS
     Private Function open_project_map_files()
         Dim strSQL As String
         Dim open_successful = True
-        Dim tempstr As Object = -1
         Dim dbe As New DBEngine
         Dim dataBase As Database = dbe.OpenDatabase(current_project)
         Dim data As Recordset
@@ -330,7 +328,7 @@ Partial Public Class frmGIS
                         data.Close()
                         ' This jumps past the layer list and grid setup straight to closing the
                         ' database.
-                        GoTo 100
+                        GoTo close_db
                     End If
                 End If
                 data.Close()
@@ -340,7 +338,7 @@ Partial Public Class frmGIS
         LayerList(False)
         setup_layers_from_project_data()
         If current_layer <> -1 Then setup_display_data_grid_horizontal(current_layer, Me.MapDataGrid, False)
-100:
+close_db:
         data = Nothing
         dataBase.Close()
         dataBase = Nothing

@@ -14,15 +14,15 @@ Partial Public Class frmGIS
     Private Sub save_layer_edits()
         LayerGrid.Enabled = True
         Move_Shape = False
-        Dim landid As Object
-        Dim FT_index As Object
-        Dim land As Object
+        Dim new_FID As Object
+        Dim type_name As Object
+        Dim GID As Object
         Dim siz As Object
         Dim z As Object
         Dim lid As Object
-        Dim check As Object
+        Dim LID_index As Object
         Dim FT_name As Object
-        Dim landn As Object
+        Dim land_name_index As Object
         Dim Row As Object
         Dim aa As Object
         Dim ee As Object
@@ -139,11 +139,11 @@ Partial Public Class frmGIS
                                 ' unlinked.
                                 If myinputbox_Cancel Then
                                     zeroc = False
-                                    check = get_shape_index_from_name(shpfile, "LID")
+                                    LID_index = get_shape_index_from_name(shpfile, "LID")
                                     ee = -1
                                     Do
                                         ee += 1
-                                        If shpfile.CellValue(check, ee) = 0 Then
+                                        If shpfile.CellValue(LID_index, ee) = 0 Then
                                             zeroc = True
                                         End If
                                         If ee = shpfile.NumShapes - 1 Then Exit Do
@@ -160,34 +160,34 @@ Partial Public Class frmGIS
                             ' Reached after the dialog closes, and also when it throws, since the
                             ' exception is swallowed. Automatic record creation is skipped and
                             ' only the areas are worked out.
-                            GoTo l2
+                            GoTo find_areas
                         End If
 ' Creates one feature record for each new row. The feature type comes from the selected palette
-' button and the land from the combo box.
+' button and the group from the combo box.
 add_automatically:
                         Row = z
                         Do
                             Row += 1
-                            landid = get_FID_from_selected_button()
-                            land = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
-                            FT_index = Feature_Type_Name_data_dictionary(landid)
-                            FT_name = get_new_feature_name(FT_index)
-                            add_new_land_withname(land, FT_name, landid, 1)
+                            new_FID = get_FID_from_selected_button()
+                            GID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+                            type_name = Feature_Type_Name_data_dictionary(new_FID)
+                            FT_name = get_new_feature_name(type_name)
+                            add_new_land_withname(GID, FT_name, new_FID, 1)
                             lid = get_new_land_details(1)
                             shape = ShapeGrid.Rows(Row).Cells("SID").Value
-                            check = get_shape_index_from_name(shpfile, "LID")
-                            landn = get_shape_index_from_name(shpfile, "Land name")
+                            LID_index = get_shape_index_from_name(shpfile, "LID")
+                            land_name_index = get_shape_index_from_name(shpfile, "Land name")
                             ' The new record's id goes into the LID column and its name into Land
                             ' name. The LID column is what links a shape to its feature data.
                             shpfile.StartEditingTable()
-                            shpfile.EditCellValue(check, shape, lid)
-                            shpfile.EditCellValue(landn, shape, FT_name)
+                            shpfile.EditCellValue(LID_index, shape, lid)
+                            shpfile.EditCellValue(land_name_index, shape, FT_name)
                             shpfile.StopEditingTable(True)
 
                             If Row = ShapeGrid.Rows.Count - 1 Then Exit Do
 
                         Loop
-l2:
+find_areas:
                         ' The grid is rebuilt again so it shows the LID values just written before
                         ' the areas of the new rows are worked out.
                         If AutoArea Then
@@ -311,8 +311,8 @@ l2:
 
     ''' <summary>
     ''' Builds the colour categories for layer LH from settings held at fixed row positions in
-    ''' CatSettingsGrid. Row 0 is the field, 1 the break type, 2 the labels, 3 the variable, 4 the
-    ''' category count, and 5 and 6 the value range.
+    ''' CatSettingsGrid. Row 0 is the field, 1 the break type, 2 the exclusion values, 3 the colour
+    ''' scheme, 4 the category count, and 5 and 6 the value range.
     ''' </summary>
     Private Sub cat_hub(ByVal LH As Integer, ByVal displaywaitcursor As Boolean)
 
@@ -323,12 +323,12 @@ l2:
             End If
             clear_selection(2)
 
-            Dim catvar, nums, nlabs As Object
-            Dim fid As Object
+            Dim colour_scheme, nums, excl_vals As Object
+            Dim field_id As Object
             Dim brks As Object
             Dim startval, finishval As Object
-            Dim catv, cats, drc As Object
-            nlabs = CatSettingsGrid.Rows(2).Cells("Value hidden").Value
+            Dim catv, grid_row, is_visible As Object
+            excl_vals = CatSettingsGrid.Rows(2).Cells("Value hidden").Value
             brks = CatSettingsGrid.Rows(1).Cells("Value hidden").Value
             ' Only break type 2 uses an explicit start and end value. Other types pass Nothing for
             ' both.
@@ -356,32 +356,32 @@ l2:
                 Exit Sub
             End If
 
-            catvar = CatSettingsGrid.Rows(3).Cells("Value hidden").Value
-            fid = CatSettingsGrid.Rows(0).Cells("Value hidden").Value
+            colour_scheme = CatSettingsGrid.Rows(3).Cells("Value hidden").Value
+            field_id = CatSettingsGrid.Rows(0).Cells("Value hidden").Value
             ' For type 1 layers, a field id of 0 means the field name is taken from the visible
             ' Value cell instead of being looked up.
             If current_layer_SFT = 1 Then
-                If fid <> 0 Then
-                    catv = get_DBF_name(fid)
+                If field_id <> 0 Then
+                    catv = get_DBF_name(field_id)
                 Else
 
                     catv = CatSettingsGrid.Rows(0).Cells("Value").Value
                 End If
-                cat_categorise(catv, catvar, nlabs, LH, brks, startval, finishval, nums, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
-                drc = AxMap1.LayerVisible(current_layer)
+                cat_categorise(catv, colour_scheme, excl_vals, LH, brks, startval, finishval, nums, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
+                is_visible = AxMap1.LayerVisible(current_layer)
                 ' A hidden layer is made visible so its new categories can be seen, and its
                 ' LayerGrid row is marked to match.
-                If drc = False Then
+                If is_visible = False Then
                     AxMap1.LayerVisible(current_layer) = True
-                    cats = LayerGrid.CurrentCell.RowIndex
-                    Me.LayerGrid.Rows(cats).Cells("Visible").Value = "X"
+                    grid_row = LayerGrid.CurrentCell.RowIndex
+                    Me.LayerGrid.Rows(grid_row).Cells("Visible").Value = "X"
                 End If
 
             ElseIf current_layer_SFT = 3 Then
                 ' For type 3 layers the field id is an index into the shapefile's own fields.
                 Dim shp As MapWinGIS.Shapefile = AxMap1.Shapefile(LH)
-                catv = shp.Field(fid).Name
-                cat_categorise(catv, catvar, nlabs, LH, brks, startval, finishval, nums, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
+                catv = shp.Field(field_id).Name
+                cat_categorise(catv, colour_scheme, excl_vals, LH, brks, startval, finishval, nums, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
             End If
             If displaywaitcursor = True Then
                 System.Windows.Forms.Cursor.Current = Cursors.Default

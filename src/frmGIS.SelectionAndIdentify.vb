@@ -90,33 +90,33 @@ exiting:
         sf = AxMap1.Shapefile(current_layer)
         Dim datafilename As Object
         datafilename = sf.Filename
-        Dim Csf As Object
-        Dim CID As Object
-        Dim CLH As Object
-        Dim catname As Object
+        Dim Cexclude_NA As Object
+        Dim Ccolour As Object
+        Dim Cfield_ID As Object
+        Dim Cnumber As Object
         Dim Crange_type As Object
         If Cat_clear = True Then
-            Csf = Nothing
-            CID = Nothing
-            CLH = Nothing
-            catname = Nothing
+            Cexclude_NA = Nothing
+            Ccolour = Nothing
+            Cfield_ID = Nothing
+            Cnumber = Nothing
             Crange_type = Nothing
         Else
             ' The settings grid rows have fixed meanings: 0 field, 1 range type, 2 exclude NA, 3
-            ' colour, 4 name, 5 min, 6 max. Reordering the rows breaks both save paths.
-            Csf = CatSettingsGrid.Rows(2).Cells("Value hidden").Value
-            CID = CatSettingsGrid.Rows(3).Cells("Value hidden").Value
-            CLH = CatSettingsGrid.Rows(0).Cells("Value hidden").Value
-            If IsNothing(CLH) Then
+            ' colour, 4 number, 5 min, 6 max. Reordering the rows breaks both save paths.
+            Cexclude_NA = CatSettingsGrid.Rows(2).Cells("Value hidden").Value
+            Ccolour = CatSettingsGrid.Rows(3).Cells("Value hidden").Value
+            Cfield_ID = CatSettingsGrid.Rows(0).Cells("Value hidden").Value
+            If IsNothing(Cfield_ID) Then
                 Dim attname As Object
                 attname = CatSettingsGrid.Rows(0).Cells("Value").Value
                 Dim n As Object
                 n = get_shape_index_from_name(sf, attname)
                 ' With no hidden value, the field index is stored negated, so field 3 is stored as
                 ' -3.
-                CLH = 0 - n
+                Cfield_ID = 0 - n
             End If
-            catname = CatSettingsGrid.Rows(4).Cells("Value").Value
+            Cnumber = CatSettingsGrid.Rows(4).Cells("Value").Value
             Crange_type = CatSettingsGrid.Rows(1).Cells("Value hidden").Value
         End If
         ' An empty filename means the categorisation belongs to a memory layer, so it is kept in
@@ -124,30 +124,30 @@ exiting:
         If datafilename = "" Then
             'If this test is true, the classification has been applied to a memory later.
             'Save settings in memory table
-            Dim nextrow As Object
-            nextrow = -1
-            'this bit of code sets nextrow to the first empty record in the set (deleted records do not appear in the Memory layer)
+            Dim layer_row As Object
+            layer_row = -1
+            'this bit of code sets layer_row to the row of the current layer, or to the last row if there is none
             Do
-                nextrow = nextrow + 1
-                If MemCatSettingsGrid.Rows(nextrow).Cells("LH").Value = current_layer Then
+                layer_row = layer_row + 1
+                If MemCatSettingsGrid.Rows(layer_row).Cells("LH").Value = current_layer Then
                     Exit Do
                 End If
-                If nextrow = MemCatSettingsGrid.Rows.Count - 1 Then
+                If layer_row = MemCatSettingsGrid.Rows.Count - 1 Then
                     Exit Do
                 End If
             Loop
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Field ID").Value = CLH
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Colour").Value = CID
-            MemCatSettingsGrid.Rows(nextrow).Cells("LH").Value = current_layer
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Number").Value = catname
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Exclude NA").Value = Csf
+            MemCatSettingsGrid.Rows(layer_row).Cells("Cat Field ID").Value = Cfield_ID
+            MemCatSettingsGrid.Rows(layer_row).Cells("Cat Colour").Value = Ccolour
+            MemCatSettingsGrid.Rows(layer_row).Cells("LH").Value = current_layer
+            MemCatSettingsGrid.Rows(layer_row).Cells("Cat Number").Value = Cnumber
+            MemCatSettingsGrid.Rows(layer_row).Cells("Cat Exclude NA").Value = Cexclude_NA
             ' When the settings are being cleared, Crange_type is Nothing, and CInt turns that
             ' into 0.
-            MemCatSettingsGrid.Rows(nextrow).Cells("Cat Range Type").Value = CInt(Crange_type)
+            MemCatSettingsGrid.Rows(layer_row).Cells("Cat Range Type").Value = CInt(Crange_type)
             ' Min and max are written only when they are numeric. Otherwise the row keeps whatever
             ' value it had before.
-            If IsNumeric(CatSettingsGrid.Rows(5).Cells("Value").Value) Then MemCatSettingsGrid.Rows(nextrow).Cells("Cat Range Min").Value = CDbl(CatSettingsGrid.Rows(5).Cells("Value").Value)
-            If IsNumeric(CatSettingsGrid.Rows(6).Cells("Value").Value) Then MemCatSettingsGrid.Rows(nextrow).Cells("Cat Range Max").Value = CDbl(CatSettingsGrid.Rows(6).Cells("Value").Value)
+            If IsNumeric(CatSettingsGrid.Rows(5).Cells("Value").Value) Then MemCatSettingsGrid.Rows(layer_row).Cells("Cat Range Min").Value = CDbl(CatSettingsGrid.Rows(5).Cells("Value").Value)
+            If IsNumeric(CatSettingsGrid.Rows(6).Cells("Value").Value) Then MemCatSettingsGrid.Rows(layer_row).Cells("Cat Range Max").Value = CDbl(CatSettingsGrid.Rows(6).Cells("Value").Value)
         Else
             'the map has already been saved so save the categorisation settings to the database
             Dim db As DAO.Database
@@ -163,10 +163,10 @@ exiting:
             End If
             rs.Fields("MapID").Value = current_user_map
             rs.Fields("FileID").Value = dbid
-            rs.Fields("IID").Value = CLH
-            rs.Fields("Cat Colour").Value = CID
-            rs.Fields("Cat Number").Value = catname
-            rs.Fields("Cat Exclude NA").Value = Csf
+            rs.Fields("IID").Value = Cfield_ID
+            rs.Fields("Cat Colour").Value = Ccolour
+            rs.Fields("Cat Number").Value = Cnumber
+            rs.Fields("Cat Exclude NA").Value = Cexclude_NA
             rs.Fields("Cat Range Type").Value = CInt(Crange_type)
             If IsNumeric(CatSettingsGrid.Rows(5).Cells("Value").Value) Then rs.Fields("Cat Range Min").Value = CDbl(CatSettingsGrid.Rows(5).Cells("Value").Value)
             If IsNumeric(CatSettingsGrid.Rows(6).Cells("Value").Value) Then rs.Fields("Cat Range Max").Value = CDbl(CatSettingsGrid.Rows(6).Cells("Value").Value)
@@ -190,23 +190,21 @@ exiting:
         End If
         Dim sf As Shapefile
         sf = AxMap1.Shapefile(current_layer)
-        Dim CheckShape As Object
-        CheckShape = ClipRadius
-        Dim no_metric As Object
-        no_metric = Nothing
-        Dim newlayer, area3035, matchcount, shape1, buffer3035, Cmap1, COMap, d1, z2, Z, COMapNam As Object
+        Dim check_radius As Object
+        check_radius = ClipRadius
+        Dim newlayer, area3035, matchcount, shape1, buffer3035, LID_index, shape_FID, dbf_name, density, Z, focal_shape As Object
         Dim sf3 As Shapefile
         newlayer = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
         sf3 = AxMap1.Shapefile(CInt(newlayer))
-        d1 = get_indicator_details(IID, 5)
-        Z = get_shape_index_from_name(sf, d1)
-        Cmap1 = get_shape_index_from_name(sf, "LID")
+        dbf_name = get_indicator_details(IID, 5)
+        Z = get_shape_index_from_name(sf, dbf_name)
+        LID_index = get_shape_index_from_name(sf, "LID")
         matchcount = 0
-        COMapNam = sf3.Shape(current_shape)
-        area3035 = COMapNam.Area
+        focal_shape = sf3.Shape(current_shape)
+        area3035 = focal_shape.Area
         'select current shape
         sf3.ShapeSelected(current_shape) = True
-        buffer3035 = add_poly_buffer(newlayer, CheckShape, "Focal shape buffered 3035", False, 3035, AxMap1)
+        buffer3035 = add_poly_buffer(newlayer, check_radius, "Focal shape buffered 3035", False, 3035, AxMap1)
         'unselect current shape in shapefile
         sf3.ShapeSelected(current_shape) = False
         Dim buffer_sf As Shapefile
@@ -219,7 +217,7 @@ exiting:
         ' The shape's own area is subtracted so the density refers only to the ring around it.
         newarea_diff = newarea - area3035
         shape1 = sf3.Shape(current_shape)
-        Dim counter, shape2, distance, num_shapes, shape_check As Object
+        Dim counter, shape2, distance, num_shapes, shape_LID As Object
         num_shapes = sf3.NumShapes - 1
         counter = -1
         With sf3
@@ -228,15 +226,15 @@ exiting:
                 If counter <> current_shape Then
                     ' The attribute is read from the original layer using an index into the
                     ' reprojected copy, so both layers must keep the same shape order.
-                    shape_check = sf.CellValue(CInt(Cmap1), CInt(counter))
-                    COMap = Land_Feature_data_dictionary(CInt(shape_check))
-                    If COMap = FID Then
+                    shape_LID = sf.CellValue(CInt(LID_index), CInt(counter))
+                    shape_FID = Land_Feature_data_dictionary(CInt(shape_LID))
+                    If shape_FID = FID Then
                         shape2 = sf3.Shape(counter)
                         'distance between core area and target shape
                         distance = shape1.Distance(shape2)
                         ' A shape exactly on the radius counts here. select_by_distance uses a
                         ' strict less-than instead.
-                        If distance <= CheckShape Then
+                        If distance <= check_radius Then
                             matchcount = matchcount + 1
                         End If
                     End If
@@ -247,12 +245,12 @@ exiting:
         ' This conversion to km² assumes the 3035 layer measures in metres. The distances compared
         ' against the 1000 radius use the same units.
         newarea_diff = newarea_diff / 1000000
-        z2 = matchcount / newarea_diff
+        density = matchcount / newarea_diff
         ' Both temporary layers are removed by name so repeated checks do not pile up layers on
         ' the map.
         modGISCore.remove_layer_by_name("Focal shape buffered 3035", AxMap1)
         modGISCore.remove_layer_by_name("3035", AxMap1)
-        spatial_data_coherence_check = z2
+        spatial_data_coherence_check = density
     End Function
     Private Sub select_by_distance()
         'Select other shapes within a given distance of the current shape
@@ -262,10 +260,8 @@ exiting:
         If IsNumeric(ans) = False Then Exit Sub
         Dim sf As Shapefile
         sf = AxMap1.Shapefile(current_layer) 'get original layer
-        Dim CheckShape As Object
-        CheckShape = ans
-        Dim no_metric As Object
-        no_metric = Nothing
+        Dim check_distance As Object
+        check_distance = ans
         Dim newlayer, shape1, counter, shape2, distance, num_shapes As Object
         newlayer = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
         Dim sf2 As Shapefile
@@ -283,7 +279,7 @@ exiting:
                     shape2 = sf2.Shape(counter)
                     'Get the distance between the cursor and target shape
                     distance = shape1.Distance(shape2)
-                    If distance < CheckShape Then sf2.ShapeSelected(counter) = True
+                    If distance < check_distance Then sf2.ShapeSelected(counter) = True
                 End If
                 If counter = num_shapes Then Exit Do
             Loop
@@ -392,8 +388,6 @@ exiting:
         Dim SelectedShapes As MapWinGIS.SelectionList
         SelectedShapes = AxMap1.IdentifiedShapes
         If SelectedShapes.Count > 0 Then
-            Dim cnt As Object
-            cnt = 0
             Dim hdl As Object
             hdl = False
             Dim j As Object

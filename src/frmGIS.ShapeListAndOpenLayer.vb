@@ -274,11 +274,11 @@ Partial Public Class frmGIS
     Private Sub add_remaining_features(ByVal dgv As DataGridView)
         ' This subrutine adds the remaining features to the map 'MapDataGrid'
 
-        Dim WSPID As String = "SELECT * from [Land]"
+        Dim sSQL As String = "SELECT * from [Land]"
 
         Dim engine As New DBEngine()
         Dim DBcurr As Database = engine.OpenDatabase(current_fmdb, False, False)
-        Dim rs As DAO.Recordset = DBcurr.OpenRecordset(WSPID)
+        Dim rs As DAO.Recordset = DBcurr.OpenRecordset(sSQL)
 
         If Not rs.EOF Then ' empty MapDataGrid otherwise
 
@@ -504,8 +504,8 @@ DONTADD:
             ElseIf ans = vbYes Then
                 Dim sfile_reproject As Object = save_shp_dialog(SaveFileDialog1, 2, sfile, False)
                 If LayerGrid.Rows.Count > 0 Then
-                    Dim file_without_ext As Object = check_layers_being_overwritten(sfile_reproject)
-                    If file_without_ext <> "" Then
+                    Dim removed_layer As Object = check_layers_being_overwritten(sfile_reproject)
+                    If removed_layer <> "" Then
                         delete_shapefile_files(sfile_reproject)
                     End If
                 End If
@@ -538,7 +538,7 @@ DONTADD:
 
                     ' This is a position, not a handle. It is converted at the LayerHandle call
                     ' below.
-                    Dim layerHandle2 = AxMap1.NumLayers - 1
+                    Dim layerPosition = AxMap1.NumLayers - 1
                     sf1.Close()
 
                     ' The reprojected copy is written to the chosen path and then dropped from the
@@ -546,7 +546,7 @@ DONTADD:
                     sf2.SaveAs(sfile_reproject)
 
                     Dim layerhandle4 As Object
-                    layerhandle4 = AxMap1.LayerHandle(layerHandle2)
+                    layerhandle4 = AxMap1.LayerHandle(layerPosition)
                     AxMap1.RemoveLayer(layerhandle4)
                     If AxMap1.NumLayers = 0 Then BM = Background_Map(BM, False, AxMap1, Label5)
 

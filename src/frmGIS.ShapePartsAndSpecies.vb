@@ -24,7 +24,7 @@ Partial Public Class frmGIS
         DBEngine = New DAO.DBEngine
         l_db = DBEngine.OpenDatabase(current_fmdb)
 
-        Dim l_ir As Object
+        Dim l_IType As Object
         Dim l_field As Object
         Dim l_name As Object
         Dim l_value As Object
@@ -61,20 +61,20 @@ Partial Public Class frmGIS
             ' saved.
             Select Case l_Type
                 Case "E"
-                    l_ir = 1
+                    l_IType = 1
                 Case "B"
-                    l_ir = 2
+                    l_IType = 2
                 Case "Q"
-                    l_ir = 3
+                    l_IType = 3
                 Case "F"
-                    l_ir = 4
+                    l_IType = 4
                 Case "S"
-                    l_ir = 4
+                    l_IType = 4
                 Case Else
-                    l_ir = Nothing
+                    l_IType = Nothing
             End Select
 
-            l_rs.Fields("IType").Value = l_ir
+            l_rs.Fields("IType").Value = l_IType
             l_rs.Fields("IID").Value = l_IID
             l_rs.Fields("Value").Value = l_value
 

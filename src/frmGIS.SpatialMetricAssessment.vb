@@ -40,9 +40,9 @@ Partial Public Class frmGIS
     Private Sub Spatial_Metric_Assessment(ByVal IID As Integer, ByVal display_fulltext As Boolean, ByVal run_assess As Boolean)
 
         Dim s As Object, V As Object, shpfile As MapWinGIS.Shapefile, shpfile_proj As MapWinGIS.Shapefile
-        Dim land_cover_column_shape_index As Object
+        Dim habitat_column_index As Object
         Dim everything_ready As Object
-        Dim report_details As Object, m, LID_value_for_RS As Object
+        Dim feature_combinations As Object, m, LID_value_for_RS As Object
         Dim interface_image, interface_image_tooltip As String
         Dim processing_time, estimated_processing_time
 
@@ -52,7 +52,7 @@ Partial Public Class frmGIS
 
         ' The value returned here is later shown as the number of feature combinations and is
         ' passed to the processing time estimate.
-        report_details = Spatial_Metric_Settings_report(IID, WebBrowser6, AxMap1, SelectedFeaturesOnlyforSM)
+        feature_combinations = Spatial_Metric_Settings_report(IID, WebBrowser6, AxMap1, SelectedFeaturesOnlyforSM)
 
         If run_assess = True Then
             Label3.Text = "Calculating..."
@@ -79,8 +79,8 @@ Partial Public Class frmGIS
             OutFile = LAD_path & "\SM_results_browser.htm"
         End If
 
-        Dim feasible_solution
-        feasible_solution = False
+        Dim feature_included
+        feature_included = False
 
         ' Every GoTo inside this block leaves the Using, so the writer is disposed on early exits
         ' as well.
@@ -122,12 +122,12 @@ Partial Public Class frmGIS
                 GoTo endpre
             End If
 
-            Dim impacted_feature_index, temp_index_LID, feature_LID, habitat_column_shape_index
+            Dim LID_index, land_name_index, feature_LID, habitat_column_name
 
-            habitat_column_shape_index = get_indicator_details(IID, 5)
-            impacted_feature_index = get_shape_index_from_name(shpfile, "LID")
-            temp_index_LID = get_shape_index_from_name(shpfile, "Land name")
-            land_cover_column_shape_index = get_shape_index_from_name(shpfile, habitat_column_shape_index)
+            habitat_column_name = get_indicator_details(IID, 5)
+            LID_index = get_shape_index_from_name(shpfile, "LID")
+            land_name_index = get_shape_index_from_name(shpfile, "Land name")
+            habitat_column_index = get_shape_index_from_name(shpfile, habitat_column_name)
 
             'Check whether there are any flagged impacts
 
@@ -140,10 +140,10 @@ Partial Public Class frmGIS
             Do While counter < shpfile.NumShapes - 1
                 counter = counter + 1
 
-                feasible_solution = conn_14_is_feature_included_based_on_HSI(shpfile, counter, IID)
-                If feasible_solution = True Then
+                feature_included = conn_14_is_feature_included_based_on_HSI(shpfile, counter, IID)
+                If feature_included = True Then
 
-                    feature_LID = shpfile.Cellvalue(impacted_feature_index, counter) 'LID of impacted feature
+                    feature_LID = shpfile.Cellvalue(LID_index, counter) 'LID of impacted feature
 
                     LID_value_for_RS = get_LID_save_status(feature_LID, 1, "Recalc")
 
@@ -211,7 +211,7 @@ Partial Public Class frmGIS
                     Dim met
                     ' If the habitat result column is missing, the metric has never been written
                     ' to this layer and must be recalculated.
-                    V = get_shape_index_from_name(shpfile, habitat_column_shape_index)
+                    V = get_shape_index_from_name(shpfile, habitat_column_name)
 
                     If V = -1 Then
                         met = "Recalc"
@@ -287,13 +287,13 @@ Partial Public Class frmGIS
                     ' Estimation modes: 1 both options on, 2 HSI transfer only, 3 connections
                     ' only, 4 neither.
                     If override_connections = True And override_HSI_trans = True Then
-                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(report_details, 1)
+                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(feature_combinations, 1)
                     ElseIf override_connections = False And override_HSI_trans = True Then
-                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(report_details, 2)
+                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(feature_combinations, 2)
                     ElseIf override_connections = True And override_HSI_trans = False Then
-                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(report_details, 3)
+                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(feature_combinations, 3)
                     Else
-                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(report_details, 4)
+                        processing_time = processing_time_estimation_using_evolving_equation_from_settings(feature_combinations, 4)
                     End If
 
                     ' A non-positive estimate is shown as "unknown" instead of a converted time.
@@ -302,7 +302,7 @@ Partial Public Class frmGIS
                     Else
                         estimated_processing_time = ConvertSecondsToMinutesAndSeconds(processing_time)
                     End If
-                    f1.WriteLine("<p>Number of feature combinations to process: " & report_details & ". " & "Estimated calculation time: " & estimated_processing_time & ".</p>")
+                    f1.WriteLine("<p>Number of feature combinations to process: " & feature_combinations & ". " & "Estimated calculation time: " & estimated_processing_time & ".</p>")
 
 
                     If US_conn_override_connections = 2 Or US_conn_override_HSI_trans = 2 Then
@@ -367,12 +367,12 @@ Partial Public Class frmGIS
                     Do
                         counter = counter + 1
 
-                        feature_LID = shpfile.Cellvalue(impacted_feature_index, counter) 'LID of impacted feature
+                        feature_LID = shpfile.Cellvalue(LID_index, counter) 'LID of impacted feature
                         LID_value_for_RS = get_LID_save_status(feature_LID, 1, "Recalc")
 
                         If LID_value_for_RS = 1 Then
                             LIDList.Items.Add(New clsItemData(feature_LID, feature_LID))
-                            f1.WriteLine("<li>" & shpfile.Cellvalue(temp_index_LID, counter) & "</li>")
+                            f1.WriteLine("<li>" & shpfile.Cellvalue(land_name_index, counter) & "</li>")
                         End If
                         If counter = shpfile.NumShapes - 1 Then Exit Do
                     Loop
@@ -438,8 +438,8 @@ endpre:
                 ' may have created the column.
                 shpfile = AxMap1.get_Shapefile(current_layer)
 
-                habitat_column_shape_index = get_indicator_details(IID, 5)
-                land_cover_column_shape_index = get_shape_index_from_name(shpfile, habitat_column_shape_index)
+                habitat_column_name = get_indicator_details(IID, 5)
+                habitat_column_index = get_shape_index_from_name(shpfile, habitat_column_name)
 
                 Dim feature_s As Object
                 everything_ready = False
@@ -448,7 +448,7 @@ endpre:
                     counter = counter + 1
                     ' If no feature has a value above zero, every essential habitat is present but
                     ' they are out of range of each other.
-                    feature_s = shpfile.CellValue(land_cover_column_shape_index, counter)
+                    feature_s = shpfile.CellValue(habitat_column_index, counter)
 
                     If feature_s > 0 Then
                         everything_ready = True
@@ -458,7 +458,7 @@ endpre:
                     If counter = shpfile.NumShapes - 1 Then Exit Do
                 Loop
 
-                If everything_ready = False And land_cover_column_shape_index <> -1 Then
+                If everything_ready = False And habitat_column_index <> -1 Then
                     f1.WriteLine("<h3>Range</h3>")
                     f1.WriteLine("<p>The spatial HSI is zero for all features. All essential habitats are present, but one or more are out of range of the others.</p>")
                 End If
@@ -502,7 +502,7 @@ endpre:
             ' The layer list is refreshed first, so that it includes the "3035" layers left by the
             ' assessment, which are removed next.
             LayerList(True)
-            Dim l4
+            Dim temp_LH
             Dim counter2
             counter2 = -1
             Do
@@ -510,8 +510,8 @@ endpre:
                 ' Map layers are removed without refreshing the grid inside the loop, so row
                 ' indices stay valid until LayerList runs again.
                 If LayerGrid.Rows(counter2).Cells("Layer").Value = "3035" Then
-                    l4 = LayerGrid.Rows(counter2).Cells("LH").Value
-                    AxMap1.RemoveLayer(l4)
+                    temp_LH = LayerGrid.Rows(counter2).Cells("LH").Value
+                    AxMap1.RemoveLayer(temp_LH)
                 End If
                 If counter2 = LayerGrid.Rows.Count - 1 Then
                     Exit Do

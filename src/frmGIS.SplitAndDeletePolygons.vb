@@ -13,7 +13,7 @@ Partial Public Class frmGIS
         'delete the selected shapes from the layer
         Dim i As Integer
         Dim j As Integer
-        Dim temp_holder, FIDtoDel, newrow As Object
+        Dim temp_holder, LIDtoDel, newrow As Object
         Dim SFtomodify, SFholder As Shapefile
 
         SFtomodify = AxMap1.Shapefile(current_layer)
@@ -56,10 +56,10 @@ Partial Public Class frmGIS
                 'we are copying the unselected shape to the out file
                 newrow = newrow + 1
                 DGV_DataSplit.Rows.Add()
-                ' FIDtoDel is reused here as the grid row index; it equals newrow because the grid
+                ' LIDtoDel is reused here as the grid row index; it equals newrow because the grid
                 ' was cleared above.
-                FIDtoDel = DGV_DataSplit.Rows.Count - 1
-                DGV_DataSplit.Rows(FIDtoDel).Cells("SID").Value = newrow
+                LIDtoDel = DGV_DataSplit.Rows.Count - 1
+                DGV_DataSplit.Rows(LIDtoDel).Cells("SID").Value = newrow
                 Dim my_shape As MapWinGIS.Shape
                 my_shape = SFtomodify.Shape(i)
                 Dim shape_index As Integer = SFholder.EditAddShape(my_shape)
@@ -67,12 +67,12 @@ Partial Public Class frmGIS
                     temp_holder = SFtomodify.Field(k).Name
                     Dim cpy_value = SFtomodify.CellValue(k, i)
                     SFholder.EditCellValue(k, shape_index, cpy_value)
-                    DGV_DataSplit.Rows(FIDtoDel).Cells(temp_holder).Value = SFtomodify.CellValue(k, i)
+                    DGV_DataSplit.Rows(LIDtoDel).Cells(temp_holder).Value = SFtomodify.CellValue(k, i)
                 Next k
             Else
-                ' Here FIDtoDel holds the value of field j, which is looked up by the name LID.
-                FIDtoDel = SFtomodify.CellValue(j, i)
-                DeleteList.Items.Add(FIDtoDel)
+                ' Here LIDtoDel holds the value of field j, which is looked up by the name LID.
+                LIDtoDel = SFtomodify.CellValue(j, i)
+                DeleteList.Items.Add(LIDtoDel)
             End If
             If i = SFtomodify.NumShapes - 1 Then Exit Do
         Loop
@@ -149,14 +149,14 @@ Partial Public Class frmGIS
         Dim temp_holder, areaToGet, ungrouped_layer As Object
         Dim SFtomodify, SFholder As Shapefile
 
-        Dim temp_tag, plugin_LID, plugin_group_LID, new_LID, FIDtoDel, newrow As Object
+        Dim land_FID, plugin_LID, plugin_group_LID, new_LID, new_SID, newrow As Object
 
         NewLIDList.Items.Clear()
 
         plugin_LID = current_LID
         plugin_group_LID = get_group_land_is_in(plugin_LID)
 
-        temp_tag = Land_Feature_data_dictionary.Item(plugin_LID)
+        land_FID = Land_Feature_data_dictionary.Item(plugin_LID)
 
         ungrouped_layer = create_memory_layer_features(AxMap1, "TEMP345", True)
 
@@ -213,7 +213,7 @@ Partial Public Class frmGIS
 
         ' Fills NewLIDList with one item per new parcel; the loop below reads item 0 first, so it
         ' expects at least one.
-        Ungroup_Polygon(current_layer, ungrouped_layer, True, AxMap1, temp_tag, plugin_group_LID, Me.NewLIDList)
+        Ungroup_Polygon(current_layer, ungrouped_layer, True, AxMap1, land_FID, plugin_group_LID, Me.NewLIDList)
 
         i = -1
         Do
@@ -235,17 +235,17 @@ Partial Public Class frmGIS
 
 
         'add layer to data browser and copy the polygons into SFtomodify
-        FIDtoDel = -1
+        new_SID = -1
 
         i = -1
         Do
             i = i + 1
-            FIDtoDel = FIDtoDel + 1
+            new_SID = new_SID + 1
             DGV_DataSplit.Rows.Add()
             newrow = DGV_DataSplit.Rows.Count - 1
             ' The grid is filled from the temporary layer after ungrouping, so it holds the new
             ' parcels rather than the selected original.
-            DGV_DataSplit.Rows(newrow).Cells("SID").Value = FIDtoDel
+            DGV_DataSplit.Rows(newrow).Cells("SID").Value = new_SID
             'add the shape attributes
             For j As Integer = 0 To SFholder.NumFields - 1
                 temp_holder = SFholder.Field(j).Name

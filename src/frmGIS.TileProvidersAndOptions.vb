@@ -375,8 +375,8 @@ Partial Public Class frmGIS
         If MetricsPanelToolStripMenuItem.Checked Then
             ' Requires an item selected in ToolStripComboBox15 whose type is clsItemData. Its
             ' ItemData, converted to Integer, is the id passed to the hub.
-            Dim pid As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
-            SMA_00_Spatial_Metric_Assessment_Hub(pid, False, False)
+            Dim IID As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
+            SMA_00_Spatial_Metric_Assessment_Hub(IID, False, False)
         End If
     End Sub
     Private Sub SelectedFeaturesOnMapLayerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SelectedFeaturesOnMapLayerToolStripMenuItem.Click
@@ -386,8 +386,8 @@ Partial Public Class frmGIS
         SaveSetting(Application.ProductName, "Settings", "SelectedFeaturesOnlyforSM", SelectedFeaturesOnlyforSM)
 
         If MetricsPanelToolStripMenuItem.Checked Then
-            Dim sid As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
-            SMA_00_Spatial_Metric_Assessment_Hub(sid, False, False)
+            Dim IID As Object = CInt(CType(ToolStripComboBox15.SelectedItem, clsItemData).ItemData)
+            SMA_00_Spatial_Metric_Assessment_Hub(IID, False, False)
         End If
     End Sub
 
@@ -534,14 +534,14 @@ Partial Public Class frmGIS
         ' The grid must have an "SID" column, and a current cell must be set.
         current_shape = ShapeGrid.Rows(irowindex).Cells("SID").Value
 
-        Dim i_index = 303
-        setup_dindex(i_index, sf)
+        Dim IID = 303
+        setup_dindex(IID, sf)
 
         ' Both conn_ values are assigned before the recursive selection starts. Moving these lines
         ' after that call would leave it with whatever values they held before.
-        conn_maxDirectDistance = get_spatial_metric_setting(i_index, 1)
-        conn_set_calc_HSI_threshold = get_spatial_metric_setting(i_index, 3)
-        conn_XX_select_shapes_connected_recursive(sf, current_shape, i_index)
+        conn_maxDirectDistance = get_spatial_metric_setting(IID, 1)
+        conn_set_calc_HSI_threshold = get_spatial_metric_setting(IID, 3)
+        conn_XX_select_shapes_connected_recursive(sf, current_shape, IID)
 
 
     End Sub

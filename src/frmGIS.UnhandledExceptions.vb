@@ -18,9 +18,9 @@ Partial Public Class frmGIS
 
         ' HResult has no public getter in .NET Framework 4.0, so the private _HResult field is
         ' read by reflection. If the field is not found, the error number stays 0.
-        Dim hresultProperty As FieldInfo = GetType(Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim hresultField As FieldInfo = GetType(Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
 
-        errorNum = If(hresultProperty IsNot Nothing, CInt(hresultProperty.GetValue(e.Exception)), 0)
+        errorNum = If(hresultField IsNot Nothing, CInt(hresultField.GetValue(e.Exception)), 0)
 
         Dim errorlocation As Object = "Form level: Exception: " & e.Exception.Message
         ' Passing True asks for file names and line numbers. These appear only where debug symbols
@@ -50,9 +50,9 @@ Partial Public Class frmGIS
         Dim errorDesc As Object
 
         Dim MyException As Exception = e.ExceptionObject
-        Dim hresultProperty As FieldInfo = GetType(Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim hresultField As FieldInfo = GetType(Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
 
-        errorNum = If(hresultProperty IsNot Nothing, CInt(hresultProperty.GetValue(MyException)), 0)
+        errorNum = If(hresultField IsNot Nothing, CInt(hresultField.GetValue(MyException)), 0)
         Dim StackTrace As Object = MyException.StackTrace.ToString
         Dim InnerStackTrace As Object = ""
         Dim InnerMessage As String = ""

@@ -152,14 +152,14 @@ Partial Public Class frmGIS
     Dim Add_Square As Boolean 'Tracks whether current Add shape command is a shape or a square.
     Dim Draw_Line As Boolean 'Tracks whether line painting command is in progress.
     ''' <summary>
-    ''' Holds 0 before any drawing mode is chosen. Which numbers stand for which mode is decided by
+    ''' Holds 0 before any background map is chosen. Which numbers stand for which map is decided by
     ''' the code that assigns it, not by this declaration.
     ''' </summary>
-    Dim BM As Integer 'Tracks drawing / painting mode - it is used as a variable to track these stream line drawing procedures etc.
+    Dim BM As Integer 'Tracks the background map shown, as returned by Background_Map.
     ''' <summary>
-    ''' Holds 0 until a value is entered, so it cannot be told apart from an entered area of zero.
+    ''' Holds 0 until a scale is stored, so it cannot be told apart from a stored scale of zero.
     ''' </summary>
-    Dim AMCS As Double 'This tracks the area of the current drawing shape - this is generally just an area that is entered directly by the user as a value in Hectares
+    Dim AMCS As Double 'Holds the map's current scale while panels and tool strips are shown or hidden, so the map does not zoom
     Dim Add_Shape_Dynamic As Boolean 'Tracks add shape function so that when adding a shape, the data grid is automatically populated by and area value etc.
     Dim Shape_Started As Boolean 'Tracks state of shape currently being drawn - i.e. whether a shape is currently being drawn or is waiting to be drawn.
     Dim Shapes_Added As Boolean 'Tracks whether an additional shape is currently being added -used as a global value to track if something has been selected in the grid that wants a shape to be assigned to it (shape added) via the map.

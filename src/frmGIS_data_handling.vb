@@ -15,18 +15,18 @@ Partial Public Class frmGIS
         ' current cell when this runs.
         Dim rownum = LayerGrid.CurrentCell.RowIndex
         Dim ds_id = LayerGrid.Rows.Item(rownum).Cells("DBID").Value
-        Dim sfile
-        Dim ftype
+        Dim save_ok
+        Dim field_IID
         Dim sfield As String
         Dim srecord
         Dim map_data_opt
-        Dim projdb As Object = Nothing
+        Dim source_file_ID As Object = Nothing
         Dim uid
-        Dim row_incr
+        Dim field_num
         Dim sfldindex
         Dim fldindex
         Dim maxv
-        Dim unittypeID
+        Dim baseline_file_ID
         Dim value
         Dim baseline_value, value_diff
         Dim use_mg_value
@@ -36,10 +36,10 @@ Partial Public Class frmGIS
 
         'GET PROJECT DATABASE DETAILS
         If current_project <> "" Then
-            projdb = get_project_file_details_using_filename(current_fmdb, 1)
+            source_file_ID = get_project_file_details_using_filename(current_fmdb, 1)
         End If
 
-        unittypeID = 0
+        baseline_file_ID = 0
         ' The option is chosen by the exact label text in the first row of MetSetGrid. Any other
         ' text keeps the default of 1.
         If MetSetGrid.Rows(0).Cells(1).Value = "Per ha" Then
@@ -51,17 +51,17 @@ Partial Public Class frmGIS
         ElseIf MetSetGrid.Rows(0).Cells(1).Value = "Compared to baseline" Then
             map_data_opt = 4
 
-            ' Only the baseline option sets unittypeID; every other option passes 0.
+            ' Only the baseline option sets baseline_file_ID; every other option passes 0.
             baseline_data_file = get_baseline_data_file()
-            unittypeID = get_project_file_details_using_filename(baseline_data_file, 1)
+            baseline_file_ID = get_project_file_details_using_filename(baseline_data_file, 1)
         End If
 
         'JUST MAKE SURE THE PROJECT NAME IS NOT EMPTY (ALTHOUGH IT CANNOT BE IF ENTERED TOOL)
         If current_project <> "" Then
-            sfile = save_map_data_type_and_source(ds_id, map_data_opt, projdb, unittypeID)
+            save_ok = save_map_data_type_and_source(ds_id, map_data_opt, source_file_ID, baseline_file_ID)
             ' A False result ends the method before the progress bar is shown or any cell is
             ' changed.
-            If sfile = False Then
+            If save_ok = False Then
                 MsgBox("Add data to map cancelled", MsgBoxStyle.Information, "Data not added to map")
                 Exit Sub
             End If
@@ -79,7 +79,7 @@ Partial Public Class frmGIS
         Cursor.Current = Cursors.WaitCursor
 
         'FIND IMPACT VALUE USING UNIQUE ID AND IMPACT CATEGORY
-        row_incr = -1
+        field_num = -1
         ' The LID column links each feature to its unit. A feature whose LID is 0 is skipped and
         ' its cells keep their old values.
         sfldindex = get_shape_index_from_name(sf, "LID")
@@ -93,20 +93,20 @@ Partial Public Class frmGIS
 
         'LOOP THROUGH EACH FIELD IN THE SHAPEFILE
         Do
-            ' row_incr starts at -1, so the first pass reads field 0. The loop ends after field
+            ' field_num starts at -1, so the first pass reads field 0. The loop ends after field
             ' NumFields - 1.
-            row_incr = row_incr + 1
+            field_num = field_num + 1
             ' This runs from 1 to NumFields, matching the Maximum set above.
-            ToolStripProgressBar1.Value = row_incr + 1
+            ToolStripProgressBar1.Value = field_num + 1
 
             'GET FIELD NAME
-            sfield = sf.Table.Field(row_incr).Name
+            sfield = sf.Table.Field(field_num).Name
 
             'GET IMPACT CATEGORY ID (BASED ON FIELD NAME)
-            ftype = get_IID_from_DBFname(sfield)
+            field_IID = get_IID_from_DBFname(sfield)
 
             'IF IMPACT CATEGORY IS NOT IN LIST THEN DON'T TRY TO ENTER DATA
-            If IsNothing(ftype) Then
+            If IsNothing(field_IID) Then
             Else
                 'IF LID IS 0 THEN DO ITERATION TO GET DATA FOR ALL FEATURES
                 If LID = 0 Then
@@ -123,7 +123,7 @@ Partial Public Class frmGIS
                         'CHECK UNIQUE ID EXISTS
                         If uid <> 0 Then
                             'GET DATA FROM FILE
-                            value = get_impact_data_for_map(uid, ftype, use_scaled)
+                            value = get_impact_data_for_map(uid, field_IID, use_scaled)
 
                             'NORMALISE DATA IF ASKED FOR
                             If norm_type = 1 Then
@@ -135,7 +135,7 @@ Partial Public Class frmGIS
                                     ' field are read from the original file again.
                                     orig_fmdb = current_fmdb
                                     current_fmdb = get_baseline_data_file()
-                                    baseline_value = get_impact_data_for_map(uid, ftype, use_scaled)
+                                    baseline_value = get_impact_data_for_map(uid, field_IID, use_scaled)
                                     current_fmdb = orig_fmdb
                                     value_diff = value - baseline_value
 
@@ -162,10 +162,10 @@ Partial Public Class frmGIS
 
                                     'GET MAX/MIN VALUE FOR ALL MANAGEMENT UNITS
                                     If US_IndiNormType = 1 Then
-                                        maxv = get_impact_maxmin_for_feature_impact(0, ftype, 1, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
+                                        maxv = get_impact_maxmin_for_feature_impact(0, field_IID, 1, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
 
                                     Else
-                                        maxv = get_min_value_for_impact_across_all_features(ftype)
+                                        maxv = get_min_value_for_impact_across_all_features(field_IID)
                                     End If
 
                                     ' Example: value -30 with maxv -60 gives 50, stored as -50.
@@ -180,9 +180,9 @@ Partial Public Class frmGIS
                                     If US_IndiNormType = 1 Then
                                         ' The third argument is 2 here and 1 in the worst-case
                                         ' branch, so each sign is scaled against its own extreme.
-                                        maxv = get_impact_maxmin_for_feature_impact(0, ftype, 2, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
+                                        maxv = get_impact_maxmin_for_feature_impact(0, field_IID, 2, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
                                     Else
-                                        maxv = get_max_value_for_impact_across_all_features(ftype)
+                                        maxv = get_max_value_for_impact_across_all_features(field_IID)
                                     End If
                                     ' Example: value 30 with maxv 60 gives 50. A value of exactly
                                     ' 0 matches neither branch and is written unchanged.
@@ -223,7 +223,7 @@ Partial Public Class frmGIS
                         'CHECK UNIQUE ID EXISTS
                         If uid = LID Then
                             'GET DATA FROM FILE
-                            value = get_impact_data_for_map(uid, ftype, use_scaled)
+                            value = get_impact_data_for_map(uid, field_IID, use_scaled)
 
                             'NORMALISE DATA IF ASKED FOR
                             If norm_type = 1 Then
@@ -232,7 +232,7 @@ Partial Public Class frmGIS
                                 If baseline_comp = True Then
                                     orig_fmdb = current_fmdb
                                     current_fmdb = get_baseline_data_file()
-                                    baseline_value = get_impact_data_for_map(uid, ftype, use_scaled)
+                                    baseline_value = get_impact_data_for_map(uid, field_IID, use_scaled)
                                     current_fmdb = orig_fmdb
                                     value_diff = value - baseline_value
 
@@ -253,9 +253,9 @@ Partial Public Class frmGIS
 
                                     'GET MAX/MIN VALUE FOR ALL MANAGEMENT UNITS
                                     If US_IndiNormType = 1 Then
-                                        maxv = get_impact_maxmin_for_feature_impact(0, ftype, 1, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
+                                        maxv = get_impact_maxmin_for_feature_impact(0, field_IID, 1, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
                                     Else
-                                        maxv = get_min_value_for_impact_across_all_features(ftype)
+                                        maxv = get_min_value_for_impact_across_all_features(field_IID)
                                     End If
                                     value = (Math.Abs(value) / Math.Abs(maxv)) * 100
                                     value = 0 - value
@@ -264,9 +264,9 @@ Partial Public Class frmGIS
 
                                     'GET MAX/MIN VALUE FOR ALL MANAGEMENT UNITS
                                     If US_IndiNormType = 1 Then
-                                        maxv = get_impact_maxmin_for_feature_impact(0, ftype, 2, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
+                                        maxv = get_impact_maxmin_for_feature_impact(0, field_IID, 2, US_WorstBestCase, TeltaFen_SE_Baseline, use_mg_value)
                                     Else
-                                        maxv = get_max_value_for_impact_across_all_features(ftype)
+                                        maxv = get_max_value_for_impact_across_all_features(field_IID)
                                     End If
                                     value = (Math.Abs(value) / Math.Abs(maxv)) * 100
                                 End If
@@ -289,7 +289,7 @@ Partial Public Class frmGIS
                 End If
             End If
 
-            If row_incr = sf.NumFields - 1 Then
+            If field_num = sf.NumFields - 1 Then
                 Exit Do
             End If
         Loop
