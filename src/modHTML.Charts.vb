@@ -13,38 +13,38 @@ Partial Module modHTML
         chart_map_key_chartjs &= "<script>"
 
         Dim c As Object
-        Dim xValues As Object = ""
+        Dim values_text As Object = ""
         c = -1
 
         ' Builds the quoted label list. Three rows with Items A, B and C give "A", "B", "C".
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= Chr(34) & dgv.Rows(c).Cells("Item").Value & Chr(34)
+            values_text &= Chr(34) & dgv.Rows(c).Cells("Item").Value & Chr(34)
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "var xValues = [" & xValues & "];"
-        chart_map_key_chartjs &= xValues
+        values_text = "var xValues = [" & values_text & "];"
+        chart_map_key_chartjs &= values_text
 
-        xValues = ""
+        values_text = ""
         c = -1
         ' Value cells are written unquoted, so each must render as a JavaScript number.
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= dgv.Rows(c).Cells("Value").Value
+            values_text &= dgv.Rows(c).Cells("Value").Value
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "var yValues = [" & xValues & "];"
-        chart_map_key_chartjs &= xValues
+        values_text = "var yValues = [" & values_text & "];"
+        chart_map_key_chartjs &= values_text
 
         ' The same colour is used for every bar.
         chart_map_key_chartjs &= "var barColors = " & Chr(34) & "blue" & Chr(34) & ";"
@@ -108,38 +108,38 @@ Partial Module modHTML
 
 
         Dim c As Object
-        Dim xValues As Object = ""
+        Dim values_text As Object = ""
         c = -1
 
         ' The grid must hold at least one row, because row 0 is read before the count is checked.
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= Chr(34) & dgv.Rows(c).Cells("Item").Value & Chr(34)
+            values_text &= Chr(34) & dgv.Rows(c).Cells("Item").Value & Chr(34)
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "var xValues = [" & xValues & "];"
-        writer.WriteLine(xValues)
+        values_text = "var xValues = [" & values_text & "];"
+        writer.WriteLine(values_text)
 
-        xValues = ""
+        values_text = ""
         c = -1
         ' Value cells are written unquoted, so each must render as a JavaScript number.
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= dgv.Rows(c).Cells("Value").Value
+            values_text &= dgv.Rows(c).Cells("Value").Value
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "var yValues = [" & xValues & "];"
-        writer.WriteLine(xValues)
+        values_text = "var yValues = [" & values_text & "];"
+        writer.WriteLine(values_text)
 
         writer.WriteLine("var barColors = " & Chr(34) & "blue" & Chr(34) & ";")
         writer.WriteLine("new Chart(" & Chr(34) & "myChart" & chart_id & Chr(34) & ", {")
@@ -159,14 +159,14 @@ Partial Module modHTML
         End If
         writer.WriteLine("title: {display: true, text: " & Chr(34) & c_title & Chr(34) & "},")
 
-        Dim area_units As Object
+        Dim y_axis_label As Object
         ' Chart "2" plots percentages. Every other chart id is labelled as counts.
         If chart_id = "2" Then
-            area_units = "Percent (%)"
+            y_axis_label = "Percent (%)"
         Else
-            area_units = "Number"
+            y_axis_label = "Number"
         End If
-        writer.WriteLine("scales: {yAxes: [{ticks: {beginAtZero: true}, scaleLabel: {display: true, labelString: '" & area_units & "'}}], xAxes: [{ticks: {beginAtZero: true}, scaleLabel: {display: true, labelString: 'Year'}}]}")
+        writer.WriteLine("scales: {yAxes: [{ticks: {beginAtZero: true}, scaleLabel: {display: true, labelString: '" & y_axis_label & "'}}], xAxes: [{ticks: {beginAtZero: true}, scaleLabel: {display: true, labelString: 'Year'}}]}")
 
         writer.WriteLine("}")
         writer.WriteLine("});")
@@ -214,22 +214,22 @@ Partial Module modHTML
         writer.WriteLine("},")
         writer.WriteLine("xAxis: {")
         Dim c As Object
-        Dim xValues As Object = ""
+        Dim values_text As Object = ""
         c = -1
 
         ' The grid must hold at least one row, because row 0 is read before the count is checked.
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= "'" & dgv.Rows(c).Cells("Item").Value & "'"
+            values_text &= "'" & dgv.Rows(c).Cells("Item").Value & "'"
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "categories: [" & xValues & "],"
-        writer.WriteLine(xValues)
+        values_text = "categories: [" & values_text & "],"
+        writer.WriteLine(values_text)
 
         writer.WriteLine("title: {")
         writer.WriteLine("text: 'Year'")
@@ -263,21 +263,21 @@ Partial Module modHTML
         writer.WriteLine("name: 'Number',")
 
 
-        xValues = ""
+        values_text = ""
         c = -1
         ' Value cells are written unquoted, so each must render as a JavaScript number.
         Do
             c += 1
-            If xValues <> "" Then
-                xValues &= ", "
+            If values_text <> "" Then
+                values_text &= ", "
             End If
-            xValues &= dgv.Rows(c).Cells("Value").Value
+            values_text &= dgv.Rows(c).Cells("Value").Value
             If c = dgv.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
-        xValues = "data: [" & xValues & "]"
-        writer.WriteLine(xValues)
+        values_text = "data: [" & values_text & "]"
+        writer.WriteLine(values_text)
 
         writer.WriteLine("}]")
         writer.WriteLine("});")

@@ -65,7 +65,7 @@ Partial Module modHTML
     ''' features, and the selected indicators.
     ''' </summary>
     Public Sub current_file_html(writer As IO.StreamWriter, display_header As Boolean, display_navkey As Boolean, display_close As Boolean, display_indi_select_link As Boolean)
-        Dim current_file_no_ext, recalc_required, alt_title, color_property, do_recalc, recalc_est, num_features
+        Dim current_file_no_ext, recalc_required, alt_title, icon_file_name, recalc_time, num_features
         ' write the top information of the HTML file that relates to the current file
         current_file_no_ext = System.IO.Path.GetFileNameWithoutExtension(current_fmdb)
         If current_project <> "" Then
@@ -104,16 +104,16 @@ Partial Module modHTML
         ' The flag and time estimate appear only when at least one feature needs its impacts
         ' recalculated.
         If recalc_required = True Then
-            color_property = "graphics/redflag32.png"
+            icon_file_name = "graphics/redflag32.png"
             alt_title = "Impacts need to be recalculated for this feature by saving the data"
             writer.WriteLine("<p>" & "<img alt=""" & alt_title & _
                              """" & " style=" & _
                              """" & "border: 0px; width: 32px; height: 32px;" & """" & _
-                             " src=" & """" & color_property & _
+                             " src=" & """" & icon_file_name & _
                              """" & "></a>")
 
-            do_recalc = modGetDataUser.estimation_features_recalculation_time(False, True, Nothing)
-            writer.WriteLine("<b>Note:</b> The impact for one or more features needs to be recalculated. Estimated calculation time: " & do_recalc & _
+            recalc_time = modGetDataUser.estimation_features_recalculation_time(False, True, Nothing)
+            writer.WriteLine("<b>Note:</b> The impact for one or more features needs to be recalculated. Estimated calculation time: " & recalc_time & _
                              " (based on recent calculations). Open the <a href=" & """" & "lll" & """" & ">land and feature manager</a> to do this.</p>")
 
         End If
@@ -174,7 +174,7 @@ Partial Module modHTML
         Dim dbe As DAO.DBEngine
         Dim db As DAO.Database
         Dim rs As DAO.Recordset
-        Dim myind, i, setting_name, whilst_counter, iid, igids, idnames, recordcount, groups, ix, itid As Object
+        Dim myind, setting_name, iid_text, whilst_counter, iid, igids, recordcount, ix, itid As Object
         ' The ListBoxes are only used as in-memory lists of clsItemData, with no form attached.
         Dim itemdata_list, itemdata_list_indis As New ListBox
 
@@ -200,11 +200,11 @@ Partial Module modHTML
             whilst_counter = 0
             Do
                 whilst_counter = whilst_counter + 1
-                i = rs.Fields("Setting").Value
-                setting_name = Replace(i, "IIDS-", "")
+                setting_name = rs.Fields("Setting").Value
+                iid_text = Replace(setting_name, "IIDS-", "")
                 ' The text after "IIDS-" must be numeric, for example "IIDS-12" gives 12. Any
                 ' other suffix makes CInt throw.
-                iid = CInt(setting_name)
+                iid = CInt(iid_text)
                 If IID_IGID_data_dictionary.ContainsKey(iid) Then
                     igids = IID_IGID_data_dictionary(iid)
                 Else

@@ -132,7 +132,7 @@ Partial Module modHTML
 
     Public Sub QuESSA_impact_LID_html(ByVal writer As StreamWriter, ByVal ILIDGrid As System.Windows.Forms.DataGridView, ByVal impact_unit As String)
         'QuESSA - table of outputs for individual landscape features
-        Dim lid, ftype, usizeval, impacthaval
+        Dim lid, ftype, usizeval, impact_value
         Dim i
         writer.WriteLine("<table class=table1>")
         writer.WriteLine("<tbody>")
@@ -185,7 +185,7 @@ Partial Module modHTML
                 lid = ILIDGrid.Rows(CInt(i)).Cells("LID").Value
                 'CSng causes rounding issues when comparing, so don't do it for the size
                 usizeval = CDbl(ILIDGrid.Rows(CInt(i)).Cells("USize").Value)
-                impacthaval = Round_By_Size(ILIDGrid.Rows(CInt(i)).Cells("Impact").Value)
+                impact_value = Round_By_Size(ILIDGrid.Rows(CInt(i)).Cells("Impact").Value)
 
                 writer.WriteLine("<td class=s1><a href=" & lid & ".fea>" & ILIDGrid.Rows(CInt(i)).Cells("LIDName").Value & "</a></td>")
 
@@ -193,11 +193,11 @@ Partial Module modHTML
                 writer.WriteLine("<td class=s1>" & ftype & "</td>")
                 ' Size is rounded to a whole number only for display.
                 writer.WriteLine("<td class=s1>" & Math.Round(usizeval, 0) & "</td>")
-                writer.WriteLine("<td class=s1>" & impacthaval & "</td>")
+                writer.WriteLine("<td class=s1>" & impact_value & "</td>")
                 ' The same variable is reused for the per-hectare value once the total cell has
                 ' been written.
-                impacthaval = Round_By_Size(ILIDGrid.Rows(CInt(i)).Cells("Impactha").Value)
-                writer.WriteLine("<td class=s1>" & impacthaval & "</td>")
+                impact_value = Round_By_Size(ILIDGrid.Rows(CInt(i)).Cells("Impactha").Value)
+                writer.WriteLine("<td class=s1>" & impact_value & "</td>")
 
                 writer.WriteLine("</tr>")
                 If i = ILIDGrid.Rows.Count - 1 Then

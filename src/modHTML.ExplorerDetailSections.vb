@@ -17,13 +17,13 @@ Partial Module modHTML
         Dim db As DAO.Database
         Dim ws As DAO.DBEngine
         Dim rst As DAO.Recordset
-        Dim rstRecordCount, i, SIAIGID, IGIDinmerg, querymerg As Object
+        Dim rstRecordCount, i, spatial_IID, row_IGID, method_description As Object
 
         ' This heading is written even when the method has no species rows.
         writer.WriteLine("<h2>Species</h2>")
 
         'get method details
-        querymerg = modGetDataCore.get_method_details(MethID, 2)
+        method_description = modGetDataCore.get_method_details(MethID, 2)
 
         ws = New DAO.DBEngine
         db = ws.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DATABASE_PASSWORD")
@@ -45,20 +45,20 @@ Partial Module modHTML
 
             Do
                 i = i + 1
-                IGIDinmerg = rst.Fields("IGID").Value
+                row_IGID = rst.Fields("IGID").Value
 
                 ' IGID 59 skips the dictionary lookup and always links to 390.
-                If IGIDinmerg = 59 Then
-                    SIAIGID = 390
+                If row_IGID = 59 Then
+                    spatial_IID = 390
                 Else
-                    SIAIGID = IGID_Spatial_IID_data_dictionary.Item(IGIDinmerg)
+                    spatial_IID = IGID_Spatial_IID_data_dictionary.Item(row_IGID)
                 End If
 
 
                 If hyperlink Then
-                    writer.writeline("<li><a href=" & SIAIGID & ".iid>" & IGID_Names_data_dictionary(IGIDinmerg) & "</a></li>")
+                    writer.writeline("<li><a href=" & spatial_IID & ".iid>" & IGID_Names_data_dictionary(row_IGID) & "</a></li>")
                 Else
-                    writer.writeline("<li>" & IGID_Names_data_dictionary(IGIDinmerg) & "</li>")
+                    writer.writeline("<li>" & IGID_Names_data_dictionary(row_IGID) & "</li>")
                 End If
 
                 ' The loop ends on the counter, not on EOF. With 3 rows, i runs 1, 2, 3 and exits
@@ -167,7 +167,7 @@ Partial Module modHTML
         Dim ws As DAO.DBEngine
         Dim rst As DAO.Recordset
         Dim sql As String
-        Dim i, tmp, IT, dims, ESG, ESUIG, SPG, rstRecordCount, len, FIDDim As Object
+        Dim i, tmp, IT, dims, ESG, es_group_name, SPG, rstRecordCount, equation_factors, row_FID As Object
 
         'indi core info
         dims = get_indicator_details(IID, 4)
@@ -183,8 +183,8 @@ Partial Module modHTML
         If IT = "E" Then
             writer.WriteLine("<p>Ecosystem service group (CICES): ")
             ESG = get_indicator_details(IID, 8)
-            ESUIG = get_es_group_details(ESG, 4)
-            writer.WriteLine(ESUIG & "</p>")
+            es_group_name = get_es_group_details(ESG, 4)
+            writer.WriteLine(es_group_name & "</p>")
         ElseIf IT = "B" Then
             writer.WriteLine("<p>Biodiversity species group: ")
             SPG = get_indicator_details(IID, 9)
@@ -220,28 +220,28 @@ Partial Module modHTML
                 Do
 
                     i = i + 1
-                    len = ""
-                    FIDDim = rst.Fields("FID").Value
+                    equation_factors = ""
+                    row_FID = rst.Fields("FID").Value
                     ' The equation factors are fetched only for indicators whose dimension is not
                     ' S.
-                    If dims <> "S" Then len = get_impact_equation_factors_details(FIDDim, IID, 1)
+                    If dims <> "S" Then equation_factors = get_impact_equation_factors_details(row_FID, IID, 1)
 
-                    Dim hidden As Object = is_feature_hidden(FIDDim)
+                    Dim hidden As Object = is_feature_hidden(row_FID)
 
                     ' Hidden features are left out of the list, but they still count towards the
                     ' loop total.
                     If hidden = False Then
-                        If len = "" Then
+                        If equation_factors = "" Then
                             If hyperlink_features = True Then
-                                FIDList = FIDList & "<li><a href=" & FIDDim & ".fea>" & Feature_Type_Name_data_dictionary.Item(FIDDim) & "</a></li>"
+                                FIDList = FIDList & "<li><a href=" & row_FID & ".fea>" & Feature_Type_Name_data_dictionary.Item(row_FID) & "</a></li>"
                             Else
-                                FIDList = FIDList & "<li>" & Feature_Type_Name_data_dictionary.Item(FIDDim) & "</li>"
+                                FIDList = FIDList & "<li>" & Feature_Type_Name_data_dictionary.Item(row_FID) & "</li>"
                             End If
                         Else
                             If hyperlink_features = True Then
-                                FIDList = FIDList & "<li><a href=" & FIDDim & ".fea>" & Feature_Type_Name_data_dictionary.Item(FIDDim) & "</a></li>"
+                                FIDList = FIDList & "<li><a href=" & row_FID & ".fea>" & Feature_Type_Name_data_dictionary.Item(row_FID) & "</a></li>"
                             Else
-                                FIDList = FIDList & "<li>" & Feature_Type_Name_data_dictionary.Item(FIDDim) & "</li>"
+                                FIDList = FIDList & "<li>" & Feature_Type_Name_data_dictionary.Item(row_FID) & "</li>"
                             End If
                         End If
                     End If
@@ -272,9 +272,9 @@ Partial Module modHTML
                 ' the table.
                 writer.WriteLine("<h2>Calculation type for " & "<a href=" & FID & ".fea>" & Feature_Type_Name_data_dictionary.Item(FID) & "</a></h2>")
 
-                len = ""
-                len = get_impact_equation_factors_details(FID, IID, 1)
-                writer.WriteLine("<p>" & len & "</p>")
+                equation_factors = ""
+                equation_factors = get_impact_equation_factors_details(FID, IID, 1)
+                writer.WriteLine("<p>" & equation_factors & "</p>")
 
             End If
 

@@ -10,17 +10,17 @@ Partial Module modHTML
             writer.WriteLine("<th>All Ecosystem Services</th>") 'write table heading
             writer.WriteLine("<th class=close></th>")
         Else
-            Dim FileName = get_es_group_details(ESID, 3)
+            Dim icon_code = get_es_group_details(ESID, 3)
             ' The icon name comes from detail 3. A value of "X" gives impact_ES_X.png.
-            Dim impact = "impact_ES_" & FileName & ".png"
+            Dim icon_file = "impact_ES_" & icon_code & ".png"
             Dim heading = get_es_group_details(ESID, 2)
             ' The check looks under LAD_path\graphics, but src is relative, so the icon resolves
             ' only when the page sits in LAD_path.
-            Dim image_exists = IO.File.Exists(LAD_path & "\graphics\" & impact)
+            Dim image_exists = IO.File.Exists(LAD_path & "\graphics\" & icon_file)
             writer.WriteLine("<th>" & heading & "</th>")
             If image_exists = True Then
                 writer.WriteLine("<th class=close><img title=""" & heading & """" & " style=" & """" & "border: 0px; width: 48px; height: 48px;" & """" _
-                                     & " src=" & """" & "graphics/" & impact & """" & "></th>")
+                                     & " src=" & """" & "graphics/" & icon_file & """" & "></th>")
             Else
                 ' The empty cell keeps the header at two columns whether or not the icon exists.
                 writer.WriteLine("<th class=close></th>")
@@ -43,16 +43,16 @@ Partial Module modHTML
             writer.WriteLine("<th>All Species</th>") 'write table heading
             writer.WriteLine("<th class=close></th>")
         Else
-            Dim FileName = get_species_group_info(SGID, 2)
+            Dim icon_code = get_species_group_info(SGID, 2)
             ' Same naming as the ecosystem header, with the BD prefix and detail 2 of the species
             ' group.
-            Dim impact = "impact_BD_" & FileName & ".png"
+            Dim icon_file = "impact_BD_" & icon_code & ".png"
             Dim heading = get_species_group_info(SGID, 1)
-            Dim image_exists = IO.File.Exists(LAD_path & "\graphics\" & impact)
+            Dim image_exists = IO.File.Exists(LAD_path & "\graphics\" & icon_file)
             writer.WriteLine("<th>" & heading & "</th>")
             If image_exists = True Then
                 writer.WriteLine("<th class=close><img title=""" & heading & """" & " style=" & """" & "border: 0px; width: 48px; height: 48px;" & """" _
-                                     & " src=" & """" & "graphics/" & impact & """" & "></th>")
+                                     & " src=" & """" & "graphics/" & icon_file & """" & "></th>")
             Else
                 writer.WriteLine("<th class=close></th>")
             End If

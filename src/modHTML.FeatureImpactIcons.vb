@@ -6,14 +6,11 @@ Partial Module modHTML
     ''' </summary>
     Public Function icon_report_FEAST(ByVal writer As System.IO.StreamWriter, ByVal dgv As DataGridView, ByVal LID As Integer, ByVal title As String, ByVal hyperlink As Boolean, ByVal showhlink As Boolean)
 
-        Dim normalised As Object = 0
+        Dim unknown_icons As Object = 0
 
         If title <> "" Then
             writer.WriteLine(("<h1>" + (title + "</h1>")))
         End If
-
-        Dim pn As Object = 0
-        Dim pc As Object = 0
 
         Dim save_status_ As Object = get_LID_save_status(LID, 1, "Recalc")
 
@@ -48,7 +45,6 @@ Partial Module modHTML
             writer.WriteLine("<tr>")
             writer.WriteLine("<td>")
 
-            Dim nn As Object = 0
 2:
 
             ' Labels 2 and 3 make two passes over every row. Pass 1 writes category "B" under
@@ -76,7 +72,7 @@ Partial Module modHTML
 
             ' Reset at the start of each pass. Each pass scans every row and sets this before the
             ' group and category filters, so its final value covers all rows that have an IID.
-            Dim states_scensario_contained_ As Object = False
+            Dim non_S_type_found As Object = False
             Dim r As Object = -1
 3:
 
@@ -88,7 +84,7 @@ Partial Module modHTML
 
             Dim ICode As Object = IID_Type_data_dictionary(IID)
 
-            If ICode <> "S" Then states_scensario_contained_ = True
+            If ICode <> "S" Then non_S_type_found = True
 
             ' With group icons only, rows are skipped when their IID has a nonzero group and a
             ' type other than "S". Rows with no group entry get 0 and are kept.
@@ -112,8 +108,8 @@ Partial Module modHTML
             If Cat01 = c Then
                 Dim normval As Object = dgv.Rows(r).Cells("Normalised").Value
                 ' Each call returns 1 only when it drew the unknown-impact icon, so this sum
-                ' counts those icons rather than any normalised value.
-                normalised = normalised + (html_icon_with_bars_FEAST(writer, IID, LID, Cat01, normval, True, hyperlink))
+                ' counts those icons.
+                unknown_icons = unknown_icons + (html_icon_with_bars_FEAST(writer, IID, LID, Cat01, normval, True, hyperlink))
             End If
 45:
             ' Skipped and processed rows both come here. In this branch dgv holds at least one
@@ -145,7 +141,7 @@ Partial Module modHTML
             ' The toggle link appears only when some row has a type other than "S", since only
             ' those rows are affected by the group filter. Its text and extension follow the
             ' current US_GroupIconsOnly setting.
-            If states_scensario_contained_ = True Then
+            If non_S_type_found = True Then
                 If US_GroupIconsOnly = 0 Then
                     writer.WriteLine("<p>" + ("<a href=" + (CStr(LID) + ".gon>Show less icons</a></p>")))
                 Else
@@ -157,10 +153,10 @@ Partial Module modHTML
         End If
 
         ' Clamping turns the count of unknown icons into a 0 or 1 result.
-        If (normalised > 0) Then
-            normalised = 1
+        If (unknown_icons > 0) Then
+            unknown_icons = 1
         End If
-        icon_report_FEAST = normalised
+        icon_report_FEAST = unknown_icons
     End Function
 
     ''' <summary>
@@ -171,15 +167,15 @@ Partial Module modHTML
                                 ByVal Cat01 As String, ByVal NormVal As Double, ByVal floattable As Boolean, ByVal hyperlink As Boolean)
         Dim extn As Object = 0
 
-        Dim cn As Object = 0
-        Dim SD As Object = get_indicator_details(IID, 4)
+        Dim unknown_used As Object = 0
+        Dim indicator_type As Object = get_indicator_details(IID, 4)
         ' Only type "S" indicators can show the unknown icon. It is chosen when the save status
         ' for this IID and feature is "Recalc".
-        If SD = "S" Then
+        If indicator_type = "S" Then
             Dim ssf As Object = get_save_status_for_IID(IID, LID, "")
             If ssf = "Recalc" Then
                 extn = "_unknown"
-                cn = 1
+                unknown_used = 1
             Else
                 extn = ""
             End If
@@ -316,7 +312,6 @@ Partial Module modHTML
                              IconFileName & Chr(34) &
                              "></td>")
         Else
-            Dim htext As Object = 0
             writer.WriteLine("<td style=" & Chr(34) &
                              "width: " & CStr(US_IconSize) &
                              "px; text-align: center; height: " & CStr(US_IconSize) &
@@ -376,7 +371,7 @@ Partial Module modHTML
         writer.WriteLine("</tbody>")
         writer.WriteLine("</table>")
 
-        html_icon_with_bars_FEAST = cn
+        html_icon_with_bars_FEAST = unknown_used
     End Function
 
 End Module

@@ -26,7 +26,7 @@ Module modHTML
         Dim rs2 As DAO.Recordset
         Dim iType, i, j, Area, ELI, val_t, IID
         Dim max, min
-        Dim uVal, norm, LUT
+        Dim uVal, per_metre_value, LUT
         Dim x
 
         Rem Open the recordset containing the data
@@ -52,7 +52,7 @@ Module modHTML
             Do
 
                 i = i + 1
-                norm = 0
+                per_metre_value = 0
                 uVal = 0
                 iType = rs2.Fields("IType").Value
 
@@ -129,9 +129,9 @@ Module modHTML
                             If LF <> 0 Then
                                 ' This gives the per-metre value. For example, uVal 40 with LF 200
                                 ' gives 0.2 per metre.
-                                norm = uVal / LF
+                                per_metre_value = uVal / LF
                             Else
-                                norm = 0
+                                per_metre_value = 0
                             End If
                         End If
                     Else
@@ -158,7 +158,7 @@ Module modHTML
 
                 If IID = 135 Then
                     If LF <> 0 Then
-                        EGrid.Rows(rw).Cells("Value2").Value = System.Math.Round(norm, 4)
+                        EGrid.Rows(rw).Cells("Value2").Value = System.Math.Round(per_metre_value, 4)
                     Else
                         EGrid.Rows(rw).Cells("Value2").Value = 0
                     End If
@@ -179,7 +179,7 @@ Module modHTML
                         EGrid.Rows(rw).Cells("Normalised").Value = 0
                     Else
                         If IID = 135 Then
-                            EGrid.Rows(rw).Cells("Normalised").Value = System.Math.Round((norm) / max * 100, 2)
+                            EGrid.Rows(rw).Cells("Normalised").Value = System.Math.Round((per_metre_value) / max * 100, 2)
                         Else
                             EGrid.Rows(rw).Cells("Normalised").Value = System.Math.Round(uVal / max * 100, 2)
                         End If

@@ -6,7 +6,7 @@ Module modHTML
         Dim Param_qd As DAO.QueryDef
         Dim tempsql As String
         Dim totrows As Object
-        Dim first_time As Object
+        Dim row_counter As Object
         Dim PID As Object
         Dim Param As Object
         Dim value As Object
@@ -38,9 +38,9 @@ Module modHTML
             Param_rec.MoveLast()
             totrows = Param_rec.RecordCount
             Param_rec.MoveFirst()
-            first_time = 0
+            row_counter = 0
             Do
-                first_time = first_time + 1
+                row_counter = row_counter + 1
                 PID = Param_rec("PID").Value
                 value = Nothing
                 If PID > 0 Then
@@ -73,7 +73,7 @@ Module modHTML
 skiprecordnext:
                 ' Skipped rows jump to this label, so they still advance the counter. Without
                 ' that, the loop would run past the last row.
-                If first_time = totrows Then Exit Do
+                If row_counter = totrows Then Exit Do
                 Param_rec.MoveNext()
             Loop
             Param_rec.Close()
@@ -90,7 +90,7 @@ skiprecordnext:
         Dim Param_rec As DAO.Recordset
         Dim tempsql As String
         Dim totrows As Object
-        Dim first_time As Object
+        Dim row_counter As Object
         Dim PID As Object
         Dim Param As Object
         Dim value As Object
@@ -117,9 +117,9 @@ skiprecordnext:
             Param_rec.MoveLast()
             totrows = Param_rec.RecordCount
             Param_rec.MoveFirst()
-            first_time = 0
+            row_counter = 0
             Do
-                first_time = first_time + 1
+                row_counter = row_counter + 1
                 writer.WriteLine("<tr>")
                 PID = Param_rec("PID").Value
                 CID = Param_rec("CID").Value
@@ -144,7 +144,7 @@ skiprecordnext:
                     End If
                 End If
                 writer.WriteLine("</tr>")
-                If first_time = totrows Then Exit Do
+                If row_counter = totrows Then Exit Do
                 Param_rec.MoveNext()
             Loop
             Param_rec.Close()

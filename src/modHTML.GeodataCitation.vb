@@ -15,10 +15,9 @@ Partial Module modHTML
         Dim dbengine As DAO.DBEngine
         Dim biblio_db As DAO.Database
         Dim biblio_rs As DAO.Recordset 'For RST In mdb
-        Dim sLength As Object
+        Dim comma_count As Object
         Dim others As Object
         Dim citation_string As Object
-        Dim r As Object
 
         dbengine = New DAO.DBEngine
         ' The database is opened for each call and closed before returning.
@@ -38,8 +37,8 @@ Partial Module modHTML
             ' Counts the commas in Other authors. For "Smith, J., Lee, K." this gives 3, so the
             ' names are joined with ", ". With one comma or none, as in "Lee, K.", they are joined
             ' with " & ".
-            sLength = others.Split(",").Length - 1
-            If sLength > 1 Then
+            comma_count = others.Split(",").Length - 1
+            If comma_count > 1 Then
                 citation_string = citation_string & biblio_rs.Fields("Main author").Value & ", " & biblio_rs.Fields("Other authors").Value
             Else
                 citation_string = citation_string & biblio_rs.Fields("Main author").Value & " & " & biblio_rs.Fields("Other authors").Value
@@ -209,7 +208,6 @@ Partial Module modHTML
 
         biblio_db = Nothing
         biblio_rs = Nothing
-        r = Nothing
 
     End Sub
 

@@ -16,20 +16,20 @@ Partial Module modHTML
     ''' </summary>
     Public Sub bd_impact_html(ByVal writer, ByVal i_Neg, ByVal i_Pos, ByVal MV)
         Dim foreColor
-        Dim leftColor
-        Dim rightColor
+        Dim pos_percent
+        Dim neg_percent
         Dim i_neutral
         ' Recalculate the percentages (rather than using ratings) 
         If i_Neg = 0 Then
-            rightColor = 0
+            neg_percent = 0
         Else
             ' Negative impact as a percentage of MV, e.g. i_Neg 30 and MV 60 give 50.
-            rightColor = (i_Neg / MV) * 100
+            neg_percent = (i_Neg / MV) * 100
         End If
         If i_Pos = 0 Then
-            leftColor = 0
+            pos_percent = 0
         Else
-            leftColor = (i_Pos / MV) * 100
+            pos_percent = (i_Pos / MV) * 100
         End If
         ' Only the starting value; each side's neutral width is recalculated below from its own
         ' bar width.
@@ -46,7 +46,7 @@ Partial Module modHTML
         foreColor = GetSetting(Application.ProductName, "Settings", "ColourRight", "#FF0000")
         ' A full 100% impact is scaled to 90% of the half, so some neutral space always remains,
         ' e.g. 50% gives a bar of 45 and a neutral cell of 55.
-        i_Neg = Math.Round((rightColor / 100) * 90, 0)
+        i_Neg = Math.Round((neg_percent / 100) * 90, 0)
         i_Neutral = Math.Round(100 - (i_Neg), 0)
         ' The neutral cell is written before the coloured cell so the bar sits against the centre
         ' icon.
@@ -62,7 +62,7 @@ Partial Module modHTML
         writer.WriteLine("<tbody>")
         ' Try to get the colour customised..
         foreColor = GetSetting(Application.ProductName, "Settings", "ColourLeft", "#228B22")
-        i_pos = Math.Round((leftColor / 100) * 90, 0)
+        i_pos = Math.Round((pos_percent / 100) * 90, 0)
         i_Neutral = Math.Round(100 - (i_pos), 0)
         ' On this side the coloured cell comes first, so the bar again sits against the centre
         ' icon.
@@ -112,8 +112,8 @@ Partial Module modHTML
     ''' The grid needs columns headed "nubKey" and "Species", because every row reads them by name.
     ''' </summary>
     Public Sub html_grid_species(ByVal writer As System.IO.StreamWriter, ByVal dgv As System.Windows.Forms.DataGridView) ' This is for the species lists which includes the nub species name.
-        Dim i_numrows As Object
-        Dim d, p, rowstart As Object
+        Dim last_row As Object
+        Dim d, p As Object
         Dim j As Integer
         Dim cellcontents As Object
         Dim thiscell As Object
@@ -133,11 +133,10 @@ Partial Module modHTML
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
         ' Cycle through the rows and write the data
-        i_numrows = dgv.Rows.Count - 1
-        If i_numrows = -1 Then
+        last_row = dgv.Rows.Count - 1
+        If last_row = -1 Then
             ' No rows to write
         Else
-            rowstart = 0
             p = -1
             Do
                 p = p + 1
@@ -186,15 +185,15 @@ Partial Module modHTML
                     If d = dgv.Columns.Count - 1 Then Exit Do
                 Loop
                 writer.WriteLine("</tr>")
-                If p = i_numrows Then Exit Do
+                If p = last_row Then Exit Do
             Loop
         End If
         writer.WriteLine("</tbody>")
         writer.WriteLine("</table>")
     End Sub
     Public Sub html_grid(ByVal writer As System.IO.StreamWriter, ByVal dgv As System.Windows.Forms.DataGridView) ' This is non-species lists
-        Dim i_numrows As Object
-        Dim d, p, rowstart As Object
+        Dim last_row As Object
+        Dim d, p As Object
         Dim j As Integer
         Dim cellcontents As Object
         ' Start the table
@@ -208,11 +207,10 @@ Partial Module modHTML
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
         ' Cycle through the rows and write the data
-        i_numrows = dgv.Rows.Count - 1
-        If i_numrows = -1 Then
+        last_row = dgv.Rows.Count - 1
+        If last_row = -1 Then
             ' No rows to write
         Else
-            rowstart = 0
             p = -1
             Do
                 p = p + 1
@@ -226,7 +224,7 @@ Partial Module modHTML
                     If d = dgv.Columns.Count - 1 Then Exit Do
                 Loop
                 writer.WriteLine("</tr>")
-                If p = i_numrows Then Exit Do
+                If p = last_row Then Exit Do
             Loop
         End If
         writer.WriteLine("</tbody>")
@@ -234,8 +232,8 @@ Partial Module modHTML
     End Sub
     Public Sub html_grid_feature_parameters(ByVal writer As System.IO.StreamWriter, ByVal dgv As System.Windows.Forms.DataGridView) ' This is non-species lists, but only works for the feature parameters table
         ' where the first column (serial) is not required.
-        Dim i_numrows As Object
-        Dim d, p, rowstart As Object
+        Dim last_row As Object
+        Dim d, p As Object
         Dim j As Integer
         Dim cellcontents As Object
         ' Start the table
@@ -249,11 +247,10 @@ Partial Module modHTML
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
         ' Cycle through the rows and write the data
-        i_numrows = dgv.Rows.Count - 1
-        If i_numrows = -1 Then
+        last_row = dgv.Rows.Count - 1
+        If last_row = -1 Then
             ' No rows to write
         Else
-            rowstart = 0
             p = -1
             Do
                 p = p + 1
@@ -272,7 +269,7 @@ Partial Module modHTML
                     Loop
                     writer.WriteLine("</tr>")
                 End If
-                If p = i_numrows Then Exit Do
+                If p = last_row Then Exit Do
             Loop
         End If
         writer.WriteLine("</tbody>")

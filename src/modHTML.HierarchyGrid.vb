@@ -21,21 +21,21 @@ Partial Module modHTML
         If US_IconSize = 48 Then iMargin = 10
         If US_IconSize = 64 Then iMargin = 15
 
-        Dim a As Object = 0
+        Dim filled_rows As Object = 0
         For iRow As Integer = 0 To dgv.Rows.Count - 1
             TID2 = CStr(dgv.Rows(iRow).Cells(0).Value)
             ' This counts non-blank cells in column 0. When there are none, only the empty table
             ' tags are written.
-            If TID2 <> Nothing Then a += 1
+            If TID2 <> Nothing Then filled_rows += 1
         Next
 
-        If a = 0 Then
+        If filled_rows = 0 Then
 
         Else
 
             writer.WriteLine("<tr>")
 
-            Dim i, j, k, m, q, Nz As Object
+            Dim i, j, k, m, q, last_row As Object
             i = -1
             Do
                 i += 1
@@ -132,10 +132,9 @@ Partial Module modHTML
             writer.WriteLine("</tr>")
 
             'find last row index
-            Nz = dgv.Rows.Count - 1
-            If Nz = -1 Then GoTo EndTable
+            last_row = dgv.Rows.Count - 1
+            If last_row = -1 Then GoTo EndTable
 
-            Dim iCountOn As Object = 0
             Dim r As Object = -1
             ' Each grid row r becomes up to four HTML rows: its icons, stubs below them,
             ' horizontal joins, and stubs above the next row's icons.
@@ -191,14 +190,12 @@ Partial Module modHTML
                         ElseIf u = 3 Then
                             'third row of the rest of table is often blank, if no values or subs below it
                             'or it is part of a section the join boxes for each L1 if joined
-                            Dim new_ As Object = 0
                             i = -1
                             Do
                                 i += 1
                                 Dim value3 As Object = ""
                                 Dim value4 As Object = ""
                                 Dim value5 As Object = ""
-                                Dim value6 As Object = ""
                                 Dim TIDv As Object = 0
                                 Dim TIDvs As Object = 0
                                 Dim value8 As Object
@@ -335,7 +332,7 @@ WriteJoin:
 
                 Loop
 
-                If r = Nz Then Exit Do
+                If r = last_row Then Exit Do
 
             Loop
 

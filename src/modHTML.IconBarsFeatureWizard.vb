@@ -157,11 +157,9 @@ Partial Module modHTML
         Dim f As Object
         Dim PID As Object
         Dim CID As Object
-        Dim rval As Object
 
         If EndValue <> -1 Then
 
-            rval = 0
             f = -1
 
             Do

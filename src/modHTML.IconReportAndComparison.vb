@@ -8,8 +8,8 @@ Partial Module modHTML
     Public Sub icon_report_from_db_NEW(writer, GIDorLID, tp2, title, hyperlink, showhlink)
         'creates icon reports (from the Impacts table) - and puts the appropriate icons in.
         'used in current, future etc not comparative
-        Dim d2, size, a, s1, lf, catlevel, ID, name, lid
-        Dim imptotal, itype, i, num, g, lt
+        Dim d2, size, lf, lid
+        Dim iid, itype, i, num, neg_value, pos_value
         Dim dbe As DAO.DBEngine
         Dim db As DAO.Database
         Dim rs As DAO.Recordset
@@ -21,12 +21,11 @@ Partial Module modHTML
 
         'get the type for the particular LID
 
-        a = 0
         size = 0
-        g = 0
-        lt = 0
+        neg_value = 0
+        pos_value = 0
         lid = GIDorLID
-        lt = get_land_details(lid, -4)
+        pos_value = get_land_details(lid, -4)
 
         dbe = New DAO.DBEngine
         db = dbe.OpenDatabase(current_fmdb, False, False)
@@ -71,23 +70,23 @@ Partial Module modHTML
                 If itype & "" = "1" Or itype & "" = "2" Then 'need an icon for this ecosystem service
 
                     'need to get the impact ID and the value
-                    imptotal = rs.Fields("IID").Value
+                    iid = rs.Fields("IID").Value
                     size = 100
 
                     num = num + 1
                     'If the value is less than zero then it is a reduction
                     If rs.Fields("Value").Value < 0 Then
-                        g = rs.Fields("Value").Value
-                        lt = 0
+                        neg_value = rs.Fields("Value").Value
+                        pos_value = 0
 
                     Else
-                        g = 0
-                        lt = rs.Fields("Value").Value
+                        neg_value = 0
+                        pos_value = rs.Fields("Value").Value
                     End If
 
                     itype = rs.Fields("IType").Value 'get the impact category
                     'display the icon in ES or BD for each
-                    Call html_icon_with_bars(writer, itype, imptotal, g, lt, size, 1, True, hyperlink)
+                    Call html_icon_with_bars(writer, itype, iid, neg_value, pos_value, size, 1, True, hyperlink)
 
 
                 End If
@@ -132,10 +131,10 @@ Partial Module modHTML
     Public Sub impact_compare_table(ByVal writer As StreamWriter, ByVal cgrid As DataGridView, ByVal hyperlink As Boolean)
         'uses the datagrid to get the data
         'groups the impacts under each ES and BD
-        Dim tp, icon, a, IName, b, itype, lid, num
+        Dim tp, a, IName, itype, iid, num
         Dim eicon
-        Dim pcell1, pcell2, tot, tcurr, num_icons, ValN, ValP, ValEN, ValEP, ValNN, ValNP, cn, cp As Object
-        Dim eden, eplus, nden, nplus, size_current As Object
+        Dim tot, ValN, ValP, ValEN, ValEP, ValNN, ValNP As Object
+        Dim size_current As Object
 
         ' An empty grid produces no headings or tables at all.
         If cgrid.Rows.Count = 0 Then Exit Sub
@@ -166,7 +165,7 @@ Partial Module modHTML
                 ' whatever the row order in the grid is.
                 If itype <> tp Then GoTo NextA
 
-                lid = cgrid.Rows.Item(a).Cells("IID").Value
+                iid = cgrid.Rows.Item(a).Cells("IID").Value
 
                 ' Every bar in all three columns and all rows is scaled against this single width,
                 ' so their lengths can be compared. For example, a size_current of 2 gives a scale
@@ -180,7 +179,7 @@ Partial Module modHTML
                 ValNP = cgrid.Rows.Item(a).Cells("NTot pos").Value
 
                 writer.WriteLine("<tr>")
-                IName = get_indicator_details(lid, 1)
+                IName = get_indicator_details(iid, 1)
                 ' An ampersand in the name would start an HTML entity in both the alt text and the
                 ' name cell.
                 IName = Replace(IName, "&", "and")
@@ -198,14 +197,14 @@ Partial Module modHTML
                 End If
 
 
-                eicon = eicon & lid
+                eicon = eicon & iid
                 ' For example, type 2 with IID 5 gives graphics/impact_BD_5.png.
                 eicon = "graphics/" & eicon & ".png"
 
                 If hyperlink = True Then
                     ' The link target carries both the indicator and its type, e.g. 5.ii2.
                     num = tp
-                    writer.WriteLine("<td class=s1 style=" & Chr(34) & "width: " & US_IconSize & "px; text-align: center; height: " & US_IconSize & "px;" & Chr(34) & "><a href=" & lid & ".ii" & num & "><img alt=" & Chr(34) & IName & Chr(34) & " style=" & Chr(34) & "border: 0px; width: " & US_IconSize & "px; height: " & US_IconSize & "px;" & Chr(34) & " src=" & Chr(34) & eicon & Chr(34) & "></a></td>")
+                    writer.WriteLine("<td class=s1 style=" & Chr(34) & "width: " & US_IconSize & "px; text-align: center; height: " & US_IconSize & "px;" & Chr(34) & "><a href=" & iid & ".ii" & num & "><img alt=" & Chr(34) & IName & Chr(34) & " style=" & Chr(34) & "border: 0px; width: " & US_IconSize & "px; height: " & US_IconSize & "px;" & Chr(34) & " src=" & Chr(34) & eicon & Chr(34) & "></a></td>")
                 Else
                     writer.WriteLine("<td class=s1 style=" & Chr(34) & "width: " & US_IconSize & "px; text-align: center; height: " & US_IconSize & "px;" & Chr(34) & "><img alt=" & Chr(34) & IName & Chr(34) & " style=" & Chr(34) & "border: 0px; width: " & US_IconSize & "px; height: " & US_IconSize & "px;" & Chr(34) & " src=" & Chr(34) & eicon & Chr(34) & "></td>")
                 End If

@@ -16,7 +16,7 @@ Partial Module modHTML
         'Purpose: To write the impact grid of the features as an html table
         '***************************************************************
 
-        Dim F, FT, I, Max, Max2, n, SVLQ, SVVQ, U, USize, Value As Object
+        Dim lid, FT, I, Max, Max2, value_pos, scaled_neg, scaled_pos, U, USize, value_neg As Object
 
         writer.WriteLine("<table class=table1>")
         writer.WriteLine("<tbody>")
@@ -63,7 +63,7 @@ Partial Module modHTML
             I = -1
             Do
                 I = I + 1
-                F = ILIDGrid.Rows.Item(I).Cells("LID").Value
+                lid = ILIDGrid.Rows.Item(I).Cells("LID").Value
                 U = ILIDGrid.Rows.Item(I).Cells("USize").Value
                 If U > Max Then Max = U
                 If I = ILIDGrid.Rows.Count - 1 Then Exit Do
@@ -77,37 +77,37 @@ Partial Module modHTML
             Do
                 I = I + 1
                 writer.WriteLine("<tr>")
-                F = ILIDGrid.Rows.Item(I).Cells("LID").Value
+                lid = ILIDGrid.Rows.Item(I).Cells("LID").Value
                 USize = CDbl(ILIDGrid.Rows.Item(I).Cells("USize").Value)
                 ' The scaled impact is split by sign. Zero or negative values go in the first
                 ' argument and positive values in the second, and the other argument is always 0.
                 If ILIDGrid.Rows.Item(I).Cells("Scaled").Value <= 0 Then
-                    SVLQ = ILIDGrid.Rows.Item(I).Cells("Scaled").Value
-                    SVVQ = 0
+                    scaled_neg = ILIDGrid.Rows.Item(I).Cells("Scaled").Value
+                    scaled_pos = 0
                 Else
-                    SVLQ = 0
-                    SVVQ = ILIDGrid.Rows.Item(I).Cells("Scaled").Value
+                    scaled_neg = 0
+                    scaled_pos = ILIDGrid.Rows.Item(I).Cells("Scaled").Value
                 End If
                 ' The feature name links to the LID value with ".fea".
-                writer.WriteLine("<td class=s1><a href=" & F & ".fea>" & ILIDGrid.Rows.Item(I).Cells("LIDName").Value & "</a></td>")
+                writer.WriteLine("<td class=s1><a href=" & lid & ".fea>" & ILIDGrid.Rows.Item(I).Cells("LIDName").Value & "</a></td>")
                 FT = ILIDGrid.Rows.Item(I).Cells("Ftype").Value
                 writer.WriteLine("<td class=s1>" & FT & "</td>")
                 ' Math.Round defaults to round-half-to-even, so a size of 2.5 shows as 2 and 3.5
                 ' shows as 4.
                 writer.WriteLine("<td class=s1>" & Math.Round(USize, 0) & "</td>")
                 writer.WriteLine("<td class=s1>")
-                Call html_impact_horizontal_bars(writer, SVLQ, SVVQ, Max)
+                Call html_impact_horizontal_bars(writer, scaled_neg, scaled_pos, Max)
                 writer.WriteLine("</td>")
                 ' The same sign split as for Scaled, with zero treated as the non-positive side.
                 If ILIDGrid.Rows.Item(I).Cells("Value").Value <= 0 Then
-                    Value = ILIDGrid.Rows.Item(I).Cells("Value").Value
-                    n = 0
+                    value_neg = ILIDGrid.Rows.Item(I).Cells("Value").Value
+                    value_pos = 0
                 Else
-                    Value = 0
-                    n = ILIDGrid.Rows.Item(I).Cells("Value").Value
+                    value_neg = 0
+                    value_pos = ILIDGrid.Rows.Item(I).Cells("Value").Value
                 End If
                 writer.WriteLine("<td class=s1>")
-                Call html_impact_horizontal_bars(writer, Value, n, Max2)
+                Call html_impact_horizontal_bars(writer, value_neg, value_pos, Max2)
                 writer.WriteLine("</td>")
                 writer.WriteLine("</tr>")
 
@@ -150,10 +150,10 @@ Partial Module modHTML
 
         Dim Dbe As DAO.DBEngine
         Dim DB As DAO.Database
-        Dim FileFound, I, K, NR, RS As Object
+        Dim FileFound, I, K, NR, file_ID As Object
         Dim RSK As DAO.Recordset
-        Dim sqsk As String
-        Dim Fn, InfoString As Object
+        Dim sql As String
+        Dim Fn, file_name As Object
 
         'get the name of the currently selected file
         Fn = System.IO.Path.GetFileNameWithoutExtension(current_project)
@@ -201,11 +201,11 @@ Partial Module modHTML
 
         'start with the data files
 
-        sqsk = "SELECT * from [A01 Project files]"
+        sql = "SELECT * from [A01 Project files]"
 
         ' This query only checks whether the table has any rows. Rows whose Type is not Data,
         ' BioMonData or Layer still suppress "None added", but the loop below never lists them.
-        RSK = DB.OpenRecordset(sqsk)
+        RSK = DB.OpenRecordset(sql)
         If RSK.EOF Then
             writer.WriteLine("<p>" & "None added" & "</p>")
             RSK.Close()
@@ -229,11 +229,11 @@ Partial Module modHTML
             Do
 
                 K = K + 1
-                If K = 1 Then sqsk = "SELECT * from [A01 Project files] where Type = 'Data'"
-                If K = 2 Then sqsk = "SELECT * from [A01 Project files] where Type = 'BioMonData'"
-                If K = 3 Then sqsk = "SELECT * from [A01 Project files] where Type = 'Layer'"
+                If K = 1 Then sql = "SELECT * from [A01 Project files] where Type = 'Data'"
+                If K = 2 Then sql = "SELECT * from [A01 Project files] where Type = 'BioMonData'"
+                If K = 3 Then sql = "SELECT * from [A01 Project files] where Type = 'Layer'"
 
-                RSK = DB.OpenRecordset(sqsk)
+                RSK = DB.OpenRecordset(sql)
 
                 If Not RSK.EOF Then
                     RSK.MoveLast()
@@ -242,11 +242,11 @@ Partial Module modHTML
                     I = 0
                     Do
                         I = I + 1
-                        InfoString = RSK.Fields("File name").Value
-                        RS = RSK.Fields("FileID").Value
+                        file_name = RSK.Fields("File name").Value
+                        file_ID = RSK.Fields("FileID").Value
                         ' File.Exists returns False rather than throwing for an empty or invalid
                         ' path, so such rows show "File not found".
-                        FileFound = System.IO.File.Exists(InfoString)
+                        FileFound = System.IO.File.Exists(file_name)
                         writer.WriteLine("<tr>")
                         writer.WriteLine("<td class=s1>" & RSK.Fields("File name").Value & "</td>")
                         If RSK.Fields("Type").Value = "Data" Or RSK.Fields("Type").Value = "BioMonData" Then 'add an indication that the file is the current file
@@ -266,29 +266,29 @@ Partial Module modHTML
                             writer.WriteLine("<td class=s1>" & RSK.Fields("Type").Value & "</td>") ' type
                         End If
                         If FileFound = True Then
-                            Dim sa, a2 As Object
+                            Dim file_status, action_text As Object
                             If RSK.Fields("Type").Value = "Data" Or RSK.Fields("Type").Value = "BioMonData" Then
-                                sa = "Exists"
-                                a2 = ""
+                                file_status = "Exists"
+                                action_text = ""
                             Else
-                                a2 = "Open"
-                                sa = "Exists"
+                                action_text = "Open"
+                                file_status = "Exists"
                             End If
-                            writer.WriteLine("<td class=s1>" & sa & "</td>") 'exists
+                            writer.WriteLine("<td class=s1>" & file_status & "</td>") 'exists
                             If RSK.Fields("Type").Value = "Data" Or RSK.Fields("Type").Value = "BioMonData" Then
-                                If a2 = "" Then
-                                    writer.WriteLine("<td class=s1>" & a2 & "</td>")    'no action - just view the summary
-                                ElseIf a2 = "Delete" Then
-                                    writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & "del" & Chr(34) & ">" & a2 & "</a>" & "</td>")    'delete the file
+                                If action_text = "" Then
+                                    writer.WriteLine("<td class=s1>" & action_text & "</td>")    'no action - just view the summary
+                                ElseIf action_text = "Delete" Then
+                                    writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & "del" & Chr(34) & ">" & action_text & "</a>" & "</td>")    'delete the file
                                 End If
                             Else
                                 ' Layer files that exist get a View link built from their FileID.
-                                writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & RS & ".lmv" & Chr(34) & ">" & "View" & "</a>" & "</td>")
+                                writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & file_ID & ".lmv" & Chr(34) & ">" & "View" & "</a>" & "</td>")
                             End If
                         Else
                             ' A missing file of any type gets a Find link built from its FileID.
                             writer.WriteLine("<td class=s1>" & "File not found" & "</td>")
-                            writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & RS & ".fnd" & Chr(34) & ">" & "Find file" & "</a>" & "</td>")
+                            writer.WriteLine("<td class=s1>" & "<a href=" & Chr(34) & file_ID & ".fnd" & Chr(34) & ">" & "Find file" & "</a>" & "</td>")
                         End If
                         writer.WriteLine("</tr>")
                         If I = NR Then Exit Do
@@ -305,9 +305,9 @@ Partial Module modHTML
         'Now the map files
         writer.WriteLine("<h2>Maps</h2>") 'show files by category
 
-        sqsk = "SELECT * from [M01 Maps]"
+        sql = "SELECT * from [M01 Maps]"
 
-        RSK = DB.OpenRecordset(sqsk)
+        RSK = DB.OpenRecordset(sql)
         If RSK.EOF Then
             writer.WriteLine("<p>" & "None created" & "</p>")
             RSK.Close()

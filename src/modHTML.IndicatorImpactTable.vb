@@ -20,7 +20,7 @@ Partial Module modHTML
         Dim area As Object
         Dim r As Object
         Dim param As Object
-        Dim impactrange As Object
+        Dim indicator_active As Object
         Dim Max_feature_impact_value As Object
         Dim Min_feature_impact_value As Object
         Dim lndcap As Object
@@ -79,10 +79,10 @@ Partial Module modHTML
                 mgc = 0
             End If
 
-            impactrange = get_indicator_details(IID, 11)
+            indicator_active = get_indicator_details(IID, 11)
 
             ' For "N" the row is still added, but all its cells stay empty.
-            If impactrange = "N" Then
+            If indicator_active = "N" Then
             Else
 
                 param = 0

@@ -24,12 +24,11 @@ Partial Module modHTML
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
         writer.WriteLine("<tbody>")
-        Dim cnt As Object = dgv.Rows.Count - 1
+        Dim last_row As Object = dgv.Rows.Count - 1
         ' A count of -1 means the grid has no rows. The row loop below runs once before testing,
         ' so it must not start on an empty grid.
-        If cnt = -1 Then
+        If last_row = -1 Then
         Else
-            Dim i As Object = 0
             Dim j As Object = -1
             While 1
                 j = j + 1
@@ -75,7 +74,7 @@ Partial Module modHTML
                         Exit While
                     End If
                 End While
-                If (j = cnt) Then
+                If (j = last_row) Then
                     Exit While
                 End If
             End While
@@ -129,63 +128,62 @@ Partial Module modHTML
         writer.WriteLine("</tr>")
         writer.WriteLine("</thead>")
         writer.WriteLine("<tbody>")
-        Dim k As Object = 0
-        Dim crow As Object
-        Dim cspp As Object
+        Dim nubKey As Object
+        Dim species As Object
         Dim indx As Object
-        Dim lat As Object
+        Dim url As Object
         Dim value As Object
         ' Rows from rowstart through rowend - 1 are written, so rowstart 0 and rowend 50 give rows
         ' 0 to 49. The loop runs once before testing, so rowend must be greater than rowstart.
         Dim j As Object = rowstart - 1
         While 1
             j = j + 1
-            crow = dgv.Rows(j).Cells("nubKey").Value
-            cspp = dgv.Rows(j).Cells("Species").Value
+            nubKey = dgv.Rows(j).Cells("nubKey").Value
+            species = dgv.Rows(j).Cells("Species").Value
             writer.WriteLine("<tr>")
             i = -1
             While 1
                 i = i + 1
                 If dgv.Columns.Item(i).visible = True Then
                     value = ""
-                    Dim link As Object = dgv.Rows(j).Cells.Item(i).value
+                    Dim cell_value As Object = dgv.Rows(j).Cells.Item(i).value
                     value = ""
                     ' Columns are matched by header text here, not by column name.
                     If (dgv.Columns.Item(i).headertext = "Species") Then
                         ' A numeric nubKey links to the species page. Any other key links to the
                         ' taxon page.
-                        If IsNumeric(crow) Then
-                            lat = "https://www.gbif.org/species/" & crow
+                        If IsNumeric(nubKey) Then
+                            url = "https://www.gbif.org/species/" & nubKey
                         Else
-                            lat = "https://www.gbif.org/taxon/" & crow
+                            url = "https://www.gbif.org/taxon/" & nubKey
                         End If
                         ' With no key, the species name is shown as plain text.
-                        If (crow <> "") Then
-                            value = "<a href=""" & html_text(lat) & """>" & html_text(link) & "</a>"
+                        If (nubKey <> "") Then
+                            value = "<a href=""" & html_text(url) & """>" & html_text(cell_value) & "</a>"
                         Else
-                            value = html_text(link)
+                            value = html_text(cell_value)
                         End If
                     Else
                         If ((dgv.Columns.Item(i).headertext = "Latitude") Or (dgv.Columns.Item(i).headertext = "Longitude")) Then
                             ' Both coordinate cells link to the same map query built from the
                             ' row's latitude and longitude.
-                            lat = "https://maps.google.com/?q=" & dgv.Rows(j).Cells("Latitude").Value & "," & dgv.Rows(j).Cells("Longitude").Value
-                            value = "<a href=""" & html_text(lat) & """>" & html_text(link) & "</a>"
+                            url = "https://maps.google.com/?q=" & dgv.Rows(j).Cells("Latitude").Value & "," & dgv.Rows(j).Cells("Longitude").Value
+                            value = "<a href=""" & html_text(url) & """>" & html_text(cell_value) & "</a>"
                         Else
                             If (dgv.Columns.Item(i).headertext = "Common name") Then
-                                Dim comname As Object = are_there_multiple_common_names(crow, cspp)
+                                Dim comname As Object = are_there_multiple_common_names(nubKey, species)
                                 If (comname <> "") Then
                                     ' InStr is 1-based, so indx - 1 is the length of the text
                                     ' before the first semicolon. For "Robin;Redbreast", indx is 6
                                     ' and the cell shows "Robin".
-                                    indx = InStr(link, ";", CompareMethod.Binary)
-                                    Dim substr As Object = link.substring(0, indx - 1)
+                                    indx = InStr(cell_value, ";", CompareMethod.Binary)
+                                    Dim substr As Object = cell_value.substring(0, indx - 1)
                                     value = "<div class=""tooltip"">" & html_text(substr) & "<span class=" & """" & "tooltiptext" & """" & ">" & html_text(comname) & "</span></div>"
                                 Else
-                                    value = html_text(link)
+                                    value = html_text(cell_value)
                                 End If
                             Else
-                                value = html_text(link)
+                                value = html_text(cell_value)
                             End If
                         End If
                     End If

@@ -1,7 +1,7 @@
 Partial Module modHTML
     Public Sub splash_html3(ByVal writer As Object, ByVal sp As Object, ByVal form_height As Object)
 
-        Dim output As Object
+        Dim show_splash As Object
         ' Logos scale with the form: one ninth of its height, rounded by CInt, so a 600 px form
         ' gives 66.67, which becomes 67 px.
         Dim logo_height As Object = CInt(form_height / 9)
@@ -124,11 +124,11 @@ Partial Module modHTML
 
             ' The setting is stored as text, and its default is the string "True", so on a first
             ' run with nothing saved the box shows as checked.
-            output = GetSetting(Application.ProductName, "Settings", "US_ShowSplash", CStr(True))
+            show_splash = GetSetting(Application.ProductName, "Settings", "US_ShowSplash", CStr(True))
 
-            ' output is an Object holding a string, so this comparison is late-bound and converts
+            ' show_splash is an Object holding a string, so the comparison is late-bound and converts
             ' the stored text to Boolean: a saved "False" selects the unchecked branch.
-            If output = True Then
+            If show_splash = True Then
                 ' The link code names the action a click requests, so a checked box carries "des"
                 ' (deselect) and an unchecked one carries "sel".
                 writer.WriteLine("<th class=close style=""width: 50px;""><a href=""des""><img title=""Indicator is selected (click to deselect)"" style=""border: 0px; width: 48px; height: 48px;"" src=""graphics/checked-48.png""></a></th>")

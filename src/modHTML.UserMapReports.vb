@@ -73,7 +73,6 @@ Partial Module modHTML
                     writer.WriteLine("<td class=s1>Biodiversity monitoring data</td>")
                 End If
                 If file_exists = True Then
-                    Dim action = "Open"
                     Dim status = "Exists"
                     writer.WriteLine("<td class=s1>" & status & "</td>")
                     ' The href is the map ID plus ".map", not a file path; MapID 7 gives "7.map".
@@ -126,7 +125,7 @@ Partial Module modHTML
     End Sub
     Public Sub maplayer_file_html(ByVal writer As Object, ByVal display_header As Object, ByVal display_close As Object, ByVal layerfile As Object, layertype As Object)
         ' Holds the file name with no folder and no extension; C:\maps\roads.shp gives "roads".
-        Dim file_name_with_ext = Path.GetFileNameWithoutExtension(layerfile)
+        Dim file_name_no_ext = Path.GetFileNameWithoutExtension(layerfile)
         If display_header = True Then
 
             writer.WriteLine("<div class=nonPrintable><div id=main>")
@@ -136,7 +135,7 @@ Partial Module modHTML
             writer.WriteLine("<tbody>")
             writer.WriteLine("<thead>")
             writer.WriteLine("<tr>")
-            writer.WriteLine("<th>" & file_name_with_ext & " - " & "Data summary</th>")
+            writer.WriteLine("<th>" & file_name_no_ext & " - " & "Data summary</th>")
             ' Types 1 and 2 have their own icons; any other value gets the habitat complementation
             ' icon.
             If layertype = 1 Then
@@ -155,15 +154,15 @@ Partial Module modHTML
         End If
 
         Dim FileNameWithoutExtension = System.IO.Path.GetFileNameWithoutExtension(layerfile)
-        Dim PathWithoutExtension = System.IO.Path.GetDirectoryName((layerfile))
+        Dim FolderPath = System.IO.Path.GetDirectoryName((layerfile))
         writer.WriteLine("<p>Files:</p>")
         writer.WriteLine("<ul>")
         ' Builds the four shapefile parts from the layer's folder and base name without checking
         ' that they exist. For example, C:\maps\roads.shp lists C:\maps\roads.dbf.
-        writer.WriteLine("<li>" & PathWithoutExtension & "\" & FileNameWithoutExtension & ".shp</li>")
-        writer.WriteLine("<li>" & PathWithoutExtension & "\" & FileNameWithoutExtension & ".dbf</li>")
-        writer.WriteLine("<li>" & PathWithoutExtension & "\" & FileNameWithoutExtension & ".shx</li>")
-        writer.WriteLine("<li>" & PathWithoutExtension & "\" & FileNameWithoutExtension & ".prj</li>")
+        writer.WriteLine("<li>" & FolderPath & "\" & FileNameWithoutExtension & ".shp</li>")
+        writer.WriteLine("<li>" & FolderPath & "\" & FileNameWithoutExtension & ".dbf</li>")
+        writer.WriteLine("<li>" & FolderPath & "\" & FileNameWithoutExtension & ".shx</li>")
+        writer.WriteLine("<li>" & FolderPath & "\" & FileNameWithoutExtension & ".prj</li>")
         writer.WriteLine("</ul>")
         Dim General_layer_ID = get_layer_dbid_from_filename(layerfile)
         writer.WriteLine("<p>" & "<a href=" & Chr(34) & General_layer_ID & ".lmv" & Chr(34) & ">Open layer in map viewer</a></p>")

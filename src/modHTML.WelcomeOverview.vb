@@ -6,7 +6,7 @@ Partial Module modHTML
     ''' </summary>
     Public Sub welcome_2_overview(writer)
         ' Each link string below is built once and reused across panels. indiExplore, mapBMM and
-        ' mapManager each appear in two panels, so editing one string changes every panel that
+        ' mapViewer each appear in two panels, so editing one string changes every panel that
         ' uses it.
         Dim sync As String = "<a href=""syn""><img title=""Open the biodiversity monitoring data tool"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/bio_mon_32.png""></a>"
         Dim mapBMM, importBMM As String
@@ -17,12 +17,10 @@ Partial Module modHTML
         ' This link uses the same "syn" href as sync, so both icons ask for the same target even
         ' though their titles and images differ.
         importBMM = "<a href=""syn""><img title=""Open the data import and synchronisation tool"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/DataSync32.png""></a>"
-        Dim mapViewer, mapEditor As String
-        ' mapManager holds the "mvw" link titled Map Viewer, and mapViewer holds the "mmn" link
-        ' titled Map Manager. Pick links by href and title, not by variable name.
-        Dim mapManager As String = "<a href=""mvw""><img title=""Open the Map Viewer"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/MapViewer32.png""></a>"
+        Dim mapManager, mapEditor As String
+        Dim mapViewer As String = "<a href=""mvw""><img title=""Open the Map Viewer"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/MapViewer32.png""></a>"
         mapEditor = "<a href=""gis""><img title=""Open the Map Editor"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/MapEditor32.png""></a>"
-        mapViewer = "<a href=""mmn""><img title=""Open the Map Manager"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/mapscroll32.png""></a>"
+        mapManager = "<a href=""mmn""><img title=""Open the Map Manager"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/mapscroll32.png""></a>"
         Dim report As String = "<a href=""rrr""><img title=""Open the report builder screen"" style=""border: 0px; width: 32px; height: 32px;"" src=""graphics/Report32.png""></a>"
 
         'image map
@@ -65,7 +63,7 @@ Partial Module modHTML
         writer.WriteLine("<tr>")
         writer.WriteLine("<td class=img128><a href=""5.wel""><img title=""Mapping"" style=""border: 0px; width: 128px; height: 128px;"" src=""graphics/mapping128.png""></a></td>")
         writer.WriteLine("<td class=txtspaced><b>Mapping</b><br>")
-        writer.WriteLine("<small>These tools provide facilities to view, create, and assess spatial data within a map environment. Use the Biodiversity Monitoring Mapping tool to view and create biodiversity monitoring data map layers; use the Map Viewer to view and select spatial data; use the Spatial Metrics tool to calculate the performance of landscapes; and use the Map Editor to create and edit maps (for advanced users).</small><br>" & importBMM & "&nbsp" & mapBMM & "&nbsp" & mapManager & "&nbsp" & mapEditor & "&nbsp" & mapViewer & "</td>")
+        writer.WriteLine("<small>These tools provide facilities to view, create, and assess spatial data within a map environment. Use the Biodiversity Monitoring Mapping tool to view and create biodiversity monitoring data map layers; use the Map Viewer to view and select spatial data; use the Spatial Metrics tool to calculate the performance of landscapes; and use the Map Editor to create and edit maps (for advanced users).</small><br>" & importBMM & "&nbsp" & mapBMM & "&nbsp" & mapViewer & "&nbsp" & mapEditor & "&nbsp" & mapManager & "</td>")
         writer.WriteLine("</tr>")
         writer.WriteLine("</tbody>")
         writer.WriteLine("</table>")
@@ -79,7 +77,7 @@ Partial Module modHTML
         writer.WriteLine("<td class=txtspaced><b>Planning & guidance</b><br>")
         ' The icon row lists only the report builder and the mvw Map Viewer link, not every tool
         ' the text mentions.
-        writer.WriteLine("<small>These tools provide facilities to support planning and implementing actions to improve farmland ecosystems. These tools are under development but are likely to include tools to build reports, create maps, access relevant guidance, and develop actions plans.</small><br>" & report & "&nbsp" & mapManager & "</td>")
+        writer.WriteLine("<small>These tools provide facilities to support planning and implementing actions to improve farmland ecosystems. These tools are under development but are likely to include tools to build reports, create maps, access relevant guidance, and develop actions plans.</small><br>" & report & "&nbsp" & mapViewer & "</td>")
         writer.WriteLine("</tr>")
         writer.WriteLine("</tbody>")
         writer.WriteLine("</table>")

@@ -29,7 +29,6 @@ Partial Module modHTML
 
         Dim l3, l3_n, l3_p As Object
         Dim l7 As Object
-        Dim qq As Integer
 
 
         cl_n = 0
@@ -121,7 +120,6 @@ endofsub:
     Sub wiz_summary_html(ByVal writer As System.IO.StreamWriter, dgvO As DataGridView, dgvEFA As DataGridView, dgvWF As DataGridView, dgvInd As DataGridView)
 
 
-        Dim l4 As Integer
         Dim l2 As Object
         writer.WriteLine("<h1>Summary and check</h1>")
         writer.WriteLine("<p class=s1>Please check the details you have selected below. If you would like to proceed click on the 'Finish' button and the file will be created. Click on the 'Previous' button to go back and amend and items.</p>")

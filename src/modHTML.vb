@@ -7,14 +7,14 @@ Imports System.IO
 
 Partial Module modHTML
     Public Function insert_guidance_hyperlinks(ByVal st_display As String, ByVal st_full As String, ByVal opennewwindow As Boolean, ByVal lst As ListBox)
-        Dim efa_term As String, st_display_final, ix, insert_param_link, slen, cit_text, biblioID, ch_data
+        Dim terms_sql As String, st_display_final, ix, insert_param_link, comma_count, cit_text, biblioID, ch_data
         st_display_final = st_display
         Dim efaDbE As New DAO.DBEngine
         Dim efaDatabase As DAO.Database
         efaDatabase = efaDbE.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
-        efa_term = "SELECT * from [B02_Biblio_Terms_Links]"
+        terms_sql = "SELECT * from [B02_Biblio_Terms_Links]"
         Dim Rs As DAO.Recordset
-        Rs = efaDatabase.OpenRecordset(efa_term)
+        Rs = efaDatabase.OpenRecordset(terms_sql)
         ' DAO reports the full RecordCount only after moving to the last record, so the count is
         ' read after MoveLast and before going back to the first record.
         Rs.MoveLast()
@@ -67,8 +67,8 @@ Partial Module modHTML
                 If (Not IsNothing(s1) And Not IsDBNull(s1)) Then
                     ' Counts the commas in detail 4. Two or more join it with ", ", otherwise with
                     ' " & ". For example, "a, b" has one comma, so it is joined with " & ".
-                    slen = s1.Split(",").Length - 1
-                    If (slen > 1) Then
+                    comma_count = s1.Split(",").Length - 1
+                    If (comma_count > 1) Then
                         ch_data = ch_data & get_biblio_details(biblioID, 2) & ", " & s1
                     Else
                         ch_data = ch_data & get_biblio_details(biblioID, 2) & " & " & s1

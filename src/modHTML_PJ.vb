@@ -14,7 +14,7 @@ Partial Module modHTML
         Dim fdb As DAO.Database
         Dim fdbe As DAO.DBEngine = New DAO.DBEngine
         fdb = fdbe.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
-        Dim ssss, first_ecoserv, cnt_parame, ivalue, rrr, rrr2, iqty, hrange1, hrange2, fmd_path_name As String
+        Dim impacts_sql, guidance_sql As String
         Dim srs_fds As DAO.Recordset
         Dim srs_pgs As DAO.Recordset
 
@@ -22,20 +22,15 @@ Partial Module modHTML
 
         inc_ecoserv = 0
 
-        Dim cnt, cnt_max, tmp11, tmp26, tmp33 As Object
-        Dim TID As Object
-        Dim rsimp As DAO.Recordset
         Dim cnt_pg As Object
-        Dim tp, caption, color As String
-        Dim EID3 As Object
+        Dim color As String
+        Dim IID As Object
         Dim cnt_ptype As Object
         Dim type2 As Object
         Dim Max_n3 As Object
         Dim first_impact As Object
-        Dim rsimp_details As DAO.Recordset
-        Dim fetch_pid As Object
-        Dim IID3 As Object
-        Dim cnt4evank, Max_n5, count_include, cnt5, tempvar3 As Object
+        Dim param_FV As Object
+        Dim cnt_impact, Max_n5, count_include, cnt5, max_selected As Object
 
         first_impact = 0
         cnt_ptype = 0
@@ -56,9 +51,9 @@ Partial Module modHTML
 
             cnt_pg = 0
 
-            ssss = "SELECT * from [I01 Feature-Impact] where [Top impact ID] = " & cnt_ptype & " and [FID] = " & Val(FID)
+            impacts_sql = "SELECT * from [I01 Feature-Impact] where [Top impact ID] = " & cnt_ptype & " and [FID] = " & Val(FID)
 
-            srs_fds = fdb.OpenRecordset(ssss)
+            srs_fds = fdb.OpenRecordset(impacts_sql)
 
             If srs_fds.EOF = True Then
                 srs_fds.Close()
@@ -75,18 +70,18 @@ Partial Module modHTML
 
                 srs_fds.MoveFirst()
 
-                cnt4evank = 0
+                cnt_impact = 0
 
                 Do
 
-                    cnt4evank = cnt4evank + 1
+                    cnt_impact = cnt_impact + 1
 
                     type2 = srs_fds.Fields("Type").Value
-                    EID3 = srs_fds.Fields("IID").Value
+                    IID = srs_fds.Fields("IID").Value
 
-                    rrr2 = "SELECT * from [Feature-Impact-Parameter-Guidance] where [TID] = " & cnt_ptype & " and [FID] = " & Val(FID) & " and [IID] = " & EID3
+                    guidance_sql = "SELECT * from [Feature-Impact-Parameter-Guidance] where [TID] = " & cnt_ptype & " and [FID] = " & Val(FID) & " and [IID] = " & IID
 
-                    srs_pgs = fdb.OpenRecordset(rrr2)
+                    srs_pgs = fdb.OpenRecordset(guidance_sql)
 
                     If srs_pgs.EOF = True Then
                         srs_pgs.Close()
@@ -120,13 +115,13 @@ Partial Module modHTML
                             ' For Type 2 impacts they are also skipped when is_max_selected is
                             ' True.
                             If LID <> 0 Then
-                                fetch_pid = (get_parameter_FV(srs_pgs.Fields("PID").Value))
-                                If fetch_pid = 1 Then
+                                param_FV = (get_parameter_FV(srs_pgs.Fields("PID").Value))
+                                If param_FV = 1 Then
                                     GoTo rmi2
                                 End If
                                 If type2 = 2 Then
-                                    tempvar3 = (is_max_selected(LID, FID, srs_pgs.Fields("PID").Value, cnt_ptype, EID3))
-                                    If tempvar3 = True Then
+                                    max_selected = (is_max_selected(LID, FID, srs_pgs.Fields("PID").Value, cnt_ptype, IID))
+                                    If max_selected = True Then
                                         GoTo rmi2
                                     End If
                                 End If
@@ -172,7 +167,7 @@ rmi2:
                             cnt_pg = 1
                         End If
 
-                        writer.WriteLine("<b style=" & Chr(34) & "color: rgb(" & color & ");" & Chr(34) & ">" & get_indicator_details(EID3, 1) & "</b>")
+                        writer.WriteLine("<b style=" & Chr(34) & "color: rgb(" & color & ");" & Chr(34) & ">" & get_indicator_details(IID, 1) & "</b>")
 
                         writer.WriteLine("<ul>")
 
@@ -192,14 +187,14 @@ rmi2:
                                 End If
                             End If
                             If LID <> 0 Then
-                                fetch_pid = (get_parameter_FV(srs_pgs.Fields("PID").Value))
-                                If fetch_pid = 1 Then
+                                param_FV = (get_parameter_FV(srs_pgs.Fields("PID").Value))
+                                If param_FV = 1 Then
                                     GoTo rmi1
                                 End If
 
                                 If type2 = 2 Then
-                                    tempvar3 = (is_max_selected(LID, FID, srs_pgs.Fields("PID").Value, cnt_ptype, EID3))
-                                    If tempvar3 = True Then
+                                    max_selected = (is_max_selected(LID, FID, srs_pgs.Fields("PID").Value, cnt_ptype, IID))
+                                    If max_selected = True Then
                                         GoTo rmi1
                                     End If
                                 End If
@@ -218,7 +213,7 @@ rmi1:
                         writer.WriteLine("</ul>")
                     End If
 rmi3:
-                    If cnt4evank = Max_n3 Then
+                    If cnt_impact = Max_n3 Then
                         Exit Do
                     End If
 
@@ -261,20 +256,17 @@ rmi3:
             writer.WriteLine("<h1>" & title & "</h1>")
         End If
 
-        Dim ddd, cnt, used As Object
+        Dim cnt, scaled_value As Object
         Dim rs As DAO.Recordset
         Dim rs111 As DAO.Recordset
-        Dim indicatinfo As String
+        Dim indicators_sql As String
         Dim fmdb As DAO.Database
         Dim efadb As DAO.Database
-        Dim tmp10 As String
-        Dim impact_exists As Object
-        Dim rsimpact As DAO.Recordset
-        Dim cnt_in As Object
-        Dim LID, CLID3, Max_n4 As Object
-        Dim dbe_0149 As DAO.DBEngine = New DAO.DBEngine
-        efadb = dbe_0149.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=<password>")
-        fmdb = dbe_0149.OpenDatabase(current_fmdb)
+        Dim impact_sql As String
+        Dim LID, Max_n4 As Object
+        Dim dbe As DAO.DBEngine = New DAO.DBEngine
+        efadb = dbe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=<password>")
+        fmdb = dbe.OpenDatabase(current_fmdb)
 
         LID = GIDorLID
 
@@ -297,9 +289,9 @@ rmi3:
 
         writer.WriteLine("<h2>Ecosystem services</h2>")
 
-        indicatinfo = "SELECT * from [A01 Indicator List] where [Type] = 'Q'"
+        indicators_sql = "SELECT * from [A01 Indicator List] where [Type] = 'Q'"
 
-        rs111 = efadb.OpenRecordset(indicatinfo)
+        rs111 = efadb.OpenRecordset(indicators_sql)
 
         If rs111.EOF = False Then
             writer.WriteLine("<table class=table1>")
@@ -326,20 +318,20 @@ rmi3:
 
                 cnt = cnt + 1
 
-                used = 0
+                scaled_value = 0
 
                 ' Val turns a non-numeric LID into 0, so the query still parses. For example,
                 ' Val("12a") gives 12.
-                tmp10 = "SELECT * from [Impact] where [LID] = " & Val(LID) & " and [IID] = " & rs111.Fields("IID").Value
+                impact_sql = "SELECT * from [Impact] where [LID] = " & Val(LID) & " and [IID] = " & rs111.Fields("IID").Value
 
-                rs = fmdb.OpenRecordset(tmp10)
+                rs = fmdb.OpenRecordset(impact_sql)
 
                 ' Only the first matching Impact row is read. A missing row or a Null Scaled value
                 ' leaves the value at 0.
                 If rs.EOF = True Then
                 Else
                     If Not IsDBNull(rs.Fields("Scaled").Value) Then
-                        used = used + rs.Fields("Scaled").Value
+                        scaled_value = scaled_value + rs.Fields("Scaled").Value
                     End If
                 End If
 
@@ -349,14 +341,14 @@ rmi3:
                 ' 1.
                 If US_CAPPestControl = 1 Then
                     If rs111.Fields("IID").Value = 132 Or rs111.Fields("IID").Value = 133 Then
-                        If used > 100 Then
-                            used = 100
+                        If scaled_value > 100 Then
+                            scaled_value = 100
                         End If
                     End If
                 End If
 
                 ' Rounding comes after the cap, so a capped value shows as the rounded 100.
-                used = Round_By_Size(used)
+                scaled_value = Round_By_Size(scaled_value)
 
                 writer.WriteLine("<tr>")
 
@@ -367,7 +359,7 @@ rmi3:
                 Else
                     writer.WriteLine("<td class=s1>" & get_indicator_details(rs111.Fields("IID").Value, 1) & "</td>")
                 End If
-                writer.WriteLine("<td class=s1>" & used & "</td>")
+                writer.WriteLine("<td class=s1>" & scaled_value & "</td>")
                 writer.WriteLine("<td class=s1>" & get_indicator_details(rs111.Fields("IID").Value, 6) & "</td>")
 
 

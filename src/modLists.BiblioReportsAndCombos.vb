@@ -227,7 +227,7 @@ next_pppgrid:
         'fills the reports list in listbox
         '***************************************
         Dim SQL As String
-        Dim i, k, x As Object
+        Dim k, x As Object
         Dim db As Database
         Dim rec As Recordset
         Dim DBE As New DBEngine

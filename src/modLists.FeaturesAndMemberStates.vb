@@ -2,7 +2,7 @@ Partial Module modLists
     Public Sub parameter_list(ByVal lst As System.Windows.Forms.ListBox, ByVal sp As String, ByVal st As String)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim j As Object
         Dim z As Object
@@ -13,13 +13,13 @@ Partial Module modLists
         Dim i As Integer
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         ' Single quotes in the search text are doubled so they cannot end the SQL string literal.
         ' The asterisks are Access wildcards, so any name containing the text matches.
         sqry = "SELECT * from [P01 Parameters] where [Parameter name] like '*" & Replace(st, "'", "''") & "*'"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
 
         lst.Items.Clear()
 
@@ -62,26 +62,26 @@ Partial Module modLists
 continue_loop:
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
 
     End Sub
     Public Sub parameter_list_Toolstrip(ByVal lst As System.Windows.Forms.ToolStripComboBox, ByVal tp As Integer)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim j As Object
         Dim z As Object
         Dim rs As DAO.Recordset
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [P01 Parameters]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
 
         lst.Items.Clear()
 
@@ -107,8 +107,8 @@ continue_loop:
         End If
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         If lst.Items.Count > 0 Then
             lst.SelectedIndex = 0
@@ -119,7 +119,7 @@ continue_loop:
     Public Sub feature_list_toolstrip_combobox(ByVal lst As System.Windows.Forms.ToolStripComboBox, ByVal add_all As Boolean, ByVal showhidden As Boolean)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim j As Object
@@ -130,7 +130,7 @@ continue_loop:
         Dim x As Object
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = ""
         If showhidden = True Then
@@ -139,7 +139,7 @@ continue_loop:
             sqry = "SELECT * from [F01 Features] where [Hidden] = 'N'"
         End If
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
 
         lst.Items.Clear()
         ' "All" is added before the sorted names so it is always the first entry, and its ID of 0
@@ -190,8 +190,8 @@ continue_loop:
         End If
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         If lst.Items.Count > 0 Then
             lst.SelectedIndex = 0
@@ -202,13 +202,13 @@ continue_loop:
     Public Sub feature_list_listbox(ByVal lst As System.Windows.Forms.ListBox, ByVal showhidden As Boolean)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim z As Object
         Dim jc As Object
         Dim rs As DAO.Recordset
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = ""
         If showhidden = True Then
@@ -217,7 +217,7 @@ continue_loop:
             sqry = "SELECT * from [F01 Features] where [Hidden] = 'N'"
         End If
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
 
         lst.Items.Clear()
 
@@ -242,8 +242,8 @@ continue_loop:
         End If
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         If lst.Items.Count > 0 Then
             lst.SelectedIndex = 0
@@ -254,7 +254,7 @@ continue_loop:
     Public Sub MS_list(ByVal lst As System.Windows.Forms.ComboBox)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim id As Object
@@ -264,11 +264,11 @@ continue_loop:
         Dim z As Integer
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [A12 Member States]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -284,8 +284,8 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         ' The stored default country ID is 0 when the setting is missing, and then the first item
         ' is selected. If the stored ID matches no item, the selection is left as it was.
@@ -309,7 +309,7 @@ continue_loop:
     Public Sub MS_list_listbox(ByVal lst As System.Windows.Forms.ListBox, ByVal MSID As Integer)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim j As Object
@@ -318,11 +318,11 @@ continue_loop:
         Dim z As Integer
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [A12 Member States]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -338,8 +338,8 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         If lst.Items.Count > 0 Then
             ' An MSID of 0 selects the first country. An ID that matches no item leaves the list
@@ -362,7 +362,7 @@ continue_loop:
     Public Sub MS_toolstrip_list(ByVal lst As System.Windows.Forms.ToolStripComboBox, ByVal tp As Integer, ByVal showEU As Boolean)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim id As Object
@@ -372,11 +372,11 @@ continue_loop:
         Dim z As Integer
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [A12 Member States]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -398,8 +398,8 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         j = 0
         ' tp picks which stored setting gives the initial country: 1 uses the user default and 2
@@ -430,18 +430,18 @@ continue_loop:
     Public Sub MS_list_button(ByVal lst As System.Windows.Forms.ToolStripDropDownButton, ByVal img As System.Windows.Forms.ImageList)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim jc As Object
         Dim rs As DAO.Recordset
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [A12 Member States]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -459,14 +459,14 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
     End Sub
     Public Sub MS_list_combobox(ByVal lst As System.Windows.Forms.ComboBox)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim jc As Object
@@ -474,11 +474,11 @@ continue_loop:
 
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = "SELECT * from [A12 Member States]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -494,8 +494,8 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
         If lst.Items.Count > 0 Then
             lst.SelectedIndex = 0
@@ -535,7 +535,7 @@ continue_loop:
     Public Sub pop_grid_combo_ppdb_types(ByVal cbo As System.Windows.Forms.DataGridViewComboBoxCell, ByVal showhidden As Boolean, ByVal tbn As String)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim jc As Object
@@ -543,7 +543,7 @@ continue_loop:
         Dim j As Object
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = ""
 
@@ -551,7 +551,7 @@ continue_loop:
         ' early.
         sqry = "SELECT DISTINCT [PUS Type] from [" & Replace(tbn, "]", "") & "]"
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -568,15 +568,15 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
     End Sub
 
     Public Sub pop_grid_combo_ppdb_actives(ByVal cbo As System.Windows.Forms.DataGridViewComboBoxCell, ByVal ptype As String, ByVal tbn As String)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim jc As Object
@@ -584,7 +584,7 @@ continue_loop:
         Dim j As Object
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = ""
         If ptype <> "" Then
@@ -596,7 +596,7 @@ continue_loop:
             sqry = "SELECT * from [" & Replace(tbn, "]", "") & "] where [PUS Type] <> 'Metabolite'"
         End If
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         rs.MoveLast()
 
         jc = rs.RecordCount
@@ -617,14 +617,14 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
     End Sub
     Public Sub pop_grid_combo_features(ByVal cbo As System.Windows.Forms.DataGridViewComboBoxCell, ByVal showhidden As Boolean)
 
         Dim sqry As String
-        Dim qdf As DAO.Database
+        Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim i As Object
         Dim jc As Object
@@ -632,7 +632,7 @@ continue_loop:
         Dim j As Object
 
         dbengine = New DAO.DBEngine
-        qdf = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        db = dbengine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         sqry = ""
         If showhidden = True Then
@@ -642,7 +642,7 @@ continue_loop:
             sqry = "SELECT * from [F01 Features] where [Hidden] = 'N'"
         End If
 
-        rs = qdf.OpenRecordset(sqry)
+        rs = db.OpenRecordset(sqry)
         jc = 0
         If Not rs.EOF Then
             rs.MoveLast()
@@ -661,8 +661,8 @@ continue_loop:
         rs.Close()
         rs = Nothing
 
-        qdf.Close()
-        qdf = Nothing
+        db.Close()
+        db = Nothing
 
     End Sub
 

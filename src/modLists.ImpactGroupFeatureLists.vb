@@ -36,8 +36,8 @@ Partial Module modLists
                 ' For user-selected lists, an indicator is listed only when the user file marks
                 ' its IID with "X".
                 If user_selected = True Then
-                    Dim hide As Object = is_IID_selected_in_user_file(rst.Fields("IID").Value)
-                    If hide = "X" Then
+                    Dim selected_flag As Object = is_IID_selected_in_user_file(rst.Fields("IID").Value)
+                    If selected_flag = "X" Then
                         checkinlist = True
                     Else
                         checkinlist = False
@@ -95,12 +95,8 @@ Partial Module modLists
         Dim db As DAO.Database
         Dim wrk As DAO.DBEngine
         Dim rst As DAO.Recordset
-        Dim t As Object
         wrk = New DAO.DBEngine
         lst.Items.Clear()
-        t = ""
-        If current_TID = 1 Then t = "ES"
-        If current_TID = 2 Then t = "BD"
 
         db = wrk.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         ' In Jet SQL through DAO, * is the LIKE wildcard, so this matches the search term anywhere
@@ -142,7 +138,6 @@ Partial Module modLists
 
         End If
         rst = Nothing
-        t = Nothing
         db.Close()
         db = Nothing
 

@@ -717,7 +717,6 @@ skip:
         Dim rs As DAO.Recordset
         Dim counter
         Dim totcount
-        Dim addcrop = 0
         dbE = New DAO.DBEngine
         db = dbE.OpenDatabase(efadb, False, False, "MS Access;PWD=<DB_PASSWORD>")
         sSQL = "SELECT * from [P03 Data Items]"

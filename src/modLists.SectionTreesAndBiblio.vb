@@ -259,7 +259,7 @@ Partial Module modLists
     End Sub
   
     Public Function get_details_from_node(ND As TreeNode, tp As Integer)
-        'type 1 = full name
+        'type 1 = first letter of the key
         'type 2 = text of code
         'type 3 = level
 

@@ -390,12 +390,10 @@ Partial Module modLists
     ''' Opens one connection to efadb and reuses it for the whole climb up the parent chain.
     ''' </summary>
     Public Sub add_parent_species_groups(SGID As Integer, lst As ToolStripComboBox)
-        Dim i As Object
         Dim WS As DAO.DBEngine = New DAO.DBEngine
         Dim db As DAO.Database
         db = WS.OpenDatabase(efadb, False, False, "MS Access;PWD=<database password>")
         Call add_parent_species_groups_recursive(db, SGID, lst)
-        i = Nothing
         db.Close()
         db = Nothing
 
@@ -410,7 +408,7 @@ Partial Module modLists
         Dim SGpID As Object
         Dim rs As DAO.Recordset
         Dim SG_text As Object
-        Dim IsItem As Object
+        Dim found_index As Object
         sSQL = "SELECT * from [Sp01 Species Groups] where [SGID] = " & SGID
         rs = db.OpenRecordset(sSQL)
         If rs.EOF = False Then
@@ -421,8 +419,8 @@ Partial Module modLists
                 ' FindStringExact finds the first item whose text equals SG_text. On a hit,
                 ' neither this parent nor its ancestors are added again, since they were added
                 ' when it was.
-                IsItem = lst.FindStringExact(SG_text)
-                If IsItem = -1 Then
+                found_index = lst.FindStringExact(SG_text)
+                If found_index = -1 Then
                     lst.Items.Add(New clsItemData(SG_text, SGpID))
                     Call add_parent_species_groups_recursive(db, SGpID, lst)
                 End If
@@ -595,7 +593,6 @@ Partial Module modLists
         Dim rs As DAO.Recordset
         Dim lngrecs As Object
         Dim i As Object
-        Dim j As Object
 
         lst.Items.Clear()
         FEASTdb = WS.OpenDatabase(efadb, False, False, "MS Access;PWD=<database password>")
@@ -623,7 +620,6 @@ Partial Module modLists
             rs.Close()
         End If
         rs = Nothing
-        j = Nothing
         FEASTdb.Close()
         FEASTdb = Nothing
         If lst.Items.Count > 0 Then

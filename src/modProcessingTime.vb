@@ -26,23 +26,23 @@ Module modProcessingTime
         Next
     End Sub
     Public Sub add_to_indicator_processing_times(featuretot, Num_Indi_On, inditot, newTime)
-        Dim rec_allcounter(10) As Integer
-        Dim rec_indis_selectedcounter(10) As Integer
-        Dim rec_combos_jcounter(10) As Integer
-        Dim rec_time_seconds_jcounter(10) As Double
+        Dim prev_features(10) As Integer
+        Dim prev_selected(10) As Integer
+        Dim prev_calculated(10) As Integer
+        Dim prev_time_seconds(10) As Double
         ' The values are snapshotted before the shift, since an in-place upward copy would smear
         ' slot 1 across all ten slots. The oldest run in slot 10 is discarded.
         For i = 1 To 10
-            rec_allcounter(i) = recent_indicator_processing_features(i)
-            rec_indis_selectedcounter(i) = recent_indicator_processing_selected(i)
-            rec_combos_jcounter(i) = recent_indicator_processing_calculated(i)
-            rec_time_seconds_jcounter(i) = recent_indicator_processing_time_seconds(i)
+            prev_features(i) = recent_indicator_processing_features(i)
+            prev_selected(i) = recent_indicator_processing_selected(i)
+            prev_calculated(i) = recent_indicator_processing_calculated(i)
+            prev_time_seconds(i) = recent_indicator_processing_time_seconds(i)
         Next i
         For i = 2 To 10
-            recent_indicator_processing_features(i) = rec_allcounter(i - 1)
-            recent_indicator_processing_selected(i) = rec_indis_selectedcounter(i - 1)
-            recent_indicator_processing_calculated(i) = rec_combos_jcounter(i - 1)
-            recent_indicator_processing_time_seconds(i) = rec_time_seconds_jcounter(i - 1)
+            recent_indicator_processing_features(i) = prev_features(i - 1)
+            recent_indicator_processing_selected(i) = prev_selected(i - 1)
+            recent_indicator_processing_calculated(i) = prev_calculated(i - 1)
+            recent_indicator_processing_time_seconds(i) = prev_time_seconds(i - 1)
         Next i
         recent_indicator_processing_features(1) = featuretot
         recent_indicator_processing_selected(1) = Num_Indi_On
@@ -71,8 +71,8 @@ Module modProcessingTime
             End If
         Next
         If need_short = True Then
-            Dim short_cutoff_new As Object = 165
-            Dim keep As Object = 0
+            Dim smallest_time As Object = 165
+            Dim replace_slot As Object = 0
             For xx = 1 To 10
                 If recent_indicator_processing_time_seconds(xx) = 0 Then
                     recent_indicator_processing_features(xx) = 18
@@ -85,20 +85,20 @@ Module modProcessingTime
             ' With every slot filled, the run with the smallest time is replaced. The inserted
             ' reference time of 30.5563537 is at most 31, so the next check finds a short run.
             For xx = 1 To 10
-                If keep = 0 OrElse recent_indicator_processing_time_seconds(xx) < short_cutoff_new Then
-                    short_cutoff_new = recent_indicator_processing_time_seconds(xx)
-                    keep = xx
+                If replace_slot = 0 OrElse recent_indicator_processing_time_seconds(xx) < smallest_time Then
+                    smallest_time = recent_indicator_processing_time_seconds(xx)
+                    replace_slot = xx
                 End If
             Next
-            recent_indicator_processing_features(keep) = 18
-            recent_indicator_processing_time_seconds(keep) = 30.5563537
-            recent_indicator_processing_selected(keep) = 12
-            recent_indicator_processing_calculated(keep) = 95
+            recent_indicator_processing_features(replace_slot) = 18
+            recent_indicator_processing_time_seconds(replace_slot) = 30.5563537
+            recent_indicator_processing_selected(replace_slot) = 12
+            recent_indicator_processing_calculated(replace_slot) = 95
 jump1:
         End If
         If need_long = True Then
-            Dim long_cutoff_new As Object = 0
-            Dim keep As Object = 0
+            Dim largest_time As Object = 0
+            Dim replace_slot As Object = 0
             For xx = 1 To 10
                 If recent_indicator_processing_time_seconds(xx) = 0 Then
                     recent_indicator_processing_features(xx) = 30
@@ -111,15 +111,15 @@ jump1:
             ' The run with the largest time is replaced. The inserted 166.1371322 is at least 165,
             ' so the next check finds a long run.
             For xx = 1 To 10
-                If recent_indicator_processing_time_seconds(xx) > long_cutoff_new Then
-                    long_cutoff_new = recent_indicator_processing_time_seconds(xx)
-                    keep = xx
+                If recent_indicator_processing_time_seconds(xx) > largest_time Then
+                    largest_time = recent_indicator_processing_time_seconds(xx)
+                    replace_slot = xx
                 End If
             Next
-            recent_indicator_processing_features(keep) = 30
-            recent_indicator_processing_time_seconds(keep) = 166.1371322
-            recent_indicator_processing_selected(keep) = 372
-            recent_indicator_processing_calculated(keep) = 138
+            recent_indicator_processing_features(replace_slot) = 30
+            recent_indicator_processing_time_seconds(replace_slot) = 166.1371322
+            recent_indicator_processing_selected(replace_slot) = 372
+            recent_indicator_processing_calculated(replace_slot) = 138
 jump2:
         End If
 
@@ -151,13 +151,13 @@ jump2:
             times(xx - 1) = Convert.ToDouble(aprec_t)
 
         Next
-        Dim qq = Indicator_FitPolynomial(combinations, times)
+        Dim coefficients = Indicator_FitPolynomial(combinations, times)
 
         ' The eleven terms are the constant, the three linear terms, the three squares, the three
         ' pairwise products and the triple product. Their order must match the B vector built in
         ' Indicator_FitPolynomial. For example, with 18 features, 12 selected and 95 calculated,
-        ' qq(10) multiplies 18·12·95 = 20520.
-        Dim estProcTime As Double = qq(0) + qq(1) * newFeatures + qq(2) * newIndicatorsSelected + qq(3) * newIndicatorsCalculation + qq(4) * newFeatures ^ 2 + qq(5) * newIndicatorsSelected ^ 2 + qq(6) * newIndicatorsCalculation ^ 2 + qq(7) * newFeatures * newIndicatorsSelected + qq(8) * newFeatures * newIndicatorsCalculation + qq(9) * newIndicatorsSelected * newIndicatorsCalculation + qq(10) * newFeatures * newIndicatorsSelected * newIndicatorsCalculation
+        ' coefficients(10) multiplies 18·12·95 = 20520.
+        Dim estProcTime As Double = coefficients(0) + coefficients(1) * newFeatures + coefficients(2) * newIndicatorsSelected + coefficients(3) * newIndicatorsCalculation + coefficients(4) * newFeatures ^ 2 + coefficients(5) * newIndicatorsSelected ^ 2 + coefficients(6) * newIndicatorsCalculation ^ 2 + coefficients(7) * newFeatures * newIndicatorsSelected + coefficients(8) * newFeatures * newIndicatorsCalculation + coefficients(9) * newIndicatorsSelected * newIndicatorsCalculation + coefficients(10) * newFeatures * newIndicatorsSelected * newIndicatorsCalculation
         esttime = estProcTime
         Return esttime
     End Function
@@ -474,19 +474,19 @@ jump1:
         Next
     End Sub
     Public Sub add_to_processing_times(newCombinations, newTime, tp)
-        Dim rec_tot_combos_jcounter(10) As Integer
-        Dim rec_tot_time_seconds_jcounter(10) As Double
+        Dim prev_combos(10) As Integer
+        Dim prev_time_seconds(10) As Double
         ' The values are copied out first because shifting in place from slot 1 upward would copy
         ' slot 1 into every slot. Slot 1 then takes the newest run and the run in slot 10 drops
         ' off.
         For i = 1 To 10
-            rec_tot_combos_jcounter(i) = recent_processing_combos(tp, i)
-            rec_tot_time_seconds_jcounter(i) = recent_processing_time_seconds(tp, i)
+            prev_combos(i) = recent_processing_combos(tp, i)
+            prev_time_seconds(i) = recent_processing_time_seconds(tp, i)
         Next i
         'processing time
         For i = 2 To 10
-            recent_processing_combos(tp, i) = rec_tot_combos_jcounter(i - 1)
-            recent_processing_time_seconds(tp, i) = rec_tot_time_seconds_jcounter(i - 1)
+            recent_processing_combos(tp, i) = prev_combos(i - 1)
+            recent_processing_time_seconds(tp, i) = prev_time_seconds(i - 1)
         Next i
         recent_processing_combos(tp, 1) = newCombinations
         recent_processing_time_seconds(tp, 1) = newTime
@@ -500,8 +500,6 @@ jump1:
         'ensure that there will be at least one long and one short estimated processing time period
         Dim short_cutoff_new As Object
         Dim long_cutoff_new As Object
-        Dim short_cutoff As Object = 241
-        Dim long_cutoff As Object = 2415
         ' These per-tp reference times must match those in
         ' processing_time_estimation_using_evolving_equation_from_settings, which substitutes them
         ' for empty slots.
@@ -518,23 +516,23 @@ jump1:
             short_cutoff_new = 3.6621215
             long_cutoff_new = 13.6149919
         End If
-        Dim need_short As Object = False
-        Dim need_long As Object = False
+        Dim has_short As Object = False
+        Dim has_long As Object = False
 
         ' Here the test is on combination counts, not times, and a count of 0 marks an empty slot,
-        ' so empty slots are ignored. need_short and need_long become True when a suitable run is
+        ' so empty slots are ignored. has_short and has_long become True when a suitable run is
         ' found, so the False branches are the ones that insert a reference run.
         For xx = 1 To 10
             If recent_processing_combos(tp, xx) <= 241 And recent_processing_combos(tp, xx) <> 0 Then
-                need_short = True
+                has_short = True
             End If
             If recent_processing_combos(tp, xx) >= 2415 And recent_processing_combos(tp, xx) <> 0 Then
-                need_long = True
+                has_long = True
             End If
         Next
-        If need_short = False Then
-            Dim keep As Object = 2415
-            Dim keepstop As Object = 0
+        If has_short = False Then
+            Dim smallest_combos As Object = 2415
+            Dim replace_slot As Object = 0
             For xx = 1 To 10
                 If recent_processing_combos(tp, xx) = 0 Then
                     recent_processing_combos(tp, xx) = 241
@@ -548,19 +546,19 @@ jump1:
             ' long reference run is never overwritten by the short one.
             For xx = 1 To 10
                 If recent_processing_combos(tp, xx) <> 2415 Then
-                    If keepstop = 0 OrElse recent_processing_combos(tp, xx) < keep Then
-                        keep = recent_processing_combos(tp, xx)
-                        keepstop = xx
+                    If replace_slot = 0 OrElse recent_processing_combos(tp, xx) < smallest_combos Then
+                        smallest_combos = recent_processing_combos(tp, xx)
+                        replace_slot = xx
                     End If
                 End If
             Next
-            recent_processing_combos(tp, keepstop) = 241
-            recent_processing_time_seconds(tp, keepstop) = short_cutoff_new
+            recent_processing_combos(tp, replace_slot) = 241
+            recent_processing_time_seconds(tp, replace_slot) = short_cutoff_new
         End If
 jump1:
-        If need_long = False Then
-            Dim keep As Object = 0
-            Dim keepstop As Object = 0
+        If has_long = False Then
+            Dim largest_combos As Object = 0
+            Dim replace_slot As Object = 0
             For xx = 1 To 10
                 If recent_processing_combos(tp, xx) = 0 Then
                     recent_processing_combos(tp, xx) = 2415
@@ -572,14 +570,14 @@ jump1:
                 ' This mirrors the short case: the largest count other than 241 is replaced, so
                 ' the short reference run survives.
                 If recent_processing_combos(tp, xx) <> 241 Then
-                    If recent_processing_combos(tp, xx) > keep Then
-                        keep = recent_processing_combos(tp, xx)
-                        keepstop = xx
+                    If recent_processing_combos(tp, xx) > largest_combos Then
+                        largest_combos = recent_processing_combos(tp, xx)
+                        replace_slot = xx
                     End If
                 End If
             Next
-            recent_processing_combos(tp, keepstop) = 2415
-            recent_processing_time_seconds(tp, keepstop) = long_cutoff_new
+            recent_processing_combos(tp, replace_slot) = 2415
+            recent_processing_time_seconds(tp, replace_slot) = long_cutoff_new
         End If
 jump2:
         ' This is reached on every path, including both jumps, so the history for tp is always

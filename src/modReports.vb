@@ -22,7 +22,7 @@ Module modReports
 
         ' The same file name is used on every call, so each call overwrites the previous page.
         Dim lfile As String = LAD_path & "\SM_settings_report.htm"   ' name of file
-        Dim BoilerX As Object
+        Dim result_combos As Object
         Using REPfile = New StreamWriter(lfile)
 
             General_header(REPfile, "report")
@@ -42,7 +42,7 @@ Module modReports
             REPfile.WriteLine("</tr>")
             REPfile.WriteLine("</thead>")
 
-            Dim rOvar As Object = Nothing
+            Dim option_value As Object = Nothing
 
             ' now get data from the database and fill in the table with the calculation settings
             Dim sss As String
@@ -56,11 +56,11 @@ Module modReports
             DBaseX = DbeX.OpenDatabase(efadb, False, False, "MS Access;PWD=<database-password>")
 
             ' get the active settings in the mapping calculations category
-            Dim LayerGroupX As String = "Mapping calculations"
+            Dim OptionCategory As String = "Mapping calculations"
 
             ' Only rows in the "Mapping calculations" category that are marked Active = 'Y' are
             ' listed.
-            sss = "SELECT * from [O1 Options and settings] where [Category] = '" & LayerGroupX & "'" & " and [Active] = 'Y'"
+            sss = "SELECT * from [O1 Options and settings] where [Category] = '" & OptionCategory & "'" & " and [Active] = 'Y'"
 
             RSetX = Nothing
             Try
@@ -84,53 +84,53 @@ Module modReports
                     REPfile.WriteLine("<td class=s1 style=""text-align: left;"">" & RSetX.Fields("Option title").Value & "</td>")
 
                     Dim StoredValue As Object = Nothing
-                    Dim DateString As Object = Nothing
+                    Dim DisplayString As Object = Nothing
 
-                    ' When the software variable is not in Options_dictionary, DateString stays
+                    ' When the software variable is not in Options_dictionary, DisplayString stays
                     ' Nothing and the cell shows only the change link.
-                    If Options_dictionary.TryGetValue(OV, rOvar) Then
+                    If Options_dictionary.TryGetValue(OV, option_value) Then
                         ' get setting for each to determine what to display
                         If RSetX.Fields("Data type").Value = "Boolean" Then
-                            StoredValue = CType(rOvar, Boolean)
+                            StoredValue = CType(option_value, Boolean)
                             If StoredValue = True Then
-                                DateString = "Yes"
+                                DisplayString = "Yes"
                             Else
-                                DateString = "No"
+                                DisplayString = "No"
                             End If
                         ElseIf RSetX.Fields("Data type").Value = "Integer" Then
-                            StoredValue = CType(rOvar, Integer)
-                            DateString = get_setting_conversion(opid, StoredValue)
+                            StoredValue = CType(option_value, Integer)
+                            DisplayString = get_setting_conversion(opid, StoredValue)
                         ElseIf RSetX.Fields("Data type").Value = "Double" Then
-                            StoredValue = CType(rOvar, Double)
+                            StoredValue = CType(option_value, Double)
                             ' For options 25, 26 and 27 a stored value of -1000 is displayed as
                             ' "Europe". options_report offers a clickable map for the same three
                             ' options.
                             If opid = 25 Or opid = 26 Or opid = 27 Then
                                 If StoredValue = -1000 Then
-                                    DateString = "Europe"
+                                    DisplayString = "Europe"
                                 Else
-                                    DateString = StoredValue
+                                    DisplayString = StoredValue
                                 End If
                             Else
-                                DateString = StoredValue
+                                DisplayString = StoredValue
                             End If
                         ElseIf RSetX.Fields("Data type").Value = "String" Then
-                            StoredValue = CType(rOvar, String)
+                            StoredValue = CType(option_value, String)
                             If opid = 12 Or opid = 13 Then
                                 sss = StoredValue
                                 ' Options 12 and 13 hold HTML colour strings. The parsed Color is
                                 ' written through its string form, and a string that cannot be
                                 ' parsed as a colour raises an exception here.
-                                DateString = ColorTranslator.ToHtml(ColorTranslator.FromHtml(sss))
+                                DisplayString = ColorTranslator.ToHtml(ColorTranslator.FromHtml(sss))
                             Else
-                                DateString = StoredValue
+                                DisplayString = StoredValue
                             End If
                         End If
                     End If
 
                     ' The link target is the option id followed by ".set", for example "12.set"
                     ' for option 12.
-                    REPfile.WriteLine("<td class=s1 style=""text-align: left;"">" & DateString & " (<a href=" & """" & opid & ".set" & """" & ">Change setting</a>).</td>")
+                    REPfile.WriteLine("<td class=s1 style=""text-align: left;"">" & DisplayString & " (<a href=" & """" & opid & ".set" & """" & ">Change setting</a>).</td>")
                     REPfile.WriteLine("</tr>")
 
                     ' The loop stops on the counted last row before calling MoveNext, so the
@@ -210,32 +210,32 @@ Module modReports
 
 
             Dim Combos_To_Process As Object = Num_Pairs
-            ' BoilerX carries the count out of the Using block for the return value.
-            BoilerX = Combos_To_Process
+            ' result_combos carries the count out of the Using block for the return value.
+            result_combos = Combos_To_Process
 
             ' estimate processing time
-            Dim ptime, Str0X, Str0Y, strTime As Object
+            Dim ptime, ConnectionsOn, HSITransOn, strTime As Object
 
             ' Override values 1 and 3 count as switched on for the estimate. Any other value
             ' counts as off.
             If US_conn_override_connections = 1 Or US_conn_override_connections = 3 Then
-                Str0X = True
+                ConnectionsOn = True
             Else
-                Str0X = False
+                ConnectionsOn = False
             End If
             If US_conn_override_HSI_trans = 1 Or US_conn_override_HSI_trans = 3 Then
-                Str0Y = True
+                HSITransOn = True
             Else
-                Str0Y = False
+                HSITransOn = False
             End If
 
             ' Equation number: 1 when both parts are on, 2 when only the HSI transects are on, 3
             ' when only the connections are on, and 4 when neither is.
-            If Str0X = True And Str0Y = True Then
+            If ConnectionsOn = True And HSITransOn = True Then
                 ptime = processing_time_estimation_using_evolving_equation_from_settings(Combos_To_Process, 1)
-            ElseIf Str0X = False And Str0Y = True Then
+            ElseIf ConnectionsOn = False And HSITransOn = True Then
                 ptime = processing_time_estimation_using_evolving_equation_from_settings(Combos_To_Process, 2)
-            ElseIf Str0X = True And Str0Y = False Then
+            ElseIf ConnectionsOn = True And HSITransOn = False Then
                 ptime = processing_time_estimation_using_evolving_equation_from_settings(Combos_To_Process, 3)
             Else
                 ptime = processing_time_estimation_using_evolving_equation_from_settings(Combos_To_Process, 4)
@@ -250,7 +250,7 @@ Module modReports
 
             REPfile.WriteLine("<p>Number of feature combinations to process: " & Combos_To_Process & ". Estimated calculation time: " & strTime & ".</p>")
             REPfile.WriteLine("<p>Options to speed up processing time:</p>")
-            Dim somevarX As Object = 0
+            Dim SuggestionCount As Object = 0
             REPfile.WriteLine("<ul>")
             ' An override value of 2 suppresses the suggestion. Otherwise the suggestion appears
             ' only when setting 8 of this metric is "Y".
@@ -258,7 +258,7 @@ Module modReports
                 Dim CalcConnX As Object
                 CalcConnX = get_spatial_metric_setting(IID, 8)  ' calculate off
                 If CalcConnX = "Y" Then
-                    somevarX = somevarX + 1
+                    SuggestionCount = SuggestionCount + 1
                     REPfile.WriteLine("<li>Set override connections calculation to Override Off</li>")
                 End If
             End If
@@ -269,21 +269,21 @@ Module modReports
                 Dim CalcHSITransX As Object
                 CalcHSITransX = get_spatial_metric_setting(IID, 6)  ' calculate off
                 If CalcHSITransX = "Y" Then
-                    somevarX = somevarX + 1
+                    SuggestionCount = SuggestionCount + 1
                     REPfile.WriteLine("<li>Habitat suitability between features calculation: Set to Override Off</li>")
                 End If
                 If US_ConnPointsSampledMAX > 1 Then
-                    somevarX = somevarX + 1
+                    SuggestionCount = SuggestionCount + 1
                     REPfile.WriteLine("<li>Habitat suitability between features calculation: Lower the maximum number of points sampled</li>")
                 End If
             End If
-            ' somevarX counts the suggestions written. At zero the list says "None available", and
+            ' SuggestionCount is the number of suggestions. At zero the list says "None available", and
             ' the accuracy caveat appears only when at least one suggestion was listed.
-            If somevarX = 0 Then
+            If SuggestionCount = 0 Then
                 REPfile.WriteLine("<li>None available</li>")
             End If
             REPfile.WriteLine("</ul>")
-            If somevarX > 0 Then
+            If SuggestionCount > 0 Then
                 REPfile.WriteLine("<p>Note: the above options will decrease the processing time, but at the expense of calculation accuracy.</p>")
             End If
 
@@ -299,7 +299,7 @@ Module modReports
         wb.Navigate(lfile)
 
         ' The returned value is the combination count, either exact or the flying-distance figure.
-        Return BoilerX
+        Return result_combos
 
     End Function
 
@@ -350,7 +350,7 @@ Module modReports
         conn_set_calc_HSI_threshold = get_spatial_metric_setting(IID, 3)
 
         Dim lfile As String = LAD_path & "\SM_settings_report.htm"   ' name of file
-        Dim BoilerX As Object
+        Dim result_combos As Object
         Using REPfile = New StreamWriter(lfile)
 
             General_header(REPfile, "report")
@@ -476,7 +476,7 @@ Module modReports
 
 
             Dim Combos_To_Process As Object = Num_Pairs
-            BoilerX = Combos_To_Process
+            result_combos = Combos_To_Process
 
             ' estimate processing time
             Dim ptime, strTime As Object
@@ -514,7 +514,7 @@ Module modReports
 
         wb.Navigate(lfile)
 
-        Return BoilerX
+        Return result_combos
 
     End Function
     ''' <summary>
@@ -921,14 +921,14 @@ Module modReports
             '
             ' now create colour category keys
             '
-            Dim Ok As Object = cat_generate_keys(LayerGrid, KeyGrid, ChartData, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6, AxMap1)
+            Dim KeyHtml As Object = cat_generate_keys(LayerGrid, KeyGrid, ChartData, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6, AxMap1)
 
-            ' If ok reply <> "" then we have been cancelled
-            If Ok <> "" Then
+            ' A non-empty reply holds the category keys to write
+            If KeyHtml <> "" Then
                 '
                 ' we still have some categories so display
                 '
-                REPfile.WriteLine(Ok)
+                REPfile.WriteLine(KeyHtml)
 
             End If
 
@@ -1112,13 +1112,13 @@ Module modReports
                     parameter_desc_html(REPfile, PID)
 
                 End If
-                Dim todisp3 As Object = get_geo_data_for_PID(PID)
+                Dim geo_data_ref As Object = get_geo_data_for_PID(PID)
 
-                If Not IsNothing(todisp3) Then
+                If Not IsNothing(geo_data_ref) Then
                     REPfile.WriteLine("<p>If you do not know the data for this parameter you can use the following to look up data:</p>")
                     REPfile.WriteLine("<ul>")
                     ' The link target is the geo-data reference followed by ".map".
-                    REPfile.WriteLine("<li><a href=" & """" & todisp3 & ".map" & """" & ">A clickable map to select data</a></li>")
+                    REPfile.WriteLine("<li><a href=" & """" & geo_data_ref & ".map" & """" & ">A clickable map to select data</a></li>")
                     REPfile.WriteLine("</ul>")
                     If Not IsNothing(tsb) Then
                         tsb.Enabled = True
@@ -1133,11 +1133,11 @@ Module modReports
                     ' nothing to display
                 Else
 
-                    Dim desc, type As Object
-                    type = get_data_item_details(PID, 1)
+                    Dim desc, item_name As Object
+                    item_name = get_data_item_details(PID, 1)
                     desc = get_data_item_details(PID, 2)
 
-                    REPfile.WriteLine("<h2>" & type & "</h2>")
+                    REPfile.WriteLine("<h2>" & item_name & "</h2>")
                     REPfile.WriteLine("<p>" & desc & "</p>")
 
 
@@ -1155,11 +1155,11 @@ Module modReports
                         REPfile.WriteLine("</ul>")
                     End If
 
-                    Dim evref = get_geo_data_for_PID(PID)
-                    If Not IsNothing(evref) Then
+                    Dim geo_data_ref = get_geo_data_for_PID(PID)
+                    If Not IsNothing(geo_data_ref) Then
                         REPfile.WriteLine("<p>If you do not know the data for this parameter you can use the following to look up data:</p>")
                         REPfile.WriteLine("<ul>")
-                        REPfile.WriteLine("<li><a href=" & """" & evref & ".map" & """" & ">A clickable map to select data</a></li>")
+                        REPfile.WriteLine("<li><a href=" & """" & geo_data_ref & ".map" & """" & ">A clickable map to select data</a></li>")
                         REPfile.WriteLine("</ul>")
                         If Not IsNothing(tsb) Then
                             tsb.Enabled = True
