@@ -66,12 +66,11 @@ Partial Module modGISCore
     Public Sub add_poly(ByVal x As Double, ByVal y As Double, ByVal Amap As AxMapWinGIS.AxMap)
         Dim sf As Shapefile
         Dim shp As Shape
-        Dim newid, extents, numsides, lat As Object, stepObj, stepYObj As Object
+        Dim newid, extents, lat As Object, stepObj, stepYObj As Object
         sf = Amap.Shapefile(current_layer)
         shp = New Shape
         sf.StartEditingShapes()
         extents = Amap.MaxExtents
-        numsides = 4
         lat = Amap.Latitude
         'converts distance to latitude
         stepObj = convert_distance_by_latitude(lat)
@@ -101,7 +100,7 @@ Partial Module modGISCore
         Dim shp_result_buffered As Shapefile = Nothing
 
         Dim long_buffer As Object
-        Dim i As Object, newhandle, output_new_hndl, buff As Object
+        Dim i As Object, newhandle, output_new_hndl As Object
 
 
         shp_result = Amap.Shapefile(hndl)
@@ -172,7 +171,7 @@ Partial Module modGISCore
     ''' </summary>
     Public Function add_poly_margin(ByVal hndl As Integer, ByVal input_distance As Double, ByVal Amap As AxMapWinGIS.AxMap)
 
-        Dim output_handle As Object = Nothing
+        Dim pasted_index As Object = Nothing
 
         Dim shp_result As Shapefile
         Dim shp_result_buffered As Shapefile
@@ -225,7 +224,7 @@ Partial Module modGISCore
 
         newshp = paste_shape(Amap)
 
-        output_handle = newshp
+        pasted_index = newshp
 
         'remove buffered shapefile
         temp.Close()
@@ -239,7 +238,7 @@ Partial Module modGISCore
 
         Amap.Redraw()
 
-        Return output_handle
+        Return pasted_index
 
     End Function
 
@@ -303,8 +302,8 @@ Partial Module modGISCore
         'NOT the intersecting polygons
         '////////////////////////////////////////////////////////////////////
 
-        Dim sf As Shapefile, sfnew, intersected_shape_result, list_int_shapes, poly_clip, shp_with_hole As Shapefile
-        Dim LIDfield, landnamefield, LID, landname, x, newshape As Object
+        Dim sf As Shapefile, sfnew, shp_with_hole As Shapefile
+        Dim LIDfield, landnamefield, LID, landname, x, hole_layer_handle As Object
         Dim i As Object
 
         sf = Amap.Shapefile(current_layer)
@@ -341,10 +340,10 @@ Partial Module modGISCore
         shp_with_hole = sf.Difference(True, sfnew, False)
 
         Amap.AddLayer(shp_with_hole, True)
-        newshape = Amap.LayerHandle(Amap.NumLayers - 1)
-        Amap.LayerName(newshape) = "Shape with hole"
+        hole_layer_handle = Amap.LayerHandle(Amap.NumLayers - 1)
+        Amap.LayerName(hole_layer_handle) = "Shape with hole"
 
-        copy_layer_handle = newshape
+        copy_layer_handle = hole_layer_handle
         copy_shape_index = 0
 
         ' After this delete, shapes that followed current_shape move down one index. The pasted
@@ -436,7 +435,7 @@ Partial Module modGISCore
         Dim sf As Shapefile
         Dim hc_c, i, j As Object
         Dim x As Shapefile
-        Dim int_list_dis As Object
+        Dim shape_index As Object
         sf = Amap.Shapefile(LH)
         hc_c = get_shape_index_from_name(sf, "Hab count")
 
@@ -445,17 +444,17 @@ Partial Module modGISCore
         Do
             i = i + 1
             j = 0
-            int_list_dis = -1
-            Do While int_list_dis < sf.NumShapes - 1
-                int_list_dis = int_list_dis + 1
+            shape_index = -1
+            Do While shape_index < sf.NumShapes - 1
+                shape_index = shape_index + 1
                 ' The selection is rebuilt on each pass so that only shapes with count i are
                 ' dissolved and deleted.
-                sf.ShapeSelected(int_list_dis) = False
-                If sf.CellValue(hc_c, int_list_dis) = i Then
+                sf.ShapeSelected(shape_index) = False
+                If sf.CellValue(hc_c, shape_index) = i Then
                     j = j + 1
-                    sf.ShapeSelected(int_list_dis) = True
+                    sf.ShapeSelected(shape_index) = True
                 End If
-                If int_list_dis = sf.NumShapes - 1 Then
+                If shape_index = sf.NumShapes - 1 Then
                     Exit Do
                 End If
             Loop
@@ -466,23 +465,23 @@ Partial Module modGISCore
                 sf.StartEditingShapes()
                 ' delete all shapes from selection
                 If sf.NumShapes > 0 Then
-                    int_list_dis = sf.NumShapes
+                    shape_index = sf.NumShapes
 
                     ' Deleting from the end backwards keeps the indices of shapes not yet visited
                     ' unchanged.
                     Do
-                        int_list_dis = int_list_dis - 1
-                        If sf.ShapeSelected(int_list_dis) = True Then sf.EditDeleteShape(int_list_dis)
-                        If int_list_dis = 0 Then Exit Do
+                        shape_index = shape_index - 1
+                        If sf.ShapeSelected(shape_index) = True Then sf.EditDeleteShape(shape_index)
+                        If shape_index = 0 Then Exit Do
                     Loop
                 End If
 
                 If Not IsNothing(x) Then
-                    Dim test As Shape
+                    Dim merged_shape As Shape
                     ' All selected shapes share the value i, so the dissolve is expected to
                     ' produce one shape.
-                    test = x.Shape(0)
-                    sf.EditAddShape(test)
+                    merged_shape = x.Shape(0)
+                    sf.EditAddShape(merged_shape)
 
                     sf.StartEditingTable()
                     sf.EditCellValue(hc_c, sf.NumShapes - 1, i)
@@ -506,7 +505,7 @@ Partial Module modGISCore
     Public Function dissolve_shapes_memory_layer(ByVal LH As Integer, ByVal mapvisible As Boolean, ByVal Amap As AxMapWinGIS.AxMap)
         Dim output As Object = Nothing
 
-        Dim sf_work, sf_new, new_result_for_attributes As Shapefile
+        Dim sf_work, sf_new As Shapefile
         sf_work = Amap.Shapefile(LH)
 
         If sf_work.NumShapes = 0 Then
@@ -514,7 +513,7 @@ Partial Module modGISCore
         End If
 
         Dim LH_3035, new_3035_hndl As Integer
-        Dim CID As Object
+        Dim merged_handle As Object
 
         LH_3035 = reproject_3857_to_3035(LH, "3035 Features", False, Amap)
         sf_work = Amap.Shapefile(LH_3035)
@@ -526,11 +525,11 @@ Partial Module modGISCore
         reproject_3035_to_3857(new_3035_hndl, "3857 Merged", mapvisible, Amap)
 
         ' reproject_3035_to_3857 adds its result as the last layer.
-        CID = Amap.LayerHandle(Amap.NumLayers - 1)
+        merged_handle = Amap.LayerHandle(Amap.NumLayers - 1)
         'add the LID etc.
-        Add_Memory_Layer_Field(Amap, CID)
+        Add_Memory_Layer_Field(Amap, merged_handle)
 
-        output = CID
+        output = merged_handle
 
         remove_layer_by_name("3035 Features", Amap)
         remove_layer_by_name("3035 Merged", Amap)
@@ -548,27 +547,27 @@ Partial Module modGISCore
     Public Sub Add_Memory_Layer_Field(ByVal Amap As AxMapWinGIS.AxMap, ByVal LH As Integer)
         Dim sf As Shapefile
         Dim fld As Field
-        Dim newid As Object
+        Dim edit_ok As Object
 
         sf = Amap.Shapefile(LH)
         fld = New Field
         fld.Name = "HCID"
         fld.Type = FieldType.INTEGER_FIELD
-        newid = sf.EditInsertField(fld, sf.NumFields)
+        edit_ok = sf.EditInsertField(fld, sf.NumFields)
 
 
         fld = New Field
 
         fld.Name = "Land name"
         fld.Type = FieldType.STRING_FIELD
-        newid = sf.EditInsertField(fld, sf.NumFields)
+        edit_ok = sf.EditInsertField(fld, sf.NumFields)
 
         fld = New Field
 
         fld.Name = "Hab count"
         fld.Type = FieldType.INTEGER_FIELD
-        newid = sf.EditInsertField(fld, sf.NumFields)
-        newid = sf.EditDeleteField(0)
+        edit_ok = sf.EditInsertField(fld, sf.NumFields)
+        edit_ok = sf.EditDeleteField(0)
     End Sub
 
     ''' <summary>
@@ -582,7 +581,7 @@ Partial Module modGISCore
 
         Dim sfshapefile1, sfshapefile2, sfshapefileinter As Shapefile
         Dim shp1, shp2, shpres As Shape
-        Dim cell_val, shape_id_x, field_hcid As Object
+        Dim cell_val, hab_count_field As Object
         Dim i, j As Integer
 
         sfshapefile1 = Amap.Shapefile(LH1)
@@ -593,7 +592,7 @@ Partial Module modGISCore
 
         ' This index is also used to read layer LH2, so Hab count must be at the same position in
         ' both layers.
-        field_hcid = get_shape_index_from_name(sfshapefileinter, "Hab count")
+        hab_count_field = get_shape_index_from_name(sfshapefileinter, "Hab count")
 
         For i = 0 To sfshapefile1.NumShapes - 1 Step 1
             shp1 = sfshapefile1.Shape(i)
@@ -608,10 +607,10 @@ Partial Module modGISCore
                         If Not shpres Is Nothing AndAlso shpres.numPoints > 0 Then
                             sfshapefileinter.EditAddShape(shpres)
 
-                            cell_val = CInt(sfshapefile2.CellValue(field_hcid, j))
+                            cell_val = CInt(sfshapefile2.CellValue(hab_count_field, j))
                             cell_val = cell_val + 1
                             sfshapefileinter.StartEditingTable()
-                            sfshapefileinter.EditCellValue(field_hcid, sfshapefileinter.NumShapes - 1, cell_val)
+                            sfshapefileinter.EditCellValue(hab_count_field, sfshapefileinter.NumShapes - 1, cell_val)
                             sfshapefileinter.StartEditingTable()
                             sfshapefileinter.Save()
                         End If
@@ -623,7 +622,7 @@ Partial Module modGISCore
                             sfshapefileinter.EditAddShape(shp2)
                             cell_val = 1
                             sfshapefileinter.StartEditingTable()
-                            sfshapefileinter.EditCellValue(field_hcid, sfshapefileinter.NumShapes - 1, cell_val)
+                            sfshapefileinter.EditCellValue(hab_count_field, sfshapefileinter.NumShapes - 1, cell_val)
                             sfshapefileinter.StartEditingTable()
                             sfshapefileinter.Save()
                         End If

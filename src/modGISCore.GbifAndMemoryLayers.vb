@@ -103,7 +103,7 @@ Partial Module modGISCore
     End Sub
     Public Function create_memory_layer_biomon(ByVal Amap As AxMapWinGIS.AxMap, ByVal IGname As String)
 
-        Dim wtf As Object
+        Dim edit_ok As Object
         Dim fld1 As MapWinGIS.Field
         Dim fld2 As MapWinGIS.Field
         Dim fld3 As MapWinGIS.Field
@@ -130,44 +130,44 @@ Partial Module modGISCore
         fld1.Type = FieldType.INTEGER_FIELD
         Dim lastIndex As Integer = SF2.NumFields
 
-        wtf = SF2.EditInsertField(fld1, lastIndex)
+        edit_ok = SF2.EditInsertField(fld1, lastIndex)
 
         fld2 = New MapWinGIS.Field
         fld2.Name = "Species"
         fld2.Type = FieldType.STRING_FIELD
         lastIndex = SF2.NumFields
-        wtf = SF2.EditInsertField(fld2, lastIndex)
+        edit_ok = SF2.EditInsertField(fld2, lastIndex)
 
         fld3 = New MapWinGIS.Field
         fld3.Name = "Com name"
         fld3.Type = FieldType.STRING_FIELD
         lastIndex = SF2.NumFields
-        wtf = SF2.EditInsertField(fld3, lastIndex)
+        edit_ok = SF2.EditInsertField(fld3, lastIndex)
 
         fld4 = New MapWinGIS.Field
         fld4.Name = "IUCN"
         fld4.Type = FieldType.STRING_FIELD
         lastIndex = SF2.NumFields
-        wtf = SF2.EditInsertField(fld4, lastIndex)
+        edit_ok = SF2.EditInsertField(fld4, lastIndex)
 
         fld5 = New MapWinGIS.Field
         fld5.Name = "nubKey"
         fld5.Type = FieldType.STRING_FIELD
         lastIndex = SF2.NumFields
-        wtf = SF2.EditInsertField(fld5, lastIndex)
+        edit_ok = SF2.EditInsertField(fld5, lastIndex)
 
         fld6 = New MapWinGIS.Field
         fld6.Name = "Year"
         fld6.Type = FieldType.STRING_FIELD
         lastIndex = SF2.NumFields
-        wtf = SF2.EditInsertField(fld6, lastIndex)
+        edit_ok = SF2.EditInsertField(fld6, lastIndex)
 
-        wtf = SF2.EditDeleteField(0)
+        edit_ok = SF2.EditDeleteField(0)
 
     End Function
     Public Function create_memory_layer_features(ByVal Amap As AxMapWinGIS.AxMap, ByVal IGname As String, ByVal with_std_fields As Boolean)
 
-        Dim wtf As Object
+        Dim edit_ok As Object
         Dim fld1 As MapWinGIS.Field
         Dim fld2 As MapWinGIS.Field
         Dim layer_num As Integer
@@ -190,20 +190,20 @@ Partial Module modGISCore
             fld1.Name = "LID"
             fld1.Type = FieldType.INTEGER_FIELD
             Dim lastIndex As Integer = SF2.NumFields
-            wtf = SF2.EditInsertField(fld1, lastIndex)
+            edit_ok = SF2.EditInsertField(fld1, lastIndex)
 
             fld2 = New MapWinGIS.Field
             fld2.Name = "Land name"
             fld2.Type = FieldType.STRING_FIELD
             lastIndex = SF2.NumFields
-            wtf = SF2.EditInsertField(fld2, lastIndex)
+            edit_ok = SF2.EditInsertField(fld2, lastIndex)
         End If
-        wtf = SF2.EditDeleteField(0)
+        edit_ok = SF2.EditDeleteField(0)
 
     End Function
 
     Public Sub Ungroup_Polygon(ByVal source_LH As Integer, ByVal destiny_LH As Integer, ByVal selected_only As Boolean, ByVal Amap As AxMapWinGIS.AxMap, ByVal FID As Integer, ByVal GID As Integer, ByVal NewLIDList As ListBox)
-        Dim wtf As Object
+        Dim edit_ok As Object
         Dim SFsource As MapWinGIS.Shapefile
         SFsource = Amap.get_Shapefile(source_LH)
         Dim SFdest As MapWinGIS.Shapefile
@@ -224,7 +224,7 @@ Partial Module modGISCore
         Dim temp_point As MapWinGIS.Point
         Dim point_indx As Integer
         Dim field_indx As Integer
-        Dim land_name As Object
+        Dim new_land_id As Object
 
         If selected_only Then
             If SFsource.ShapeSelected(shape_counter) = False Then GoTo dont_bother 'if selected_only is true, process only selected shapes
@@ -249,15 +249,15 @@ Partial Module modGISCore
 
                 For point_indx = part_start To max_point
                     temp_point = SFsource.Shape(shape_counter).Point(point_indx)
-                    wtf = temp_shape.InsertPoint(temp_point, temp_shape.numPoints)
+                    edit_ok = temp_shape.InsertPoint(temp_point, temp_shape.numPoints)
                 Next
                 shape_indx = SFdest.NumShapes
-                wtf = SFdest.EditInsertShape(temp_shape, shape_indx)
+                edit_ok = SFdest.EditInsertShape(temp_shape, shape_indx)
 
                 ' Each source field is copied to the same column index. The destination needs at
                 ' least as many fields, in the same order.
                 For field_indx = 0 To SFsource.NumFields - 1
-                    wtf = SFdest.EditCellValue(field_indx, shape_indx, SFsource.CellValue(field_indx, shape_counter))
+                    edit_ok = SFdest.EditCellValue(field_indx, shape_indx, SFsource.CellValue(field_indx, shape_counter))
                 Next
 
                 Dim Feature_Type_Name As Object = Feature_Type_Name_data_dictionary.Item(FID)
@@ -265,17 +265,17 @@ Partial Module modGISCore
                 ' Every part becomes its own new land record. Columns 0 and 1 from the copy above
                 ' are then replaced with the new ID and name.
                 add_new_land_withname(GID, new_land_name, FID, 1)
-                land_name = get_new_land_details(1)
-                wtf = SFdest.EditCellValue(0, shape_indx, land_name)
-                wtf = SFdest.EditCellValue(1, shape_indx, new_land_name)
-                NewLIDList.Items.Add(New clsItemData(land_name, shape_indx))
+                new_land_id = get_new_land_details(1)
+                edit_ok = SFdest.EditCellValue(0, shape_indx, new_land_id)
+                edit_ok = SFdest.EditCellValue(1, shape_indx, new_land_name)
+                NewLIDList.Items.Add(New clsItemData(new_land_id, shape_indx))
             Next
 
         End If
 ' Both paths end here, so editing is always stopped and the destination layer is always saved.
 dont_bother:
-        wtf = SFdest.StopEditingShapes(True, True)
-        wtf = SFdest.Save()
+        edit_ok = SFdest.StopEditingShapes(True, True)
+        edit_ok = SFdest.Save()
     End Sub
 
 End Module

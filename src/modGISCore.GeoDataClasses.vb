@@ -30,9 +30,9 @@ Partial Module modGISCore
         Dim f As DAO.DBEngine
         Dim i
         Dim j
-        Dim sum_value
-        Dim sum_perc
-        Dim apc
+        Dim percent_sum
+        Dim weighted_sum
+        Dim weighted_avg
         Dim check_val
         Dim unique_r As String()
         Dim n
@@ -132,25 +132,25 @@ Partial Module modGISCore
                 Else
 
                     'Weighted average
-                    sum_perc = 0
-                    sum_value = 0
-                    apc = 0
+                    weighted_sum = 0
+                    percent_sum = 0
+                    weighted_avg = 0
                     If dgv_sum.Rows.Count > 0 Then
                         j = -1
                         Do
                             j = j + 1
-                            ' sum_perc collects value times percent and sum_value collects
+                            ' weighted_sum collects value times percent and percent_sum collects
                             ' percent. For example, 2 at 30% and 6 at 70% give (60 + 420) / 100 =
                             ' 4.8.
-                            sum_perc = sum_perc + (dgv_sum.Rows(j).Cells("Value").Value * dgv_sum.Rows(j).Cells("Percent").Value)
-                            sum_value = sum_value + dgv_sum.Rows(j).Cells("Percent").Value
+                            weighted_sum = weighted_sum + (dgv_sum.Rows(j).Cells("Value").Value * dgv_sum.Rows(j).Cells("Percent").Value)
+                            percent_sum = percent_sum + dgv_sum.Rows(j).Cells("Percent").Value
 
                             If j = dgv_sum.Rows.Count - 1 Then Exit Do
                         Loop
-                        apc = sum_perc / sum_value
+                        weighted_avg = weighted_sum / percent_sum
                     End If
 
-                    GeoData_store(rs.Fields("GeoDataID").Value, 1) = apc
+                    GeoData_store(rs.Fields("GeoDataID").Value, 1) = weighted_avg
                 End If
             End If
 
@@ -202,7 +202,7 @@ Partial Module modGISCore
         Dim class_id
         Dim row
         Dim yn
-        Dim col
+        Dim param_PID
 
         yn = MsgBox("Do you want to add spatial data for all relevant parameters (Yes) or just the parameter selected (No)?", MsgBoxStyle.YesNoCancel, "Get spatial data")
         If yn = MsgBoxResult.Cancel Then Exit Sub
@@ -215,13 +215,13 @@ Partial Module modGISCore
             i = -1
             Do
                 i = i + 1
-                col = CType(dgv_single.Rows(i).Cells(0).Value, Integer)
+                param_PID = CType(dgv_single.Rows(i).Cells(0).Value, Integer)
                 ' Answering No fills only the selected parameter sPID.
                 If yn = MsgBoxResult.No Then
-                    If sPID <> col Then GoTo Cont_I
+                    If sPID <> param_PID Then GoTo Cont_I
                 End If
 
-                strSQL = "SELECT * from [G03 PID-GeoDataID]  where [PID] = " & col
+                strSQL = "SELECT * from [G03 PID-GeoDataID]  where [PID] = " & param_PID
                 rs = dbs.OpenRecordset(strSQL)
                 If rs.EOF = False Then
                     found_it = True
@@ -242,19 +242,19 @@ Partial Module modGISCore
                     ' a raster value that is matched exactly against [G05_GeoData conversion].
                     If rs.Fields("GD conversion type").Value = 1 Then
                         'Direct conversion from raster
-                        strSQL2 = "SELECT * from [G05_GeoData conversion] where [PID] = " & col & " and [GeoData value] = " & map_value_number
+                        strSQL2 = "SELECT * from [G05_GeoData conversion] where [PID] = " & param_PID & " and [GeoData value] = " & map_value_number
                         rs_class = dbs.OpenRecordset(strSQL2)
                         If rs_class.EOF = False Then
                             class_id = rs_class.Fields("CID").Value
-                            dgv_single.Rows(i).Cells("Value").Value = parameter_class_from_ID(col, class_id, 1)
+                            dgv_single.Rows(i).Cells("Value").Value = parameter_class_from_ID(param_PID, class_id, 1)
                         End If
                         rs_class.Close()
                     ElseIf rs.Fields("GD conversion type").Value = 2 Then
                         'Convert to class
-                        class_id = convert_to_class(col, map_value_number)
+                        class_id = convert_to_class(param_PID, map_value_number)
                         ' A cell is written only when a class comes back, so otherwise it keeps
                         ' its earlier value.
-                        If IsNothing(class_id) = False Then dgv_single.Rows(i).Cells("Value").Value = parameter_class_from_ID(col, class_id, 1)
+                        If IsNothing(class_id) = False Then dgv_single.Rows(i).Cells("Value").Value = parameter_class_from_ID(param_PID, class_id, 1)
                     ElseIf rs.Fields("GD conversion type").Value = 3 Then
                         'No conversion - raw value needed by FEAST processes in "value" field
                         dgv_single.Rows(i).Cells("Value").Value = map_value_number
@@ -276,12 +276,12 @@ Cont_I:
                 ' dgv_group must have a current cell. Every column is written into that one row.
                 row = dgv_group.CurrentCell.RowIndex
                 ' Column names must be integer PIDs, and the same name addresses the cell below.
-                col = CType(dgv_group.Columns(j).Name, Integer)
+                param_PID = CType(dgv_group.Columns(j).Name, Integer)
                 If yn = MsgBoxResult.No Then
-                    If sPID <> col Then GoTo Cont_J
+                    If sPID <> param_PID Then GoTo Cont_J
                 End If
 
-                strSQL = "SELECT * from [G03 PID-GeoDataID]  where [PID] = " & col
+                strSQL = "SELECT * from [G03 PID-GeoDataID]  where [PID] = " & param_PID
                 rs = dbs.OpenRecordset(strSQL)
                 If rs.EOF = False Then
                     found_it = True
@@ -300,21 +300,21 @@ Cont_I:
 
                     If rs.Fields("GD conversion type").Value = 1 Then
                         'Direct conversion from raster
-                        strSQL2 = "SELECT * from [G05_GeoData conversion] where [PID] = " & col & " and [GeoData value] = " & map_value_number
+                        strSQL2 = "SELECT * from [G05_GeoData conversion] where [PID] = " & param_PID & " and [GeoData value] = " & map_value_number
 
                         rs_class = dbs.OpenRecordset(strSQL2)
                         If rs_class.EOF = False Then
                             class_id = rs_class.Fields("CID").Value
-                            dgv_group.Rows(row).Cells(CStr(col)).Value = parameter_class_from_ID(col, class_id, 1)
+                            dgv_group.Rows(row).Cells(CStr(param_PID)).Value = parameter_class_from_ID(param_PID, class_id, 1)
                         End If
                         rs_class.Close()
                     ElseIf rs.Fields("GD conversion type").Value = 2 Then
                         'Convert to class
-                        class_id = convert_to_class(col, map_value_number)
-                        If IsNothing(class_id) = False Then dgv_group.Rows(row).Cells(CStr(col)).Value = parameter_class_from_ID(col, class_id, 1)
+                        class_id = convert_to_class(param_PID, map_value_number)
+                        If IsNothing(class_id) = False Then dgv_group.Rows(row).Cells(CStr(param_PID)).Value = parameter_class_from_ID(param_PID, class_id, 1)
                     ElseIf rs.Fields("GD conversion type").Value = 3 Then
                         'No conversion - raw value needed by FEAST processes in "value" field
-                        dgv_group.Rows(row).Cells(CStr(col)).Value = map_value_number
+                        dgv_group.Rows(row).Cells(CStr(param_PID)).Value = map_value_number
                     End If
                     rs.Close()
                 End If

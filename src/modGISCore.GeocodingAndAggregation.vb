@@ -104,13 +104,12 @@ Partial Module modGISCore
         Dim longg As Object
         Dim posa As Object
         Dim posb As Object
-        Dim range, pos_a As Object
-        Dim min_lat, max_lat, min_long, max_long As Object
+        Dim lat_offset, long_offset As Object
+        Dim south_lat, west_long, north_lat, east_long As Object
 
         Dim format As Object = "json"
-        Dim limit As Object = 0
-        Dim one As Object = 1
-        Dim countrycodes As Object = "UK"
+        Dim address_details As Object = 0
+        Dim limit As Object = 1
         Dim website_email As Object = ""
 
         ' website_email starts empty, so the prompt is always shown. An empty entry or Cancel
@@ -124,10 +123,10 @@ Partial Module modGISCore
         End If
 
 
-        ' limit holds 0 and goes to addressdetails, one goes to limit. Only one match is
+        ' address_details holds 0 and limit holds 1. Only one match is
         ' requested, so the first "boundingbox" is the only one.
         Dim url = (String.Format("https://nominatim.openstreetmap.org/search?q=" & Uri.EscapeDataString(Rquery) & "&format=" & format _
-                               & "&addressdetails=" & limit & "&limit=" & one))
+                               & "&addressdetails=" & address_details & "&limit=" & limit))
 
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 'needed to get url to work.
 
@@ -179,27 +178,27 @@ Partial Module modGISCore
 
             ' By the code, words(0) and words(1) are south and north, and words(2) and words(3)
             ' are west and east.
-            min_lat = Double.Parse(Replace(words(0), """", ""), System.Globalization.CultureInfo.InvariantCulture)
-            max_lat = Double.Parse(Replace(words(2), """", ""), System.Globalization.CultureInfo.InvariantCulture)
-            min_long = Double.Parse(Replace(words(1), """", ""), System.Globalization.CultureInfo.InvariantCulture)
-            max_long = Double.Parse(Replace(words(3), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            south_lat = Double.Parse(Replace(words(0), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            west_long = Double.Parse(Replace(words(2), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            north_lat = Double.Parse(Replace(words(1), """", ""), System.Globalization.CultureInfo.InvariantCulture)
+            east_long = Double.Parse(Replace(words(3), """", ""), System.Globalization.CultureInfo.InvariantCulture)
 
             '' open street maps gives bounding box = S, N, W, E.
 
-            range = min_long - min_lat
+            lat_offset = north_lat - south_lat
 
             ' Half the gap between the two latitudes. For example, S = 51.0 and N = 52.0 give
-            ' range = 0.5 and latt = 51.5.
-            range = range / 2
+            ' lat_offset = 0.5 and latt = 51.5.
+            lat_offset = lat_offset / 2
 
-            pos_a = max_long - max_lat
+            long_offset = east_long - west_long
 
             ' Half the gap between the two longitudes. For example, W = -1.0 and E = -0.5 give
-            ' pos_a = 0.25 and longg = -0.75.
-            pos_a = pos_a / 2
+            ' long_offset = 0.25 and longg = -0.75.
+            long_offset = long_offset / 2
 
-            latt = min_lat + range 'latitude for center of view
-            longg = max_lat + pos_a 'longitude for center of view
+            latt = south_lat + lat_offset 'latitude for center of view
+            longg = west_long + long_offset 'longitude for center of view
 
             myLatLon = New clsLatLon(Convert.ToDouble(latt), Convert.ToDouble(longg))
 
@@ -224,7 +223,7 @@ Partial Module modGISCore
         Dim agg As Object
         Dim temp_s_shape As Shape
         Dim shp As Shape
-        Dim i, j, p, n, n_points, ab, k As Integer
+        Dim p, n, n_points, part_end, k As Integer
 
         Dim s_shp As Shapefile = Amap.Shapefile(source_LH)
         Dim d_shp As Shapefile = Amap.Shapefile(destiny_LH)
@@ -255,16 +254,16 @@ Partial Module modGISCore
                 n_points = 0
 
                 If p = shp.NumParts - 1 Then
-                    ab = shp.numPoints - 1 ''end point of last part
+                    part_end = shp.numPoints - 1 ''end point of last part
                 Else
                     ' End point is start of next part minus 1
-                    ab = shp.Part(p + 1) - 1
+                    part_end = shp.Part(p + 1) - 1
                 End If
 
                 ' Example: parts start at 0 and 5 in a 12-point shape. Part 0 covers points 0..4
                 ' (5 points) and part 1 covers 5..11 (7 points).
-                n_points = ab - n + 1 'find number of points
-                For k = n To ab
+                n_points = part_end - n + 1 'find number of points
+                For k = n To part_end
                     'get coods
                     temp_s_shape.AddPoint(shp.Point(k).x, shp.Point(k).y)
                 Next

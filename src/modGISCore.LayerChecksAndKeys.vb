@@ -98,21 +98,21 @@ Partial Module modGISCore
         Dim mydbengine2 As New DAO.DBEngine
         Dim mydb As DAO.Database
         Dim rs As DAO.Recordset
-        Dim TableNames, mypath As Object
+        Dim table_name, mypath As Object
 
         is_LID_on_map_OLD = False
 
         sfile = GetShortName(sfile)
         myPath = Path.GetDirectoryName(sfile)
 
-        TableNames = Path.GetFileNameWithoutExtension(sfile)
-        TableNames = TableNames & ".dbf"
+        table_name = Path.GetFileNameWithoutExtension(sfile)
+        table_name = table_name & ".dbf"
 
         ' The folder is opened as a dBASE IV database and the .dbf file beside the shapefile is
         ' read as its table.
         mydb = mydbengine2.OpenDatabase(myPath, False, False, "dBASE IV;")
 
-        rs = mydb.OpenRecordset("Select * From [" & TableNames & "] where [LID] = " & CStr(CDbl(LID)))
+        rs = mydb.OpenRecordset("Select * From [" & table_name & "] where [LID] = " & CStr(CDbl(LID)))
 
         If Not rs.EOF Then
 
@@ -184,7 +184,7 @@ Partial Module modGISCore
 
         Dim mydbengine2 As New DAO.DBEngine
         Dim mydb As DAO.Database
-        Dim TableNames, fcount, i, field_name As Object
+        Dim table_name, fcount, i, field_name As Object
 
         Dim rs As DAO.Recordset
         Dim myPath As Object
@@ -194,13 +194,13 @@ Partial Module modGISCore
         sfile = GetShortName(sfile)
 
         myPath = Path.GetDirectoryName(sfile)
-        TableNames = Path.GetFileNameWithoutExtension(sfile)
+        table_name = Path.GetFileNameWithoutExtension(sfile)
 
-        TableNames = TableNames & ".dbf"
+        table_name = table_name & ".dbf"
 
         mydb = mydbengine2.OpenDatabase(myPath, False, False, "dBASE IV;")
 
-        rs = mydb.OpenRecordset("Select * From [" & TableNames & "]")
+        rs = mydb.OpenRecordset("Select * From [" & table_name & "]")
 
         fcount = rs.Fields.Count
         i = -1
@@ -234,7 +234,7 @@ Partial Module modGISCore
     End Function
     Public Sub label_load(ByVal label_expression As String, ByVal CheckedListBox3 As CheckedListBox)
 
-        Dim sid, i, apid, zpid As Object
+        Dim found_at, i, apid, label_name As Object
 
         ' loads the labels check boxes according to the contents of the current shapefile
 
@@ -252,19 +252,19 @@ Partial Module modGISCore
             ' 5.
             If apid = 0 Then
 
-                zpid = CheckedListBox3.Items(i).ToString
+                label_name = CheckedListBox3.Items(i).ToString
 
             Else
-                zpid = get_indicator_details(apid, 5)
+                label_name = get_indicator_details(apid, 5)
 
             End If
 
             ' This is a plain substring test, so any item whose text appears anywhere in the
             ' expression is ticked.
-            sid = InStr(label_expression, zpid)
+            found_at = InStr(label_expression, label_name)
 
             ' Items are only ever ticked here; boxes already ticked are never cleared.
-            If sid <> 0 Then
+            If found_at <> 0 Then
                 CheckedListBox3.SetItemChecked(i, True)
             End If
 
@@ -278,10 +278,10 @@ Partial Module modGISCore
 
         ' takes the first shp file in the data grid and loads it up for categorisation
 
-        Dim retval, lid, dbid, locname, bid_name, afield, zfield, zname, iname, dbrader, bsize, bstart As Object
+        Dim retval, layer_handle, dbid, cat_number, cat_colour, afield, gis_type, calc_sfile, cat_exclude, cat_min, cat_max As Object
 
         retval = ""
-        zname = ""
+        calc_sfile = ""
 
         Dim i As Object
         Dim MyShapeFile As MapWinGIS.Shapefile
@@ -293,14 +293,13 @@ Partial Module modGISCore
         Do
             i = i + 1
 
-            lid = LayerGrid.Rows(i).Cells("LH").Value
-            MyShapeFile = AxMap1.Shapefile(lid)
+            layer_handle = LayerGrid.Rows(i).Cells("LH").Value
+            MyShapeFile = AxMap1.Shapefile(layer_handle)
             dbid = LayerGrid.Rows(i).Cells("DBID").Value
 
             criteria_field = get_layer_details_from_db(current_user_map, dbid, 9)
 
             afield = ""
-            dbrader = ""
             shpfield = 0
 
             ' A negative criteria field marks a map calc, and its absolute value is the field
@@ -312,24 +311,23 @@ Partial Module modGISCore
                 shpfield = Abs(criteria_field)
                 afield = MyShapeFile.Field(shpfield).Name
 
-                ' zname is set only for map-calc layers and is not reset per row, so later layers
+                ' calc_sfile is set only for map-calc layers and is not reset per row, so later layers
                 ' keep the last map-calc filename.
-                zname = MyShapeFile.Filename
+                calc_sfile = MyShapeFile.Filename
 
             End If
 
             If Not IsNothing(criteria_field) Then
 
-                zfield = get_layer_details_from_db(Nothing, dbid, 17)
+                gis_type = get_layer_details_from_db(Nothing, dbid, 17)
 
                 ' A detail-17 value of 3 marks a string field, whose name is read straight from
                 ' the shapefile.
-                If zfield = 3 Then
+                If gis_type = 3 Then
 
                     ' it is a string
                     newfield = MyShapeFile.Field(Abs(criteria_field)).Name
                     afield = newfield
-                    dbrader = afield
 
 
                 Else
@@ -347,18 +345,18 @@ Partial Module modGISCore
 
                 End If
 
-                bid_name = get_layer_details_from_db(current_user_map, dbid, 10)
-                locname = get_layer_details_from_db(current_user_map, dbid, 11)
-                iname = get_layer_details_from_db(current_user_map, dbid, 12)
+                cat_colour = get_layer_details_from_db(current_user_map, dbid, 10)
+                cat_number = get_layer_details_from_db(current_user_map, dbid, 11)
+                cat_exclude = get_layer_details_from_db(current_user_map, dbid, 12)
 
                 criteria_mode = get_layer_details_from_db(current_user_map, dbid, 13)
 
-                bsize = get_layer_details_from_db(current_user_map, dbid, 14)
-                bstart = get_layer_details_from_db(current_user_map, dbid, 15)
+                cat_min = get_layer_details_from_db(current_user_map, dbid, 14)
+                cat_max = get_layer_details_from_db(current_user_map, dbid, 15)
 
-                Call cat_categorise(newfield, bid_name, iname, lid, criteria_mode, bsize, bstart, locname, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
+                Call cat_categorise(newfield, cat_colour, cat_exclude, layer_handle, criteria_mode, cat_min, cat_max, cat_number, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
 
-                If zfield = 3 Then
+                If gis_type = 3 Then
 
                     ' it's a string - remove the key values so they get set when the user re-requests more categories/breaks
 
@@ -377,7 +375,7 @@ Partial Module modGISCore
                 End If
 
                 ' Keys from every layer are appended into one returned string.
-                retval = retval & map_print_key(AxMap1, KeyGrid, ChartData, afield, criteria_field, iname, zfield, shpfield, zname)
+                retval = retval & map_print_key(AxMap1, KeyGrid, ChartData, afield, criteria_field, cat_exclude, gis_type, shpfield, calc_sfile)
 
             End If
 

@@ -15,11 +15,10 @@ Partial Module modGISCore
         Dim sn, n As Object
         Dim i As Integer
         Dim r, g, b As Object
-        Dim fld As Object
-        Dim category As MapWinGIS.Shapefile
+        Dim category As Object
+        Dim layer_sf As MapWinGIS.Shapefile
         Dim category_col As Object
-        Dim colindex As Object
-        Dim PutsOPlease As Object
+        Dim counter As Object
         Dim qtrans As Object
 
         ToolStripProgressBar1.Value = 0
@@ -79,30 +78,30 @@ Partial Module modGISCore
             sn = KeyGrid.Rows.Count - 1
             KeyGrid.Rows(sn).Cells("Value").Value = "Not applicable"
 
-            fld = sf.Categories.Add("Not applicable")
-            fld.ValueType = tkCategoryValue.cvRange
+            category = sf.Categories.Add("Not applicable")
+            category.ValueType = tkCategoryValue.cvRange
 
             If (excl_vals = 1) Then 'exclude negative values
 
-                fld.Expression = "[" + fn + "] < 0"
+                category.Expression = "[" + fn + "] < 0"
 
             ElseIf (excl_vals = 2) Then 'exclude zero and negative values
 
-                fld.Expression = "[" + fn + "] <= 0"
+                category.Expression = "[" + fn + "] <= 0"
 
             ElseIf (excl_vals = 4) Then 'exclude positive values
 
-                fld.Expression = "[" + fn + "] > 0"
+                category.Expression = "[" + fn + "] > 0"
 
             ElseIf (excl_vals = 5) Then 'exclude positive values and zeros
 
-                fld.Expression = "[" + fn + "] >= 0"
+                category.Expression = "[" + fn + "] >= 0"
 
             End If
 
             ' Shapes in this category are drawn without fill, and the legend swatch is white to
             ' match.
-            fld.DrawingOptions.FillVisible = False
+            category.DrawingOptions.FillVisible = False
             sf.Categories.ApplyExpressions()
             KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
             KeyGrid.Rows(sn).Cells(0).Value = "T"
@@ -117,30 +116,30 @@ Partial Module modGISCore
             CatTempGrid.Columns.Clear()
             CatTempGrid.Columns.Add("Value", "Value")
 
-            category = AxMap1.Shapefile(LH)
+            layer_sf = AxMap1.Shapefile(LH)
 
-            category_col = get_shape_index_from_name(category, fn)
+            category_col = get_shape_index_from_name(layer_sf, fn)
 
-            ToolStripProgressBar1.Maximum = (category.NumShapes - 1)
+            ToolStripProgressBar1.Maximum = (layer_sf.NumShapes - 1)
             ToolStripProgressBar1.Value = 0
             ToolStripStatusLabel6.Text = "Determining unique values..."
             Application.DoEvents()
 
-            If (category.NumShapes > 0) Then
+            If (layer_sf.NumShapes > 0) Then
 
-                colindex = -1
+                counter = -1
 
                 ' Reads field fn for every shape, index 0 to NumShapes - 1, into CatTempGrid so
                 ' distinct values can be taken from it.
                 Do
 
-                    colindex = colindex + 1
-                    ToolStripProgressBar1.Value = colindex
+                    counter = counter + 1
+                    ToolStripProgressBar1.Value = counter
                     CatTempGrid.Rows.Add()
                     sn = CatTempGrid.Rows.Count - 1
-                    CatTempGrid.Rows(sn).Cells("Value").Value = CDbl(category.CellValue(category_col, colindex))
+                    CatTempGrid.Rows(sn).Cells("Value").Value = CDbl(layer_sf.CellValue(category_col, counter))
 
-                    If (colindex = (category.NumShapes - 1)) Then
+                    If (counter = (layer_sf.NumShapes - 1)) Then
 
                         Exit Do
 
@@ -234,58 +233,58 @@ Partial Module modGISCore
 
             ' When the "Not applicable" row was added above it is row 0, so category rows are read
             ' from the row after it up to the last row.
-            colindex = 0
+            counter = 0
             Do
-                colindex = colindex + 1
-                ri = colindex - 1 + na_rows
-                ToolStripProgressBar1.Value = colindex
+                counter = counter + 1
+                ri = counter - 1 + na_rows
+                ToolStripProgressBar1.Value = counter
                 n = KeyGrid.Rows(ri).Cells("CatVal").Value
-                fld = sf.Categories.Add(CStr(n))
-                fld.ValueType = tkCategoryValue.cvRange
-                fld.Expression = "[" & fn & "] = " & n
+                category = sf.Categories.Add(CStr(n))
+                category.ValueType = tkCategoryValue.cvRange
+                category.Expression = "[" & fn & "] = " & n
 
                 KeyGrid.Rows(ri).Cells("Value").Value = n
 
-                If (colindex = 1) Then
+                If (counter = 1) Then
 
                     If (tp = 1) Then
                         ' RGB packs the colour as red + green*256 + blue*65536 for the map fill.
                         ' The grid swatch gets the same colour from Color.FromArgb, so legend and
                         ' map agree.
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     ElseIf (tp = 2) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 3) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 4) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     Else
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     End If
 
                     sf.Categories.ApplyExpressions()
 
-                ElseIf (colindex = catnum) Then
+                ElseIf (counter = catnum) Then
 
                     If (tp = 1) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(50, 90, 50)
                     ElseIf (tp = 2) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 3) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 4) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(0, 0, 90)
                     Else
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     End If
 
@@ -295,56 +294,56 @@ Partial Module modGISCore
 
                     If (tp = 1) Then
                         ' Ramp from white towards the final colour (50,90,50). With catnum 5 and
-                        ' colindex 3 the step is 2/5, giving r 255-82=173, g 255-66=189, b 173.
-                        ' Using colindex - 1 keeps interior bands short of the end colour, which
+                        ' counter 3 the step is 2/5, giving r 255-82=173, g 255-66=189, b 173.
+                        ' Using counter - 1 keeps interior bands short of the end colour, which
                         ' only the last band gets.
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 50))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 90))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 50))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 50))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 90))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 50))
                     ElseIf (tp = 2) Then 'red to green
                         b = 0
                         ' Red to green through yellow: red stays full while green climbs over the
-                        ' first half, then red falls. With catnum 6, colindex 2 gives (255,170,0)
-                        ' and colindex 4 gives (170,255,0).
-                        If (colindex < (catnum / 2)) Then
+                        ' first half, then red falls. With catnum 6, counter 2 gives (255,170,0)
+                        ' and counter 4 gives (170,255,0).
+                        If (counter < (catnum / 2)) Then
                             r = 255
-                            g = CInt(((colindex) / (catnum / 2)) * 255)
+                            g = CInt(((counter) / (catnum / 2)) * 255)
                         Else
-                            r = 255 - CInt((((colindex) - (catnum / 2)) / (catnum / 2)) * 255)
+                            r = 255 - CInt((((counter) - (catnum / 2)) / (catnum / 2)) * 255)
                             g = 255
                         End If
                     ElseIf (tp = 3) Then 'green to red
                         b = 0
                         ' Mirror of the red-to-green ramp, with r and g swapped.
-                        If (colindex < (catnum / 2)) Then
+                        If (counter < (catnum / 2)) Then
                             g = 255
-                            r = CInt(((colindex) / (catnum / 2)) * 255)
+                            r = CInt(((counter) / (catnum / 2)) * 255)
                         Else
-                            g = 255 - CInt((((colindex) - (catnum / 2)) / (catnum / 2)) * 255)
+                            g = 255 - CInt((((counter) - (catnum / 2)) / (catnum / 2)) * 255)
                             r = 255
                         End If
 
                     ElseIf (tp = 4) Then
                         ' Ramp from white to the final colour (0,0,90): red and green fall to 0
                         ' while blue falls only by 165.
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 90))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 90))
                     Else
                         ' Red stays 255 while green and blue fall, ramping from white to the final
                         ' red.
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 255))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 255))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
                     End If
 
-                    fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(r, g, b))
+                    category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(r, g, b))
                     KeyGrid.Rows(ri).Cells(0).Style.BackColor = Color.FromArgb(r, g, b)
                     sf.Categories.ApplyExpressions()
 
                 End If
 
-                If (colindex = catnum) Then
+                If (counter = catnum) Then
                     Exit Do
                 End If
 
@@ -353,21 +352,21 @@ Partial Module modGISCore
         Else
 
             ToolStripProgressBar1.Maximum = (catnum)
-            colindex = 0
+            counter = 0
             Do
-                colindex = colindex + 1
+                counter = counter + 1
 
-                ToolStripProgressBar1.Value = colindex
+                ToolStripProgressBar1.Value = counter
 
-                If (colindex = 1) Then
+                If (counter = 1) Then
 
                     KeyGrid.Rows.Add()
                     sn = KeyGrid.Rows.Count - 1
                     ' The legend label is rounded by Round_By_Size, while the category name and
                     ' expression use the full value.
                     KeyGrid.Rows(sn).Cells("Value").Value = "Less than " & Round_By_Size(vmin + step_size)
-                    fld = sf.Categories.Add("Less than " & (vmin + step_size))
-                    fld.ValueType = tkCategoryValue.cvRange
+                    category = sf.Categories.Add("Less than " & (vmin + step_size))
+                    category.ValueType = tkCategoryValue.cvRange
 
                     If (excl_vals = 1 Or excl_vals = 2) Then
 
@@ -375,72 +374,72 @@ Partial Module modGISCore
                             ' For excl_vals 1 and 2 the excluded side lies below the range, so
                             ' only this lowest band needs a lower limit. That keeps excluded
                             ' values out of it and in the "Not applicable" category.
-                            fld.Expression = "[" & fn & "] >= 0 AND [" & fn & "] <= " & (vmin + step_size)
+                            category.Expression = "[" & fn & "] >= 0 AND [" & fn & "] <= " & (vmin + step_size)
                         ElseIf (excl_vals = 2) Then
-                            fld.Expression = "[" & fn & "] > 0 AND [" & fn & "] <= " & (vmin + step_size)
+                            category.Expression = "[" & fn & "] > 0 AND [" & fn & "] <= " & (vmin + step_size)
                         End If
 
                     Else
-                        fld.Expression = "[" & fn & "] <= " & (vmin + step_size)
+                        category.Expression = "[" & fn & "] <= " & (vmin + step_size)
                     End If
 
-                    fld.DrawingOptions.FillBgTransparent = 0.5
+                    category.DrawingOptions.FillBgTransparent = 0.5
 
                     If (tp = 1) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     ElseIf (tp = 2) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 3) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 4) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     Else
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                     End If
 
                     sf.Categories.ApplyExpressions()
 
-                ElseIf (colindex = catnum) Then
+                ElseIf (counter = catnum) Then
 
                     KeyGrid.Rows.Add()
                     sn = KeyGrid.Rows.Count - 1
                     KeyGrid.Rows(sn).Cells("Value").Value = "Greater than " & Round_By_Size(vmax - step_size)
-                    fld = sf.Categories.Add("Greater than " & (vmax - step_size))
-                    fld.ValueType = tkCategoryValue.cvRange
+                    category = sf.Categories.Add("Greater than " & (vmax - step_size))
+                    category.ValueType = tkCategoryValue.cvRange
 
                     If (excl_vals = 4 Or excl_vals = 5) Then
 
                         If (excl_vals = 4) Then
                             ' For excl_vals 4 and 5 the excluded side lies above the range, so
                             ' only this highest band is capped at zero.
-                            fld.Expression = "[" & fn & "] > " & (vmax - step_size) & " AND [" & fn & "] <= 0"
+                            category.Expression = "[" & fn & "] > " & (vmax - step_size) & " AND [" & fn & "] <= 0"
                         ElseIf (excl_vals = 5) Then
-                            fld.Expression = "[" & fn & "] > " & (vmax - step_size) & " AND [" & fn & "] < 0"
+                            category.Expression = "[" & fn & "] > " & (vmax - step_size) & " AND [" & fn & "] < 0"
                         End If
 
                     Else
-                        fld.Expression = "[" & fn & "] > " & (vmax - step_size)
+                        category.Expression = "[" & fn & "] > " & (vmax - step_size)
                     End If
 
                     If (tp = 1) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(50, 90, 50)
                     ElseIf (tp = 2) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
                     ElseIf (tp = 3) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     ElseIf (tp = 4) Then
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(0, 0, 90)
                     Else
-                        fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
+                        category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                         KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
                     End If
 
@@ -450,47 +449,47 @@ Partial Module modGISCore
 
                     KeyGrid.Rows.Add()
                     sn = KeyGrid.Rows.Count - 1
-                    KeyGrid.Rows(sn).Cells("Value").Value = (Round_By_Size(vmin + (step_size * (colindex - 1)))) & " to " & (Round_By_Size(vmin + (step_size * (colindex))))
-                    fld = sf.Categories.Add((vmin + (step_size * (colindex - 1))) & " to " & (vmin + (step_size * (colindex))))
-                    fld.ValueType = tkCategoryValue.cvRange
+                    KeyGrid.Rows(sn).Cells("Value").Value = (Round_By_Size(vmin + (step_size * (counter - 1)))) & " to " & (Round_By_Size(vmin + (step_size * (counter))))
+                    category = sf.Categories.Add((vmin + (step_size * (counter - 1))) & " to " & (vmin + (step_size * (counter))))
+                    category.ValueType = tkCategoryValue.cvRange
                     ' Bands are open below and closed above, so a value on a boundary falls in the
                     ' lower band. With vmin 0 and step_size 20, a value of 40 lands in "20 to 40",
                     ' not "40 to 60".
-                    fld.Expression = "[" & fn & "] > " & (vmin + (step_size * (colindex - 1))) & " AND [" & fn & "] <=" & (vmin + (step_size * (colindex)))
+                    category.Expression = "[" & fn & "] > " & (vmin + (step_size * (counter - 1))) & " AND [" & fn & "] <=" & (vmin + (step_size * (counter)))
 
                     If (tp = 1) Then
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 50))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 90))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 50))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 50))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 90))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 50))
                     ElseIf (tp = 2) Then 'red to green
                         b = 0
-                        If (colindex < (catnum / 2)) Then
+                        If (counter < (catnum / 2)) Then
                             r = 255
-                            g = CInt(((colindex) / (catnum / 2)) * 255)
+                            g = CInt(((counter) / (catnum / 2)) * 255)
                         Else
-                            r = 255 - CInt((((colindex) - (catnum / 2)) / (catnum / 2)) * 255)
+                            r = 255 - CInt((((counter) - (catnum / 2)) / (catnum / 2)) * 255)
                             g = 255
                         End If
                     ElseIf (tp = 3) Then 'green to red
                         b = 0
-                        If (colindex < (catnum / 2)) Then
+                        If (counter < (catnum / 2)) Then
                             g = 255
-                            r = CInt(((colindex) / (catnum / 2)) * 255)
+                            r = CInt(((counter) / (catnum / 2)) * 255)
                         Else
-                            g = 255 - CInt((((colindex) - (catnum / 2)) / (catnum / 2)) * 255)
+                            g = 255 - CInt((((counter) - (catnum / 2)) / (catnum / 2)) * 255)
                             r = 255
                         End If
                     ElseIf (tp = 4) Then
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 90))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 90))
                     Else
-                        r = 255 - CInt(((colindex - 1) / catnum) * (255 - 255))
-                        g = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
-                        b = 255 - CInt(((colindex - 1) / catnum) * (255 - 0))
+                        r = 255 - CInt(((counter - 1) / catnum) * (255 - 255))
+                        g = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
+                        b = 255 - CInt(((counter - 1) / catnum) * (255 - 0))
                     End If
 
-                    fld.DrawingOptions.FillColor = Convert.ToUInt32(RGB(r, g, b))
+                    category.DrawingOptions.FillColor = Convert.ToUInt32(RGB(r, g, b))
                     KeyGrid.Rows(sn).Cells(0).Style.BackColor = Color.FromArgb(r, g, b)
                     sf.Categories.ApplyExpressions()
 
@@ -498,7 +497,7 @@ Partial Module modGISCore
 
                 ' Exits after the last band. With catnum 1 only the first, "Less than", band is
                 ' made, covering everything up to vmax.
-                If (colindex = catnum) Then
+                If (counter = catnum) Then
                     Exit Do
                 End If
 
@@ -517,7 +516,6 @@ Partial Module modGISCore
 
         AxMap1.Redraw()
 
-        PutsOPlease = False
         ToolStripProgressBar1.Visible = False
         ToolStripStatusLabel6.Visible = False
 

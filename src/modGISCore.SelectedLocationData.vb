@@ -99,7 +99,7 @@ Partial Module modGISCore
 
         Dim index2 As Object = -1
         Dim sh2
-        Dim ft As Object = 0
+        Dim selected_count As Object = 0
         Do
 
             index2 = index2 + 1
@@ -112,7 +112,7 @@ Partial Module modGISCore
 
                     sf.ShapeSelected(index2) = True
 
-                    ft = ft + 1
+                    selected_count = selected_count + 1
 
                 End If
 
@@ -120,7 +120,7 @@ Partial Module modGISCore
 
         Loop Until index2 = sf.NumShapes - 1
 
-        select_intersecting_shapes = ft
+        select_intersecting_shapes = selected_count
 
     End Function
 
@@ -270,11 +270,11 @@ Partial Module modGISCore
 
         Dim sql2 As String
 
-        Dim gd_column_name As Object
+        Dim gd_name As Object
 
         Dim GD_ID As Object
 
-        Dim interp_column_name As Object
+        Dim conversion_type As Object
 
         Dim rec_count2 As Object
 
@@ -325,11 +325,11 @@ Partial Module modGISCore
 
                         dbf_column_number = get_shape_index_from_name(sfil, re2.Fields("DBFName").Value)
 
-                        gd_column_name = re2.Fields("GD Name").Value
+                        gd_name = re2.Fields("GD Name").Value
 
                         GD_ID = re2.Fields("GeoDataID").Value
 
-                        interp_column_name = re2.Fields("GD Conversion type").Value
+                        conversion_type = re2.Fields("GD Conversion type").Value
 
                         dgv.Rows.Add()
 
@@ -337,11 +337,11 @@ Partial Module modGISCore
 
                         dgv.Rows(rowa).Cells("GeoDataID").Value = GD_ID
 
-                        dgv.Rows(rowa).Cells("Item").Value = gd_column_name
+                        dgv.Rows(rowa).Cells("Item").Value = gd_name
 
                         dgv.Rows(rowa).Cells("Value").Value = sfil.CellValue(dbf_column_number, selected_sh_index)
 
-                        dgv.Rows(rowa).Cells("Interp").Value = convert_geodata(GD_ID, interp_column_name, sfil.CellValue(dbf_column_number, selected_sh_index))
+                        dgv.Rows(rowa).Cells("Interp").Value = convert_geodata(GD_ID, conversion_type, sfil.CellValue(dbf_column_number, selected_sh_index))
 
                         If idx2 = rec_count2 Then
 
@@ -455,11 +455,11 @@ Partial Module modGISCore
 
         Dim sql2 As String
 
-        Dim gd_column_name As Object
+        Dim gd_name As Object
 
         Dim GD_ID As Object
 
-        Dim interp_column_name As Object
+        Dim conversion_type As Object
 
         Dim rec_count2 As Object
 
@@ -470,7 +470,7 @@ Partial Module modGISCore
         Dim new_sf As Shapefile
         Dim new_sh As Shape
 
-        Dim shape_area_in_LU As Object
+        Dim percent_covered As Object
 
 
         Do
@@ -489,9 +489,9 @@ Partial Module modGISCore
             new_sh = new_selection_shapefile.Shape(shape_selected)
 
             dbf_column_number = 0
-            gd_column_name = ""
+            gd_name = ""
             GD_ID = 0
-            interp_column_name = 0
+            conversion_type = 0
 
             current_sh_index = -1
 
@@ -505,18 +505,18 @@ Partial Module modGISCore
                 ' sfil at the same index. Both layers must keep the same shape order.
                 If new_sh.Intersects(current_sh) = True Then
 
-                    Dim kl As Object = new_sh.Clip(current_sh, tkClipOperation.clIntersection)
+                    Dim clipped As Object = new_sh.Clip(current_sh, tkClipOperation.clIntersection)
 
-                    shape_area_in_LU = 0
+                    percent_covered = 0
 
                     ' When the clip returns Nothing, the rows are still added with Percent 0.
-                    If IsNothing(kl) = False Then
-                        ar = kl.area
+                    If IsNothing(clipped) = False Then
+                        ar = clipped.area
                         ' The share is a percentage of the selected shape's area, rounded to one
                         ' decimal. For example, a 2500 overlap inside a 10000 shape gives 25.0.
-                        shape_area_in_LU = ar / new_sh.Area * 100
+                        percent_covered = ar / new_sh.Area * 100
 
-                        shape_area_in_LU = Math.Round(shape_area_in_LU, 1)
+                        percent_covered = Math.Round(percent_covered, 1)
 
 
                     End If
@@ -539,11 +539,11 @@ Partial Module modGISCore
 
                         dbf_column_number = get_shape_index_from_name(sfil, re2.Fields("DBFName").Value)
 
-                        gd_column_name = re2.Fields("GD Name").Value
+                        gd_name = re2.Fields("GD Name").Value
 
                         GD_ID = re2.Fields("GeoDataID").Value
 
-                        interp_column_name = re2.Fields("GD Conversion type").Value
+                        conversion_type = re2.Fields("GD Conversion type").Value
 
                         dgv.Rows.Add()
 
@@ -551,13 +551,13 @@ Partial Module modGISCore
 
                         dgv.Rows(rowa).Cells("GeoDataID").Value = GD_ID
 
-                        dgv.Rows(rowa).Cells("Item").Value = gd_column_name
+                        dgv.Rows(rowa).Cells("Item").Value = gd_name
 
                         dgv.Rows(rowa).Cells("Value").Value = sfil.CellValue(dbf_column_number, current_sh_index)
 
-                        dgv.Rows(rowa).Cells("Interp").Value = convert_geodata(GD_ID, interp_column_name, sfil.CellValue(dbf_column_number, current_sh_index))
+                        dgv.Rows(rowa).Cells("Interp").Value = convert_geodata(GD_ID, conversion_type, sfil.CellValue(dbf_column_number, current_sh_index))
 
-                        dgv.Rows(rowa).Cells("Percent").Value = shape_area_in_LU
+                        dgv.Rows(rowa).Cells("Percent").Value = percent_covered
 
                         If idx2 = rec_count2 Then
 

@@ -292,7 +292,7 @@ next_s_point:
 
     ''' <summary>
     ''' Phase 1 appends each part of each multi-part source shape to sf2. Phase 2 copies the source
-    ''' attributes onto those pieces, using msf to know which pieces belong to which source shape.
+    ''' attributes onto those pieces, using pieces_of_shape to know which pieces belong to which source shape.
     ''' </summary>
     Public Sub Separate_Features_central_01_create_separate_shapes_NEW2(ByVal source_LH As Integer, ByVal destiny_LH As Integer, ByVal selected_only As Boolean, _
                                                                          ByVal Amap As AxMapWinGIS.AxMap)
@@ -303,7 +303,7 @@ next_s_point:
 
         'PHASE 1: INSERT ALL OF THE SEPARATE PIECES IN SF1 AS SEPARATE SHAPES IN SF2, A DBL PLYGON IN SF1 WILL BE ADDED TWICE IN SF2 AT the END of IT'S FILE
         'NEW DATA STRUCTURE KEEPS TRACK OF wHICH shapes in sf2 correspond to sf1, designed this way in order to be able DOUBLE BACK UPON SUCCESS/FINISH
-        Dim msf As New Dictionary(Of Integer, List(Of Integer))
+        Dim pieces_of_shape As New Dictionary(Of Integer, List(Of Integer))
 
         For s As Integer = 0 To sf.NumShapes - 1
 
@@ -311,7 +311,7 @@ next_s_point:
 
             If sh.NumParts > 1 Then
                 ' Only multi-part shapes get a key, so phase 2 touches only new pieces.
-                msf(s) = New List(Of Integer)
+                pieces_of_shape(s) = New List(Of Integer)
                 For p As Integer = 0 To sh.NumParts - 1 '           <=since updr
                     Dim shnew As New MapWinGIS.Shape
                     shnew.Create(sh.ShapeType)
@@ -330,10 +330,10 @@ next_s_point:
                     Next n
 
                     ' Appending at sf2.NumShapes makes moveto the exact index of the inserted
-                    ' piece, which is what msf records.
+                    ' piece, which is what pieces_of_shape records.
                     Dim moveto As Integer = sf2.NumShapes  '           <=since updr
                     sf2.EditInsertShape(shnew, moveto) '                <=since updr
-                    msf(s).Add(moveto) '                                <=since updr
+                    pieces_of_shape(s).Add(moveto) '                                <=since updr
 
                 Next p
             Else
@@ -365,10 +365,10 @@ next_s_point:
         sf2 = Amap.Shapefile(destiny_LH)
         sf2.StartEditingTable()
 
-        For Each k As Integer In msf.Keys
+        For Each k As Integer In pieces_of_shape.Keys
 
 
-            For Each n As Integer In msf(k)
+            For Each n As Integer In pieces_of_shape(k)
 
                 'this function depends on the list, if not present, then excluded from spatial intersect, meaning, keep it simple do 1 to 1
                 'so could allow for something to be picked up by point or line if the overlap is strong enough so more than one 1 can use this subroutine this is true
@@ -490,9 +490,9 @@ start_again:
         r = Interop.GetShortPathName(sfile, vbNullString, 0)
         If r = 0 Then Throw New Win32Exception(Marshal.GetLastWin32Error)
         Dim b As New System.Text.StringBuilder(r)
-        Dim shortname As Integer = Interop.GetShortPathName(sfile, b, b.Capacity)
+        Dim copied_len As Integer = Interop.GetShortPathName(sfile, b, b.Capacity)
         ' A non-zero result means the buffer was filled. Otherwise the function returns "".
-        If shortname Then
+        If copied_len Then
             Dim file As String = b.ToString
             GetShortName = file
         End If
@@ -534,8 +534,8 @@ start_again:
                 Dim fn As Object = s.Fields("File name").Value
                 y = File.Exists(fn)
                 If y = True Then
-                    Dim x3 As Object = get_shapefile_type_without_opening_file(fn)
-                    If x3 = 1 Then 'polygon
+                    Dim shp_type As Object = get_shapefile_type_without_opening_file(fn)
+                    If shp_type = 1 Then 'polygon
                         Dim x As Object = is_LID_on_map(LID, fn)
                         If x = True Then
                             is_LID_on_any_layers = True

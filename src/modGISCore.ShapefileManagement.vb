@@ -115,7 +115,7 @@ skipme:
     End Function
 
     Public Function get_shapefile_feast_type(ByVal sf As MapWinGIS.Shapefile)
-        Dim fehash
+        Dim field_index
 
         get_shapefile_feast_type = 0
 
@@ -131,20 +131,20 @@ skipme:
 
         ' The first field named LID, BID or HCID, in column order, decides the type: 1, 2 or 3; 0
         ' if none; -1 for no shapefile or no fields.
-        fehash = -1
+        field_index = -1
         Do
-            fehash = fehash + 1
-            If sf.Table.Field(fehash).Name = "LID" Then
+            field_index = field_index + 1
+            If sf.Table.Field(field_index).Name = "LID" Then
                 get_shapefile_feast_type = 1
                 Exit Function
-            ElseIf sf.Table.Field(fehash).Name = "BID" Then
+            ElseIf sf.Table.Field(field_index).Name = "BID" Then
                 get_shapefile_feast_type = 2
                 Exit Function
-            ElseIf sf.Table.Field(fehash).Name = "HCID" Then
+            ElseIf sf.Table.Field(field_index).Name = "HCID" Then
                 get_shapefile_feast_type = 3
                 Exit Function
             End If
-        Loop Until fehash = sf.NumFields - 1
+        Loop Until field_index = sf.NumFields - 1
     End Function
 
     Public Function get_shape_index_from_name(ByVal sf As MapWinGIS.Shapefile, ByVal fname As String)
@@ -170,7 +170,7 @@ skipme:
 #Region "FEAST shapefile management"
     Public Sub convert_shapefile_to_FEAST(ByVal Amap As AxMapWinGIS.AxMap, ByVal LH As Integer, ByVal FEAST_type As Integer)
         Dim sf As MapWinGIS.Shapefile
-        Dim felid As MapWinGIS.Field
+        Dim fe_landname As MapWinGIS.Field
         Dim fe_lid As MapWinGIS.Field
         Dim febid As MapWinGIS.Field
         Dim fespecies As MapWinGIS.Field
@@ -178,16 +178,16 @@ skipme:
         Dim feiucn As MapWinGIS.Field
         Dim fenub As MapWinGIS.Field
         Dim feyear As MapWinGIS.Field
-        Dim LID, Species, Com_name, IUCN, nubKey, year
+        Dim bid_added, species_added, com_name_added, iucn_added, nubkey_added, year_added
         sf = Amap.Shapefile(LH)
         sf.StartEditingTable()
         If FEAST_type = 1 Then 'LINKAGE LAYER
-            felid = New MapWinGIS.Field()
-            felid.Name = "Land name"
-            felid.Type = MapWinGIS.FieldType.STRING_FIELD
+            fe_landname = New MapWinGIS.Field()
+            fe_landname.Name = "Land name"
+            fe_landname.Type = MapWinGIS.FieldType.STRING_FIELD
             ' Both fields go in at index 0, so LID, inserted last, ends up in column 0 and "Land
             ' name" in column 1.
-            sf.EditInsertField(felid, 0)
+            sf.EditInsertField(fe_landname, 0)
 
             fe_lid = New MapWinGIS.Field()
             fe_lid.Name = "LID"
@@ -201,37 +201,37 @@ skipme:
             febid.Type = MapWinGIS.FieldType.INTEGER_FIELD
             ' Any type other than 1 gets this layout: BID in column 0, the other five appended in
             ' this order.
-            LID = sf.EditInsertField(febid, 0)
+            bid_added = sf.EditInsertField(febid, 0)
 
             'Species name
             fespecies = New MapWinGIS.Field()
             fespecies.Name = "Species"
             fespecies.Type = MapWinGIS.FieldType.STRING_FIELD
-            Species = sf.EditInsertField(fespecies, sf.NumFields)
+            species_added = sf.EditInsertField(fespecies, sf.NumFields)
 
             'Common name
             fecom = New MapWinGIS.Field()
             fecom.Name = "Com name"
             fecom.Type = MapWinGIS.FieldType.STRING_FIELD
-            Com_name = sf.EditInsertField(fecom, sf.NumFields)
+            com_name_added = sf.EditInsertField(fecom, sf.NumFields)
 
             'IUCN code
             feiucn = New MapWinGIS.Field()
             feiucn.Name = "IUCN"
             feiucn.Type = MapWinGIS.FieldType.STRING_FIELD
-            IUCN = sf.EditInsertField(feiucn, sf.NumFields)
+            iucn_added = sf.EditInsertField(feiucn, sf.NumFields)
 
             'GBIF NUB KEY
             fenub = New MapWinGIS.Field()
             fenub.Name = "nubKey"
             fenub.Type = MapWinGIS.FieldType.STRING_FIELD
-            nubKey = sf.EditInsertField(fenub, sf.NumFields)
+            nubkey_added = sf.EditInsertField(fenub, sf.NumFields)
 
             'GBIF YEAR OF RECORD
             feyear = New MapWinGIS.Field()
             feyear.Name = "Year"
             feyear.Type = MapWinGIS.FieldType.STRING_FIELD
-            year = sf.EditInsertField(feyear, sf.NumFields)
+            year_added = sf.EditInsertField(feyear, sf.NumFields)
         End If
         ' The new columns are saved to disk before returning.
         sf.StopEditingTable()
@@ -348,7 +348,7 @@ skipme:
     Sub create_circle_hub(ByVal maplong As Double, ByVal maplat As Double, ByVal Amap As AxMapWinGIS.AxMap, ByVal radius As Double)
         Dim circle_LH
         Dim circle_buffer_LH
-        Dim feast_LH
+        Dim circle_3035_LH
         Dim cpixel_x, cpixel_y, cproj_x, cproj_y
         Dim sf As MapWinGIS.Shapefile
 
@@ -373,13 +373,13 @@ skipme:
         ' buffer.
         add_poly_circle(cproj_x, cproj_y, circle_LH, 0.1, Amap)
 
-        feast_LH = reproject_3857_to_3035(circle_LH, "3035 circle", False, Amap)
+        circle_3035_LH = reproject_3857_to_3035(circle_LH, "3035 circle", False, Amap)
 
-        sf = Amap.Shapefile(feast_LH)
+        sf = Amap.Shapefile(circle_3035_LH)
         ' The circle is selected before buffering; add_poly_buffer gets a True flag right after.
         sf.ShapeSelected(0) = True
 
-        circle_buffer_LH = add_poly_buffer(feast_LH, radius, radius & "m buffer", True, 3857, Amap)
+        circle_buffer_LH = add_poly_buffer(circle_3035_LH, radius, radius & "m buffer", True, 3857, Amap)
 
         ' The buffer layer is taken to be the last one added; copy_layer_handle and
         ' copy_shape_index are set before paste_shape runs.
@@ -399,10 +399,10 @@ skipme:
     End Sub
 
     Public Sub add_poly_circle(ByVal x As Double, ByVal y As Double, ByVal LH As Integer, ByVal radius As Double, ByVal Amap As AxMapWinGIS.AxMap)
-        Dim shape_count
+        Dim point_no
         Dim nx As Double
         Dim ny As Double
-        Dim feadd
+        Dim newid
 
         ' sf_add is module-level and stays pointing at this layer after the call.
         sf_add = Amap.Shapefile(LH)
@@ -417,23 +417,23 @@ skipme:
         addedshape.Create(MapWinGIS.ShpfileType.SHP_POLYGON)
 
         'Add the points to the shape
-        shape_count = 0
+        point_no = 0
         Do
-            shape_count = shape_count + 1
+            point_no = point_no + 1
             ' Steps of pi/18 are 10 degrees, so points 1 to 37 run from 10 to 370 degrees; point
             ' 37 lands on point 1 and closes the ring. Subtracting the sine makes the ring run
             ' clockwise, the shapefile order for an outer ring.
-            nx = x + (radius * Math.Cos((shape_count * Math.PI) / 18))
-            ny = y - (radius * Math.Sin((shape_count * Math.PI) / 18))
+            nx = x + (radius * Math.Cos((point_no * Math.PI) / 18))
+            ny = y - (radius * Math.Sin((point_no * Math.PI) / 18))
             addedshape.AddPoint(nx, ny)
-            If shape_count = 37 Then Exit Do
+            If point_no = 37 Then Exit Do
         Loop
-        feadd = sf_add.EditAddShape(addedshape)
+        newid = sf_add.EditAddShape(addedshape)
         Amap.Redraw()
     End Sub
 
     Public Sub add_poly_square(ByVal x As Double, ByVal y As Double, ByVal Amap As AxMapWinGIS.AxMap)
-        Dim feadd
+        Dim newid
         ' The square always goes on current_layer.
         sf_add = Amap.Shapefile(current_layer)
         sf_add.StartEditingShapes(True)
@@ -456,7 +456,7 @@ skipme:
         addedshape.AddPoint(x + changex, y - changey)
         addedshape.AddPoint(x, y - changey)
         addedshape.AddPoint(x, y)
-        feadd = sf_add.EditAddShape(addedshape)
+        newid = sf_add.EditAddShape(addedshape)
         Amap.Redraw()
     End Sub
 

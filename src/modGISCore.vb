@@ -44,7 +44,7 @@ Partial Module modGISCore
         Try
             Dim Bing_key = Bkey
 
-            Dim barch_name As String 'Lat and long
+            Dim response_text As String 'response body
             Dim q As Object
             ' The status is matched as literal JSON text with no spaces around the colon, so
             ' "statusCode": 200 written with a space would not be found.
@@ -71,9 +71,9 @@ Partial Module modGISCore
                 ' ASCII decoding turns non-ASCII characters into '?', which does not affect the
                 ' search for the status text.
                 Dim enc As New System.Text.ASCIIEncoding()
-                barch_name = enc.GetString(result)  ' This is the requested information
+                response_text = enc.GetString(result)  ' This is the requested information
 
-                q = InStr(barch_name, searchstring)
+                q = InStr(response_text, searchstring)
 
                 If q = 0 Then
                     Return False
@@ -165,7 +165,7 @@ Partial Module modGISCore
                 ' the previous provider on the map.
                 If internet_check_generic() = False Then
                     MsgBox("You do not appear to be connected to the internet. An internet connection is required to display a backgound map. Please check your connection and try again.", vbOK + vbCritical, "Display background map")
-                    GoTo okay
+                    GoTo no_connection
                 End If
 
         End Select
@@ -315,7 +315,7 @@ Partial Module modGISCore
         ' The return value is the provider number actually shown, which may be 13 after a failed
         ' Bing key.
         Background_Map = tp
-okay:
+no_connection:
     End Function
     Public Sub Background_Map_Add_Custom_Providers(ByVal Amap As AxMapWinGIS.AxMap, ByVal tp As Integer)
         '************************************************
@@ -425,7 +425,7 @@ okay:
 
         Dim Bing_key = "XXXX"
 
-        Dim barch_name As String 'Lat and long
+        Dim response_text As String 'response body
         Dim n, p1, p2, a As Object
         Dim b() As String
 
@@ -447,15 +447,15 @@ okay:
             ms.Close()
             Dim result() As Byte = ms.ToArray()
             Dim enc As New System.Text.ASCIIEncoding()
-            barch_name = enc.GetString(result)  ' This is the requested information
+            response_text = enc.GetString(result)  ' This is the requested information
 
             ' Only the first "coordinates" in the response is used, so when several locations
             ' match, the first result wins.
-            n = InStr(barch_name, "coordinates")
+            n = InStr(response_text, "coordinates")
             If n = 0 Then
                 Return Nothing
             End If
-            p1 = barch_name.Substring(n, (barch_name.Length - n))
+            p1 = response_text.Substring(n, (response_text.Length - n))
             p2 = InStr(p1, "[")
             a = InStr(p1, "]")
             p1 = p1.Substring(p2, a - 14)

@@ -10,25 +10,25 @@ Partial Module modGISMetrics
     ''' or 0 if no path is found. Con3035 is used as scratch geometry for test lines.
     ''' </summary>
     Public Function conn_XX_alternative_indirect_distance(ByVal sfmerged As MapWinGIS.Shapefile, ByVal Con3035 As MapWinGIS.Shapefile, ByVal sf3035features As MapWinGIS.Shapefile, ByVal AxMap1 As AxMapWinGIS.AxMap, ByVal s_start As Integer, ByVal s_end As Integer, ByVal tp As Integer)
-        Dim o, xs, it, ip
+        Dim o, forward_distance, backward_distance, ip
         Dim L, LX, LXTOT, LYTOT
         Dim iX1, iY1
         Dim cX1, cY1, cX2, cY2
         Dim iX1P, iY1P, iX2P, iY2P
-        Dim LCXMIN, LCXMAX
-        Dim lcyy
+        Dim inside_length, direct_distance
+        Dim feature_shape
 
         conn_XX_alternative_indirect_distance = 0
 
-        lcyy = sf3035features.Shape(s_start)
-        cX1 = lcyy.Centroid.x
-        cY1 = lcyy.Centroid.y
+        feature_shape = sf3035features.Shape(s_start)
+        cX1 = feature_shape.Centroid.x
+        cY1 = feature_shape.Centroid.y
 
-        lcyy = sf3035features.Shape(s_end)
-        cX2 = lcyy.Centroid.x
-        cY2 = lcyy.Centroid.y
+        feature_shape = sf3035features.Shape(s_end)
+        cX2 = feature_shape.Centroid.x
+        cY2 = feature_shape.Centroid.y
 
-        LCXMAX = AxMap1.GeodesicDistance(cX1, cY1, cX2, cY2)
+        direct_distance = AxMap1.GeodesicDistance(cX1, cY1, cX2, cY2)
 
         o = sfmerged.Shape(0)
 
@@ -39,12 +39,12 @@ Partial Module modGISMetrics
             Dim IC1 As MapWinGIS.Shape
             IC1 = ic.Clip(o, tkClipOperation.clIntersection)
             If Not IsNothing(IC1) Then
-                LCXMIN = IC1.Length
+                inside_length = IC1.Length
                 ' A clipped length equal to the full length means no part of the straight line
                 ' leaves the area.
-                If ic.Length <= LCXMIN Then
+                If ic.Length <= inside_length Then
                     MsgBox("Direct connection")
-                    conn_XX_alternative_indirect_distance = LCXMAX
+                    conn_XX_alternative_indirect_distance = direct_distance
                     Exit Function
                 End If
             End If
@@ -54,13 +54,13 @@ Partial Module modGISMetrics
         ' next line drawn.
         Con3035.EditDeleteShape(Con3035.NumShapes - 1)
 
-        Dim ip1 As Object = Nothing
-        Dim ipP As Object = Nothing
-        Dim ip1X As Object = Nothing
-        Dim ip1Y As Object = Nothing
+        Dim nearest_dist As Object = Nothing
+        Dim nearest_index As Object = Nothing
+        Dim nearest_x As Object = Nothing
+        Dim nearest_y As Object = Nothing
 
         ' With tp = 1, every boundary vertex is checked to find the one nearest the start
-        ' centroid. ip1 holds that distance and ipP holds its index.
+        ' centroid. nearest_dist holds that distance and nearest_index holds its index.
         If tp = 1 Then
 
             ip = -1
@@ -76,15 +76,15 @@ Partial Module modGISMetrics
                 LX = AxMap1.GeodesicDistance(cX1, cY1, iX1, iY1)
 
                 ' Nothing marks the first vertex, which always seeds the minimum.
-                If IsNothing(ip1) Then
-                    ip1 = LX
-                    ipP = ip
-                    ip1X = iX1 : ip1Y = iY1
+                If IsNothing(nearest_dist) Then
+                    nearest_dist = LX
+                    nearest_index = ip
+                    nearest_x = iX1 : nearest_y = iY1
                 Else
-                    If LX < ip1 Then
-                        ip1 = LX
-                        ipP = ip
-                        ip1X = iX1 : ip1Y = iY1
+                    If LX < nearest_dist Then
+                        nearest_dist = LX
+                        nearest_index = ip
+                        nearest_x = iX1 : nearest_y = iY1
                     End If
                 End If
 
@@ -94,15 +94,15 @@ Partial Module modGISMetrics
             Loop
 
         Else
-            ipP = conn_alt_ind_perim_point
-            ip1X = conn_alt_ind_distance_perim_X
-            ip1Y = conn_alt_ind_distance_perim_Y
-            ip1 = AxMap1.GeodesicDistance(cX1, cY1, ip1X, ip1Y)
+            nearest_index = conn_alt_ind_perim_point
+            nearest_x = conn_alt_ind_distance_perim_X
+            nearest_y = conn_alt_ind_distance_perim_Y
+            nearest_dist = AxMap1.GeodesicDistance(cX1, cY1, nearest_x, nearest_y)
         End If
 
-        DrawLine(cX1, cY1, ip1X, ip1Y, Con3035, AxMap1)
-        L = AxMap1.GeodesicDistance(ip1X, ip1Y, cX2, cY2)
-        DrawLine(ip1X, ip1Y, cX2, cY2, Con3035, AxMap1)
+        DrawLine(cX1, cY1, nearest_x, nearest_y, Con3035, AxMap1)
+        L = AxMap1.GeodesicDistance(nearest_x, nearest_y, cX2, cY2)
+        DrawLine(nearest_x, nearest_y, cX2, cY2, Con3035, AxMap1)
 
         Dim b2 As Shape
         b2 = Con3035.Shape(Con3035.NumShapes - 1)
@@ -115,11 +115,11 @@ Partial Module modGISMetrics
                 ' The part inside the area is at least as long as the whole leg, so the leg from
                 ' the boundary point to the end stays inside.
                 If L <= LXTOT Then
-                    conn_XX_alternative_indirect_distance = ip1 + L
+                    conn_XX_alternative_indirect_distance = nearest_dist + L
 
-                    conn_alt_ind_perim_point = ipP
-                    conn_alt_ind_distance_perim_X = ip1X
-                    conn_alt_ind_distance_perim_Y = ip1Y
+                    conn_alt_ind_perim_point = nearest_index
+                    conn_alt_ind_distance_perim_X = nearest_x
+                    conn_alt_ind_distance_perim_Y = nearest_y
                     Exit Function
                 End If
             End If
@@ -127,23 +127,23 @@ Partial Module modGISMetrics
 
         Con3035.EditDeleteShape(Con3035.NumShapes - 1)
 
-        Dim ipm As Object = Nothing
-        Dim ipmX As Object = Nothing
-        Dim ipmY As Object = Nothing
-        Dim ipm2 As Object = Nothing
-        Dim ipm2X As Object = Nothing
-        Dim ipm2Y As Object = Nothing
+        Dim forward_index As Object = Nothing
+        Dim forward_x As Object = Nothing
+        Dim forward_y As Object = Nothing
+        Dim backward_index As Object = Nothing
+        Dim backward_x As Object = Nothing
+        Dim backward_y As Object = Nothing
         Dim ip3X, ip3Y
 
         ' -1 marks a walk direction that found no vertex with a clear line to the end.
-        xs = -1
-        it = -1
+        forward_distance = -1
+        backward_distance = -1
 
         ' The forward walk adds up edge lengths and tests a line from each vertex to the end.
-        ' Example: ip1 = 120, edges 50 and 30, last leg 40 gives xs = 240.
+        ' Example: nearest_dist = 120, edges 50 and 30, last leg 40 gives forward_distance = 240.
         LXTOT = 0
         iX2P = 0
-        ip = ipP - 1
+        ip = nearest_index - 1
         Do
 
             ip = ip + 1
@@ -181,8 +181,8 @@ Partial Module modGISMetrics
                     LYTOT = IC2.Length
 
                     If L <= LYTOT Then
-                        xs = ip1 + LXTOT - LX + L
-                        ipm = ip : ipmX = iX1P : ipmY = iY1P
+                        forward_distance = nearest_dist + LXTOT - LX + L
+                        forward_index = ip : forward_x = iX1P : forward_y = iY1P
                         Exit Do
                     End If
                 End If
@@ -196,11 +196,11 @@ Partial Module modGISMetrics
             If iX2P = o.numPoints - 1 Then Exit Do
 
         Loop
-        ' The backward walk runs from ipP toward vertex 0. It does not wrap, and it stops once
+        ' The backward walk runs from nearest_index toward vertex 0. It does not wrap, and it stops once
         ' vertex 0 has been used.
         LXTOT = 0
 
-        ip = ipP + 1
+        ip = nearest_index + 1
         Do While ip > 1
             ip = ip - 1
 
@@ -227,8 +227,8 @@ Partial Module modGISMetrics
                     LYTOT = IC2.Length
 
                     If L <= LYTOT Then
-                        it = ip1 + LXTOT + L
-                        ipm2 = ip : ipm2X = iX2P : ipm2Y = iY2P
+                        backward_distance = nearest_dist + LXTOT + L
+                        backward_index = ip : backward_x = iX2P : backward_y = iY2P
                         Exit Do
                     End If
                 End If
@@ -241,25 +241,25 @@ Partial Module modGISMetrics
         Loop
 
         ' If both are -1, the return value stays 0 and the stored point is unchanged.
-        If xs = -1 And it = -1 Then
+        If forward_distance = -1 And backward_distance = -1 Then
             Exit Function
-        ElseIf xs = -1 Or it = -1 Then
-            If xs = -1 Then
-                conn_XX_alternative_indirect_distance = it
-                conn_alt_ind_perim_point = ipm2 : conn_alt_ind_distance_perim_X = ipm2X : conn_alt_ind_distance_perim_Y = ipm2Y
+        ElseIf forward_distance = -1 Or backward_distance = -1 Then
+            If forward_distance = -1 Then
+                conn_XX_alternative_indirect_distance = backward_distance
+                conn_alt_ind_perim_point = backward_index : conn_alt_ind_distance_perim_X = backward_x : conn_alt_ind_distance_perim_Y = backward_y
             End If
-            If it = -1 Then
-                conn_XX_alternative_indirect_distance = xs
-                conn_alt_ind_perim_point = ipm : conn_alt_ind_distance_perim_X = ipmX : conn_alt_ind_distance_perim_Y = ipmY
+            If backward_distance = -1 Then
+                conn_XX_alternative_indirect_distance = forward_distance
+                conn_alt_ind_perim_point = forward_index : conn_alt_ind_distance_perim_X = forward_x : conn_alt_ind_distance_perim_Y = forward_y
             End If
         Else
             ' On a tie, the backward result is used.
-            If xs < it Then
-                conn_XX_alternative_indirect_distance = xs
-                conn_alt_ind_perim_point = ipm : conn_alt_ind_distance_perim_X = ipmX : conn_alt_ind_distance_perim_Y = ipmY
+            If forward_distance < backward_distance Then
+                conn_XX_alternative_indirect_distance = forward_distance
+                conn_alt_ind_perim_point = forward_index : conn_alt_ind_distance_perim_X = forward_x : conn_alt_ind_distance_perim_Y = forward_y
             Else
-                conn_XX_alternative_indirect_distance = it
-                conn_alt_ind_perim_point = ipm2 : conn_alt_ind_distance_perim_X = ipm2X : conn_alt_ind_distance_perim_Y = ipm2Y
+                conn_XX_alternative_indirect_distance = backward_distance
+                conn_alt_ind_perim_point = backward_index : conn_alt_ind_distance_perim_X = backward_x : conn_alt_ind_distance_perim_Y = backward_y
             End If
         End If
 

@@ -20,7 +20,7 @@ Partial Module modGISMetrics
                                              ByVal rc As Integer, _
                                              ByVal SIDprefix As String)
 
-        Dim fldval As Object
+        Dim fldindex As Object
         Dim fldname As Object
         Dim i As Object
         i = 0
@@ -28,9 +28,9 @@ Partial Module modGISMetrics
             i = i + 1
 
             fldname = conn_DBFNames(i)
-            fldval = conn_DataIndex(i)
+            fldindex = conn_DataIndex(i)
 
-            dgv.Rows(rc).Cells.Item(SIDprefix & fldname).Value = sf.CellValue(fldval, sindex)
+            dgv.Rows(rc).Cells.Item(SIDprefix & fldname).Value = sf.CellValue(fldindex, sindex)
 
             If i = conn_dataCount Then
                 Exit Do
@@ -49,10 +49,10 @@ Partial Module modGISMetrics
                                                           ByVal IID As Integer)
         Dim sshape As Object
         Dim dist, fsid As Object
-        Dim eshape, iValue, iSid As Object
+        Dim eshape, iValue, is_included As Object
         sshape = sf.Shape(cs)
 
-        iSid = 0
+        is_included = 0
         Dim i As Object
         i = -1
         Do
@@ -63,8 +63,8 @@ Partial Module modGISMetrics
             If iValue = 0 Then GoTo skip
             fsid = Land_Feature_data_dictionary(iValue)
 
-            iSid = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
-            If iSid = False Then GoTo skip
+            is_included = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
+            If is_included = False Then GoTo skip
 
             If i <> cs Then
 
@@ -95,11 +95,10 @@ skip:
                                                      ByVal findex As Integer, _
                                                      ByVal fval As String)
         Dim sshape As Object
-        Dim dist, fsid As Object
-        Dim eshape, iValue, iSid As Object
+        Dim dist, field_val As Object
+        Dim eshape As Object
         sshape = sf.Shape(cs)
 
-        iSid = 0
         Dim i As Object
         i = -1
         Do
@@ -109,8 +108,8 @@ skip:
 
                 eshape = sf.Shape(i)
 
-                fsid = sf.CellValue(findex, i)
-                If fsid <> fval Then GoTo skip
+                field_val = sf.CellValue(findex, i)
+                If field_val <> fval Then GoTo skip
 
                 dist = sshape.Distance(eshape)
                 If sf.ShapeSelected(i) = False Then
@@ -131,8 +130,8 @@ skip:
                                                      ByVal cs As Integer, _
                                                     ByVal fval As String)
         Dim sshape As Object
-        Dim dist, fsid As Object
-        Dim eshape, iValue, iSid As Object
+        Dim dist, data_val As Object
+        Dim eshape As Object
         Dim reply As Object
 
         ' Once the stop is confirmed (conn_STOP = 2), every pending recursive call returns at
@@ -152,7 +151,6 @@ skip:
 
         sshape = sf.Shape(cs)
 
-        iSid = 0
         Dim i As Object
         i = -1
         Do
@@ -162,8 +160,8 @@ skip:
 
                 eshape = sf.Shape(i)
 
-                fsid = conn_Merge_DataVal_data_dictionary(i)
-                If fsid <> fval Then GoTo skip
+                data_val = conn_Merge_DataVal_data_dictionary(i)
+                If data_val <> fval Then GoTo skip
 
                 dist = sshape.Distance(eshape)
                 If sf.ShapeSelected(i) = False Then
@@ -191,10 +189,10 @@ skip:
                                                 ByVal s_end As Integer, _
                                                 ByVal showlines As Boolean) As Object
 
-        Dim AvgIndDistance As Object
+        Dim ind_distance As Object
         Dim ind_sfi, sfi_3035 As Object
         Dim Shape3035 As Shapefile
-        AvgIndDistance = 0
+        ind_distance = 0
         conn_alt_ind_distance_perim_X = 0
         conn_alt_ind_distance_perim_Y = 0
 
@@ -215,11 +213,11 @@ skip:
                 ind_sfi = reproject_3035_to_3857(sfi_3035, "3857 Connections", True, AxMap1)
             End If
         End If
-        AvgIndDistance = dist2
+        ind_distance = dist2
 
         AxMap1.RemoveLayer(sfi_3035)
 
-        conn_XX_alternative_indirect_distance_hub = AvgIndDistance
+        conn_XX_alternative_indirect_distance_hub = ind_distance
 
     End Function
 

@@ -89,7 +89,7 @@ Partial Module modGISMetrics
         ToolStripStatusLabel6.Visible = True
         ToolStripStatusLabel6.Text = "Calculating " & get_indicator_details(IID, 1) & "..."
 
-        Dim name_args As Object = IID_Name_data_dictionary.Item(IID)
+        Dim iid_name As Object = IID_Name_data_dictionary.Item(IID)
 
         Dim pt_shpfil As Shapefile
 
@@ -152,35 +152,35 @@ Partial Module modGISMetrics
         CalcDataGrid.Columns.Add("Index", "Index")
         CalcDataGrid.Columns.Add("Notes", "Notes")
         Dim cn As Integer = 0
-        Dim sfsw As Object
-        sfsw = 0
+        Dim included_count As Object
+        included_count = 0
         n2 = -1
         Do
             n2 += 1
             If SelectedOnly = True Then
                 If ShapefileX1.ShapeSelected(n2) = False Then GoTo end_loop
             End If
-            Dim eI1 As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n2, IID)
-            If eI1 = True Then sfsw += 1
+            Dim is_included As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n2, IID)
+            If is_included = True Then included_count += 1
 end_loop:
             If n2 = shapenum Then Exit Do
         Loop
-        Dim uni As Object = conn_0X_number_of_relevant_features(in_layer_proj_id, AxMap1, IID, SelectedOnly)
-        Dim params As Object = conn_0X_max_distance_between_relevant_features(in_layer_proj_id, AxMap1, IID, SelectedOnly)
-        Dim params2 As Object
+        Dim relevant_count As Object = conn_0X_number_of_relevant_features(in_layer_proj_id, AxMap1, IID, SelectedOnly)
+        Dim distance_score As Object = conn_0X_max_distance_between_relevant_features(in_layer_proj_id, AxMap1, IID, SelectedOnly)
+        Dim work_estimate As Object
         ' Rough work estimate: pairs of relevant features times the largest distance between them.
         ' With 10 features and a distance of 20 this gives 45 × 20 = 900, under 1000, so the exact
         ' count is fetched; with 50 features and a distance of 1 it gives 1225, which is used as
         ' it stands.
-        params2 = uni * ((uni - 1) / 2 * params)
-        Dim result1 As Object
-        If params2 < 1000 Then
-            result1 = conn_0X_number_of_combinations(in_layer_proj_id, AxMap1, IID, SelectedOnly)
+        work_estimate = relevant_count * ((relevant_count - 1) / 2 * distance_score)
+        Dim combination_count As Object
+        If work_estimate < 1000 Then
+            combination_count = conn_0X_number_of_combinations(in_layer_proj_id, AxMap1, IID, SelectedOnly)
         Else
-            result1 = CInt(params2)
+            combination_count = CInt(work_estimate)
         End If
 
-        If result1 > 1000 Then
+        If combination_count > 1000 Then
             Dim result As Object = MsgBox("There are over 1000 combinations of features to process for this species. The spatial habitat suitability assessment may take a long time to run. Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Spatial habitat suitability assessment")
             If result = MsgBoxResult.Cancel Or result = MsgBoxResult.No Then
                 GoTo end_now
@@ -193,9 +193,9 @@ end_loop:
             n = -1
             Do
                 n += 1
-                Dim eI1 As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n, IID)
+                Dim is_included As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n, IID)
 
-                If eI1 = True Then
+                If is_included = True Then
                     ' Add throws on a duplicate key, so this relies on the dictionary being
                     ' cleared at the start of the run.
                     conn_Merge_DataVal_data_dictionary.Add(n, 1)
@@ -204,7 +204,7 @@ end_loop:
                 End If
                 If n = pt_shpfil.NumShapes - 1 Then Exit Do
             Loop
-            ToolStripStatusLabel6.Text = name_args & ": Calculating landscape connections..."
+            ToolStripStatusLabel6.Text = iid_name & ": Calculating landscape connections..."
             ToolStripProgressBar1.Value = 0
             ToolStripProgressBar1.Maximum = pt_shpfil.NumShapes
             Application.DoEvents()
@@ -278,14 +278,14 @@ end_loop2:
         End If
         ' *****************
 
-        Dim pts As New ListBox
+        Dim included_shapes As New ListBox
 
         ToolStripProgressBar1.Maximum = ShapefileX1.NumShapes
         ToolStripProgressBar1.Value = 0
-        ToolStripStatusLabel6.Text = name_args & ": Calculating habitat suitability scores..."
+        ToolStripStatusLabel6.Text = iid_name & ": Calculating habitat suitability scores..."
         Application.DoEvents()
 
-        Dim cov_val As Object
+        Dim LID_val As Object
         Dim SID1_HSI_val As Object
         Dim shapefield_index As Object
         Dim shape1 As Object
@@ -306,39 +306,37 @@ end_loop2:
 
             shape1 = pt_shpfil.Shape(n2)
             current_shape = n2
-            cov_val = pt_shpfil.CellValue(0, n2)
+            LID_val = pt_shpfil.CellValue(0, n2)
 
             SID1_HSI_val = (0)
             If SelectedOnly = True Then
                 If ShapefileX1.ShapeSelected(n2) = False Then GoTo loop2_end
             End If
 
-            Dim eI1 As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n2, IID)
+            Dim is_included As Object = conn_14_is_feature_included_based_on_HSI(ShapefileX1, n2, IID)
             ' Features that fail the HSI test get a score of 0 straight away and are never sent to
             ' conn_02_calc_NEW.
-            If eI1 = False Then
-                Dim bufferPercovval As Object
-                bufferPercovval = -1
+            If is_included = False Then
                 ' copy HSI score to habitat suitability field
-                Dim shapefield_HSIindex As Object
-                shapefield_HSIindex = ShapefileX1.CellValue(1, current_shape)
+                Dim field1_value As Object
+                field1_value = ShapefileX1.CellValue(1, current_shape)
 
-                Dim valueSHSI As Object
-                valueSHSI = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                Dim HSI_field_index As Object
+                HSI_field_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
 
                 ' The field is created when missing, and its index is looked up again below
                 ' because adding a field can change it.
-                If valueSHSI = -1 Then
+                If HSI_field_index = -1 Then
                     Add_Field_to_DBF(indicator_name_val, 2, current_layer, AxMap1)
                 End If
                 ShapefileX1.StartEditingTable()
                 shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
                 ShapefileX1.EditCellValue(shapefield_index, current_shape, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
-                save_spatial_metric_impact_data(cov_val, IID, SID1_HSI_val)
+                save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
             Else
-                pts.Items.Add(n2)
+                included_shapes.Items.Add(n2)
                 cn += 1
 
                 ' *******
@@ -374,83 +372,83 @@ loop2_end:
 
         ' Scoring runs only after every included feature has been through conn_02_calc_NEW,
         ' because SM_calc_HSI_base_score_NEW is handed the grid those calls filled.
-        ToolStripProgressBar1.Maximum = pts.Items.Count
+        ToolStripProgressBar1.Maximum = included_shapes.Items.Count
         ToolStripProgressBar1.Value = 0
-        ToolStripStatusLabel6.Text = name_args & ": Processing habitat suitability scores..."
+        ToolStripStatusLabel6.Text = iid_name & ": Processing habitat suitability scores..."
         Application.DoEvents()
 
-        Dim save_cell As Object
-        If pts.Items.Count > 0 Then
+        Dim shape_index As Object
+        If included_shapes.Items.Count > 0 Then
             n2 = -1
             Do
                 n2 += 1
-                save_cell = CInt(pts.Items(n2).ToString)
+                shape_index = CInt(included_shapes.Items(n2).ToString)
                 ToolStripProgressBar1.Value = n2 + 1
 
-                shape1 = pt_shpfil.Shape(save_cell)
+                shape1 = pt_shpfil.Shape(shape_index)
                 current_shape = n2
-                cov_val = pt_shpfil.CellValue(0, save_cell)
+                LID_val = pt_shpfil.CellValue(0, shape_index)
 
                 SID1_HSI_val = (0)
-                SID1_HSI_val = SM_calc_HSI_base_score_NEW(cov_val, IID, ShapefileX1, save_cell, CalcDataGrid)
+                SID1_HSI_val = SM_calc_HSI_base_score_NEW(LID_val, IID, ShapefileX1, shape_index, CalcDataGrid)
                 ' Only positive scores are rounded, to 2 decimals; zero or negative values are
                 ' stored as returned.
                 If SID1_HSI_val > 0 Then
                     SID1_HSI_val = Math.Round(SID1_HSI_val, 2)
                 End If
                 ' copy HSI score to habitat suitability field
-                Dim shapefield_HSIindex As Object
-                shapefield_HSIindex = ShapefileX1.CellValue(1, current_shape)
+                Dim field1_value As Object
+                field1_value = ShapefileX1.CellValue(1, current_shape)
 
-                Dim valueSHSI As Object
-                valueSHSI = get_shape_index_from_name(ShapefileX1, indicator_name_val)
-                If valueSHSI = -1 Then
+                Dim HSI_field_index As Object
+                HSI_field_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                If HSI_field_index = -1 Then
                     Add_Field_to_DBF(indicator_name_val, 2, current_layer, AxMap1)
                 End If
                 ShapefileX1.StartEditingTable()
                 shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
-                ShapefileX1.EditCellValue(shapefield_index, save_cell, SID1_HSI_val)
+                ShapefileX1.EditCellValue(shapefield_index, shape_index, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
-                save_spatial_metric_impact_data(cov_val, IID, SID1_HSI_val)
+                save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
-                If n2 = pts.Items.Count - 1 Then Exit Do
+                If n2 = included_shapes.Items.Count - 1 Then Exit Do
             Loop
         End If
         ' note only include next lines for species which have a patch based distance threhold - ie VMP in Austraia
-        If IID = 527 And pts.Items.Count > 0 Then
+        If IID = 527 And included_shapes.Items.Count > 0 Then
             Dim result As Object = False
             n2 = -1
             Do
                 n2 += 1
-                save_cell = CInt(pts.Items(n2).ToString)
+                shape_index = CInt(included_shapes.Items(n2).ToString)
                 shapefield_index = get_shape_index_from_name(ShapefileX1, "FGCNewtA")
-                Dim value1 As Object = ShapefileX1.CellValue(shapefield_index, save_cell)
+                Dim value1 As Object = ShapefileX1.CellValue(shapefield_index, shape_index)
                 If value1 > 0 Then
                     Dim shapefield_index5 As Object = get_shape_index_from_name(ShapefileX1, indicator_name_val)
-                    Dim HSIScore As Object = ShapefileX1.CellValue(shapefield_index5, save_cell)
+                    Dim HSIScore As Object = ShapefileX1.CellValue(shapefield_index5, shape_index)
                     If HSIScore > 0 Then
                         result = True
                         ' One qualifying patch is enough, so the search stops at the first match.
                         GoTo skip_next
                     End If
                 End If
-                If n2 = pts.Items.Count - 1 Then Exit Do
+                If n2 = included_shapes.Items.Count - 1 Then Exit Do
             Loop
 skip_next:
             If result = False Then
                 n2 = -1
                 Do
                     n2 += 1
-                    save_cell = CInt(pts.Items(n2).ToString)
-                    cov_val = pt_shpfil.CellValue(0, save_cell)
+                    shape_index = CInt(included_shapes.Items(n2).ToString)
+                    LID_val = pt_shpfil.CellValue(0, shape_index)
                     SID1_HSI_val = 0
                     ShapefileX1.StartEditingTable()
                     shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
-                    ShapefileX1.EditCellValue(shapefield_index, save_cell, SID1_HSI_val)
+                    ShapefileX1.EditCellValue(shapefield_index, shape_index, SID1_HSI_val)
                     ShapefileX1.StopEditingTable()
-                    save_spatial_metric_impact_data(cov_val, IID, SID1_HSI_val)
+                    save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)
                     ShapefileX1.StopEditingTable()
-                    If n2 = pts.Items.Count - 1 Then Exit Do
+                    If n2 = included_shapes.Items.Count - 1 Then Exit Do
                 Loop
             End If
         End If
@@ -459,16 +457,16 @@ skip_next:
         End If
         Dim endDBFRead As Object = System.DateTime.Now
         Dim timediff As Object = endDBFRead.Subtract(startDBFRead).TotalSeconds
-        ' Run times are recorded against result1 in four buckets: 1 for both options on, 2 for HSI
+        ' Run times are recorded against combination_count in four buckets: 1 for both options on, 2 for HSI
         ' transformation only, 3 for indirect connections only, 4 for neither.
         If conn_set_calc_account_for_indirect_connections = True And conn_set_calc_HSI_trans = True Then
-            add_to_processing_times(result1, timediff, 1)
+            add_to_processing_times(combination_count, timediff, 1)
         ElseIf conn_set_calc_account_for_indirect_connections = False And conn_set_calc_HSI_trans = True Then
-            add_to_processing_times(result1, timediff, 2)
+            add_to_processing_times(combination_count, timediff, 2)
         ElseIf conn_set_calc_account_for_indirect_connections = True And conn_set_calc_HSI_trans = False Then
-            add_to_processing_times(result1, timediff, 3)
+            add_to_processing_times(combination_count, timediff, 3)
         Else
-            add_to_processing_times(result1, timediff, 4)
+            add_to_processing_times(combination_count, timediff, 4)
 
         End If
 ' Reached both on normal completion and on cancel or stop; a cancelled run skips the timing record

@@ -78,12 +78,12 @@ skip2_feature:
 
         Dim shapeA As Object
         Dim IsIncludedA As Object
-        Dim count1_of_NonSelFeaturesInDistance As Object
+        Dim relevant_count As Object
         Dim shp As MapWinGIS.Shapefile
         Dim counterA As Object
 
         shp = AxMap1.get_Shapefile(LH)
-        count1_of_NonSelFeaturesInDistance = 0
+        relevant_count = 0
         ' This is the same guard as in the pair counts, since an empty shapefile would keep the Do
         ' loop from ever meeting its exit test.
         If shp.NumShapes > 0 Then
@@ -95,12 +95,12 @@ skip2_feature:
                 shapeA = shp.Shape(counterA)
                 IsIncludedA = conn_14_is_feature_included_based_on_HSI(shp, counterA, IID)
                 If IsIncludedA = True Then
-                    count1_of_NonSelFeaturesInDistance = count1_of_NonSelFeaturesInDistance + 1
+                    relevant_count = relevant_count + 1
                 End If
 skip1_feature:
             Loop Until counterA = shp.NumShapes - 1
         End If
-        conn_0X_number_of_relevant_features = count1_of_NonSelFeaturesInDistance
+        conn_0X_number_of_relevant_features = relevant_count
 
     End Function
 
@@ -115,7 +115,7 @@ skip1_feature:
         Dim IsIncludedA As Object
         Dim shp As MapWinGIS.Shapefile
         Dim counterA As Integer
-        Dim dist, distanceSq, icount As Object
+        Dim dist, distanceSq, score As Object
         ' The extents are seeded at the extremes so the first included feature sets all four
         ' edges.
         Dim minx As Double = Double.MaxValue
@@ -124,10 +124,10 @@ skip1_feature:
         Dim maxy As Double = Double.MinValue
         Dim count As Integer = 0
         Dim maxDistance As Object
-        Dim maxminusmin As Object
+        Dim box_width As Object
         Dim cntMinX, cntmaxX, cntminY, cntmaxY As Object
         Dim shapeAreaSum As Object
-        Dim shapeArea As Object
+        Dim box_height As Object
 
         shp = AxMap1.get_Shapefile(LH)
         maxDistance = get_spatial_metric_setting(IID, 1)
@@ -163,20 +163,20 @@ skip1_feature:
         ' The distance is the square root of the box area less the summed feature areas. Example:
         ' a 100 by 50 box holding features of 1,000 total area leaves 4,000, so dist is about
         ' 63.2. With a setting of 50 the score is 50 / 63.2, about 0.79.
-        maxminusmin = maxx - minx
-        shapeArea = (maxy - miny)
-        distanceSq = maxminusmin * shapeArea
+        box_width = maxx - minx
+        box_height = (maxy - miny)
+        distanceSq = box_width * box_height
         distanceSq = distanceSq - shapeAreaSum
         If distanceSq < 0 Then distanceSq = 0
         dist = System.Math.Sqrt(distanceSq)
-        icount = 0
+        score = 0
         If dist <= maxDistance Then
-            icount = 1
+            score = 1
         Else
-            icount = 1 / (dist / maxDistance)
+            score = 1 / (dist / maxDistance)
         End If
 
-        conn_0X_max_distance_between_relevant_features = icount
+        conn_0X_max_distance_between_relevant_features = score
 
     End Function
 
@@ -195,7 +195,6 @@ skip1_feature:
         Dim shp As MapWinGIS.Shapefile
         Dim counterA As Object
         Dim counterB As Object
-        Dim newVal As Object = 0
 
         shp = AxMap1.get_Shapefile(LH)
         count2_of_NonSelFeaturesInDistance = 0

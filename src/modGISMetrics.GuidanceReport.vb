@@ -32,8 +32,7 @@ Partial Module modGISMetrics
         Dim sql As String
 
         Dim dbengine As DAO.DBEngine  'use this to workaround MS Jet engine limitations
-        ' The DAO engine is created late-bound from its class ID instead of with New. The database
-        ' opened below comes from this instance.
+        ' The database opened below comes from this DAO engine instance.
         dbengine = New DAO.DBEngine
 
         Dim strings_multiple As Object
@@ -78,7 +77,7 @@ Partial Module modGISMetrics
         Dim fulltext As Object
         Dim Linked_IID As Object
         Dim Linked_IID_Type As Object
-        Dim link_recordcount As Object
+        Dim link_IID As Object
         Dim metric_Linked_IID_type As String
         Dim numLinked_IID_types As Object
         Dim setting_type_print As String
@@ -103,9 +102,9 @@ Partial Module modGISMetrics
         Dim feature_name As Object
         Dim Feature_Type_Name As Object
         Dim metrics_summary_part As String
-        Dim colon_position As Object
+        Dim cut_length As Object
         Dim short_tex_part As Object
-        Dim position_holder As Object
+        Dim last_space As Object
         Dim max_guidance As Object
         Dim num_linked_IIDs As Object
         Dim num_spatialmetrics_IIDs As Object
@@ -187,7 +186,7 @@ Partial Module modGISMetrics
                 i = i + 1
                 strings_essential_line = ""
 
-                link_recordcount = rs_SMU.Fields("Linked IID").Value
+                link_IID = rs_SMU.Fields("Linked IID").Value
 
                 ' Only 'D' and 'E' get a label. Each 'E' link also adds to strings_essential,
                 ' which decides the return value.
@@ -200,14 +199,14 @@ Partial Module modGISMetrics
 
 
                 objFile.WriteLine("<tr>")
-                objFile.WriteLine(writeline_open & get_indicator_details(link_recordcount, 1) & writeline_close)
+                objFile.WriteLine(writeline_open & get_indicator_details(link_IID, 1) & writeline_close)
 
                 'XL02 Version
                 If ShowAreas = True Then
                     ' The last argument picks the plain mapped area (False) or the
                     ' suitability-weighted area (True) for this sub-indicator.
-                    area_for_layer_for_feature = get_area_data_for_indicator(IID, True, link_recordcount, False)
-                    area_for_layer_for_feature_HSI = get_area_data_for_indicator(IID, True, link_recordcount, True) 'returns weighted area
+                    area_for_layer_for_feature = get_area_data_for_indicator(IID, True, link_IID, False)
+                    area_for_layer_for_feature_HSI = get_area_data_for_indicator(IID, True, link_IID, True) 'returns weighted area
 
                     ' The zero guard avoids dividing by a zero total. For example, 12.5 ha out of
                     ' 50 ha gives 25.0%; both percentages are rounded to one decimal.
@@ -232,7 +231,7 @@ Partial Module modGISMetrics
                 objFile.WriteLine("<td class=s1>")
 
                 'get feature-impact info per linked indicator
-                sql_feature = "SELECT * from [I01 Feature-Impact] where [IID] = " & link_recordcount
+                sql_feature = "SELECT * from [I01 Feature-Impact] where [IID] = " & link_IID
                 rs_feature = db.OpenRecordset(sql_feature)
 
                 ' A sub-indicator with no feature-impact rows gets a single "NA" in its features
@@ -264,7 +263,7 @@ Partial Module modGISMetrics
                         objFile.WriteLine(feature_name)
 
                         'get the max guidance
-                        max_guidance = get_max_guidance(rs_feature.Fields("FID").Value, link_recordcount)
+                        max_guidance = get_max_guidance(rs_feature.Fields("FID").Value, link_IID)
 
                         ' Only guidance that is not Nothing, not DBNull and not empty adds a line
                         ' break and text under the feature name.
@@ -295,10 +294,10 @@ Partial Module modGISMetrics
                                             objFile.WriteLine(max_guidance)
                                         Else
                                             short_tex_part = max_guidance.substring(0, 100)
-                                            position_holder = short_tex_part.LastIndexOf(" ")
-                                            If position_holder < 0 Then position_holder = short_tex_part.length
-                                            colon_position = position_holder
-                                            short_tex_part = short_tex_part.substring(0, colon_position)
+                                            last_space = short_tex_part.LastIndexOf(" ")
+                                            If last_space < 0 Then last_space = short_tex_part.length
+                                            cut_length = last_space
+                                            short_tex_part = short_tex_part.substring(0, cut_length)
                                             max_guidance = insert_guidance_hyperlinks(short_tex_part, max_guidance, opennewwindow, BiblioList)
                                             objFile.WriteLine(max_guidance & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
 
@@ -371,18 +370,16 @@ Partial Module modGISMetrics
         'get the highest HSI, but need to rank the guidance options, as different SM indicator HSIs are not additive?
         'just look at all the possible guidance options per feature and present highest for each, then look at the combinations? Complex!
 
-        Dim layer_index, cv, found_string_suitable, i, shape_index_for_Indicator As Object
+        Dim cv, i, field_index_for_Indicator As Object
         Dim sf_current As MapWinGIS.Shapefile
-
-        found_string_suitable = False
 
         ' current_layer is module state; this function reads whichever layer it points to when
         ' called.
         sf_current = AxMap1.Shapefile(current_layer)
 
         Dim Indicator_Name = get_indicator_details(IID, 5)
-        'get layer index for Indicator_Name
-        shape_index_for_Indicator = get_shape_index_from_name(sf_current, Indicator_Name)
+        'get field index for Indicator_Name
+        field_index_for_Indicator = get_shape_index_from_name(sf_current, Indicator_Name)
 
 
         'step 1: check which suitable (score = 2) Indicator_Name shapes the feature (1) overlaps (there could be more than one per indicator, especially if HSI doesn't start at 2 for all)
@@ -395,7 +392,7 @@ Partial Module modGISMetrics
 
         While True
             i = i + 1
-            cv = sf_current.CellValue(shape_index_for_Indicator, i)
+            cv = sf_current.CellValue(field_index_for_Indicator, i)
 
             ' The first positive value is enough to decide the result, so the scan stops there.
             If cv > 0 Then

@@ -9,7 +9,7 @@ Partial Module modGISMetrics
     ''' the grid's HSI area columns, which the scoring pass then reads.
     ''' </summary>
     Private Function SM_calc_HSI_base_score_NEW(ByVal LID As Integer, ByVal IID As Integer, ByVal sf As MapWinGIS.Shapefile, ByVal sindex As Integer, ByVal CalcDataGrid As DataGridView)
-        Dim Ihab, layer_area, tR, t_SID, c_IID, min_Area As Object
+        Dim Ihab, cell_HSI, tR, t_SID, c_IID, min_Area As Object
         Dim score As Object = 0
         Dim sql As String
 
@@ -33,13 +33,13 @@ Partial Module modGISMetrics
         Dim n_hab = rs.RecordCount
         rs.MoveFirst()
 
-        Dim cprop As Object = 0
+        Dim n_hab_required As Object = 0
         Dim cp As Object = 0
-        ' Exits on the counter rather than EOF; cprop is the total number of habitats that all 'E'
+        ' Exits on the counter rather than EOF; n_hab_required is the total number of habitats that all 'E'
         ' links require.
         Do
             cp = cp + 1
-            cprop = cprop + rs.Fields("Number habs required").Value
+            n_hab_required = n_hab_required + rs.Fields("Number habs required").Value
 
             If cp = n_hab Then
                 Exit Do
@@ -61,7 +61,7 @@ Partial Module modGISMetrics
         rs.MoveFirst()
 
         Dim n_hab_available As Object = 0
-        Dim n_hab_cond_met As Object = 0
+        Dim own_area As Object = 0
         ' Min Area must be in m2, since it is compared with this value.
         Dim t_Area As Object = get_land_size(LID, -4)       'in m2
         Dim p As Object = 0
@@ -183,26 +183,26 @@ SkipRecord:
 
             'If we have enough hhabitats then calc the score for this layer
             Ihab = get_shape_index_from_name(sf, c_Ind)
-            layer_area = sf.CellValue(Ihab, sindex)
+            cell_HSI = sf.CellValue(Ihab, sindex)
 
-            ' n_hab_cond_met ends up holding the land area in m2, not a count. Later it serves as
+            ' own_area ends up holding the land area in m2, not a count. Later it serves as
             ' the cell's own area share and is also added to the proportion total.
             t_Area_CondMet = t_Area
 
             ' The cell itself counts as one habitat when its own suitability meets the threshold
             ' and the land area meets the minimum.
-            If layer_area >= conn_set_calc_HSI_threshold Then
+            If cell_HSI >= conn_set_calc_HSI_threshold Then
                 If t_Area_CondMet >= min_Area Then
                     If rs.Fields("Setting").Value = "E" Then
                         n_hab_found = n_hab_found + 1
                     End If
-                    n_hab_cond_met = t_Area_CondMet
+                    own_area = t_Area_CondMet
                 End If
             End If
 
             ' Each satisfied link adds its own requirement, not the number found, so the sum
-            ' reaches cprop only when every 'E' link is met. Example: requirements 2 and 1 give
-            ' cprop 3; finding 5 and 0 gives 2, and the score is zero.
+            ' reaches n_hab_required only when every 'E' link is met. Example: requirements 2 and 1 give
+            ' n_hab_required 3; finding 5 and 0 gives 2, and the score is zero.
             If n_hab_found > nhab_req - 1 Then              'in case we need to satisfy more than 1
                 n_hab_available = n_hab_available + nhab_req
             End If
@@ -219,7 +219,7 @@ SkipRecord:
         Dim layers_w_scores As New Dictionary(Of Integer, Double)
         Dim Max_Cell_total As Object = 0
 
-        If n_hab_available = cprop Then             'All the required habitats are met
+        If n_hab_available = n_hab_required Then             'All the required habitats are met
 
             'run the analysis here
             Dim Cell_total As Object = 0
@@ -249,7 +249,7 @@ SkipRecord2:
             End If
 
             ' This is added whether or not the grid has rows.
-            hsi_dist_Total = hsi_dist_Total + n_hab_cond_met  'This is the area of the CELL RASTER
+            hsi_dist_Total = hsi_dist_Total + own_area  'This is the area of the CELL RASTER
 
             rs.MoveFirst()
 
@@ -320,10 +320,10 @@ SkipRecord2:
                             t_hsi_dist_Total = t_hsi_dist_Total + CalcDataGrid.Rows(tR).Cells(t_SID & "Intersect_Area").Value
                             cell_score = cell_score * CalcDataGrid.Rows(tR).Cells(t_SID & c_Ind).Value
 
-                            ' Despite its name this holds the neighbour's suitability value, so
+                            ' This holds the neighbour's suitability value, so
                             ' t_score_perHab and the best-cell value are weighted suitabilities,
                             ' not areas.
-                            Dim cell_area = CalcDataGrid.Rows(tR).Cells(t_SID & c_Ind).Value
+                            Dim cell_suitability = CalcDataGrid.Rows(tR).Cells(t_SID & c_Ind).Value
                             Dim cdistance = CalcDataGrid.Rows(tR).Cells("Distance").Value
 
                             Dim d_trans As Object
@@ -362,17 +362,17 @@ SkipRecord2:
                                 End If
 
                                 cell_score = cell_score * prev_edge
-                                cell_area = cell_area * prev_edge
+                                cell_suitability = cell_suitability * prev_edge
 
-                                If cell_area > t_cell_sum_bestCell Then t_cell_sum_bestCell = cell_area             'best cell for each habitat that we will sum up
+                                If cell_suitability > t_cell_sum_bestCell Then t_cell_sum_bestCell = cell_suitability             'best cell for each habitat that we will sum up
                             Else
                                 'not within max dis
                                 cell_score = cell_score * 0
-                                cell_area = cell_area * 0
+                                cell_suitability = cell_suitability * 0
                             End If
 
                             t_cell_sum = t_cell_sum + cell_score
-                            t_score_perHab = t_score_perHab + cell_area
+                            t_score_perHab = t_score_perHab + cell_suitability
 
                         End If
 
@@ -384,14 +384,14 @@ SkipRecord3:
                 End If
 
                 Ihab = get_shape_index_from_name(sf, c_Ind)
-                layer_area = sf.CellValue(Ihab, sindex)
+                cell_HSI = sf.CellValue(Ihab, sindex)
 
-                If layer_area >= conn_set_calc_HSI_threshold Then
-                    If n_hab_cond_met >= min_Area Then
-                        t_cell_sum = t_cell_sum + (n_hab_cond_met * layer_area)
-                        t_hsi_dist_Total = t_hsi_dist_Total + n_hab_cond_met
-                        t_score_perHab = t_score_perHab + layer_area
-                        If layer_area > t_cell_sum_bestCell Then t_cell_sum_bestCell = layer_area
+                If cell_HSI >= conn_set_calc_HSI_threshold Then
+                    If own_area >= min_Area Then
+                        t_cell_sum = t_cell_sum + (own_area * cell_HSI)
+                        t_hsi_dist_Total = t_hsi_dist_Total + own_area
+                        t_score_perHab = t_score_perHab + cell_HSI
+                        If cell_HSI > t_cell_sum_bestCell Then t_cell_sum_bestCell = cell_HSI
                     End If
                 End If
 
@@ -461,7 +461,7 @@ SkipRecord3:
             ElseIf US_SHSI_Index_Calc_Type = 3 Then
                 score = Cell_total_max
             Else
-                score = (Cell_total_max / cprop) * 100
+                score = (Cell_total_max / n_hab_required) * 100
             End If
 
         Else

@@ -57,19 +57,19 @@ Module modGISMetrics
         Dim B As Object
         Dim j As Object
         Dim p_int As Object
-        Dim i As Object = modMain.US_ConnPointsSampled
+        Dim sample_frac As Object = modMain.US_ConnPointsSampled
         Dim q_int As Object = 1
         ' US_ConnPointsSampled is a percentage. With 10 and a 200-vertex shape, p_int = 20 and
         ' every 10th vertex is used. If the cap is 15, q_int = CInt(200 / 15) = 13 instead.
-        i = i / 100
+        sample_frac = sample_frac / 100
         ' Divide both shapes into pieces depending on the number of 100 pieces of the physically biggest shape
-        p_int = i * shp1.numPoints
+        p_int = sample_frac * shp1.numPoints
         ' To reduce division effect
         If p_int > modMain.US_ConnPointsSampledMAX Then
             p_int = modMain.US_ConnPointsSampledMAX
             q_int = CInt(shp1.numPoints / p_int)
         Else
-            q_int = CInt(shp1.numPoints / (i * shp1.numPoints))
+            q_int = CInt(shp1.numPoints / (sample_frac * shp1.numPoints))
         End If
         ' A sampling percentage above 100 makes CInt(1 / i) round to 0, so the step is floored at
         ' 1; a zero step would never advance B and the loop would not end.
@@ -89,7 +89,7 @@ Module modGISMetrics
             If B >= shp1.numPoints - 1 Then Exit Do
             Dim x3 As Object = shp1.Point(B).x
             Dim y3 As Object = shp1.Point(B).y
-            k = CInt(shp2.numPoints / (i * shp2.numPoints))
+            k = CInt(shp2.numPoints / (sample_frac * shp2.numPoints))
             If k < 1 Then k = 1
             ' Loop over the minor shape and compute the piece coordinates
             j = -1
@@ -121,12 +121,9 @@ Module modGISMetrics
         ' ### Accounts for direct connections on road crossings
         ' ###########################################
 
-        Dim A As Object = 0
-        Dim B As Object = 0
-        Dim D As Object = 0
         Dim classifierVal As Object
-        Dim totarea As Object
-        Dim counter_array As Object
+        Dim clip_length As Object
+        Dim max_val As Object
         Dim count_distance As Object = 0
         Dim count_index As Object
         Dim counter As Integer
@@ -187,14 +184,14 @@ Module modGISMetrics
                         clip_shape = links_shape.Clip(current_shape, MapWinGIS.tkClipOperation.clIntersection)
                         If Not IsNothing(clip_shape) Then
 
-                            totarea = clip_shape.Length
+                            clip_length = clip_shape.Length
 
                             ' If clip shape is still not the same as forest or transport shapes
                             If counter <> modGISCore.current_shape And counter <> current_shape2_trans Then
 
                                 ' First find the biggest value  on this RCL path
                                 classifierVal = 0
-                                counter_array = 0
+                                max_val = 0
                                 classifierValN = -1
                                 count_index = 0
                                 Do
@@ -202,7 +199,7 @@ Module modGISMetrics
                                     feat_size = sf_features.CellValue(dataIndex(count_index), counter)
                                     ' Starting from 0, the maximum ignores negatives. A feature
                                     ' with only negative values gets weight 0.
-                                    If feat_size > counter_array Then counter_array = feat_size
+                                    If feat_size > max_val Then max_val = feat_size
                                     ' A negative value in any sampled column marks the feature as
                                     ' a barrier. classifierValN keeps the last such column, or
                                     ' stays -1 if there is none.
@@ -210,13 +207,13 @@ Module modGISMetrics
                                     If feat_size < classifierVal Then classifierVal = feat_size
                                     If count_index = dcount Then Exit Do
                                 Loop
-                                feat_size = counter_array ' take the greatest RCL distance on this path and put it in the equation
+                                feat_size = max_val ' take the greatest RCL distance on this path and put it in the equation
 
                                 ' Find smallest negative value exists
                                 If classifierValN = -1 Then
                                     ' Weight is overlap length times the largest value. For
                                     ' example, a 100 overlap with value 0.8 adds 80.
-                                    prnt_dist = prnt_dist + totarea * feat_size
+                                    prnt_dist = prnt_dist + clip_length * feat_size
                                 Else
                                     rcl_val = sf_features.CellValue(classifierValN, counter)
                                     If rcl_val < 0 Then
@@ -224,7 +221,7 @@ Module modGISMetrics
                                         sum_connections = sum_connections + Abs(rcl_val)
                                     Else
                                         ' Sum up all other values based on proportional connectivity
-                                        prnt_dist = prnt_dist + totarea * feat_size
+                                        prnt_dist = prnt_dist + clip_length * feat_size
                                     End If
                                 End If
 
@@ -232,7 +229,7 @@ Module modGISMetrics
 
                             Else
 
-                                ltl_bar = ltl_bar + totarea
+                                ltl_bar = ltl_bar + clip_length
 
                             End If
                         End If
@@ -300,13 +297,12 @@ Module modGISMetrics
 
         Dim A As Object = 0
         Dim B As Object = 0
-        Dim D As Object = 0
         Dim classifierVal As Object
-        Dim tarea As Object
+        Dim clip_length As Object
         ' Index of the last link, used as the loop's exit condition.
-        Dim origin_shape As Object = sf_links.NumShapes - 1
+        Dim last_link As Object = sf_links.NumShapes - 1
         Dim count_array As Object = 0
-        Dim counter As Object = 0
+        Dim count_distance As Object = 0
         Dim rcl_val As Object
         Dim clip_shape As Shape
         Dim feat_size As Object
@@ -359,7 +355,7 @@ Module modGISMetrics
                     If links_shape.Intersects(feat_shape) Then
                         clip_shape = links_shape.Clip(feat_shape, MapWinGIS.tkClipOperation.clIntersection)
                         If Not IsNothing(clip_shape) Then
-                            tarea = clip_shape.Length
+                            clip_length = clip_shape.Length
 
                             ' If clip shape is still not the same as forest or transport shapes
                             If k <> modGISCore.current_shape And k <> current_shape2_trans Then
@@ -368,7 +364,7 @@ Module modGISMetrics
                                 If classifierVal = -1 Then
 
                                     ' No negative values on this path
-                                    prnt_dist = prnt_dist + tarea * feat_size
+                                    prnt_dist = prnt_dist + clip_length * feat_size
 
                                 Else
 
@@ -379,12 +375,12 @@ Module modGISMetrics
                                         conn_Barrier = True
                                         sum_connections = sum_connections + Abs(rcl_val)
                                     Else
-                                        prnt_dist = prnt_dist + tarea * feat_size
+                                        prnt_dist = prnt_dist + clip_length * feat_size
                                     End If
 
                                 End If
                             Else
-                                ltl_bar = ltl_bar + tarea ' total value of small bits on link
+                                ltl_bar = ltl_bar + clip_length ' total value of small bits on link
                             End If
                             value_dist = value_dist + 1
                         End If
@@ -401,10 +397,10 @@ Module modGISMetrics
 
                     ' Sum up all values for this shape for subsequent averaging and division
                     sum_distance = sum_distance + prnt_dist
-                    counter = counter + hsi_transect
+                    count_distance = count_distance + hsi_transect
                 End If
             End If
-            If dShape = origin_shape Then Exit Do
+            If dShape = last_link Then Exit Do
         Loop
 
         If line_count > 0 Then
@@ -421,10 +417,10 @@ Module modGISMetrics
         Else
             ' If the length of overlapping line segments is greater than total distance b/w features then set distance_travelled
             ' equal to 100 (maximum proportional connectivity)
-            If sum_distance > counter Then
+            If sum_distance > count_distance Then
                 hsi_index = 100
             Else
-                hsi_index = (sum_distance / counter) * 100
+                hsi_index = (sum_distance / count_distance) * 100
             End If
         End If
 

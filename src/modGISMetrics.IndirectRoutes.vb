@@ -36,16 +36,14 @@ Partial Module modGISMetrics
         Do
             i = i + 1
 
-            Dim Prop As Object = sf.CellValue(0, i)
+            Dim LID_val As Object = sf.CellValue(0, i)
             ' A value of 0 in field 0 means the shape has no feature, so it is skipped.
-            If Prop = 0 Then GoTo nxti
+            If LID_val = 0 Then GoTo nxti
 
-            Dim fname As Object = Land_Feature_data_dictionary(Prop) 'feature name
-            Dim iyes As Object
-            Dim skipped As Object
-            iyes = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
-            If iyes = False Then
-                skipped = -1
+            Dim feature_ID As Object = Land_Feature_data_dictionary(LID_val) 'feature ID
+            Dim is_included As Object
+            is_included = conn_14_is_feature_included_based_on_HSI(sf, i, IID)
+            If is_included = False Then
                 GoTo nxti
             End If
 
@@ -290,7 +288,7 @@ nxti:
 
         Dim i As Object
         Dim rep As Object
-        Dim rstart As Object
+        Dim dead_end_pos As Object
         Dim dash As Object
         Dim subs As Object
         Dim tmp As Object
@@ -305,8 +303,8 @@ nxti:
             rep = IndirectStrings.Rows(i).Cells("Route").Value
 
             ' Dead-end routes are skipped, so they get no distance.
-            rstart = InStr(rep, "Dead end")
-            If rstart <> 0 Then GoTo nxti
+            dead_end_pos = InStr(rep, "Dead end")
+            If dead_end_pos <> 0 Then GoTo nxti
 L0:
             dash = InStr(rep, "-")
             ' InStr is 1-based and Substring is 0-based. For "3-7-12", dash = 2, so subs = "3" and
@@ -316,11 +314,11 @@ L0:
 
             Dim currentrow As Object
 
-            Dim rstart1 As Object
-            rstart1 = CInt(subs)
+            Dim route_shape As Object
+            route_shape = CInt(subs)
             RouteGrid.Rows.Add()
             currentrow = RouteGrid.Rows.Count - 1
-            RouteGrid.Rows(currentrow).Cells("R").Value = rstart1
+            RouteGrid.Rows(currentrow).Cells("R").Value = route_shape
 
             rep = tmp
             dash = InStr(rep, "-")

@@ -25,7 +25,7 @@ Partial Module modGISMetrics
         Dim ID_array As Array = conn_DataIndex
         Dim ID_array_length As Integer = conn_dataCount
 
-        Dim rasted As MapWinGIS.Shapefile = Nothing
+        Dim merged_sf As MapWinGIS.Shapefile = Nothing
         Dim shpC As MapWinGIS.Shape = Nothing
 
         Dim shp2aIndex As Object = -1
@@ -102,12 +102,12 @@ Partial Module modGISMetrics
                     ' Buffers only the selected, connected shapes by the direct connection
                     ' tolerance with 30 segments and merges them. The result holds one shape,
                     ' which is read as Shape(0) below.
-                    rasted = shpfile_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
-                    AxMap1.AddLayer(rasted, False)
-                    Dim tempCount As Object = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
-                    AxMap1.LayerName(tempCount) = "3035 Merged"
+                    merged_sf = shpfile_3035.BufferByDistance(US_ConnDirectConTol, 30, True, True)
+                    AxMap1.AddLayer(merged_sf, False)
+                    Dim merged_handle As Object = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
+                    AxMap1.LayerName(merged_handle) = "3035 Merged"
 
-                    shpC = rasted.Shape(0)
+                    shpC = merged_sf.Shape(0)
                 End If
 
                 ' Clears the selection made by the recursive call. Otherwise the next pass's count
@@ -118,8 +118,8 @@ Partial Module modGISMetrics
 #Disable Warning BC42016 ' Conversion from 'Object' to 'String' is implicit.
             ' The current shape is never paired with itself.
             If shp2aIndex <> current_shape Then
-                Dim HSI As Object
-                HSI = shpfile_3035.CellValue(0, shp2aIndex)
+                Dim LID_val As Object
+                LID_val = shpfile_3035.CellValue(0, shp2aIndex)
 
                 Dim check_feature_inclusion_id_Result As Object
                 check_feature_inclusion_id_Result = conn_14_is_feature_included_based_on_HSI(shpfile_3035, shp2aIndex, IID)
@@ -214,8 +214,6 @@ Partial Module modGISMetrics
                     SM_add_Feature_value_To_CalcGrid_NEW(shpfile_3035, shp2aIndex, CalcDataGrid, row_index, "SID2_")
 
                     If conn_set_calc_account_for_indirect_connections = True Then
-                        Dim find_indirect As Object
-                        find_indirect = False
                         Dim distanceBetweenB As Object
                         Dim shp1b = shpfile_3035.Shape(current_shape)
                         Dim shp2b = shpfile_3035.Shape(shp2aIndex)
@@ -254,8 +252,8 @@ Partial Module modGISMetrics
                     ' value for the same row.
                     If conn_set_calc_indirect_distances = True Then
 
-                        Dim find_indirect As Object
-                        find_indirect = False
+                        Dim show_lines As Object
+                        show_lines = False
                         Dim distanceBetweenB As Object
                         Dim shp1b = shpfile_3035.Shape(current_shape)
                         Dim shp2b = shpfile_3035.Shape(shp2aIndex)
@@ -293,7 +291,7 @@ Partial Module modGISMetrics
                                 IDP_cancel = False
 
 
-                                conn_06_determine_indirect_routes(shpfile_3035, current_shape, shp2aIndex, find_indirect, IID, IndirectGrid, IndirectStrings, AxMap1, RouteGrid, RouteGridRev)
+                                conn_06_determine_indirect_routes(shpfile_3035, current_shape, shp2aIndex, show_lines, IID, IndirectGrid, IndirectStrings, AxMap1, RouteGrid, RouteGridRev)
 
                                 Dim final_indirect_distance
                                 final_indirect_distance = 0
@@ -304,7 +302,7 @@ Partial Module modGISMetrics
                                 If IDP_cancel = True Then
                                     If conn_IndirectTargetReached = False Then
 
-                                        final_indirect_distance = conn_XX_alternative_indirect_distance_hub(rasted, shpfile_3035, AxMap1, current_shape, shp2aIndex, False)
+                                        final_indirect_distance = conn_XX_alternative_indirect_distance_hub(merged_sf, shpfile_3035, AxMap1, current_shape, shp2aIndex, False)
 
                                         CalcDataGrid.Rows(row_index).Cells("Indirect Distance").Value = final_indirect_distance
                                         CalcDataGrid.Rows(row_index).Cells("Notes").Value = "Alternative indirect distance used"

@@ -22,10 +22,10 @@ Partial Module modGISMetrics
 
         Dim Shape_A, Shape_B As MapWinGIS.Shape
         Dim Shape_C, SC1, SC2, Dist1X, Dist2X, Dist3X, Dist1Y, Dist2Y, Dist3Y, Dist1, Dist2, Dist3, xo, yo, DistFlag, MP As Object
-        Dim index, i As Object
+        Dim index, total_dist As Object
 
         index = -1
-        i = 0
+        total_dist = 0
 
         DistFlag = True
 
@@ -77,7 +77,7 @@ Partial Module modGISMetrics
                 End If
 
                 'count distance
-                i = i + Dist3
+                total_dist = total_dist + Dist3
 
             End If
 
@@ -130,7 +130,7 @@ Partial Module modGISMetrics
 
             DrawLine(xo, yo, sCenX2, sCenY2, Con3035, AxMap1)
             Dist3 = AxMap1.GeodesicDistance(xo, yo, sCenX2, sCenY2)
-            i = i + Dist3
+            total_dist = total_dist + Dist3
 
             ' index runs from 0 to Rows.Count - 2, so the last pass handles the pair ending at the
             ' last row.
@@ -141,7 +141,7 @@ Partial Module modGISMetrics
         Loop
 
 
-        Return i
+        Return total_dist
 
     End Function
     ''' <summary>
@@ -207,17 +207,17 @@ Partial Module modGISMetrics
 
         Dim iarray() As Integer
         Dim sarray() As String
-        Dim shapeindex
+        Dim field_index
 
         Dim sqlStr As String
-        Dim frmpods As String
+        Dim db_path As String
         Dim fmdb As DAO.Database
         Dim fmrs As DAO.Recordset
 
         'Spatial Metric Data Links
-        frmpods = modMain.efadb
+        db_path = modMain.efadb
         Dim DBE_SM As DAO.DBEngine = New DAO.DBEngine
-        fmdb = DBE_SM.OpenDatabase(frmpods, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        fmdb = DBE_SM.OpenDatabase(db_path, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         sqlStr = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & IID
         fmrs = fmdb.OpenRecordset(sqlStr)
         ' DAO's RecordCount counts only the rows visited so far, so MoveLast is needed to get the
@@ -231,19 +231,18 @@ Partial Module modGISMetrics
         ReDim iarray(Cnt)
         ReDim sarray(Cnt)
 
-        Dim ND As Object = Cnt
         Dim q As Object = 0
-        Dim LID As Object
+        Dim linked_IID As Object
 
         Do
 
             q = q + 1
-            LID = fmrs.Fields("Linked IID").Value
-            Dim ind = get_indicator_details(LID, 5)
+            linked_IID = fmrs.Fields("Linked IID").Value
+            Dim ind = get_indicator_details(linked_IID, 5)
 
-            shapeindex = get_shape_index_from_name(sf, ind)
+            field_index = get_shape_index_from_name(sf, ind)
 
-            iarray(q) = shapeindex
+            iarray(q) = field_index
             sarray(q) = ind
 
             'if this is the last record then exit
@@ -269,16 +268,16 @@ Partial Module modGISMetrics
     Public Function SM_does_DBF_contain_linked_metrics(ByVal IID As Integer, ByVal sf As MapWinGIS.Shapefile, ByVal AxMap1 As AxMapWinGIS.AxMap, ByVal propmt_to_add_submetrics As Boolean, ByVal writer As System.IO.StreamWriter) As Object
 
         Dim sqlStr As String
-        Dim frmpods As String
+        Dim db_path As String
         Dim fmdb As DAO.Database
         Dim fmrs As DAO.Recordset
-        Dim x, b, index, LID, spatial_metric_name As Object
+        Dim x, b, index, linked_IID, spatial_metric_name As Object
         Dim result As Object = False
 
         'Spatial Metric Data Links
-        frmpods = modMain.efadb
+        db_path = modMain.efadb
         Dim DBE_SM As DAO.DBEngine = New DAO.DBEngine
-        fmdb = DBE_SM.OpenDatabase(frmpods, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        fmdb = DBE_SM.OpenDatabase(db_path, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         sqlStr = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & IID
         fmrs = fmdb.OpenRecordset(sqlStr)
 
@@ -296,9 +295,9 @@ Partial Module modGISMetrics
         Do
 
             index = index + 1
-            LID = fmrs.Fields("Linked IID").Value
+            linked_IID = fmrs.Fields("Linked IID").Value
 
-            spatial_metric_name = get_indicator_details(LID, 5)
+            spatial_metric_name = get_indicator_details(linked_IID, 5)
 
             b = get_shape_index_from_name(sf, spatial_metric_name)
 
@@ -320,8 +319,8 @@ Partial Module modGISMetrics
                     Do
 
                         index = index + 1
-                        LID = fmrs.Fields("Linked IID").Value
-                        writer.WriteLine("<li>" & get_indicator_details(LID, 1) & "</li>")
+                        linked_IID = fmrs.Fields("Linked IID").Value
+                        writer.WriteLine("<li>" & get_indicator_details(linked_IID, 1) & "</li>")
                         If index = Cnt Then
                             Exit Do
                         End If
@@ -380,14 +379,14 @@ exit_and_false:
     Public Sub add_submetrics(ByVal IID As Integer, ByVal sf As MapWinGIS.Shapefile, ByVal AxMap1 As AxMapWinGIS.AxMap)
 
         Dim sqlStr As String
-        Dim frmpods As String
+        Dim db_path As String
         Dim fmdb As DAO.Database
         Dim fmrs As DAO.Recordset
-        Dim LID, spatial_metric_name, b, index, cnt As Object
+        Dim linked_IID, spatial_metric_name, b, index, cnt As Object
         'Spatial Metric Data Links
-        frmpods = modMain.efadb
+        db_path = modMain.efadb
         Dim DBE_SM As DAO.DBEngine = New DAO.DBEngine
-        fmdb = DBE_SM.OpenDatabase(frmpods, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        fmdb = DBE_SM.OpenDatabase(db_path, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         sqlStr = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & IID
         fmrs = fmdb.OpenRecordset(sqlStr)
         fmrs.MoveLast()
@@ -398,9 +397,9 @@ exit_and_false:
         Do
 
             index = index + 1
-            LID = fmrs.Fields("Linked IID").Value
+            linked_IID = fmrs.Fields("Linked IID").Value
 
-            spatial_metric_name = get_indicator_details(LID, 5)
+            spatial_metric_name = get_indicator_details(linked_IID, 5)
 
             b = get_shape_index_from_name(sf, spatial_metric_name)
 
@@ -410,7 +409,7 @@ exit_and_false:
             End If
 
             'Add Impact Data to sub-metric map layer.
-            add_impact_data_to_map_layer_NEW(LID, sf)
+            add_impact_data_to_map_layer_NEW(linked_IID, sf)
             'If this is the last record then exit
             If index = cnt Then
                 Exit Do
@@ -437,15 +436,15 @@ exit_and_false:
         Dim index, cnt, sname, imp_value, id As Object
         'connect to Frame File and get Data
         Dim sqlStr As String
-        Dim frmpods As String
+        Dim db_path As String
         Dim fmdb As DAO.Database
         Dim fmrs As DAO.Recordset
 
         'Frame Metrics Table, stores all of the subportions in the table
-        frmpods = current_fmdb
+        db_path = current_fmdb
         Dim DBE_fm As DAO.DBEngine = New DAO.DBEngine
         ' Reads current_fmdb, not modMain.efadb, and opens it without a password.
-        fmdb = DBE_fm.OpenDatabase(frmpods, False, False)
+        fmdb = DBE_fm.OpenDatabase(db_path, False, False)
         ' Each Impact row for IID supplies a LID and a Value. All of them go into the one field
         ' named by get_indicator_details(IID, 5).
         sqlStr = "SELECT * from [Impact] where [IID] = " & IID

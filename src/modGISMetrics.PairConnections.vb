@@ -28,14 +28,13 @@ Partial Module modGISMetrics
         Dim Indicies As Array
 
         Dim dataCount As Object
-        Dim st As Object
+        Dim LID_val As Object
         Dim HSI_Trans_Index As Object
-        Dim indirect As Object
         Dim ans As Object
         Dim sf3 As Shapefile
 
-        Dim SID2_Area As Object
-        Dim tarea As Object
+        Dim boundary_area As Object
+        Dim row_index As Object
         Dim RCount As Object
 
 
@@ -54,14 +53,14 @@ Partial Module modGISMetrics
         feat1 = sf3.Shape(current_shape)
         poly1 = Nothing
 
-        SID2_Area = 0
+        boundary_area = 0
         If US_SHSI_Index_Calc_Type = 2 Then
             sf2Intersect = AxMap1.Shapefile(BLH3035)
             ' The study boundary is shape 0 of the BLH3035 layer. Outside this mode poly1 stays
-            ' Nothing and SID2_Area stays 0, so poly1 may only be touched under the same type-2
+            ' Nothing and boundary_area stays 0, so poly1 may only be touched under the same type-2
             ' test.
             poly1 = sf2Intersect.Shape(0)
-            SID2_Area = poly1.Area
+            boundary_area = poly1.Area
         End If
 
         Indicies = conn_DataIndex
@@ -135,7 +134,7 @@ Partial Module modGISMetrics
                             End If
                             ''------------------------------------
 
-                            CalcDataGrid.Rows(c1).Cells("SID2_MAx_Area").Value = SID2_Area
+                            CalcDataGrid.Rows(c1).Cells("SID2_MAx_Area").Value = boundary_area
                             Continue Do
 
                         ElseIf c1 = CalcDataGrid.Rows.Count - 1 Then
@@ -173,7 +172,7 @@ Partial Module modGISMetrics
 
             If (i <> current_shape) Then
 
-                st = sf3.CellValue(0, i)
+                LID_val = sf3.CellValue(0, i)
 
                 ' c1 is reused here as the inclusion flag.
                 c1 = conn_14_is_feature_included_based_on_HSI(sf3, i, IID)
@@ -188,15 +187,15 @@ Partial Module modGISMetrics
                     current_shape2_trans = i
 
                     x = feat1.Distance(shp2)
-                    tarea = 0
+                    row_index = 0
                     CalcDataGrid.Rows.Add()
-                    ' tarea is reused as the index of the row just added.
-                    tarea = CalcDataGrid.Rows.Count - 1
+                    ' row_index is the index of the row just added.
+                    row_index = CalcDataGrid.Rows.Count - 1
 
-                    CalcDataGrid.Rows(tarea).Cells("SID1").Value = current_shape
-                    CalcDataGrid.Rows(tarea).Cells("SID1_Shape").Value = sf3.CellValue(1, current_shape)
-                    CalcDataGrid.Rows(tarea).Cells("SID1_Area").Value = feat1.Area
-                    CalcDataGrid.Rows(tarea).Cells("SID1_MAx_Area").Value = SID2_Area
+                    CalcDataGrid.Rows(row_index).Cells("SID1").Value = current_shape
+                    CalcDataGrid.Rows(row_index).Cells("SID1_Shape").Value = sf3.CellValue(1, current_shape)
+                    CalcDataGrid.Rows(row_index).Cells("SID1_Area").Value = feat1.Area
+                    CalcDataGrid.Rows(row_index).Cells("SID1_MAx_Area").Value = boundary_area
 
                     If US_SHSI_Index_Calc_Type = 2 Then
 
@@ -207,84 +206,83 @@ Partial Module modGISMetrics
                             If Not IsNothing(intersect_poly1) Then
 
                                 intersectarea = intersect_poly1.area
-                                CalcDataGrid.Rows(tarea).Cells("SID2_Intersect_Area").Value = intersectarea
+                                CalcDataGrid.Rows(row_index).Cells("SID2_Intersect_Area").Value = intersectarea
                             End If
 
                         End If
                     End If
 
 
-                    CalcDataGrid.Rows(tarea).Cells("SID2").Value = i
-                    CalcDataGrid.Rows(tarea).Cells("SID2_Shape").Value = sf3.CellValue(1, i)
+                    CalcDataGrid.Rows(row_index).Cells("SID2").Value = i
+                    CalcDataGrid.Rows(row_index).Cells("SID2_Shape").Value = sf3.CellValue(1, i)
 
-                    CalcDataGrid.Rows(tarea).Cells("Distance").Value = x
+                    CalcDataGrid.Rows(row_index).Cells("Distance").Value = x
 
                     If x <= conn_maxDirectDistance Then
 
                         ' A linear falloff from 100 at touching to 0 at the limit. For example,
                         ' with a 500 limit and a distance of 125, the index is (1 - 0.25) * 100 =
                         ' 75.
-                        CalcDataGrid.Rows(tarea).Cells("Distance Index").Value = (1 - (x / conn_maxDirectDistance)) * 100
+                        CalcDataGrid.Rows(row_index).Cells("Distance Index").Value = (1 - (x / conn_maxDirectDistance)) * 100
                     Else
-                        CalcDataGrid.Rows(tarea).Cells("Distance Index").Value = 0
+                        CalcDataGrid.Rows(row_index).Cells("Distance Index").Value = 0
                     End If
 
 
-                    CalcDataGrid.Rows(tarea).Cells("SID2_Area").Value = shp2.Area
+                    CalcDataGrid.Rows(row_index).Cells("SID2_Area").Value = shp2.Area
 
                     If conn_set_calc_HSI_trans = True Then
 
                         ' Builds a connections layer, reprojects it into a 3035 copy and drops the
                         ' unprojected source, so only the copy is used for transects.
-                        Dim successnotused = conn_03_Create_Connections_Shapefile(False, AxMap1)
+                        Dim conn_handle = conn_03_Create_Connections_Shapefile(False, AxMap1)
                         'build the reprojected copy
-                        Dim newcopynumber = modGISprojection.reproject_3857_to_3035(successnotused, "3035 Connections", False, AxMap1)
+                        Dim copy_handle = modGISprojection.reproject_3857_to_3035(conn_handle, "3035 Connections", False, AxMap1)
                         'then remove the newly projected shapefile.
-                        AxMap1.RemoveLayer(successnotused)
-                        sf2Intersect = AxMap1.Shapefile(newcopynumber)
+                        AxMap1.RemoveLayer(conn_handle)
+                        sf2Intersect = AxMap1.Shapefile(copy_handle)
 
                         y = conn_04_draw_lines_between_shapes(feat1, shp2, sf2Intersect, AxMap1)
-                        CalcDataGrid.Rows(tarea).Cells("Line count").Value = y
+                        CalcDataGrid.Rows(row_index).Cells("Line count").Value = y
                         ' Reset before each pair so the Barrier cell cannot carry a previous
                         ' pair's value if nothing sets it.
                         conn_Barrier_Index = 0.0
                         HSI_Trans_Index = conn_05_get_HSI_transect_index_NEW(sf2Intersect, sf3, y, IID, Indicies, dataCount, ToolStripProgressBar2)
 
-                        CalcDataGrid.Rows(tarea).Cells("Barrier").Value = conn_Barrier_Index
-                        CalcDataGrid.Rows(tarea).Cells("HSI trans").Value = HSI_Trans_Index
-                        CalcDataGrid.Rows(tarea).Cells("Direct count").Value = dc_count
+                        CalcDataGrid.Rows(row_index).Cells("Barrier").Value = conn_Barrier_Index
+                        CalcDataGrid.Rows(row_index).Cells("HSI trans").Value = HSI_Trans_Index
+                        CalcDataGrid.Rows(row_index).Cells("Direct count").Value = dc_count
                         ' Removes the per-pair copy so layers do not pile up on the map across
                         ' pairs.
-                        AxMap1.RemoveLayer(newcopynumber)
+                        AxMap1.RemoveLayer(copy_handle)
                     End If
 
 
-                    SM_add_Feature_value_To_CalcGrid_NEW(sf3, current_shape, CalcDataGrid, tarea, "SID1_")
-                    SM_add_Feature_value_To_CalcGrid_NEW(sf3, i, CalcDataGrid, tarea, "SID2_")
+                    SM_add_Feature_value_To_CalcGrid_NEW(sf3, current_shape, CalcDataGrid, row_index, "SID1_")
+                    SM_add_Feature_value_To_CalcGrid_NEW(sf3, i, CalcDataGrid, row_index, "SID2_")
 
                     If conn_set_calc_account_for_indirect_connections = True Then
 
-                        indirect = False
                         Dim feature1 = sf3.Shape(current_shape)
                         Dim feature2 = sf3.Shape(i)
 
                         y = feature1.Distance(feature2)
                         ' Features within the direct-connection tolerance always count as linked.
                         If y <= US_ConnDirectConTol Then
-                            CalcDataGrid.Rows(tarea).Cells("Indirect").Value = "Y"
+                            CalcDataGrid.Rows(row_index).Cells("Indirect").Value = "Y"
                         Else
                             ' A merge ID of -1 means the feature belongs to no group.
                             ' Dictionary.Item throws if a shape index is missing, so every index
                             ' needs an entry when this option is on.
                             If conn_MergeID_data_dictionary.Item(current_shape) = -1 Then
-                                CalcDataGrid.Rows(tarea).Cells("Indirect").Value = "N"
+                                CalcDataGrid.Rows(row_index).Cells("Indirect").Value = "N"
 
                             ElseIf conn_MergeID_data_dictionary.Item(current_shape) = conn_MergeID_data_dictionary.Item(i) Then
                                 ' Features sharing a merge group are treated as indirectly linked.
-                                CalcDataGrid.Rows(tarea).Cells("Indirect").Value = "Y"
+                                CalcDataGrid.Rows(row_index).Cells("Indirect").Value = "Y"
 
                             Else
-                                CalcDataGrid.Rows(tarea).Cells("Indirect").Value = "N"
+                                CalcDataGrid.Rows(row_index).Cells("Indirect").Value = "N"
                             End If
                         End If
 

@@ -21,7 +21,7 @@ Partial Module modGISMetrics
     Public conn_dataCount As Integer
     Public conn_DataIndex As Array 'I thought that use of Array was a simpler way to do this than the listbox...so lastIndex just has to be the count# of the listbox
     Public conn_DBFNames As Array
-    Public conn_STOP As Integer 'not sure this is used anymore. previously used in iterate - now obsolete?
+    Public conn_STOP As Integer 'stop request: above 0 asks running calculations to stop, 2 once confirmed
     Public SM_must_be_connected As Boolean
 
     ''' <summary>
@@ -52,28 +52,25 @@ Partial Module modGISMetrics
         Dim recset_nebs As DAO.Recordset
         Dim assessment_complete, total_count As Object
         assessment_complete = False
-        Dim result As Shapefile
-        result = AxMap1.Shapefile(current_layer)
+        Dim hsi_layer As Shapefile
+        hsi_layer = AxMap1.Shapefile(current_layer)
         db_TEL = dbeng_TEL.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
 
         Dim link_ID As Object
-        Dim habitat_layer_name As Object
-        Dim habs_req_total As Object
+        Dim habitat_field_name As Object
+        Dim habs_found As Object
         Dim present2 As Object
 
         Dim essential_total As Object
         Dim link_type_string As Object
-        Dim link_type_string2 As Object
+        Dim link_name As Object
         Dim cell_value As Object
         Dim essential_habs_present_count As Object
-        Dim LAD_path_file As String
         Dim i As Object
-
-        LAD_path_file = LAD_path & "\SM_results" & ".htm"
 
         essential_total = 0
 
-        Dim feature_ID As Object
+        Dim shape_index As Object
         essential_habs_present_count = 0
         MissingEssentialHabitatsList.Items.Clear()
 
@@ -123,56 +120,56 @@ Partial Module modGISMetrics
                 End If
 
                 writer.WriteLine("<tr>")
-                link_type_string2 = get_indicator_details(link_ID, 1)
+                link_name = get_indicator_details(link_ID, 1)
 
                 ' Links needing more than one feature get an asterisk, explained by the footnote
                 ' written after the table.
                 If recset_nebs.Fields("Number habs required").Value > 1 Then
-                    link_type_string2 = link_type_string2 & "*"
+                    link_name = link_name & "*"
                     flag_for_at_least_two_habitats = True
                 End If
 
 
-                writer.WriteLine("<td class=s1>" & link_type_string2)
+                writer.WriteLine("<td class=s1>" & link_name)
 
 
                 writer.WriteLine("<td class=s1 style=""text-align: center;"">" & link_type_string & "</td>")
 
-                habitat_layer_name = get_indicator_details(link_ID, 5)
+                habitat_field_name = get_indicator_details(link_ID, 5)
 
                 ' i is the attribute field index of the linked indicator's habitat column;
                 ' CellValue takes the field first, then the shape.
-                i = get_shape_index_from_name(result, habitat_layer_name)
+                i = get_shape_index_from_name(hsi_layer, habitat_field_name)
                 present2 = False
-                habs_req_total = 0
-                feature_ID = -1
-                ' feature_ID starts at -1 so the first pass reads shape 0. The scan stops at the
+                habs_found = 0
+                shape_index = -1
+                ' shape_index starts at -1 so the first pass reads shape 0. The scan stops at the
                 ' last shape, or as soon as the required number of qualifying features has been
                 ' counted.
                 Do
-                    feature_ID = feature_ID + 1
+                    shape_index = shape_index + 1
 
                     If SelectedOnly Then
-                        If result.ShapeSelected(feature_ID) = False Then
+                        If hsi_layer.ShapeSelected(shape_index) = False Then
                             ' Unselected shapes are skipped but still reach the last-shape check,
                             ' so the loop always ends.
-                            GoTo found_the_link
+                            GoTo next_shape
                         End If
                     End If
 
-                    cell_value = result.CellValue(i, feature_ID)
+                    cell_value = hsi_layer.CellValue(i, shape_index)
 
                     ' The threshold is inclusive: a value equal to conn_set_calc_HSI_threshold
                     ' counts as habitat.
                     If cell_value >= conn_set_calc_HSI_threshold Then
-                        habs_req_total = habs_req_total + 1
-                        If habs_req_total = recset_nebs.Fields("Number habs required").Value Then
+                        habs_found = habs_found + 1
+                        If habs_found = recset_nebs.Fields("Number habs required").Value Then
                             present2 = True
                             Exit Do
                         End If
                     End If
-found_the_link:
-                    If feature_ID >= result.NumShapes - 1 Then
+next_shape:
+                    If shape_index >= hsi_layer.NumShapes - 1 Then
 
                         Exit Do
                     End If
@@ -193,7 +190,7 @@ found_the_link:
                     If recset_nebs.Fields("Setting").Value = "E" Then
                         ' The list is cleared at the start of each call, so it holds only the
                         ' essential links missing from this run.
-                        MissingEssentialHabitatsList.Items.Add(New clsItemData(link_type_string2, link_ID))
+                        MissingEssentialHabitatsList.Items.Add(New clsItemData(link_name, link_ID))
                     End If
                 End If
 
@@ -255,12 +252,12 @@ found_the_link:
         Dim sql_actions As String
         Dim recset_actions As DAO.Recordset
 
-        Dim tempstr2 As Object
+        Dim cut_length As Object
         Dim actions_total As Object
 
         Dim link_ID, link_type_string As Object
-        Dim bracket_location As Object
-        Dim essential_total_result As Object
+        Dim last_space As Object
+        Dim link_count As Object
         Dim actions_total_result As Object
         Dim text_temp_short As Object
 
@@ -271,13 +268,13 @@ found_the_link:
         essential_total = 0
         actions_total = 0
 
-        Dim HSI_area_total, min_max_HSI_guidance, lookup_new As Object
+        Dim HSI_area_total, min_max_HSI_guidance, feature_name As Object
         sql_nebs = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & CStr(IID) & " and [Setting] <> 'B'"
         recset_nebs = db_TEL.OpenRecordset(sql_nebs)
 
         If Not recset_nebs.EOF() Then
             recset_nebs.MoveLast(0)
-            essential_total_result = recset_nebs.RecordCount()
+            link_count = recset_nebs.RecordCount()
 
             writer.WriteLine("<h3>Areas</h3>")
             writer.WriteLine("<p>")
@@ -328,9 +325,9 @@ found_the_link:
                 writer.WriteLine("<td class=s1>" & HSI_area_percent_arable & "</td>")
                 writer.WriteLine("<td class=s1>" & HSI_area_percent_pot_hab & "</td>")
 
-                ' essential_total_result holds the count of all non-B links, not only essential
-                ' ones, so both loops visit every link row.
-                If gridrow_gone_thru = essential_total_result Then
+                ' link_count holds the count of all non-B links, not only essential ones, so
+                ' both loops visit every link row.
+                If gridrow_gone_thru = link_count Then
                     Exit Do
                 End If
                 recset_nebs.MoveNext()
@@ -395,9 +392,9 @@ found_the_link:
                         gridrow_gone_thru_2 = gridrow_gone_thru_2 + 1
 
                         writer.WriteLine("<li>")
-                        lookup_new = Feature_Type_Name_data_dictionary(recset_actions.Fields("FID").Value)
-                        lookup_new = insert_guidance_hyperlinks(CStr(lookup_new), CStr(lookup_new), opennewwindow, BiblioList)
-                        writer.WriteLine(lookup_new)
+                        feature_name = Feature_Type_Name_data_dictionary(recset_actions.Fields("FID").Value)
+                        feature_name = insert_guidance_hyperlinks(CStr(feature_name), CStr(feature_name), opennewwindow, BiblioList)
+                        writer.WriteLine(feature_name)
 
                         min_max_HSI_guidance = get_max_guidance(recset_actions.Fields("FID").Value, link_ID)
 
@@ -430,10 +427,10 @@ found_the_link:
                                             ' characters so no word is split. For example, a last
                                             ' space at index 94 keeps 94 characters. With no
                                             ' space, all 100 characters are kept.
-                                            bracket_location = text_temp_short.LastIndexOf(" ")
-                                            If bracket_location < 0 Then bracket_location = text_temp_short.Length
-                                            tempstr2 = bracket_location
-                                            text_temp_short = text_temp_short.substring(0, tempstr2)
+                                            last_space = text_temp_short.LastIndexOf(" ")
+                                            If last_space < 0 Then last_space = text_temp_short.Length
+                                            cut_length = last_space
+                                            text_temp_short = text_temp_short.substring(0, cut_length)
                                             min_max_HSI_guidance = insert_guidance_hyperlinks(CStr(text_temp_short), CStr(min_max_HSI_guidance), opennewwindow, BiblioList)
                                             writer.WriteLine(min_max_HSI_guidance & "... <a href=" & """" & "new.nbw" & """" & ">Click to view full details in a new browser window</a>")
                                         End If
@@ -458,7 +455,7 @@ found_the_link:
                 recset_actions.Close()
                 writer.WriteLine("</td>")
 
-                If gridrow_gone_thru = essential_total_result Then
+                If gridrow_gone_thru = link_count Then
                     Exit Do
                 End If
                 recset_nebs.MoveNext()

@@ -7,7 +7,7 @@ Module modGISprojection
     ''' handle of the added layer.
     ''' </summary>
     Function reproject_3857_to_3035(ByVal LH3857 As Integer, ByVal sfname As String, ByVal display As Boolean, ByVal Amap As AxMapWinGIS.AxMap)
-        Dim sf3035, c3035, c3857
+        Dim c3035, c3857
         Dim sf3857 As MapWinGIS.Shapefile
         Dim util As MapWinGIS.UtilsClass
         Dim sf2 As MapWinGIS.Shapefile
@@ -36,7 +36,7 @@ Module modGISprojection
     ''' the same last-position rule for the returned handle.
     ''' </summary>
     Function reproject_3035_to_3857(ByVal LH3035 As Integer, ByVal sfname As String, ByVal display As Boolean, ByVal Amap As AxMapWinGIS.AxMap)
-        Dim sf3857, c3035, c3857
+        Dim c3035, c3857
         Dim sf3035 As MapWinGIS.Shapefile
         Dim util As MapWinGIS.UtilsClass
         Dim sf2 As MapWinGIS.Shapefile

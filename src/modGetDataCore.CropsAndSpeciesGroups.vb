@@ -8,12 +8,12 @@ Partial Module modGetDataCore
         Dim strsql As String
         Dim result As Object
         result = Nothing
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        ' The instance must support DAO.DBEngine, or the assignment on the next line fails.
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        ' dao_type holds the COM type of the DAO engine; it is not used below.
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' CLng keeps the query numeric. A CropID that is not a number throws before the query
@@ -50,11 +50,11 @@ Partial Module modGetDataCore
         Dim strsql As String
         Dim result
         result = Nothing
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' A tp of 1 matches the scientific name; any other value matches the common name. If names
@@ -81,11 +81,11 @@ Partial Module modGetDataCore
         Dim result = Nothing
         Dim csid
         Dim cname As Object
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         cname = Replace(class_name, "'", "''")
@@ -118,11 +118,11 @@ Partial Module modGetDataCore
         Dim strsql As String
         Dim result As Object
         result = ""
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' An efa_year of 0 drops the year filter, and the first row of that version type is used.
@@ -146,11 +146,11 @@ Partial Module modGetDataCore
         Dim strsql As String
         Dim result As Object
         result = ""
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         ' This database is opened without a password, unlike the lookup database used elsewhere.
         DB = eng.OpenDatabase(FEAST_species_data_db, False, False)
@@ -170,11 +170,11 @@ Partial Module modGetDataCore
         Dim result As Object
         ' Unlike the other lookups, an unknown name returns 0, not Nothing.
         result = 0
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         strsql = "SELECT * from [Sp01 Species Groups] where [Species group name] = '" & Replace(sgname, "'", "''") & "'"
@@ -194,11 +194,11 @@ Partial Module modGetDataCore
         Dim strsql As String
         Dim result As Object
         result = Nothing
-        Dim DBE As Type
+        Dim dao_type As Type
         Dim DB As DAO.Database
         Dim eng As DAO.DBEngine
         Dim RS As DAO.Recordset
-        DBE = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
+        dao_type = Type.GetTypeFromCLSID(New Guid("00000100-0000-0010-8000-00AA006D2EA4"))
         eng = New DAO.DBEngine
         DB = eng.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         ' Type 4 returns the full path of names from the top ancestor down to this group, for

@@ -322,13 +322,13 @@ Partial Module modGetDataCore
                     ' this IID, and that is stored as Nothing.
                     query = "SELECT " & x & "([" & y & "]) AS " & z & " from [I01 Feature-Impact] where [IID] = " & CLng(IID)
                     qrst = g.OpenRecordset(query)
-                    Dim minVal As Object
+                    Dim range_val As Object
                     If Not IsDBNull(qrst.Fields(z).Value) Then
-                        minVal = qrst.Fields(z).Value
+                        range_val = qrst.Fields(z).Value
                     Else
-                        minVal = Nothing
+                        range_val = Nothing
                     End If
-                    Feature_Impact_MaxMin_dictionary.Add("F0" & "I" & IID & v, minVal) 'feature 0 because impacts not defined for registered combinations
+                    Feature_Impact_MaxMin_dictionary.Add("F0" & "I" & IID & v, range_val) 'feature 0 because impacts not defined for registered combinations
                     qrst.Close()
                     If pc = 6 Then Exit Do
                 Loop

@@ -7,7 +7,7 @@ Partial Module modGetDataCore
 
         Dim Accessfile, recset2_sql As String
         Dim efa_dbengine As New DAO.DBEngine
-        Dim item_count, sp_id As Object
+        Dim item_index, sp_id As Object
         Dim efadb_db As DAO.Database
         Dim recset2 As DAO.Recordset
         Dim minval
@@ -22,16 +22,16 @@ Partial Module modGetDataCore
         If missinghabsonly = True Then
             recset2_sql = "SELECT Min([Direct distance]) AS MinVal from [S03 Spatial Metrics IID Links] where "
             'load the details from the missingEssentialhabitats list
-            item_count = -1
+            item_index = -1
             Do
-                item_count = item_count + 1
+                item_index = item_index + 1
                 ' Each item's ItemData is an IID. " OR " is added only after the last-item test,
                 ' so it never trails; items 4 and 9 give "[Linked IID] = 4 OR [Linked IID] = 9".
                 ' In this mode the IID argument is used only for the fallback.
-                sp_id = CInt(CType(modMain.MissingEssentialHabitatsList.Items(item_count), clsItemData).ItemData)
+                sp_id = CInt(CType(modMain.MissingEssentialHabitatsList.Items(item_index), clsItemData).ItemData)
                 recset2_sql = recset2_sql & "[Linked IID] = " & sp_id
                 'are we on the last item
-                If item_count = modMain.MissingEssentialHabitatsList.Items.Count - 1 Then 'at last item so get out of the loop
+                If item_index = modMain.MissingEssentialHabitatsList.Items.Count - 1 Then 'at last item so get out of the loop
                     Exit Do
                 End If
                 recset2_sql = recset2_sql & " OR "

@@ -598,7 +598,7 @@ Partial Module modGetDataCore
     ''' </summary>
     Public Function get_spatial_indicator_submetric_details(ByVal IID, ByVal tp)
 
-        'tp = 1 indicator number, tp = 2 sub-metric indicator description, tp = 3 min area, tp = 4 target proportion total, tp = 5 direct distance, tp = 6 indirect distance
+        'tp = 1 indicator number, tp = 2 setting, tp = 3 min area, tp = 4 target proportion total, tp = 5 direct distance, tp = 6 indirect distance
 
         Dim DB_dao As DAO.Database
         Dim SQLstring As String

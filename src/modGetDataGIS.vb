@@ -91,7 +91,7 @@ Module modGetDataGIS
 
         Dim db As DAO.Database
         Dim ws As DAO.DBEngine
-        Dim id As Object
+        Dim rec_num As Object
         Dim rc As Object
         Dim r As Object
         Dim g As DAO.Recordset
@@ -106,15 +106,15 @@ Module modGetDataGIS
             g.MoveLast()
             rc = g.RecordCount
             g.MoveFirst()
-            id = 0
+            rec_num = 0
             Do
-                id += 1
+                rec_num += 1
                 dgv.Rows.Add()
                 r = dgv.Rows.Count - 1
                 dgv.Rows(r).Cells("LID").Value = g.Fields("LID").Value
                 ' The loop stops on the counted total rather than on EOF, so it never reads past
                 ' the last record.
-                If id = rc Then Exit Do
+                If rec_num = rc Then Exit Do
                 g.MoveNext()
             Loop
         End If
@@ -146,7 +146,7 @@ Module modGetDataGIS
         Dim ws As DAO.DBEngine
         Dim id As Object
         Dim rc As Object
-        Dim value As Object
+        Dim rec_num As Object
         Dim key As Object
         Dim g As DAO.Recordset
 
@@ -158,13 +158,13 @@ Module modGetDataGIS
             g.MoveLast()
             rc = g.RecordCount
             g.MoveFirst()
-            value = 0
+            rec_num = 0
             Do
-                value += 1
+                rec_num += 1
                 key = g.Fields("LID").Value
                 id = get_land_feature_ID(key)
                 Land_Feature_data_dictionary.Add(key, id)
-                If value = rc Then Exit Do
+                If rec_num = rc Then Exit Do
                 g.MoveNext()
             Loop
         End If
@@ -184,7 +184,7 @@ Module modGetDataGIS
         Dim ws As DAO.DBEngine
         Dim id As Object
         Dim rc As Object
-        Dim value As Object
+        Dim rec_num As Object
         Dim key As Object
         Dim g As DAO.Recordset
 
@@ -196,9 +196,9 @@ Module modGetDataGIS
             g.MoveLast()
             rc = g.RecordCount
             g.MoveFirst()
-            value = 0
+            rec_num = 0
             Do
-                value += 1
+                rec_num += 1
                 key = g.Fields("LID").Value
                 ' A database null is stored as Nothing, so callers never see DBNull.
                 If IsDBNull(g.Fields("Value ID").Value) Then
@@ -207,7 +207,7 @@ Module modGetDataGIS
                     id = g.Fields("Value ID").Value
                 End If
                 Land_Feature_data_dictionary.Add(key, id)
-                If value = rc Then Exit Do
+                If rec_num = rc Then Exit Do
                 g.MoveNext()
             Loop
         End If
@@ -225,9 +225,9 @@ Module modGetDataGIS
 
         Dim db As DAO.Database
         Dim ws As DAO.DBEngine
-        Dim id As Object
+        Dim land_area As Object
         Dim rc As Object
-        Dim value As Object
+        Dim rec_num As Object
         Dim key As Object
         Dim g As DAO.Recordset
 
@@ -239,13 +239,13 @@ Module modGetDataGIS
             g.MoveLast()
             rc = g.RecordCount
             g.MoveFirst()
-            value = 0
+            rec_num = 0
             Do
-                value += 1
+                rec_num += 1
                 key = g.Fields("LID").Value
-                id = get_land_size(key, -4)
-                Land_Area_data_dictionary.Add(key, id)
-                If value = rc Then Exit Do
+                land_area = get_land_size(key, -4)
+                Land_Area_data_dictionary.Add(key, land_area)
+                If rec_num = rc Then Exit Do
                 g.MoveNext()
             Loop
         End If
@@ -262,7 +262,7 @@ Module modGetDataGIS
 
         Dim db As DAO.Database
         Dim ws As DAO.DBEngine
-        Dim id As Object
+        Dim rec_num As Object
         Dim rc As Object
 
         Dim value As Object
@@ -277,13 +277,13 @@ Module modGetDataGIS
             g.MoveLast()
             rc = g.RecordCount
             g.MoveFirst()
-            id = 0
+            rec_num = 0
             Do
-                id += 1
+                rec_num += 1
                 key = g.Fields("LID").Value
                 value = g.Fields("Value").Value
                 Land_Area_data_dictionary.Add(key, value)
-                If id = rc Then Exit Do
+                If rec_num = rc Then Exit Do
                 g.MoveNext()
             Loop
         End If
@@ -346,7 +346,7 @@ Module modGetDataGIS
         Dim db As DAO.Database
         Dim ws As DAO.DBEngine
 
-        Dim IID As Object = Nothing
+        Dim ind_type As Object = Nothing
         Dim g As DAO.Recordset
 
         ws = New DAO.DBEngine
@@ -358,13 +358,13 @@ Module modGetDataGIS
         g = db.OpenRecordset(sSQL)
 
         If g.EOF = False Then
-            IID = g.Fields("Type").Value
+            ind_type = g.Fields("Type").Value
         End If
         g.Close()
         g = Nothing
         db.Close()
         db = Nothing
-        Return IID
+        Return ind_type
     End Function
     ''' <summary>
     ''' Returns Nothing when no Impact row matches. The use_scaled flag picks the Scaled column over
