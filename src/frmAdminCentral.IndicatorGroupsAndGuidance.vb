@@ -11,7 +11,7 @@ Partial Public Class frmAdminCentral
         Dim squery As String
         Dim dbs As Database
         Dim ds As New DAO.DBEngine
-        Dim IGID, IID, il, ngi As Object
+        Dim IGID, il, ngi As Object
         Dim rs As Recordset
 
         If ListBox2.SelectedItem Is Nothing Then Exit Sub
@@ -44,7 +44,7 @@ Partial Public Class frmAdminCentral
             Loop
         End If
         ''get non-children of selected indicator
-        Dim IID1, rid1 As Object
+        Dim IID1 As Object
         If ListBox5.Items.Count <> 0 Then
             il = -1
             Do
@@ -114,7 +114,7 @@ Partial Public Class frmAdminCentral
     Private Sub ListBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox2.SelectedIndexChanged
         Dim squery As String
         Dim dbs As Database
-        Dim IGID, IID, il, ngi As Object
+        Dim IGID, il, ngi As Object
         Dim rs As Recordset
 
         If skipflag = 1 Then Exit Sub
@@ -361,7 +361,7 @@ Partial Public Class frmAdminCentral
         Dim squery As String
         Dim rs As Recordset
         Dim il, ngi, PID As Object
-        Dim factor_name As Object
+        Dim parameter_name As Object
         Dim ic As Object
         Dim temp1 As Object
         Dim temp2 As Object
@@ -393,12 +393,12 @@ Partial Public Class frmAdminCentral
 
             ic = get_max_guidance_source2_LF_values(FID, IID, FactorID, PID, db)
 
-            factor_name = get_parameter_name_fromID(PID)
+            parameter_name = get_parameter_name_fromID(PID)
 
             If Not IsNothing(ic) Then
-                get_max_guidance_source2_LF_hub = factor_name & ": " & ic
+                get_max_guidance_source2_LF_hub = parameter_name & ": " & ic
             Else
-                get_max_guidance_source2_LF_hub = factor_name
+                get_max_guidance_source2_LF_hub = parameter_name
             End If
 
         Else
@@ -418,12 +418,12 @@ Partial Public Class frmAdminCentral
             Do
                 il = il + 1
                 PID = rs.Fields("PID").Value
-                factor_name = get_parameter_name_fromID(PID)
-                temp1 = temp1 & factor_name
+                parameter_name = get_parameter_name_fromID(PID)
+                temp1 = temp1 & parameter_name
 
                 ' The column name is the PID, so the cells can be read back below with
                 ' PID.ToString.
-                PClassesGrid.Columns.Add(PID, factor_name)
+                PClassesGrid.Columns.Add(PID, parameter_name)
 
                 If il = ngi Then Exit Do
                 temp1 = temp1 & ", "
@@ -453,8 +453,8 @@ Partial Public Class frmAdminCentral
             Do
                 il = il + 1
                 PID = rs.Fields("PID").Value
-                factor_name = get_parameter_name_fromID(PID) & " values: "
-                temp2 = temp2 & factor_name
+                parameter_name = get_parameter_name_fromID(PID) & " values: "
+                temp2 = temp2 & parameter_name
 
                 temp3 = ""
 

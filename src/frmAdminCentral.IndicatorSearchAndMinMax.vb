@@ -38,26 +38,26 @@ Partial Public Class frmAdminCentral
         load_indicator_grid("", IndGrid, 1, False)
 
 
-        Dim Module_application As Object
-        Module_application = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
-        Dim Feature_application As Object
-        Feature_application = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
+        Dim FID As Object
+        FID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        Dim category As Object
+        category = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
 
 
-        Module_application = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
+        FID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         Dim TType As Object = ""
 
-        Dim Farm_application As Object
-        Farm_application = 0
+        Dim tp As Object
+        tp = 0
         Dim ss As String
         ss = ""
 
-        ' Feature_application maps 0, 1 and 2 to the type codes "", "B" and "E". Any other value
+        ' category maps 0, 1 and 2 to the type codes "", "B" and "E". Any other value
         ' leaves TType empty.
-        If Feature_application = 0 Then TType = ""
-        If Feature_application = 1 Then TType = "B"
-        If Feature_application = 2 Then TType = "E"
-        indicator_search_grid(IndGrid, ToolStripTextBox1.Text, ss, TType, Module_application, True, Farm_application)
+        If category = 0 Then TType = ""
+        If category = 1 Then TType = "B"
+        If category = 2 Then TType = "E"
+        indicator_search_grid(IndGrid, ToolStripTextBox1.Text, ss, TType, FID, True, tp)
 
     End Sub
 
@@ -449,15 +449,15 @@ Partial Public Class frmAdminCentral
     End Sub
 
     Private Sub ToolStripButton14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton14.Click
-        Dim Feature_application As Object
-        Feature_application = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)
-        Dim Module_application As Object
-        Module_application = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)
+        Dim category As Object
+        category = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)
+        Dim FID As Object
+        FID = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)
         Dim TType As Object = ""
-        If Feature_application = 0 Then TType = ""
-        If Feature_application = 1 Then TType = "B"
-        If Feature_application = 2 Then TType = "E"
-        indicator_search_listbox(ListBox6, ToolStripTextBox3.Text, "", TType, Module_application, 0, False, False)
+        If category = 0 Then TType = ""
+        If category = 1 Then TType = "B"
+        If category = 2 Then TType = "E"
+        indicator_search_listbox(ListBox6, ToolStripTextBox3.Text, "", TType, FID, 0, False, False)
     End Sub
 
     Private Sub ToolStripTextBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox3.KeyPress

@@ -4,7 +4,6 @@ Partial Public Class frmAdminCentral
     Function get_max_guidance_source2_LF_values_MULTI(ByVal FID As Integer, ByVal IID As Integer, ByVal FactorID As Integer, ByVal PID As Integer, ByVal useGrid As Boolean, ByVal db As DAO.Database)
         Dim sql As String
         Dim ClassCode As Object
-        Dim ClassCodeF As Object
         Dim result As Object
         Dim results As Object
         result = Nothing
@@ -38,10 +37,8 @@ Partial Public Class frmAdminCentral
                 Dim spc As Object
                 Dim Cl As Object
                 Dim Param As Object
-                Dim res As Object
                 Dim nextres As Object
                 Dim pcc As Object
-                Dim f3 As Double
 
                 Dim s = ""
                 ' A row is added for every record, whether or not useGrid is set. CR is the
@@ -128,7 +125,6 @@ Partial Public Class frmAdminCentral
     Function get_max_guidance_source2_LF_values(ByVal FID As Integer, ByVal IID As Integer, ByVal FactorID As Integer, ByVal PID As Integer, ByVal db As DAO.Database)
         Dim sql As String
         Dim ClassCode As Object
-        Dim ClassCodeF As Object
         Dim result As Object
         Dim results As Object
         result = Nothing
@@ -182,8 +178,6 @@ Partial Public Class frmAdminCentral
 
     Function get_max_guidance_source1_RF_hub(ByVal FID As Integer, ByVal IID As Integer, ByVal FactorID As Integer, ByVal db As DAO.Database)
         Dim sql As String
-        Dim ClassCode As Object
-        Dim ClassCodeF As Object
         Dim result As Object
         Dim results As Object
         result = Nothing
@@ -247,8 +241,6 @@ Partial Public Class frmAdminCentral
 
     Function get_max_guidance_source1_RF_values(ByVal FID As Integer, ByVal IID As Integer, ByVal FactorID As Integer, ByVal PID As Integer, ByVal db As DAO.Database)
         Dim sql As String
-        Dim ClassCode As Object
-        Dim ClassCodeF As Object
         Dim result As Object
         Dim results As Object
         result = Nothing
@@ -313,7 +305,6 @@ Partial Public Class frmAdminCentral
 
         Dim f As Object
         Dim p As Object
-        Dim k As Object
 
         Dim sa As Array = Split(fn, "MAXOF")
 
@@ -362,9 +353,9 @@ Partial Public Class frmAdminCentral
             Loop
             ' s2 = 13 - 1 = 12, so this takes "MAXOF[0;0;1]", which is replaced by the maximum
             ' to leave "(1)*0".
-            Dim minStr As Object = fn.substring(m_start - 1, s2)
+            Dim maxStr As Object = fn.substring(m_start - 1, s2)
 
-            fn = Replace(fn, minStr, maxOf)
+            fn = Replace(fn, maxStr, maxOf)
 
             MsgBox(fn)
 

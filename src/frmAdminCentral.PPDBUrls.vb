@@ -20,13 +20,10 @@ Partial Public Class frmAdminCentral
         Dim i As Object
         Dim db As DAO.Database
         Dim dbe As DAO.DBEngine
-        Dim dbenGuid As Guid
 
         Dim MaxCount As Object
         Dim Dbtable As Object
         Dim ID As Object
-        Dim URL As Object
-        Dim URLt As Object
         Dim FullURL As Object
         Dim r As Object
 
@@ -42,9 +39,7 @@ Partial Public Class frmAdminCentral
         ToolStripStatusLabel1.Text = "Checking URLs..."
 
         'Initialise DAO
-        dbenGuid = New Guid("00000100-0000-0010-8000-00AA006D2EA4")
-        ' Creates the DAO engine through COM from its class ID, so the program does not need a
-        ' direct reference to create it.
+        ' The DAO engine is created directly through the DAO reference.
         dbe = New DAO.DBEngine
         db = dbe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=<password>")
 
@@ -62,7 +57,6 @@ Partial Public Class frmAdminCentral
 
         ToolStripStatusLabel1.Visible = True
         ToolStripProgressBar1.Visible = True
-        URLt = ""
 
 
         Application.DoEvents()
@@ -79,7 +73,6 @@ Partial Public Class frmAdminCentral
             ' The PPDB page is tried first, and BPDB only if it fails. A record found on neither
             ' site keeps its stored URL.
             If rstatus = 1 Then
-                URL = "Valid URL"
                 rs.Edit()
                 rs.Fields("URL").Value = FullURL
                 rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
@@ -88,7 +81,6 @@ Partial Public Class frmAdminCentral
                 FullURL = "https://sitem.herts.ac.uk/aeru/bpdb/Reports/" & ID & ".htm"
                 rstatus = URLExists(FullURL)
                 If rstatus = 1 Then
-                    URL = "Valid URL"
                     rs.Edit()
                     rs.Fields("URL").Value = FullURL
                     rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular)

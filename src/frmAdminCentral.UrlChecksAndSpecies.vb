@@ -118,10 +118,9 @@ close_biblio:
     ''' status, and a negative code when WinHttp raises an error.
     ''' </summary>
     Function URLExists(ByVal url As String) As Integer
-        Dim objhttp, response, msg, status, errflag As Object
+        Dim objhttp, response, status, errflag As Object
         URLExists = 0
 
-        msg = ""
         response = ""
         On Error GoTo 10
 
@@ -310,7 +309,7 @@ close_biblio:
     Private Sub ToolStripButton19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton19.Click
         Dim InsertSQL As String
         Dim efa_rec As DAO.Recordset
-        Dim efadb As DAO.Database
+        Dim efa_db As DAO.Database
         Dim DBE As DAO.DBEngine
         Dim NoRecs, y, speciesKeyvalue As Object
 
@@ -319,15 +318,14 @@ close_biblio:
         'Setting the database object equal to the open MDI Database.
         DBE = New DAO.DBEngine
 
-        ' Qualified with modMain because the local variable efadb hides the module-level path of
-        ' the same name.
-        efadb = DBE.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        ' The database is opened from the module-level path modMain.efadb.
+        efa_db = DBE.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         Dim IGID As Object
         IGID = CInt(DirectCast(ListBox2.SelectedItem, clsItemData).ItemData)
 
         InsertSQL = "SELECT * from [" & "A06 Indicator Groups IGID-GBIF nubkey Links" & "] where [" & "IGID" & "] = " & IGID
-        efa_rec = efadb.OpenRecordset(InsertSQL)
+        efa_rec = efa_db.OpenRecordset(InsertSQL)
 
         ' Every existing link for this IGID is deleted first, so saving replaces the group's
         ' species with exactly the contents of ListBox3; an empty list clears the group.
@@ -372,8 +370,8 @@ close_biblio:
         efa_rec.Close()
         efa_rec = Nothing
 
-        efadb.Close()
-        efadb = Nothing
+        efa_db.Close()
+        efa_db = Nothing
 
     End Sub
 
@@ -414,14 +412,13 @@ close_biblio:
         Dim subjectTextBoxText = My.Application.Info.Title & " - " & dev_version & " version: Update alert: Version: " & My.Application.Info.Version.ToString & " available"
         Dim bodyTextBoxText = message
 
-        ' The names run one place off: subject holds the escaped recipient, body the escaped
-        ' subject line and bodymessage the escaped text, matching slots 0 to 2 of the mailto
-        ' format below.
-        Dim subject As String = System.Uri.EscapeDataString(sendto)
-        Dim body As String = System.Uri.EscapeDataString(subjectTextBoxText)
+        ' recipient, subject and body hold the escaped recipient, subject line and text for
+        ' slots 0 to 2 of the mailto format below.
+        Dim recipient As String = System.Uri.EscapeDataString(sendto)
+        Dim subject As String = System.Uri.EscapeDataString(subjectTextBoxText)
         ' Escaping turns the line breaks into %0D%0A, so the mail client keeps the message's line
         ' layout.
-        Dim bodymessage As String = System.Uri.EscapeDataString(bodyTextBoxText)
+        Dim body As String = System.Uri.EscapeDataString(bodyTextBoxText)
 
         Dim contact_sqlstring As String
         Dim contact_db As DAO.Database
@@ -460,7 +457,7 @@ close_biblio:
         Dim bcc As String = System.Uri.EscapeDataString(tmp)
 
         Dim mailToLink As String = String.Format( _
-        "mailto:{0}?subject={1}&body={2}&bcc={3}", subject, body, bodymessage, bcc)
+        "mailto:{0}?subject={1}&body={2}&bcc={3}", recipient, subject, body, bcc)
         Try
             ' Opens the default mail client with the message filled in; any failure is swallowed,
             ' so with no mail client registered nothing happens and no message appears.

@@ -181,12 +181,12 @@ Partial Public Class frmAdminCentral
                         paramrs.Fields("FID").Value = FID
                         paramrs.Fields("PID").Value = PID
 
-                        Dim puaval As Object
-                        puaval = get_impact_factor_type(FID, IID, frecI05.Fields("Factor ID").Value)
+                        Dim factor_type As Object
+                        factor_type = get_impact_factor_type(FID, IID, frecI05.Fields("Factor ID").Value)
 
                         ' A factor type of 1 gives a management coefficient of 0. Every other
                         ' value gives 1.
-                        If puaval = 1 Then
+                        If factor_type = 1 Then
                             paramrs.Fields("Mgt Coeff").Value = 0
                         Else
                             paramrs.Fields("Mgt Coeff").Value = 1
@@ -207,10 +207,10 @@ Partial Public Class frmAdminCentral
                         paramrs.Fields("FID").Value = FID
                         paramrs.Fields("PID").Value = PID
 
-                        Dim puaval As Object
-                        puaval = get_impact_factor_type(FID, IID, frecI05.Fields("Factor ID").Value)
+                        Dim factor_type As Object
+                        factor_type = get_impact_factor_type(FID, IID, frecI05.Fields("Factor ID").Value)
 
-                        If puaval = 1 Then
+                        If factor_type = 1 Then
                             paramrs.Fields("Mgt Coeff").Value = 0
                         Else
                             paramrs.Fields("Mgt Coeff").Value = 1

@@ -11,10 +11,10 @@ Partial Public Class frmAdminImpact
 
         Dim fid As Object = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         Dim iid As Object = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
-        Dim filter_fid As Object = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData) 'the factor-id (fid) from the element-based things (FID, IID, fid combo) listed on left
+        Dim factor_id As Object = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData) 'the factor-id (fid) from the element-based things (FID, IID, fid combo) listed on left
         Dim sql As String
         Dim rs As DAO.Recordset
-        Dim i, j, k, n, ncols, nparams As Object
+        Dim i, j, k, n, ncols, class_code As Object
 
         Dim myworkspace As DAO.DBEngine
         Dim mydatabase As DAO.Database
@@ -54,18 +54,18 @@ Partial Public Class frmAdminImpact
             ' Sorting makes the code independent of column order. For example, cells 3, 1 and 2
             ' give "1-2-3".
             Array.Sort(nparam_val)
-            nparams = ""
+            class_code = ""
             For k = 0 To ncols
-                If nparams <> "" Then
-                    nparams = nparams & "-"
+                If class_code <> "" Then
+                    class_code = class_code & "-"
                 End If
-                nparams = nparams & nparam_val(k)
+                class_code = class_code & nparam_val(k)
             Next
 
             ' ClassCode is matched as text, so the stored code must use the same sorted,
             ' dash-joined form.
             sql = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] " &
-                  "where [FID] = " & fid & " and [IID] = " & iid & " and [Factor ID] = " & filter_fid & " and [ClassCode] = '" & nparams & "'"
+                  "where [FID] = " & fid & " and [IID] = " & iid & " and [Factor ID] = " & factor_id & " and [ClassCode] = '" & class_code & "'"
             rs = mydatabase.OpenRecordset(sql)
             ' When no row matches, the cell keeps its current Value.
             If Not rs.EOF Then
@@ -90,26 +90,26 @@ Partial Public Class frmAdminImpact
     ''' </summary>
     Private Sub ToolStripButton38_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton38.Click
         'sets the value of all cells in a column to the value stored in the first cell.
-        Dim PIDix, i, c As Object
-        Dim cn, CID, PID As Object
-        PID = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)    'the PID
+        Dim crop_data, i, c As Object
+        Dim PID, CID, tp As Object
+        tp = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)    'the tp
         c = ImpactGrid.CurrentCell.ColumnIndex
         i = -1
         Do
             i = i + 1
             CID = ImpactGrid.Rows(i).Cells.Item(c).value
             ' The column name must parse as an integer.
-            cn = CInt(ImpactGrid.Columns.Item(c).Name)
+            PID = CInt(ImpactGrid.Columns.Item(c).Name)
             ' The combo item is passed as the tp argument.
-            PIDix = get_crop_data(cn, CID, PID)
+            crop_data = get_crop_data(PID, CID, tp)
             ' A filled Value is replaced only when a result exists. An empty one takes the result
             ' even when that is Nothing.
             If Not IsNothing(ImpactGrid.Rows(i).Cells("Value").Value) Then
-                If Not IsNothing(PIDix) Then
-                    ImpactGrid.Rows(i).Cells("Value").Value = PIDix
+                If Not IsNothing(crop_data) Then
+                    ImpactGrid.Rows(i).Cells("Value").Value = crop_data
                 End If
             Else
-                ImpactGrid.Rows(i).Cells("Value").Value = PIDix
+                ImpactGrid.Rows(i).Cells("Value").Value = crop_data
             End If
 
             If i = ImpactGrid.Rows.Count - 1 Then
@@ -127,7 +127,7 @@ Partial Public Class frmAdminImpact
         'for any given PID for a CID
         'PID screens for tp. tp = 1 (titles), 2 (scores), 3 (weights)
 
-        Dim PIDix As Object = Nothing
+        Dim crop_data As Object = Nothing
         Dim CropID As Object
         Dim myWS As Object
         Dim myDB As DAO.Database
@@ -148,13 +148,13 @@ Partial Public Class frmAdminImpact
 
         ' A stored CropID of 0 is treated the same as no link.
         If CropID <> 0 Then
-            PIDix = get_crop_details(CropID, tp) 'in modGetDataCore
+            crop_data = get_crop_details(CropID, tp) 'in modGetDataCore
         End If
 
         myDB.Close()
         myDB = Nothing
 
-        Return PIDix
+        Return crop_data
     End Function
 
     ''' <summary>
@@ -163,23 +163,23 @@ Partial Public Class frmAdminImpact
     ''' </summary>
     Private Sub ToolStripButton39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton39.Click
         'sets the value of all cells in a column to the value stored in the first cell - classes, but parameter value-dependent.
-        Dim CID, i, c, PID, curPID, tp, PIDix As Object
+        Dim CID, i, c, PID, currow, tp, crop_data As Object
         tp = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)    'the tp - whether it's a title, score, or weight
-        curPID = ParameterWeightGrid.CurrentCell.RowIndex
-        PID = ParameterWeightGrid.Rows(curPID).Cells("PID").Value
+        currow = ParameterWeightGrid.CurrentCell.RowIndex
+        PID = ParameterWeightGrid.Rows(currow).Cells("PID").Value
         c = ClassScoreGrid.CurrentCell.ColumnIndex
         i = -1
         ' The body runs before the row count is checked, so the grid must have at least one row.
         Do
             i = i + 1
             CID = ClassScoreGrid.Rows(i).Cells.Item(0).value
-            PIDix = get_crop_data(PID, CID, tp)
+            crop_data = get_crop_data(PID, CID, tp)
             If Not IsNothing(ClassScoreGrid.Rows(i).Cells("Score").Value) Then
-                If Not IsNothing(PIDix) Then
-                    ClassScoreGrid.Rows(i).Cells("Score").Value = PIDix
+                If Not IsNothing(crop_data) Then
+                    ClassScoreGrid.Rows(i).Cells("Score").Value = crop_data
                 End If
             Else
-                ClassScoreGrid.Rows(i).Cells("Score").Value = PIDix
+                ClassScoreGrid.Rows(i).Cells("Score").Value = crop_data
             End If
 
             If i = ClassScoreGrid.Rows.Count - 1 Then
@@ -206,7 +206,7 @@ Partial Public Class frmAdminImpact
 
         Dim sql As String
         Dim rs As DAO.Recordset
-        Dim i, FID, IID, PID, currow, CID, rfid, cv, CropID, CID1 As Object
+        Dim i, FID, IID, PID, currow, CID, curcol, cv, CropID, CID1 As Object
         Dim myworkspace As Object
         Dim mydatabase As DAO.Database
 
@@ -217,7 +217,7 @@ Partial Public Class frmAdminImpact
         currow = ParameterWeightGrid.CurrentCell.RowIndex
         PID = ParameterWeightGrid.Rows(currow).Cells("PID").Value
 
-        rfid = ClassScoreGrid.CurrentCell.ColumnIndex
+        curcol = ClassScoreGrid.CurrentCell.ColumnIndex
 
         myworkspace = New DBEngine
 
@@ -283,7 +283,7 @@ Partial Public Class frmAdminImpact
         Dim FID As Object = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         Dim IID As Object = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
         Dim FctrID As Object = CType(ListBox1.SelectedItem, clsItemData).ItemData
-        Dim fill_name As Object = ToolStripComboBox1.SelectedItem.ToString
+        Dim feature_name As Object = ToolStripComboBox1.SelectedItem.ToString
         Dim impact_name As Object = ToolStripComboBox2.SelectedItem.ToString
         Dim factor_name As Object = ListBox1.SelectedItem.ToString
 
@@ -295,7 +295,7 @@ Partial Public Class frmAdminImpact
             General_header(finalfile, "report")
             finalfile.WriteLine("<div id=""maincontent"" style=""top: 0px; background: #E8EBEE;"">")
             finalfile.WriteLine("<h1>Parameters and factor scores</h1>")
-            finalfile.WriteLine("<h2>Feature: " & fill_name & "<br>")
+            finalfile.WriteLine("<h2>Feature: " & feature_name & "<br>")
             finalfile.WriteLine("<h2>Impact: " & impact_name & "<br>")
             finalfile.WriteLine("<h2>Factor: " & factor_name & "</h2>")
 

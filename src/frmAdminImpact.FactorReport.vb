@@ -13,8 +13,8 @@ Partial Public Class frmAdminImpact
         Dim icount As Object
         Dim pcount As Object
         Dim PID As Object
+        Dim FeatureName As Object
         Dim ImpactName As Object
-        Dim ElName As Object
 
         ' Every ListBox1 item is reported below, so the list must first be limited to the factors
         ' in this equation.
@@ -64,8 +64,8 @@ Partial Public Class frmAdminImpact
 
         Loop
 
-        ImpactName = ToolStripComboBox1.SelectedItem.ToString
-        ElName = ToolStripComboBox2.SelectedItem.ToString
+        FeatureName = ToolStripComboBox1.SelectedItem.ToString
+        ImpactName = ToolStripComboBox2.SelectedItem.ToString
         FactorName = ListBox1.SelectedItem.ToString
 
         Dim tempfile As String
@@ -80,7 +80,7 @@ Partial Public Class frmAdminImpact
 
 
             writer.WriteLine("<h1>" & "Parameters and factor scores" & "</h1>")
-            writer.WriteLine("<h2>" & "Feature-Impact: " & ImpactName & " - " & ElName & "</h2>")
+            writer.WriteLine("<h2>" & "Feature-Impact: " & FeatureName & " - " & ImpactName & "</h2>")
 
 
             writer.WriteLine("<p><b>" & "Equation:" & "</b> " & tmpstr & "</p>")

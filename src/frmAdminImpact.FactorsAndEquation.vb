@@ -443,14 +443,14 @@ Partial Public Class frmAdminImpact
     End Sub
 
     Private Sub get_factor_details()
-        ' Here FID holds the selected factor's ID, which is matched against FactorID.
-        Dim FID As Object = CType(ListBox1.SelectedItem, clsItemData).ItemData
+        ' Here FACID holds the selected factor's ID, which is matched against FactorID.
+        Dim FACID As Object = CType(ListBox1.SelectedItem, clsItemData).ItemData
         Dim sSQL As String
         'create a database instance
         Dim efaDBe As New DAO.DBEngine
         'create new db password set (dbname, exclusive mode,read only, connection)
         Dim efaDB As DAO.Database = efaDBe.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
-        sSQL = "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = " & FID
+        sSQL = "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = " & FACID
         'Open a table-type/dynaset-type recordset.
         Dim rs As DAO.Recordset
         rs = efaDB.OpenRecordset(sSQL)

@@ -19,7 +19,7 @@ Partial Public Class frmAdminImpact
     Private Sub add_normal_parameter_classes(ByVal Pname, ByVal PID)
         'add all normal parameter classes
         Dim strsql As String
-        Dim CID, CNAME, cmdo
+        Dim class_count
         Dim dbs As New DAO.DBEngine
         Dim db As DAO.Database
         Dim qdf As DAO.QueryDef
@@ -40,13 +40,13 @@ Partial Public Class frmAdminImpact
 
         Else
             ' DAO fills RecordCount only as far as records have been visited. Moving to the last
-            ' record first makes cmdo the full class count.
+            ' record first makes class_count the full count.
             rst.MoveLast()
-            cmdo = rst.RecordCount
+            class_count = rst.RecordCount
             rst.MoveFirst()
 
             'loop through the records to add the various parameter classes
-            Dim iDelta = 0, increment = True
+            Dim iDelta = 0
             Dim j, k
             Dim count = 0
 
@@ -57,7 +57,7 @@ Partial Public Class frmAdminImpact
 
             'scenario 1: nothing in the table, add the rows
             If ImpactGrid.Rows.Count = 0 Then
-                For j = 1 To cmdo
+                For j = 1 To class_count
                     'add the rows first:
                     ImpactGrid.Rows.Add()
                     rst.MoveNext()
@@ -65,7 +65,7 @@ Partial Public Class frmAdminImpact
                 'now loop back through the rows and add the parameter classes and CIDs
                 rst.MoveFirst()
                 ' The CIDs go into column 0, the column just added, because count is 1 here.
-                For j = 0 To cmdo - 1
+                For j = 0 To class_count - 1
                     ImpactGrid.Rows(j).Cells.Item(count - 1).Value = rst.Fields!CID.Value
                     rst.MoveNext()
                 Next
@@ -99,12 +99,12 @@ Partial Public Class frmAdminImpact
                 Next
                 'now have ImpactGrid = Duplicate.  (copy the data back again)
                 'need to set as many rows in the new ImpactGrid as Duplicate x (number of PCs in the current parameter class)
-                For j = 1 To (Duplicate.Rows.Count * cmdo)
+                For j = 1 To (Duplicate.Rows.Count * class_count)
                     ImpactGrid.Rows.Add()
                 Next
                 iDelta = -1
                 'fill down the data from duplicate
-                For k = 1 To cmdo
+                For k = 1 To class_count
                     For row As Integer = 0 To Duplicate.Rows.Count - 1
                         iDelta = iDelta + 1
 
@@ -118,7 +118,7 @@ Partial Public Class frmAdminImpact
 
                     Next
                     ' The recordset moves only once per block, so every row in a block gets the
-                    ' same CID. This relies on cmdo equalling the number of records.
+                    ' same CID. This relies on class_count equalling the number of records.
                     rst.MoveNext()
 
                 Next
@@ -196,8 +196,7 @@ Partial Public Class frmAdminImpact
         Dim objExcel As Excel.Application
         Dim objBook As Excel.Workbook
         Dim objSheet As Excel.Worksheet
-        Dim throwAway
-        Dim i, j, r, rr, counter As Integer
+        Dim i, j As Integer
 
         'open new instance of excel
         objExcel = CreateObject("Excel.Application")

@@ -13,7 +13,7 @@ Partial Public Class frmAdminImpact
         ImpactGrid.Rows.Clear()
         ImpactGrid.Columns.Clear()
         Dim sqlstring As String
-        Dim classcode, substring, CID, stepback As Object
+        Dim classcode, substring, PID, stepback As Object
         Dim location, tempcode As Object
         Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
@@ -100,7 +100,7 @@ Partial Public Class frmAdminImpact
                                 ' ClassCode holds dash-separated class IDs. For example, "3-7-12"
                                 ' puts 3, 7 and 12 into the columns of the PIDs that get_PID maps
                                 ' them to. A mapped PID with no matching column fails at
-                                ' Cells(CStr(CID)).
+                                ' Cells(CStr(PID)).
                                 Do
                                     'check for 0 (end of string)
                                     location = InStr(1, classcode, "-", CompareMethod.Text)
@@ -108,8 +108,8 @@ Partial Public Class frmAdminImpact
                                         'need to add this PID
                                         substring = classcode
                                         i = CInt(substring)
-                                        CID = get_PID(i)
-                                        ImpactGrid.Rows(j).Cells(CStr(CID)).Value = i
+                                        PID = get_PID(i)
+                                        ImpactGrid.Rows(j).Cells(CStr(PID)).Value = i
 
                                         Exit Do
                                     End If
@@ -121,8 +121,8 @@ Partial Public Class frmAdminImpact
                                     ' "7".
                                     substring = tempcode.substring(0, location - 1)
                                     i = CInt(substring)
-                                    CID = get_PID(i)
-                                    ImpactGrid.Rows(j).Cells(CStr(CID)).Value = i
+                                    PID = get_PID(i)
+                                    ImpactGrid.Rows(j).Cells(CStr(PID)).Value = i
 
                                     stepback = tempcode.substring(location)
                                     classcode = stepback
@@ -169,17 +169,16 @@ Partial Public Class frmAdminImpact
 
     Private Sub save_feature_lookup_factor_data()
         Dim sqlstring As String
-        Dim classcode, substring As Object
-        Dim location As Integer
+        Dim classcode As Object
         Dim db As DAO.Database
         Dim dbengine As DAO.DBEngine
         Dim rs As DAO.Recordset
         Dim temp, k, i, j As Object
         Dim idx, lastindex As Object
-        Dim FID, IID, PID, CID As Object
+        Dim FID, IID, FactorID As Object
         FID = CInt(CType(ToolStripComboBox1.SelectedItem, clsItemData).ItemData)
         IID = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
-        CID = CType(ListBox1.SelectedItem, clsItemData).ItemData
+        FactorID = CType(ListBox1.SelectedItem, clsItemData).ItemData
 
         ' The check runs before the database is opened, so no rows are deleted when it exits.
         If IID = Nothing Then Exit Sub
@@ -189,8 +188,8 @@ Partial Public Class frmAdminImpact
 
 
         'the following deletes ALL data in the Parameters table and 
-        'inserts the CID PID data into the Parameters table
-        sqlstring = "SELECT * from [I05 Impact Feature-Lookup-Factor-Parameters] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & CID
+        'inserts the FactorID PID data into the Parameters table
+        sqlstring = "SELECT * from [I05 Impact Feature-Lookup-Factor-Parameters] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID
         rs = db.OpenRecordset(sqlstring)
         If rs.EOF = False Then
             rs.MoveLast()
@@ -216,7 +215,7 @@ Partial Public Class frmAdminImpact
                     rs.AddNew()
                     rs.Fields("FID").Value = CInt(FID)
                     rs.Fields("IID").Value = CInt(IID)
-                    rs.Fields("Factor ID").Value = CInt(CID)
+                    rs.Fields("Factor ID").Value = CInt(FactorID)
                     rs.Fields("PID").Value = CInt(k)
                     rs.Update()
                 End If
@@ -229,7 +228,7 @@ Partial Public Class frmAdminImpact
 
         'the following deletes ALL data in the Values table and 
         'inserts ALL the data from the temp grid
-        sqlstring = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & CID
+        sqlstring = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & FID & " and [IID] = " & IID & " and [Factor ID] = " & FactorID
         rs = db.OpenRecordset(sqlstring)
         If rs.EOF = False Then
             rs.MoveLast()
@@ -253,7 +252,7 @@ Partial Public Class frmAdminImpact
                     rs.AddNew()
                     rs.Fields("FID").Value = CInt(FID)
                     rs.Fields("IID").Value = CInt(IID)
-                    rs.Fields("Factor ID").Value = CInt(CID)
+                    rs.Fields("Factor ID").Value = CInt(FactorID)
                     ' RID is the grid row index from 0, which the loader uses to place each value
                     ' back in its row.
                     rs.Fields("RID").Value = j
@@ -314,7 +313,7 @@ Partial Public Class frmAdminImpact
     ''' get_parameterID_from_classID and adds it to the cache.
     ''' </summary>
     Private Function get_PID(ByVal CID)
-        Dim temp, TID As Object
+        Dim temp, PID As Object
         If PIDBox.Items.Count = 0 Then
             'do nothing, drop to below
         Else
@@ -322,17 +321,17 @@ Partial Public Class frmAdminImpact
             Do
                 temp = temp + 1
                 If CInt(PIDBox.Items(temp).ToString) = CID Then
-                    TID = CType(PIDBox.Items(temp), clsItemData).ItemData
-                    Return TID
+                    PID = CType(PIDBox.Items(temp), clsItemData).ItemData
+                    Return PID
                 End If
                 If temp = PIDBox.Items.Count - 1 Then Exit Do
             Loop
         End If
 
         'when we get here, have to add to ccID list
-        TID = get_parameterID_from_classID(CID)
-        PIDBox.Items.Add(New clsItemData(CID, TID))
-        Return TID
+        PID = get_parameterID_from_classID(CID)
+        PIDBox.Items.Add(New clsItemData(CID, PID))
+        Return PID
     End Function
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         Dim k, pname, PID As Object

@@ -120,10 +120,10 @@ Partial Public Class frmAdminImpact
             For iIndex = 0 To ParameterWeightGrid.Rows.Count - 1
                 '   Select parameter from name and call class variables
                 ParameterWeightGrid.CurrentCell = ParameterWeightGrid.Rows(iIndex).Cells("PID")
-                Dim foo = ParameterWeightGrid.Rows(iIndex).Cells("PID").Value
+                Dim PID = ParameterWeightGrid.Rows(iIndex).Cells("PID").Value
 
-                Call reset_ClassScoreGrid(copied_FID, copied_IID, copied_FactorID, foo)
-                Call load_RF_Class_Scores(copied_FID, copied_IID, copied_FactorID, foo)
+                Call reset_ClassScoreGrid(copied_FID, copied_IID, copied_FactorID, PID)
+                Call load_RF_Class_Scores(copied_FID, copied_IID, copied_FactorID, PID)
 
                 ' The save handler reads the PID from the current row, set a few lines above, and
                 ' the feature, impact and factor from the current selections. So the copied scores

@@ -5,13 +5,13 @@ Partial Public Class frmAdminParameters
         Dim sql As String
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
-        Dim variable As Object
+        Dim dbEngine As Object
         Dim GeoDataID, rowcount As Object
         Dim n As Object
 
         GeoDataID = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)
-        variable = New DAO.DBEngine
-        dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        dbEngine = New DAO.DBEngine
+        dbs = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         'delete the mapping details
         sql = "SELECT * from [G05_GeoData conversion] where [PID] = " & PID & " and [GeoDataID] = " & GeoDataID
@@ -113,13 +113,13 @@ Partial Public Class frmAdminParameters
         Dim sql As String
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
-        Dim variable As Object
+        Dim dbEngine As Object
         Dim CropName, Defn As Object
         Dim toAdd As Object
         Dim CID As Object
 
-        variable = New DAO.DBEngine
-        dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        dbEngine = New DAO.DBEngine
+        dbs = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         ' The P05 link is the duplicate guard: a crop already linked to this PID is not added
         ' again.
@@ -174,62 +174,62 @@ Partial Public Class frmAdminParameters
     End Sub
 
     Private Sub ToolStripButton16_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton16.Click
-        Dim PID, CID, rflag, FID, a As Object
+        Dim SelectedCID, CID, rflag, n, a As Object
         Dim sql As String
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
-        Dim variable As Object
-        Dim FIDlist2 As ListBox
-        Dim testname As Object
+        Dim dbEngine As Object
+        Dim CIDlist As ListBox
+        Dim classcode As Object
         Dim vardetails As Object
         Dim ClassID As Object
 
-        ' Here PID holds the class ID selected in ListBox7, not the parameter ID.
-        PID = CType(ListBox7.SelectedItem, clsItemData).ItemData
-        variable = New DAO.DBEngine
-        dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        ' Here SelectedCID holds the class ID selected in ListBox7, not a parameter ID.
+        SelectedCID = CType(ListBox7.SelectedItem, clsItemData).ItemData
+        dbEngine = New DAO.DBEngine
+        dbs = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         ' LIKE matches substrings, so class 5 also matches codes such as "15-25"; the exact check
         ' is the dash split below.
-        sql = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [ClassCode] like '*" & PID & "*'"
+        sql = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [ClassCode] like '*" & SelectedCID & "*'"
         rs = dbs.OpenRecordset(sql)
         rflag = False
-        FIDlist2 = New ListBox
+        CIDlist = New ListBox
 
         Do While rs.EOF = False
-            testname = rs.Fields("ClassCode").Value
+            classcode = rs.Fields("ClassCode").Value
 
             Do
                 ' ClassCode is a dash-separated list of class IDs, e.g. "3-15-7" gives 3, 15 and
                 ' 7.
-                a = InStr(1, testname, "-", CompareMethod.Text)
+                a = InStr(1, classcode, "-", CompareMethod.Text)
                 If a = 0 Then
-                    vardetails = testname
+                    vardetails = classcode
                     ClassID = CInt(vardetails)
-                    FIDlist2.Items.Add(New clsItemData(CStr(ClassID), CLng(ClassID)))
+                    CIDlist.Items.Add(New clsItemData(CStr(ClassID), CLng(ClassID)))
                     Exit Do
                 Else
-                    vardetails = testname
+                    vardetails = classcode
                     ' InStr is 1-based, so a - 1 is the length before the dash: for "12-34", a = 3
                     ' and this takes "12".
                     ClassID = CInt(vardetails.substring(0, a - 1))
-                    FIDlist2.Items.Add(New clsItemData(CStr(ClassID), CLng(ClassID)))
-                    vardetails = testname
+                    CIDlist.Items.Add(New clsItemData(CStr(ClassID), CLng(ClassID)))
+                    vardetails = classcode
                     ' Substring is 0-based, so index a is the first character after the dash ("34"
                     ' in the example).
-                    testname = vardetails.substring(a)
+                    classcode = vardetails.substring(a)
                 End If
             Loop
 
-            If FIDlist2.Items.Count > 0 Then
-                FID = -1
+            If CIDlist.Items.Count > 0 Then
+                n = -1
                 Do
-                    FID = FID + 1
-                    CID = CInt(CType(FIDlist2.Items(CInt(FID)), clsItemData).ItemData)
-                    If PID = CID Then
+                    n = n + 1
+                    CID = CInt(CType(CIDlist.Items(CInt(n)), clsItemData).ItemData)
+                    If SelectedCID = CID Then
                         rflag = True
                         Exit Do
                     End If
-                    If FID = FIDlist2.Items.Count - 1 Then
+                    If n = CIDlist.Items.Count - 1 Then
                         Exit Do
                     End If
                 Loop
@@ -239,7 +239,7 @@ Partial Public Class frmAdminParameters
         rs.Close()
         If rflag = False Then
             ' A class is also treated as in use when it has scores in I08 under the same ID.
-            sql = "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [CID] = " & PID
+            sql = "SELECT * from [I08 Impact Feature-RF-Factor-Parameter-Class-Scores] where [CID] = " & SelectedCID
             rs = dbs.OpenRecordset(sql)
             If rs.EOF = False Then
                 rflag = True
@@ -261,7 +261,7 @@ Partial Public Class frmAdminParameters
         Dim sql As String
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
-        Dim variable As Object
+        Dim dbEngine As Object
         Dim catvalue As Object
         Dim PID As Object
         Dim CIDgroup1 As Object
@@ -275,8 +275,8 @@ Partial Public Class frmAdminParameters
         ' grouped here; CLng fails if that cell is not numeric.
         catvalue = ParamDetailsGrid.Rows(13).Cells("Value").Value
         PID = CType(ListBox6.SelectedItem, clsItemData).ItemData
-        variable = New DAO.DBEngine
-        dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        dbEngine = New DAO.DBEngine
+        dbs = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
         ' The crop must be listed in the grouped parameter, not the one selected in ListBox6, to
         ' give the class ID to group.
@@ -344,7 +344,7 @@ Partial Public Class frmAdminParameters
         Dim sql As String
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
-        Dim variable As DAO.DBEngine
+        Dim dbEngine As DAO.DBEngine
         Dim rowcount As Object
         Dim catvalue As Object
         Dim GCID As Object
@@ -356,8 +356,8 @@ Partial Public Class frmAdminParameters
         GCID = CInt(CType(ListBox7.SelectedItem, clsItemData).ItemData)
         catvalue = ParamDetailsGrid.Rows(13).Cells("Value").Value
 
-        variable = New DAO.DBEngine
-        dbs = variable.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        dbEngine = New DAO.DBEngine
+        dbs = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         ' Saving replaces the whole group: existing rows for this group are deleted, then the list
         ' is written back, so an empty list clears the group.
         sql = "SELECT * from [P06 Crop groups] where [PID] = " & PID & " and [GCID] = " & GCID & " and [PID grouped] = " & CLng(catvalue)
@@ -426,22 +426,22 @@ Partial Public Class frmAdminParameters
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
-        Dim FID As Object
+        Dim FactorID As Object
 
         ' While skipflag is 1, selection changes do not reload the factor details grid.
         If skipflag = 1 Then
             Exit Sub
         End If
 
-        FID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
-        load_EqFactorsDetailsGrid(FID)
+        FactorID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
+        load_EqFactorsDetailsGrid(FactorID)
 
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
-        Dim FID As Object
-        FID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
-        save_EqFactor_details(FID)
+        Dim FactorID As Object
+        FactorID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
+        save_EqFactor_details(FactorID)
 
     End Sub
 
@@ -449,14 +449,14 @@ Partial Public Class frmAdminParameters
         html_factor_use(ListBox1)
     End Sub
 
-    Private Sub load_EqFactorsDetailsGrid(ByVal FID)
+    Private Sub load_EqFactorsDetailsGrid(ByVal FactorID)
         Dim dbEngine As New DAO.DBEngine
         Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = [pFactorID]")
-        qdf.Parameters("pFactorID").Value = FID
+        qdf.Parameters("pFactorID").Value = FactorID
         Dim rs As DAO.Recordset = qdf.OpenRecordset()
 
-        ' Here FID holds the factor's ID, as in the selection handler. Each row's Parameter cell
+        ' Here FactorID holds the factor's ID, as in the selection handler. Each row's Parameter cell
         ' names the field it shows.
         Dim xrow As Object = -1
         Do
@@ -475,7 +475,7 @@ Partial Public Class frmAdminParameters
     ''' Writes the factor details grid back to the factor's row. A blank name, or one another factor
     ''' already has, is refused as the impact screen refuses it.
     ''' </summary>
-    Private Sub save_EqFactor_details(ByVal FID)
+    Private Sub save_EqFactor_details(ByVal FactorID)
         EqFactorsDetailsGrid.EndEdit()
         Dim NewName As Object = EqFactorsDetailsGrid.Rows(0).Cells("Value").Value
         If NewName = "" Then Exit Sub
@@ -484,7 +484,7 @@ Partial Public Class frmAdminParameters
         Dim db As DAO.Database = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         Dim qdf As DAO.QueryDef = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [Factor name] = [pname] and [FactorID] <> [pFactorID]")
         qdf.Parameters("pname").Value = NewName
-        qdf.Parameters("pFactorID").Value = FID
+        qdf.Parameters("pFactorID").Value = FactorID
         Dim rs As DAO.Recordset = qdf.OpenRecordset()
         If Not rs.EOF Then
             MsgBox("That Factor name already exists. Please enter another name.", MsgBoxStyle.Exclamation, "Name already exists")
@@ -497,7 +497,7 @@ Partial Public Class frmAdminParameters
         rs.Close()
 
         qdf = db.CreateQueryDef("", "SELECT * from [I02 Impact Equation Factors List] where [FactorID] = [pFactorID]")
-        qdf.Parameters("pFactorID").Value = FID
+        qdf.Parameters("pFactorID").Value = FactorID
         rs = qdf.OpenRecordset()
         rs.Edit()
         Dim xrow As Object = -1

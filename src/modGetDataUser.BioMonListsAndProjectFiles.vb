@@ -4,14 +4,14 @@ Partial Module modGetDataUser
     ' SQL WHERE statement for each value of the fname field
     ' e.g. if passed "Asmithai; Pinmabii" and a field name of "Species notes"
     ' it returns [Species notes] = 'Asmithai' OR [Species notes] = 'Pinmabii'
-    ' NOTE: NOT USED ANYMORE
+    ' Used by biomon_data_search_using_grid for the IUCN status and Source filters.
     Public Function create_multifilter_sql(ByVal dsource, ByVal fname)
         ' Returns an SQL condition joining each "; "-separated value as [fname] = 'value' with OR.
         ' The separator must be exactly a semicolon then a space, and an empty dsource still
         ' yields one condition matching ''.
         create_multifilter_sql = ""
 
-        Dim L, st, i, filter_start, end_of_string, foundstring, dstr, joining_sql
+        Dim L, i, filter_start, dstr, joining_sql
 
         dstr = dsource
         joining_sql = ""
@@ -359,7 +359,7 @@ Partial Module modGetDataUser
 
         Dim sql As String, rst As DAO.Recordset, dbe As DAO.DBEngine
         Dim wrkDefault As DAO.Workspace, dtb As DAO.Database
-        Dim tbl_col, l
+        Dim tbl_col
 
         ' if variables are blank then exit
         If IsNothing(dbid) Then Exit Function

@@ -39,43 +39,43 @@ Partial Module modGetDataUser
                 substanceID = rs.Fields("Substance ID").Value
                 Dim xx As Object
                 xx = PPDB_Soil_DT50_data_dictionary(substanceID)
-                Dim aname As Object = Nothing
+                Dim metaboliteID As Object = Nothing
                 Dim usesMetabolite As Boolean = False
                 ' A DT50 of 1 or less switches to the metabolite. The mode 2 result is used as the
                 ' key for both the DT50 lookup and the mobility lookup. Its DT50 replaces xx only
                 ' when it is not null.
                 If Not IsDBNull(xx) AndAlso xx <= 1 Then
                     usesMetabolite = True
-                    aname = get_metabolite_tox_data(IID, substanceID, tbn, 2)
+                    metaboliteID = get_metabolite_tox_data(IID, substanceID, tbn, 2)
                     Dim yy As Object
-                    yy = PPDB_Soil_DT50_data_dictionary(aname)
+                    yy = PPDB_Soil_DT50_data_dictionary(metaboliteID)
                     If Not IsDBNull(yy) Then
                         xx = yy
                     End If
                 End If
-                Dim years As Object
+                Dim extra_months As Object
                 If Not (IsDBNull(xx)) Then
                     ' The DT50 in days is divided by 30 and rounded to a whole count. Math.Round
                     ' rounds midpoints to even, so 45 days gives 1.5 and becomes 2, while 75 days
                     ' gives 2.5 and also becomes 2.
-                    years = xx / 30
-                    years = Math.Round(years, 0)
+                    extra_months = xx / 30
+                    extra_months = Math.Round(extra_months, 0)
                 Else
-                    years = 1
+                    extra_months = 1
                 End If
-                Dim dt50In1Year As Object
-                If years > 1 Then
+                Dim mobility_coefficient As Object
+                If extra_months > 1 Then
                     If usesMetabolite Then
-                        dt50In1Year = get_mobility_coefficient(aname, tbn)
+                        mobility_coefficient = get_mobility_coefficient(metaboliteID, tbn)
                     Else
-                        dt50In1Year = get_mobility_coefficient(substanceID, tbn)
+                        mobility_coefficient = get_mobility_coefficient(substanceID, tbn)
                     End If
                     ' A count above 1 is scaled by the mobility coefficient, floored at 1 and
                     ' rounded again. A count of 0 or 1 is left as is, so it still marks only the
                     ' activity month.
-                    years = years * dt50In1Year
-                    If years < 1 Then years = 1
-                    years = Math.Round(years, 0)
+                    extra_months = extra_months * mobility_coefficient
+                    If extra_months < 1 Then extra_months = 1
+                    extra_months = Math.Round(extra_months, 0)
                 End If
                 'now for each month:
                 Dim month As Object
@@ -102,20 +102,20 @@ Partial Module modGetDataUser
                 Dim jj As Object
                 ii = 0
                 ' Builds a 12-character month mask. The activity month gets a '1', followed by up
-                ' to `years` further months, and the mask never wraps past December. Example:
-                ' March with years = 2 gives "001110000000".
+                ' to `extra_months` further months, and the mask never wraps past December. Example:
+                ' March with extra_months = 2 gives "001110000000".
                 Do
                     ii = ii + 1
                     If ii = month Then
                         totalmonthstoapply = totalmonthstoapply & "1"
-                        If years > 1 And ii < 12 Then
+                        If extra_months > 1 And ii < 12 Then
                             jj = 0
                             Do
                                 jj = jj + 1
                                 ii = ii + 1
                                 totalmonthstoapply = totalmonthstoapply & "1"
                                 If ii = 12 Then Exit Do
-                                If jj = years Then Exit Do
+                                If jj = extra_months Then Exit Do
                             Loop
                         End If
                     Else

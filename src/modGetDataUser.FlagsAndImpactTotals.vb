@@ -17,9 +17,8 @@ Partial Module modGetDataUser
         ' With no project open, the result is False and no database is opened.
         If current_project = "" Then Return is_LID_in_any_map_layers_result
 
-        ' A new DAO engine is created from its class ID on each call, and the database is closed
-        ' before returning.
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
+        ' A new DAO engine is created on each call, and the database is closed before
+        ' returning.
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_project, False, False)
@@ -111,7 +110,6 @@ Partial Module modGetDataUser
         tablename = System.IO.Path.GetFileNameWithoutExtension(shortname)
         tablename = tablename & ".dbf"
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         ' The shapefile's folder is opened as a dBASE IV database, so its attribute .dbf file can
@@ -139,7 +137,6 @@ Partial Module modGetDataUser
 
         If current_fmdb = "" Then Return is_IID_selected_in_user_file_result
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -188,7 +185,6 @@ Partial Module modGetDataUser
     Sub harmonise_decimal_sym()
 
         Dim sqlstr
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -265,7 +261,6 @@ Partial Module modGetDataUser
 
         Dim NI, NA, DIndex
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -354,12 +349,11 @@ Partial Module modGetDataUser
     ''' </summary>
     Function has_database_been_updated()
 
-        Dim sqlstr, sqlstr2
+        Dim sqlstr
 
         Dim has_database_been_updated_result As Boolean
         has_database_been_updated_result = False
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -383,7 +377,7 @@ Partial Module modGetDataUser
 
         count = 0
 
-        Dim landLID, arable_changed, arable, res_changed, res, change
+        Dim landLID
 
         Do
 
@@ -532,7 +526,6 @@ Line100:
 
         Dim get_min_value_for_impact_across_all_features_result = Nothing
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -563,7 +556,6 @@ Line100:
 
         Dim get_max_value_for_impact_across_all_features_result = Nothing
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -593,7 +585,6 @@ Line100:
 
         Dim is_impact_in_current_file_result As Boolean = False
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -622,7 +613,6 @@ Line100:
 
         Dim is_FW_impact_in_current_file_result As Boolean = False
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -648,25 +638,24 @@ Line100:
 
         Dim sqlstr As String
 
-        Dim is_impact_in_current_file_result As Object = 0
+        Dim get_aggregated_impact_result As Object = 0
 
 
-        Dim isoilGID As Object = 0
-        Dim isoilLID As Object = 0
-        Dim oilAID As Object = 0
+        Dim GID As Object = 0
+        Dim LID As Object = 0
+        Dim AID As Object = 0
 
         ' tp2 1 filters on LID and tp2 4 filters on AID. Every other value, not only 2, queries by
         ' GID, and the GID stays 0 unless tp2 is 2.
         If tp2 = 1 Then
-            isoilLID = GIDorLID
+            LID = GIDorLID
         ElseIf tp2 = 2 Then
-            isoilGID = GIDorLID
+            GID = GIDorLID
         ElseIf tp2 = 4 Then
-            oilAID = GIDorLID
+            AID = GIDorLID
         End If
 
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -676,13 +665,13 @@ Line100:
 
         If tp2 = 1 Then
             sqlstr = "SELECT * from [Impact (aggregated)]" & _
-                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [LID] = " & sql_number(isoilLID)
+                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [LID] = " & sql_number(LID)
         ElseIf tp2 = 4 Then
             sqlstr = "SELECT * from [Impact (aggregated) Group]" & _
-                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [AID] = " & sql_number(oilAID)
+                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [AID] = " & sql_number(AID)
         Else
             sqlstr = "SELECT * from [Impact (aggregated) Group]" & _
-                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [GID] = " & sql_number(isoilGID)
+                       " where [TID] = " & sql_number(TID) & " and [IID] = " & sql_number(IID) & " and [Level] = " & sql_number(Level) & " and [GID] = " & sql_number(GID)
         End If
 
         rs = db.OpenRecordset(sqlstr)
@@ -698,11 +687,11 @@ Line100:
             ' matching row is read, and no row returns 0.
             If pn = 0 Then
 
-                is_impact_in_current_file_result = rs.Fields("Sneg").Value
+                get_aggregated_impact_result = rs.Fields("Sneg").Value
 
             Else
 
-                is_impact_in_current_file_result = rs.Fields("Spos").Value
+                get_aggregated_impact_result = rs.Fields("Spos").Value
 
             End If
 
@@ -715,7 +704,7 @@ Line100:
         db.Close()
         db = Nothing
 
-        get_aggregated_impact = is_impact_in_current_file_result
+        get_aggregated_impact = get_aggregated_impact_result
 
     End Function
 
@@ -727,7 +716,6 @@ Line100:
 
         Dim NA, count, total_no As Object
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)
@@ -806,7 +794,6 @@ Line100:
 
         get_version = -1
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         ' Only the read is guarded. A missing Version table or field gives -1, but a file that
@@ -842,7 +829,6 @@ Line100:
 
         get_current_MSID = 0
 
-        Dim WorkspaceID As New System.Guid("{00000100-0000-0010-8000-00AA006D2EA4}") '< DAO Workspace object 
         Dim wrkNew As DAO.DBEngine = New DAO.DBEngine
 
         Dim db As DAO.Database = wrkNew.OpenDatabase(current_fmdb, False, False)

@@ -17,9 +17,7 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        ' Every function creates its own engine from this class ID and opens and closes its own
-        ' connection.
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
+        ' Every function creates its own engine and opens and closes its own connection.
         dbEngine =
         New DAO.DBEngine
 
@@ -48,7 +46,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
 
@@ -83,7 +80,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 
@@ -113,7 +109,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 
@@ -168,7 +163,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 
@@ -240,7 +234,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
 
@@ -308,7 +301,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
         db = dbEngine.OpenDatabase(pat, False, False, "dBASE IV;") 'can use this database to add or delete fields
@@ -341,7 +333,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 
@@ -403,7 +394,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
@@ -430,7 +420,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
 
@@ -461,7 +450,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
 
@@ -531,7 +519,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 
@@ -566,7 +553,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine =
         New DAO.DBEngine
         db = dbEngine.OpenDatabase(current_fmdb, False, False)
@@ -600,7 +586,6 @@ Partial Module modGetDataUser
         Dim sSQL As String
         Dim dbEngine As DAO.DBEngine
 
-        Dim tmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
         dbEngine = _
         New DAO.DBEngine
 

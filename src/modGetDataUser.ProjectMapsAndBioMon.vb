@@ -76,7 +76,7 @@ cleanup:
         Dim SQL As String
         Dim retval As Object
         DBE = New DAO.DBEngine
-        DB = DBE.OpenDatabase(current_project, False, False) 'open FM db
+        DB = DBE.OpenDatabase(current_project, False, False) 'open proj db
         retval = Nothing
         ' Only the first file flagged as baseline data is returned. Returns Nothing when none is
         ' flagged.
@@ -99,7 +99,7 @@ cleanup:
         Dim SQL As String
         Dim retval As Object
         DBE = New DAO.DBEngine
-        DB = DBE.OpenDatabase(current_project, False, False) 'open FM db
+        DB = DBE.OpenDatabase(current_project, False, False) 'open proj db
         retval = Nothing
         ' Single quotes are doubled so the file name stays inside the SQL string literal.
         ' Appending "" turns Nothing into an empty name.
@@ -126,7 +126,7 @@ cleanup:
         Dim SQL As String
         Dim retval As Object
         DBE = New DAO.DBEngine
-        DB = DBE.OpenDatabase(current_project, False, False) 'open FM db
+        DB = DBE.OpenDatabase(current_project, False, False) 'open proj db
         retval = Nothing
         SQL = "SELECT * from [A01 Project files] where [FileID] = " & FileID
         RS = DB.OpenRecordset(SQL)
@@ -152,7 +152,7 @@ cleanup:
         Dim retval As Object
         Dim status As Object
         DBE = New DAO.DBEngine
-        DB = DBE.OpenDatabase(current_project, False, False) 'open FM db
+        DB = DBE.OpenDatabase(current_project, False, False) 'open proj db
         retval = Nothing
         SQL = "SELECT * from [A01 Project files] where [File name] = '" & Replace(fname & "", "'", "''") & "'"
         RS = DB.OpenRecordset(SQL)
@@ -210,7 +210,6 @@ cleanup:
         Dim DB As DAO.Database
         Dim SQL As String
         Dim c1 As Object
-        Dim records As Object
         Dim RecCount As Object
 
         Dim retval As Object

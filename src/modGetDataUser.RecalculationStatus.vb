@@ -13,7 +13,7 @@ Partial Module modGetDataUser
         Dim cmd_text As String
         Dim estimation_time As Object
         Dim nf_count As Object
-        Dim tp As Object
+        Dim IID As Object
         Dim recent_av_features_per_active_indicators As Object
         Dim res As Object
         Dim I As Object
@@ -22,7 +22,7 @@ Partial Module modGetDataUser
         Dim dbe As New DAO.DBEngine
 
 
-        Dim available_data As Object
+        Dim IID_type As Object
         Dim recent_av_indicator_processing_time_seconds As Object
         Dim recent_av_indicator_processing_calculated As Object
         Dim recent_av_indicator_processing_selected As Object
@@ -34,9 +34,9 @@ Partial Module modGetDataUser
 
         'generate list of all active indicators that need recalculation
         Dim number_active_indicators As Object
-        Dim av_active_indicators As Object
+        Dim status_row_count As Object
         Dim needs_recalculation_count As Object
-        Dim n, LID, math_check_LID As Object
+        Dim n, list_index, listed_LID As Object
         Dim av_avail_per_ind, av_avail_per_recent_ind, avail_diff_avg_sim, avail_diff As Object
         Dim feature_diff, gtff, feature_scaled, area_diff, gtt, area_diff_scaled, sim_score, avg_feature_diff As Object
 
@@ -60,28 +60,28 @@ Partial Module modGetDataUser
             ' DAO reports RecordCount only for rows already visited, so MoveLast is needed before
             ' the count is used as the loop bound.
             rs1.MoveLast()
-            av_active_indicators = rs1.RecordCount()
+            status_row_count = rs1.RecordCount()
             rs1.MoveFirst()
             'this does avaiable data.
             I = 0
             Do
                 I = I + 1
-                tp = rs1.Fields("Value ID").Value
+                IID = rs1.Fields("Value ID").Value
                 If AllLand = False Then
                     'need to determine if LID is in list here
                     n = 0
-                    LID = -1
+                    list_index = -1
                     Do
-                        LID = LID + 1
+                        list_index = list_index + 1
                         ' Items(0) is read before the count is checked, so LIDList must hold at
                         ' least one item when AllLand is False. The match compares ItemData with
                         ' the row's LID.
-                        math_check_LID = CInt(CType(LIDList.Items(LID), clsItemData).ItemData)
-                        If math_check_LID = rs1.Fields("LID").Value Then
+                        listed_LID = CInt(CType(LIDList.Items(list_index), clsItemData).ItemData)
+                        If listed_LID = rs1.Fields("LID").Value Then
                             n = 1
                             Exit Do
                         End If
-                        If LID = LIDList.Items.Count - 1 Then
+                        If list_index = LIDList.Items.Count - 1 Then
                             Exit Do
                         End If
                     Loop
@@ -91,11 +91,11 @@ Partial Module modGetDataUser
                         GoTo nextI
                     End If
                 End If
-                available_data = IID_Type_data_dictionary(tp)
+                IID_type = IID_Type_data_dictionary(IID)
                 'number to process here is the same for doAll as not doall
                 'things have already been recalculated and are not worth it
                 If rs1.Fields("Value").Value <> "Keep" Then
-                    If available_data <> "S" Then
+                    If IID_type <> "S" Then
                         needs_recalculation_count = needs_recalculation_count + 1
                     End If
                 Else
@@ -104,7 +104,7 @@ Partial Module modGetDataUser
 nextI:
                 ' The loop ends by count rather than on EOF, so it stops at the last row without
                 ' stepping past it.
-                If I = av_active_indicators Then
+                If I = status_row_count Then
                     Exit Do
                 Else
                     rs1.MoveNext()

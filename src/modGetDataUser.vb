@@ -8,21 +8,21 @@ Partial Module modGetDataUser
     Public Function get_field_activity_max_tox(ByVal FAID As Integer, ByVal IID As Integer, ByVal CropCID As Integer, ByVal tbn As String, ByVal tp As Integer)
         Dim sql As String
         Dim i
-        Dim mmm
+        Dim month_count
         Dim temp_score
         Dim flowering As Object
         Dim applications As Object     'binary: 000100000000
-        Dim n, s, t, v, yyy, zzz
+        Dim n, s, t, v, app_month, extra_months
         Dim max_tox
-        Dim checker
+        Dim application_overlap
         Dim m_rows
         Dim monthly_max_tox(11) As Double
         Dim mvalue1
         Dim mvalue2
-        Dim max_lctype
+        Dim max_pass
         Dim sID
-        Dim toxval_LD50_bees_contact, toxval_LD50_bees_oral_ave, toxval_LD50_bees_contact_ave
-        Dim topical_contact_chemical_tox_score
+        Dim toxval_RL50, toxval_RL50_on_plant, toxval_RL50_in_plant
+        Dim chemical_tox_score
         Dim flowering_char As Char
         Dim application_char As Char
 
@@ -72,9 +72,9 @@ Partial Module modGetDataUser
             ' These IIDs make two passes over the records: n=1 uses contact data and n=2 uses oral
             ' data. Every other IID makes one pass.
             If IID = 307 Or IID = 178 Or IID = 175 Or IID = 393 Or IID = 396 Then
-                max_lctype = 2
+                max_pass = 2
             Else
-                max_lctype = 1
+                max_pass = 1
             End If
             'calculating toxicity for chemical or chemicals in each application
 
@@ -90,68 +90,68 @@ Partial Module modGetDataUser
 
                     sID = rs.Fields("Substance ID").Value
 
-                    toxval_LD50_bees_contact = 0
+                    toxval_RL50 = 0
 
                     If IID = 307 Or IID = 178 Or IID = 175 Or IID = 393 Or IID = 396 Then
                         If n = 1 Then 'contact
-                            If PPDB_ON_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_LD50_bees_contact = PPDB_ON_Plant_Matrix_RL50_data_dictionary.Item(sID)
+                            If PPDB_ON_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_RL50 = PPDB_ON_Plant_Matrix_RL50_data_dictionary.Item(sID)
                         Else        'oral
-                            If PPDB_IN_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_LD50_bees_contact = PPDB_IN_Plant_Matrix_RL50_data_dictionary.Item(sID)
+                            If PPDB_IN_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_RL50 = PPDB_IN_Plant_Matrix_RL50_data_dictionary.Item(sID)
                         End If
 
                     Else
-                        toxval_LD50_bees_oral_ave = 0
-                        toxval_LD50_bees_contact_ave = 0
+                        toxval_RL50_on_plant = 0
+                        toxval_RL50_in_plant = 0
 
                         ' A missing key leaves 0, and the larger of the two values sets the
                         ' persistence.
-                        If PPDB_ON_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_LD50_bees_oral_ave = PPDB_ON_Plant_Matrix_RL50_data_dictionary.Item(sID)
-                        If PPDB_IN_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_LD50_bees_contact_ave = PPDB_IN_Plant_Matrix_RL50_data_dictionary.Item(sID)
+                        If PPDB_ON_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_RL50_on_plant = PPDB_ON_Plant_Matrix_RL50_data_dictionary.Item(sID)
+                        If PPDB_IN_Plant_Matrix_RL50_data_dictionary.ContainsKey(sID) = True Then toxval_RL50_in_plant = PPDB_IN_Plant_Matrix_RL50_data_dictionary.Item(sID)
 
-                        toxval_LD50_bees_contact = Math.Max(toxval_LD50_bees_oral_ave, toxval_LD50_bees_contact_ave)
+                        toxval_RL50 = Math.Max(toxval_RL50_on_plant, toxval_RL50_in_plant)
 
                     End If
 
 
                     '--------------
-                    Dim zzz2
-                    zzz = 1
+                    Dim flowering_overlap
+                    extra_months = 1
 
-                    If Not IsDBNull(toxval_LD50_bees_contact) Then
-                        If Not IsNothing(toxval_LD50_bees_contact) Then
+                    If Not IsDBNull(toxval_RL50) Then
+                        If Not IsNothing(toxval_RL50) Then
 
                             ' Converts the value from the RL50 dictionaries into a count of extra
                             ' months the chemical persists. Math.Round rounds halves to even, so
                             ' 75/30=2.5 gives 2 and 45/30=1.5 gives 2. A value of 0 (no dictionary
                             ' entry) gives 0.
-                            zzz = toxval_LD50_bees_contact / 30
+                            extra_months = toxval_RL50 / 30
 
-                            zzz = Math.Round(zzz, 0)
+                            extra_months = Math.Round(extra_months, 0)
 
                         End If
                     Else
-                        zzz = 1
+                        extra_months = 1
                     End If
 
-                    yyy = Month(rs.Fields("Activity date").Value)
+                    app_month = Month(rs.Fields("Activity date").Value)
                     s = ""
 
-                    ' Builds a 12-character mask of the application month plus the zzz following
-                    ' months, cut off at December. Only a zzz above 1 extends it. Example: a March
-                    ' application with zzz=2 gives "001110000000".
+                    ' Builds a 12-character mask of the application month plus the extra_months
+                    ' following months, cut off at December. Only an extra_months above 1 extends it.
+                    ' Example: a March application with extra_months=2 gives "001110000000".
                     t = 0
                     Do
                         t = t + 1
-                        If t = yyy Then
+                        If t = app_month Then
                             s = s & "1"
-                            If zzz > 1 And t < 12 Then
+                            If extra_months > 1 And t < 12 Then
                                 v = 0
                                 Do
                                     v = v + 1
                                     t = t + 1
                                     s = s & "1"
                                     If t = 12 Then Exit Do
-                                    If v = zzz Then Exit Do
+                                    If v = extra_months Then Exit Do
                                 Loop
                             End If
                         Else
@@ -163,28 +163,28 @@ Partial Module modGetDataUser
 
                     ' A row whose persistence window misses the application mask adds nothing to
                     ' any score.
-                    checker = HasOverlapBitwise(CStr(applications), CStr(s))
-                    If checker = False Then GoTo skipssi
+                    application_overlap = HasOverlapBitwise(CStr(applications), CStr(s))
+                    If application_overlap = False Then GoTo skipssi
 
                     'check that this chemical is applied while crop is flowering
 
-                    zzz2 = HasOverlapBitwise(CStr(flowering), CStr(s))
-                    If zzz2 = True Then
+                    flowering_overlap = HasOverlapBitwise(CStr(flowering), CStr(s))
+                    If flowering_overlap = True Then
 
 
                         ' Reset for every row, so an IID in neither group scores 0 for this row.
-                        topical_contact_chemical_tox_score = 0
+                        chemical_tox_score = 0
 
                         If IID = 307 Or IID = 178 Or IID = 175 Or IID = 393 Or IID = 396 Then
 
                             'honeybee toxicity
 
                             If n = 1 Then
-                                topical_contact_chemical_tox_score = get_tox_score(sID, "Honey bees Contact LD50 μg/bee", tbn)
-                                If topical_contact_chemical_tox_score > max_tox Then max_tox = topical_contact_chemical_tox_score
+                                chemical_tox_score = get_tox_score(sID, "Honey bees Contact LD50 μg/bee", tbn)
+                                If chemical_tox_score > max_tox Then max_tox = chemical_tox_score
                             Else
-                                topical_contact_chemical_tox_score = get_tox_score(sID, "Honey bees oral LD50 μg/bee", tbn)
-                                If topical_contact_chemical_tox_score > max_tox Then max_tox = topical_contact_chemical_tox_score
+                                chemical_tox_score = get_tox_score(sID, "Honey bees oral LD50 μg/bee", tbn)
+                                If chemical_tox_score > max_tox Then max_tox = chemical_tox_score
                             End If
 
                         End If
@@ -192,26 +192,26 @@ Partial Module modGetDataUser
 
                         If (IID >= 465 And IID <= 470) Or (IID >= 475 And IID <= 480) Then
                             'beneficial insects
-                            topical_contact_chemical_tox_score = get_tox_score(sID, "Beneficial insects (Parasitic wasp)", tbn)
-                            If topical_contact_chemical_tox_score > max_tox Then max_tox = topical_contact_chemical_tox_score
+                            chemical_tox_score = get_tox_score(sID, "Beneficial insects (Parasitic wasp)", tbn)
+                            If chemical_tox_score > max_tox Then max_tox = chemical_tox_score
                         End If
 
-                        ' Index yyy-1 is the application month. The same score is copied to the
-                        ' next zzz months only when this month's score rises, overwriting what
-                        ' those months held and stopping at index 11. March with zzz=2 writes
-                        ' indexes 2, 3 and 4.
-                        If topical_contact_chemical_tox_score > monthly_max_tox(yyy - 1) Then
-                            monthly_max_tox(yyy - 1) = topical_contact_chemical_tox_score
+                        ' Index app_month-1 is the application month. The same score is copied to the
+                        ' next extra_months months only when this month's score rises, overwriting
+                        ' what those months held and stopping at index 11. March with extra_months=2
+                        ' writes indexes 2, 3 and 4.
+                        If chemical_tox_score > monthly_max_tox(app_month - 1) Then
+                            monthly_max_tox(app_month - 1) = chemical_tox_score
                             ' here we examine adjacent months
-                            If zzz > 1 And yyy < 12 Then
-                                t = yyy - 1
+                            If extra_months > 1 And app_month < 12 Then
+                                t = app_month - 1
                                 v = 0
                                 Do
                                     v = v + 1
                                     t = t + 1
-                                    monthly_max_tox(yyy - 1 + v) = topical_contact_chemical_tox_score
+                                    monthly_max_tox(app_month - 1 + v) = chemical_tox_score
                                     If t = 11 Then Exit Do
-                                    If v = zzz Then Exit Do
+                                    If v = extra_months Then Exit Do
                                 Loop
                             End If
                         End If
@@ -223,7 +223,7 @@ skipssi:
 
                 Loop
 
-                If n = max_lctype Then Exit Do
+                If n = max_pass Then Exit Do
 
             Loop
 
@@ -233,7 +233,7 @@ skipssi:
             Else
 
                 temp_score = 0
-                mmm = 0
+                month_count = 0
 
                 ' Averages only over months set in both flowering and applications. When no month
                 ' is shared the result is 0, which avoids a division by zero.
@@ -247,7 +247,7 @@ skipssi:
                     'check that this chemical is applied while crop is flowering
 
                     If flowering_char = "1" And application_char = "1" Then
-                        mmm = mmm + 1
+                        month_count = month_count + 1
                         mvalue1 = monthly_max_tox(t)
                         temp_score = temp_score + mvalue1
 
@@ -255,10 +255,10 @@ skipssi:
                     If t = 11 Then Exit Do
                 Loop
 
-                If mmm = 0 Then
+                If month_count = 0 Then
                     mvalue2 = 0
                 Else
-                    mvalue2 = temp_score / mmm
+                    mvalue2 = temp_score / month_count
                 End If
 
                 get_field_activity_max_tox = mvalue2
@@ -275,12 +275,11 @@ skipssi:
 
     End Function
 
-    Private Function get_mobility_coefficient(PID, tbn)
+    Private Function get_mobility_coefficient(substanceID, tbn)
         Dim mobility_text
-        Dim result
         Dim mobility_coefficient
 
-        mobility_text = get_ppdb_data_interp(PID, 0, "Mobility (SW Drain flow)", tbn)
+        mobility_text = get_ppdb_data_interp(substanceID, 0, "Mobility (SW Drain flow)", tbn)
         mobility_coefficient = 1
         If mobility_text = "Very mobile" Then mobility_coefficient = 0.2
         If mobility_text = "Mobile" Then mobility_coefficient = 0.4
@@ -292,10 +291,10 @@ skipssi:
 
     End Function
 
-    Private Function get_tox_score(PID, fname, tbn) 'simply return high = 1, medium = 0.5 or low = 0 scores for high, medi and low toxiic chemicals
+    Private Function get_tox_score(substanceID, fname, tbn) 'simply return high = 1, medium = 0.5 or low = 0 scores for high, medi and low toxiic chemicals
         Dim tox_text
 
-        tox_text = get_ppdb_data_interp(PID, 0, fname, tbn)
+        tox_text = get_ppdb_data_interp(substanceID, 0, fname, tbn)
         ' Any text other than Low or High, including empty text, scores 0.5.
         If tox_text = "Low" Then
             get_tox_score = 0
@@ -307,12 +306,12 @@ skipssi:
 
     End Function
 
-    Private Function HasOverlapBitwise(ByVal flowering As String, ByVal applications As String) As Boolean
+    Private Function HasOverlapBitwise(ByVal mask1 As String, ByVal mask2 As String) As Boolean
         ' Both strings must hold only 0 and 1, or base-2 Convert.ToInt32 throws FormatException.
         ' Position 0 is the most significant bit, so equal lengths keep the same month in the same
         ' bit.
-        Dim dec1 As Integer = Convert.ToInt32(flowering, 2)
-        Dim dec2 As Integer = Convert.ToInt32(applications, 2)
+        Dim dec1 As Integer = Convert.ToInt32(mask1, 2)
+        Dim dec2 As Integer = Convert.ToInt32(mask2, 2)
         Dim andOp As Integer = dec1 And dec2
         Return andOp <> 0
     End Function
@@ -322,7 +321,7 @@ skipssi:
     ''' formation fraction. tp=1 returns that score, any other tp its ID. Strict &gt; keeps the
     ''' first metabolite reaching the top score, and when none scores above 0 both results are 0.
     ''' </summary>
-    Private Function get_metabolite_tox_data(ByVal IID, ByVal PID, ByVal tbn, ByVal tp)
+    Private Function get_metabolite_tox_data(ByVal IID, ByVal substanceID, ByVal tbn, ByVal tp)
 
         Dim sql As String
         Dim i
@@ -338,8 +337,8 @@ skipssi:
         dbEngine = New DAO.DBEngine
         ddb = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
 
-        ' Single quotes in PID are doubled so the value stays inside the SQL string literal.
-        sql = "SELECT * from [" & tbn & "] where [Metabolite parent] = 'Met [" & Replace(PID & "", "'", "''") & "]' and [Max formation fraction] > 0"
+        ' Single quotes in substanceID are doubled so the value stays inside the SQL string literal.
+        sql = "SELECT * from [" & tbn & "] where [Metabolite parent] = 'Met [" & Replace(substanceID & "", "'", "''") & "]' and [Max formation fraction] > 0"
         rs = ddb.OpenRecordset(sql)
 
         met_tox_score = 0

@@ -21,20 +21,19 @@ Partial Module modImpact
         Dim IID_selection_list As List(Of Integer)
         Dim SQL_Indi_list As Object             'internal
         Dim SQL_result As Object                'internal
-        Dim index_m As Object
         Dim i As Object
         Dim J As Object
         Dim Counting As Object
         Dim Counting2 As Object
-        Dim index_value_max As Object
+        Dim loop_count As Object
         Dim Ave_Dist As Object 'distance used to weight connectivity
         Dim ConnectivityWeight1 As Object 'weighted value for connectivity (1-3)
         Dim ConnectivityWeight2 As Object 'weighted value for connectivity (1-3)
         Dim ConnectivityWeight3 As Object 'weighted value for connectivity (1-3)
         Dim ArableDistanceNB As Object 'MID value distance from edge of feature as none buffer
         Dim ArableDistanceWB As Object 'MID value distance from edge of feature as with buffer
-        Dim user_input_value As Object 'distance from edge of feature as none buffer used in equation
-        Dim PopDen As Object 'distance from edge of feature as with buffer used in equation
+        Dim ArableDistanceNBUsed As Object 'distance from edge of feature as none buffer used in equation
+        Dim ArableDistanceWBUsed As Object 'distance from edge of feature as with buffer used in equation
         Dim EdgeLengthNB As Object 'MID value edge length as none buffer
         Dim EdgeLengthWB As Object 'MID value  edge length as with buffer
         Dim Slope As Object 'slope value
@@ -56,9 +55,9 @@ Partial Module modImpact
         Dim spatial_IID As Object
         Dim Direction_result As Object
         Dim Scaling_Neut As Object
-        Dim MQ_Gen_Attr_value As Object
+        Dim impact_equation As Object
         Dim position_found As Object
-        Dim Macro_dictionary_REV As Object
+        Dim macro_text As Object
         Dim macro_total_value As Object
         Dim impact_factor_ID As Object
         Dim impact_coeffs_codes As Object       'internal
@@ -69,11 +68,9 @@ Partial Module modImpact
         Dim Multi_Min_Max_Av As Object
         Dim impact_factor_value As Object 'holds impact factor value
         Dim F1 As Object
-        Dim generic_result As Object
         Dim index_found As Object
         Dim index_mSubstart As Object
         Dim index_mSubend As Object
-        Dim string_length As Object
         Dim sub_string As Object
         Dim sub_result As Object
         Dim index_Minmax_array As Array
@@ -81,7 +78,7 @@ Partial Module modImpact
         Dim index_Minmax_array_len As Object
         Dim Row_count As Object
         Dim DataGridRow As Object
-        Dim DBID As Object
+        Dim rows_written As Object
         Dim processing_current As Object 'this becomes text string in registry 'impact processing time indi count'
         Dim processing_total As Object
 
@@ -105,8 +102,8 @@ Partial Module modImpact
         ConnectivityWeight3 = Nothing
         ArableDistanceNB = Nothing 'MID value distance from edge of feature as none buffer
         ArableDistanceWB = Nothing 'MID value distance from edge of feature as with buffer
-        user_input_value = Nothing
-        PopDen = Nothing
+        ArableDistanceNBUsed = Nothing
+        ArableDistanceWBUsed = Nothing
         EdgeLengthNB = Nothing 'MID value edge length as none buffer
         EdgeLengthWB = Nothing 'MID value  edge length as with buffer
         Slope = Nothing
@@ -128,9 +125,9 @@ Partial Module modImpact
             table.MoveLast(0)
             Counting = table.RecordCount
             table.MoveFirst()
-            index_value_max = 0
+            loop_count = 0
             Do
-                index_value_max = index_value_max + 1
+                loop_count = loop_count + 1
 
                 ' A null or empty Value leaves the parameter as Nothing, the same as a missing
                 ' row. If a PID appears more than once, the last row read wins.
@@ -230,7 +227,7 @@ Partial Module modImpact
                     End If
                 End If
 
-                If index_value_max = Counting Then Exit Do
+                If loop_count = Counting Then Exit Do
                 table.MoveNext()
             Loop
         End If
@@ -350,7 +347,7 @@ Partial Module modImpact
             table2.Close()
         End If
 
-        DBID = 0
+        rows_written = 0
 
         ' Only indicators marked "X" in the user selection are assessed.
         IID_selection_list = GetKeysByValue(User_IID_Selection_data_dictionary, "X")
@@ -369,7 +366,6 @@ Partial Module modImpact
 
         Next dgv_select_ii
 
-        index_m = 1
 
         ' With nothing selected, no query runs and no row is written.
         If SQL_result <> "" Then
@@ -438,7 +434,7 @@ Partial Module modImpact
 
                         ' The equation is text keyed by "FID-IID". Named terms and factor handles
                         ' in it are replaced by numbers before it is evaluated.
-                        MQ_Gen_Attr_value = IID_FID_impact_equation_data_dictionary(FID & "-" & IID_raw_value)
+                        impact_equation = IID_FID_impact_equation_data_dictionary(FID & "-" & IID_raw_value)
 
                         If IsNothing(farm_area) Then farm_area = 0
                         If IsNothing(arable_area) Then arable_area = 0
@@ -448,7 +444,7 @@ Partial Module modImpact
                         ' evaluation is skipped. The row is still written with 0 and saved. This
                         ' check ignores case.
                         If farm_area = 0 Then
-                            position_found = InStr(1, MQ_Gen_Attr_value, "FarmArea", CompareMethod.Text)
+                            position_found = InStr(1, impact_equation, "FarmArea", CompareMethod.Text)
                             If position_found > 0 Then
                                 macro_total_value = 0
                                 GoTo ARABLE_Q_or_M
@@ -456,14 +452,14 @@ Partial Module modImpact
                         End If
 
                         If arable_area = 0 Then
-                            position_found = InStr(1, MQ_Gen_Attr_value, "ArableArea", CompareMethod.Text)
+                            position_found = InStr(1, impact_equation, "ArableArea", CompareMethod.Text)
                             If position_found > 0 Then
                                 macro_total_value = 0
                                 GoTo ARABLE_Q_or_M
                             End If
                         End If
 
-                        Macro_dictionary_REV = MQ_Gen_Attr_value
+                        macro_text = impact_equation
 
                         'replace connectivity terms with actual values based on the indicator and FID. These are not cell size dependent
 
@@ -471,100 +467,100 @@ Partial Module modImpact
                             ' For IIDs 135, 132 and 133, a missing distance defaults to the full
                             ' forage range, to 0, or to half the range, depending on
                             ' US_WorstBestCase.
-                            user_input_value = ArableDistanceNB
+                            ArableDistanceNBUsed = ArableDistanceNB
                             If IsNothing(ArableDistanceNB) Then
                                 If US_WorstBestCase = 0 Then
-                                    user_input_value = US_ForageRangePoll
+                                    ArableDistanceNBUsed = US_ForageRangePoll
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    user_input_value = 0
+                                    ArableDistanceNBUsed = 0
                                 Else
-                                    user_input_value = US_ForageRangePoll / 2
+                                    ArableDistanceNBUsed = US_ForageRangePoll / 2
                                 End If
 
                             End If
 
-                            PopDen = ArableDistanceWB
+                            ArableDistanceWBUsed = ArableDistanceWB
                             If IsNothing(ArableDistanceWB) Then
                                 If US_WorstBestCase = 0 Then
-                                    PopDen = US_ForageRangePoll
+                                    ArableDistanceWBUsed = US_ForageRangePoll
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    PopDen = 0
+                                    ArableDistanceWBUsed = 0
                                 Else
-                                    PopDen = US_ForageRangePoll / 2
+                                    ArableDistanceWBUsed = US_ForageRangePoll / 2
                                 End If
 
                             End If
 
                             ' Both distances are capped at the forage range. For example, a
                             ' distance of 800 with a range of 500 is inserted as 500.
-                            If US_ForageRangePoll <= user_input_value Then user_input_value = US_ForageRangePoll
-                            If US_ForageRangePoll <= PopDen Then PopDen = US_ForageRangePoll
+                            If US_ForageRangePoll <= ArableDistanceNBUsed Then ArableDistanceNBUsed = US_ForageRangePoll
+                            If US_ForageRangePoll <= ArableDistanceWBUsed Then ArableDistanceWBUsed = US_ForageRangePoll
 
                         End If
 
                         If IID_raw_value = 132 Then 'need to pick up connectivity values if not present in user data
-                            user_input_value = ArableDistanceNB
+                            ArableDistanceNBUsed = ArableDistanceNB
                             If IsNothing(ArableDistanceNB) Then
                                 If US_WorstBestCase = 0 Then
-                                    user_input_value = US_ForageRangePCAerial
+                                    ArableDistanceNBUsed = US_ForageRangePCAerial
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    user_input_value = 0
+                                    ArableDistanceNBUsed = 0
                                 Else
-                                    user_input_value = US_ForageRangePCAerial / 2
+                                    ArableDistanceNBUsed = US_ForageRangePCAerial / 2
                                 End If
 
                             End If
 
-                            PopDen = ArableDistanceWB
+                            ArableDistanceWBUsed = ArableDistanceWB
                             If IsNothing(ArableDistanceWB) Then
                                 If US_WorstBestCase = 0 Then
-                                    PopDen = US_ForageRangePCAerial
+                                    ArableDistanceWBUsed = US_ForageRangePCAerial
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    PopDen = 0
+                                    ArableDistanceWBUsed = 0
                                 Else
-                                    PopDen = US_ForageRangePCAerial / 2
+                                    ArableDistanceWBUsed = US_ForageRangePCAerial / 2
                                 End If
 
                             End If
 
-                            If US_ForageRangePCAerial <= user_input_value Then user_input_value = US_ForageRangePCAerial
-                            If US_ForageRangePCAerial <= PopDen Then PopDen = US_ForageRangePCAerial
+                            If US_ForageRangePCAerial <= ArableDistanceNBUsed Then ArableDistanceNBUsed = US_ForageRangePCAerial
+                            If US_ForageRangePCAerial <= ArableDistanceWBUsed Then ArableDistanceWBUsed = US_ForageRangePCAerial
 
                         End If
 
                         If IID_raw_value = 133 Then 'need to pick up connectivity values if not present in user data
-                            user_input_value = ArableDistanceNB
+                            ArableDistanceNBUsed = ArableDistanceNB
                             If IsNothing(ArableDistanceNB) Then
                                 If US_WorstBestCase = 0 Then
-                                    user_input_value = US_ForageRangePCGround
+                                    ArableDistanceNBUsed = US_ForageRangePCGround
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    user_input_value = 0
+                                    ArableDistanceNBUsed = 0
                                 Else
-                                    user_input_value = US_ForageRangePCGround / 2
+                                    ArableDistanceNBUsed = US_ForageRangePCGround / 2
                                 End If
 
                             End If
 
-                            PopDen = ArableDistanceWB
+                            ArableDistanceWBUsed = ArableDistanceWB
                             If IsNothing(ArableDistanceWB) Then
                                 If US_WorstBestCase = 0 Then
-                                    PopDen = US_ForageRangePCGround
+                                    ArableDistanceWBUsed = US_ForageRangePCGround
                                 ElseIf US_WorstBestCase = 1 Then
                                     'worst case
-                                    PopDen = 0
+                                    ArableDistanceWBUsed = 0
                                 Else
-                                    PopDen = US_ForageRangePCGround / 2
+                                    ArableDistanceWBUsed = US_ForageRangePCGround / 2
                                 End If
 
                             End If
 
-                            If US_ForageRangePCGround <= user_input_value Then user_input_value = US_ForageRangePCGround
-                            If US_ForageRangePCGround <= PopDen Then PopDen = US_ForageRangePCGround
+                            If US_ForageRangePCGround <= ArableDistanceNBUsed Then ArableDistanceNBUsed = US_ForageRangePCGround
+                            If US_ForageRangePCGround <= ArableDistanceWBUsed Then ArableDistanceWBUsed = US_ForageRangePCGround
 
                         End If
 
@@ -572,19 +568,19 @@ Partial Module modImpact
                         ' whose name is contained in another term or handle would corrupt it, so
                         ' term names must stay distinct. FarmArea is inserted multiplied by 10000,
                         ' so 2.5 becomes 25000. FeatureArea and ArableArea are inserted unchanged.
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "FarmArea", LocaleRep(farm_area * 10000))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "FeatureArea", LocaleRep(uwsize))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ArableArea", LocaleRep(arable_area))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ForageRangePoll", LocaleRep(US_ForageRangePoll))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ForageRangeAerial", LocaleRep(US_ForageRangePCAerial))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ForageRangeGround", LocaleRep(US_ForageRangePCGround))
+                        macro_text = Replace(macro_text, "FarmArea", LocaleRep(farm_area * 10000))
+                        macro_text = Replace(macro_text, "FeatureArea", LocaleRep(uwsize))
+                        macro_text = Replace(macro_text, "ArableArea", LocaleRep(arable_area))
+                        macro_text = Replace(macro_text, "ForageRangePoll", LocaleRep(US_ForageRangePoll))
+                        macro_text = Replace(macro_text, "ForageRangeAerial", LocaleRep(US_ForageRangePCAerial))
+                        macro_text = Replace(macro_text, "ForageRangeGround", LocaleRep(US_ForageRangePCGround))
 
-                        ' For IIDs other than 132, 133 and 135, user_input_value and PopDen hold
-                        ' whatever an earlier pass set, or Nothing.
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ArableDistanceNB", LocaleRep(user_input_value))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ArableDistanceWB", LocaleRep(PopDen))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "EdgeLengthNB", LocaleRep(EdgeLengthNB))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "EdgeLengthWB", LocaleRep(EdgeLengthWB))
+                        ' For IIDs other than 132, 133 and 135, ArableDistanceNBUsed and ArableDistanceWBUsed
+                        ' hold whatever an earlier pass set, or Nothing.
+                        macro_text = Replace(macro_text, "ArableDistanceNB", LocaleRep(ArableDistanceNBUsed))
+                        macro_text = Replace(macro_text, "ArableDistanceWB", LocaleRep(ArableDistanceWBUsed))
+                        macro_text = Replace(macro_text, "EdgeLengthNB", LocaleRep(EdgeLengthNB))
+                        macro_text = Replace(macro_text, "EdgeLengthWB", LocaleRep(EdgeLengthWB))
 
                         ' For IIDs 136 and 81, the L, S, R and CGC terms are filled in. A missing
                         ' slope length defaults to 300, 0 or 150 by US_WorstBestCase, and the
@@ -640,9 +636,9 @@ Partial Module modImpact
                             ' then raised to 0.05.
                             If LSBaseFactor = 0 Then LSBaseFactor = 0.05
 
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "LSFactor", LocaleRep(LSFactor))
+                            macro_text = Replace(macro_text, "LSFactor", LocaleRep(LSFactor))
 
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "LSBaseFactor", LocaleRep(LSBaseFactor))
+                            macro_text = Replace(macro_text, "LSBaseFactor", LocaleRep(LSBaseFactor))
 
                             ' With no stored R factor, US_WorstBestCase 0 gives 1301, 1 gives 340
                             ' and other values give 820.
@@ -659,16 +655,16 @@ Partial Module modImpact
 
                             End If
 
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "RFactor", LocaleRep(RFactor))
+                            macro_text = Replace(macro_text, "RFactor", LocaleRep(RFactor))
 
                             CGC = get_Crop_Group_Coefficient(LID, 106, 59)
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "CGC", LocaleRep(CGC))
+                            macro_text = Replace(macro_text, "CGC", LocaleRep(CGC))
 
                         End If
 
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ConnectivityWeight1", LocaleRep(ConnectivityWeight1))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ConnectivityWeight2", LocaleRep(ConnectivityWeight2))
-                        Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ConnectivityWeight3", LocaleRep(ConnectivityWeight3))
+                        macro_text = Replace(macro_text, "ConnectivityWeight1", LocaleRep(ConnectivityWeight1))
+                        macro_text = Replace(macro_text, "ConnectivityWeight2", LocaleRep(ConnectivityWeight2))
+                        macro_text = Replace(macro_text, "ConnectivityWeight3", LocaleRep(ConnectivityWeight3))
 
                         ' Only IID 80 on FID 27 gets ArableNLeachBase, which is looked up through
                         ' impact factor 17.
@@ -679,8 +675,8 @@ Partial Module modImpact
                             ArableNLeachBase = get_lookup_factor_value(LID, FID, IID_raw_value, impact_factor_ID, impact_coeffs_codes, impact_coeffs_values, False, 0, 0)
 
                             CGC = get_Crop_Group_Coefficient(LID, 106, 59)
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "ArableNLeachBase", LocaleRep(ArableNLeachBase))
-                            Macro_dictionary_REV = Replace(Macro_dictionary_REV, "CGC", LocaleRep(CGC))
+                            macro_text = Replace(macro_text, "ArableNLeachBase", LocaleRep(ArableNLeachBase))
+                            macro_text = Replace(macro_text, "CGC", LocaleRep(CGC))
 
                         End If
 
@@ -692,10 +688,9 @@ Partial Module modImpact
                             Else
                                 F1 = 0
                             End If
-                            Macro_dictionary_REV = replace_handle(Macro_dictionary_REV, "F1", LocaleRep(F1))
+                            macro_text = replace_handle(macro_text, "F1", LocaleRep(F1))
                         End If
 
-                        generic_result = 0
                         SQL_Alt = "SELECT * from [I04 Impact Equation Factors Allocated] where [FID] = " & FID & " and [IID] = " & IID_raw_value
 
                         table2 = DB.OpenRecordset(SQL_Alt)
@@ -772,7 +767,7 @@ Partial Module modImpact
                                     End If
 
                                     'replace the factor handle in the macro
-                                    Macro_dictionary_REV = replace_handle(Macro_dictionary_REV, F_handle, LocaleRep(impact_factor_value))
+                                    macro_text = replace_handle(macro_text, F_handle, LocaleRep(impact_factor_value))
 
                                 End If
 
@@ -789,19 +784,18 @@ Partial Module modImpact
                         Do
                             ' Each pass evaluates one SUB{...} block and puts its result back into
                             ' the text. The loop ends when the text no longer contains "SUB".
-                            index_found = InStr(Macro_dictionary_REV, "SUB")
+                            index_found = InStr(macro_text, "SUB")
                             If index_found <> 0 Then
-                                index_found = InStr(Macro_dictionary_REV, "SUB")
-                                index_mSubstart = InStr(Macro_dictionary_REV, "{")
-                                index_mSubend = InStr(Macro_dictionary_REV, "}")
-                                string_length = index_mSubend - (index_found - 1)
+                                index_found = InStr(macro_text, "SUB")
+                                index_mSubstart = InStr(macro_text, "{")
+                                index_mSubend = InStr(macro_text, "}")
                                 ' The first "{" and "}" in the whole text mark the block, so a
                                 ' block must contain no braces and must be the first braced block.
                                 ' For example, "2*SUB{3+4}" has "{" at 6 and "}" at 10, which
                                 ' gives Substring(6, 3) = "3+4".
-                                sub_string = Macro_dictionary_REV.substring(index_mSubstart, (index_mSubend - index_mSubstart) - 1)
+                                sub_string = macro_text.substring(index_mSubstart, (index_mSubend - index_mSubstart) - 1)
                                 sub_result = New DataTable().Compute(sub_string, Nothing)
-                                Macro_dictionary_REV = Replace(Macro_dictionary_REV, "SUB{" & sub_string & "}", LocaleRep(sub_result))
+                                macro_text = Replace(macro_text, "SUB{" & sub_string & "}", LocaleRep(sub_result))
                             Else
                                 Exit Do
                             End If
@@ -809,19 +803,19 @@ Partial Module modImpact
 
                         'check for next case of MAXOF
                         Do
-                            index_found = InStr(Macro_dictionary_REV, "MAXOF")
+                            index_found = InStr(macro_text, "MAXOF")
                             If index_found <> 0 Then
                                 ' Split yields one more part than there are MAXOF occurrences, so
                                 ' get_MAXOF is called once per occurrence. The outer loop repeats
                                 ' while any MAXOF remains. MINOF below follows the same rule.
-                                index_Minmax_array = Split(Macro_dictionary_REV, "MAXOF")
+                                index_Minmax_array = Split(macro_text, "MAXOF")
                                 index_Minmax_array_len = index_Minmax_array.Length - 1
-                                index_value_max = 0
+                                loop_count = 0
                                 Do
 
-                                    index_value_max = index_value_max + 1
-                                    Macro_dictionary_REV = get_MAXOF(Macro_dictionary_REV)
-                                    If index_value_max = index_Minmax_array_len Then Exit Do
+                                    loop_count = loop_count + 1
+                                    macro_text = get_MAXOF(macro_text)
+                                    If loop_count = index_Minmax_array_len Then Exit Do
 
                                 Loop
                             Else
@@ -831,16 +825,16 @@ Partial Module modImpact
 
                         'check for next case of MINOF
                         Do
-                            index_found = InStr(Macro_dictionary_REV, "MINOF")
+                            index_found = InStr(macro_text, "MINOF")
                             If index_found <> 0 Then
-                                index_Minof_array = Split(Macro_dictionary_REV, "MINOF")
+                                index_Minof_array = Split(macro_text, "MINOF")
                                 index_Minmax_array_len = index_Minof_array.Length - 1
-                                index_value_max = 0
+                                loop_count = 0
                                 Do
 
-                                    index_value_max = index_value_max + 1
-                                    Macro_dictionary_REV = get_MINOF(Macro_dictionary_REV)
-                                    If index_value_max = index_Minmax_array_len Then Exit Do
+                                    loop_count = loop_count + 1
+                                    macro_text = get_MINOF(macro_text)
+                                    If loop_count = index_Minmax_array_len Then Exit Do
 
                                 Loop
                             Else
@@ -850,7 +844,7 @@ Partial Module modImpact
 
                         ' After all substitutions, the whole text must be an expression that
                         ' DataTable.Compute accepts, or the call throws.
-                        macro_total_value = New DataTable().Compute(Macro_dictionary_REV, Nothing)
+                        macro_total_value = New DataTable().Compute(macro_text, Nothing)
 
                         ' For negative indicators the result is made non-positive, so 12 becomes
                         ' -12 and -3 stays -3.
@@ -923,8 +917,8 @@ WRITE_DATA:
                         ' recalculation can skip it.
                         Call set_indicator_recalculation_status(LID, IID_raw_value, "Saved")
 
-                        ' DBID counts the rows written in this call, including zero-area rows.
-                        DBID = DBID + 1
+                        ' rows_written counts the rows written in this call, including zero-area rows.
+                        rows_written = rows_written + 1
 
                     End If
 
@@ -957,10 +951,10 @@ SKIP_INDI:
         Duration = finished.Subtract(start).TotalSeconds
         ' The indicator total grows by the rows written and the feature total by 1. Both counters
         ' change only when at least one row was written.
-        If DBID > 0 Then
+        If rows_written > 0 Then
             'A row has been written - record counts
             processing_current = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Indi Count Total", CStr(0))
-            processing_current = processing_current + DBID
+            processing_current = processing_current + rows_written
             SaveSetting(Application.ProductName, "Processing", "Impact Processing Time Indi Count Total", CStr(processing_current))
 
             'get number of processed impacts

@@ -3,33 +3,33 @@ Partial Module modImpact
 
     Public Function [get_MAXOF](ByVal QE2) As String
         Dim lint_MAXOF As Double
-        Dim lMINOF_start As Object
-        Dim lMINOF_end As Object
-        Dim lMINOF_length As Object
-        Dim MINOF_string As Object
+        Dim lMAXOF_start As Object
+        Dim lbracket_open As Object
+        Dim lbracket_close As Object
+        Dim MAXOF_string As Object
         Dim lcount_max As Object
         Dim a() As String
         Dim lsymbol_1_end As Object
         Dim ltemp_val As Object
         Dim lcount As Object
-        Dim z1 As Object
+        Dim lMAXOF_span As Object
 
         Dim result As String
         result = ""
 
         ' The first "[" and "]" anywhere in the text are used, so they must belong to this MAXOF
         ' expression. Each call resolves only the first MAXOF.
-        lMINOF_start = InStr(QE2, "MAXOF")
-        lMINOF_end = InStr(QE2, "[")
-        lMINOF_length = InStr(QE2, "]")
-        Dim lq_length As Object = lMINOF_length - (lMINOF_start - 1)
+        lMAXOF_start = InStr(QE2, "MAXOF")
+        lbracket_open = InStr(QE2, "[")
+        lbracket_close = InStr(QE2, "]")
+        Dim lq_length As Object = lbracket_close - (lMAXOF_start - 1)
 
 
         ' For "MAXOF[2;5;3]", "[" is at 6 and "]" at 12, so this takes 5 characters from index 6,
         ' which gives "2;5;3", the text between the brackets.
-        MINOF_string = QE2.substring(lMINOF_end, lMINOF_length - lMINOF_end - 1)
-        'get the MINOF list of values ready for analysis, strip out the current symbol
-        a = Split(MINOF_string, ";")
+        MAXOF_string = QE2.substring(lbracket_open, lbracket_close - lbracket_open - 1)
+        'get the MAXOF list of values ready for analysis, strip out the current symbol
+        a = Split(MAXOF_string, ";")
 
         lcount_max = a.Length - 1 + 1
 
@@ -42,14 +42,13 @@ Partial Module modImpact
 
             lcount = lcount + 1
             If lcount = lcount_max Then
-                ltemp_val = MINOF_string
+                ltemp_val = MAXOF_string
                 lsymbol_1_end = 0
             Else
-                Dim x As Integer
                 
-                lsymbol_1_end = InStr(MINOF_string, ";")
+                lsymbol_1_end = InStr(MAXOF_string, ";")
 
-                ltemp_val = MINOF_string.substring(0, lsymbol_1_end - 1)
+                ltemp_val = MAXOF_string.substring(0, lsymbol_1_end - 1)
 
             End If
             ' CDbl parses with the current culture. An empty item, such as one from ";;", cannot
@@ -61,14 +60,14 @@ Partial Module modImpact
             If lcount = lcount_max Then Exit Do
             ' This drops the value and its ";". The last item is then whatever text is left, with
             ' no separator.
-            MINOF_string = MINOF_string.substring(lsymbol_1_end, MINOF_string.length - lsymbol_1_end)
+            MAXOF_string = MAXOF_string.substring(lsymbol_1_end, MAXOF_string.length - lsymbol_1_end)
 
         Loop
         ' The span runs from the M of MAXOF through "]". Replace swaps every identical copy of
         ' that span at once.
-        z1 = QE2.substring(lMINOF_start - 1, lq_length)
+        lMAXOF_span = QE2.substring(lMAXOF_start - 1, lq_length)
 
-        QE2 = Replace(QE2, z1, lint_MAXOF)
+        QE2 = Replace(QE2, lMAXOF_span, lint_MAXOF)
 
         result = QE2
         Return result
@@ -80,26 +79,26 @@ Partial Module modImpact
 Public Function [get_MINOF](ByVal QE2) As String
         Dim lint_MINOF As Double
         Dim lMINOF_start As Object
-        Dim lMINOF_end As Object
-        Dim lMINOF_length As Object
+        Dim lbracket_open As Object
+        Dim lbracket_close As Object
         Dim MINOF_string As Object
         Dim lcount_max As Object
         Dim a() As String
         Dim lsymbol_1_end As Object
         Dim ltemp_val As Object
         Dim lcount As Object
-    Dim z1 As Object
+    Dim lMINOF_span As Object
 
     Dim result As String
         result = ""
 
        lMINOF_start = InStr(QE2, "MINOF")
-       lMINOF_end = InStr(QE2, "[")
-       lMINOF_length = InStr(QE2, "]")
+       lbracket_open = InStr(QE2, "[")
+       lbracket_close = InStr(QE2, "]")
 
-       Dim lq_length As Object = lMINOF_length - (lMINOF_start - 1)
+       Dim lq_length As Object = lbracket_close - (lMINOF_start - 1)
 
-    MINOF_string = QE2.substring(lMINOF_end, lMINOF_length - lMINOF_end - 1)
+    MINOF_string = QE2.substring(lbracket_open, lbracket_close - lbracket_open - 1)
     'get the MINOF list of values ready for analysis, strip out the current symbol
     a = Split(MINOF_string, ";")
 
@@ -116,7 +115,6 @@ Public Function [get_MINOF](ByVal QE2) As String
           ltemp_val = MINOF_string
           lsymbol_1_end = 0
         Else
-            Dim x As Integer
 
             lsymbol_1_end = InStr(MINOF_string, ";")
           
@@ -135,9 +133,9 @@ Public Function [get_MINOF](ByVal QE2) As String
         MINOF_string = MINOF_string.substring(lsymbol_1_end, (MINOF_string.length - lsymbol_1_end))
 
     Loop
-    z1 = QE2.substring(lMINOF_start - 1, lq_length)
+    lMINOF_span = QE2.substring(lMINOF_start - 1, lq_length)
 
-    QE2 = Replace(QE2, z1, lint_MINOF)
+    QE2 = Replace(QE2, lMINOF_span, lint_MINOF)
 
     result = QE2
     Return result
@@ -170,11 +168,11 @@ End Function
         Dim lefaDB As DAO.Database
         Dim fmDB As DAO.Database
 
-        Dim lCID
+        Dim lCropID
         Dim lCropN
         Dim lN_uptake
-        Dim linshouse_max
-        Dim linsHouse_val_count
+        Dim lcount_max
+        Dim lcount
 
 
         lDAO = New DAO.DBEngine()
@@ -198,14 +196,14 @@ End Function
             ' DAO reports RecordCount only for the rows visited so far, so the cursor moves to the
             ' end to get the full count and then back to the first row before the loop.
             rs1.MoveLast()
-            linshouse_max = rs1.RecordCount
+            lcount_max = rs1.RecordCount
             rs1.MoveFirst()
 
-            linsHouse_val_count = 0
+            lcount = 0
 
             Do
 
-                linsHouse_val_count = linsHouse_val_count + 1
+                lcount = lcount + 1
 
                 lvalue = rs1.Fields("Value ID").Value
 
@@ -213,10 +211,10 @@ End Function
 
                 Dim rs As DAO.Recordset
                 rs = lefaDB.OpenRecordset(lSQL)
-                lCID = rs.Fields("CropID").Value
+                lCropID = rs.Fields("CropID").Value
                 rs.Close()
 
-                lSQL = "SELECT * from [P04 Crops] where [CropID] = " & CLng(lCID)
+                lSQL = "SELECT * from [P04 Crops] where [CropID] = " & CLng(lCropID)
 
                 rs = lefaDB.OpenRecordset(lSQL)
 
@@ -226,7 +224,7 @@ End Function
                 ' Only the largest uptake is kept. With no rows the result stays 0.
                 If lCropN > lN_uptake Then lN_uptake = lCropN
 
-                If linsHouse_val_count = linshouse_max Then
+                If lcount = lcount_max Then
                     Exit Do
 
                 End If
@@ -258,7 +256,7 @@ End Function
     ''' it returns 1, which includes the case of no rows.
     ''' </summary>
     Public Function [get_Crop_Group_Coefficient](ByVal LID As Object, ByVal PID_group_classes As Object, ByVal PID_grouped As Object)
-        Dim lCID_Coefficient As Object
+        Dim lGroup_Coefficient As Object
         Dim lDAO As DAO.DBEngine
         Dim lefaDB As DAO.Database
         Dim fmDB As DAO.Database
@@ -266,12 +264,12 @@ End Function
         Dim SQL As String
         Dim lvalue As Object
         Dim lGCID As Object
-        Dim lListBoxItemData As ListBox
+        Dim lGCID_list As ListBox
         Dim lcount As Object
         Dim lcount2 As Object
-        Dim lfound0max As Object
+        Dim lcount_max As Object
 
-        lCID_Coefficient = 1
+        lGroup_Coefficient = 1
 
      
 
@@ -282,7 +280,7 @@ End Function
 
 
         ' The ListBox only holds the distinct group IDs. It is never shown.
-        lListBoxItemData = New ListBox
+        lGCID_list = New ListBox
 
         SQL = "SELECT * from [Data] where [LID] = " & CLng(LID) & " and [PID] = " & CLng(PID_grouped)
         Dim rs1 As DAO.Recordset
@@ -290,7 +288,7 @@ End Function
         If Not rs1.EOF Then
 
             rs1.MoveLast()
-            lfound0max = rs1.RecordCount
+            lcount_max = rs1.RecordCount
             rs1.MoveFirst()
 
             lcount = 0
@@ -309,26 +307,26 @@ End Function
                 rs = lefaDB.OpenRecordset(lSQL)
                 lGCID = rs.Fields("GCID").Value
                 rs.Close()
-                If lListBoxItemData.Items.Count = 0 Then
-                    Call lListBoxItemData.Items.Add(New clsItemData(lGCID, lGCID))
+                If lGCID_list.Items.Count = 0 Then
+                    Call lGCID_list.Items.Add(New clsItemData(lGCID, lGCID))
                 Else
 
                     lcount2 = -1
                     Do
                         lcount2 = lcount2 + 1
 
-                        lvalue = CInt(CType(lListBoxItemData.Items(lcount2), clsItemData).ItemData)
+                        lvalue = CInt(CType(lGCID_list.Items(lcount2), clsItemData).ItemData)
                         ' The group is already listed, so adding it again is skipped to keep the
                         ' list distinct.
                         If lvalue = lGCID Then GoTo 1976
                     
-                        If lcount2 = lListBoxItemData.Items.Count - 1 Then Exit Do
+                        If lcount2 = lGCID_list.Items.Count - 1 Then Exit Do
 
                     Loop
-                    Call lListBoxItemData.Items.Add(New clsItemData(lGCID, lGCID))
+                    Call lGCID_list.Items.Add(New clsItemData(lGCID, lGCID))
                 End If
 1976:
-                If lcount = lfound0max Then Exit Do
+                If lcount = lcount_max Then Exit Do
 
                 rs1.MoveNext()
 
@@ -337,10 +335,10 @@ End Function
         End If
         rs1.Close()
 
-        If lListBoxItemData.Items.Count > 1 Then
-            lCID_Coefficient = 0.9
+        If lGCID_list.Items.Count > 1 Then
+            lGroup_Coefficient = 0.9
         Else
-            lCID_Coefficient = 1
+            lGroup_Coefficient = 1
         End If
 
         lefaDB.Close()
@@ -348,7 +346,7 @@ End Function
         fmDB.Close()
         fmDB = Nothing
 
-        get_Crop_Group_Coefficient = lCID_Coefficient
+        get_Crop_Group_Coefficient = lGroup_Coefficient
     End Function
 
 

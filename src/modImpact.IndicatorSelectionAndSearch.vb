@@ -113,14 +113,14 @@ Partial Module modImpact
         Add_New_Indicator = -1
         Dim db As DAO.Database
         Dim rsA As DAO.Recordset
-        Dim CrtFC As String
+        Dim SQL As String
         Dim engine As DAO.DBEngine
         engine = New DAO.DBEngine
         db = engine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DATABASE_PASSWORD")
         ' Single quotes are doubled so that names containing an apostrophe stay inside the SQL
         ' string literal.
-        CrtFC = "SELECT * from [A01 Indicator List] where [Indicator name] = '" & Replace(Iname, "'", "''") & "' and [Type] = '" & Replace(Itype, "'", "''") & "'"
-        rsA = db.OpenRecordset(CrtFC)
+        SQL = "SELECT * from [A01 Indicator List] where [Indicator name] = '" & Replace(Iname, "'", "''") & "' and [Type] = '" & Replace(Itype, "'", "''") & "'"
+        rsA = db.OpenRecordset(SQL)
         ' A name is rejected only when it matches together with the same type. The same name with
         ' a different type is allowed.
         If rsA.EOF = False Then
@@ -146,12 +146,12 @@ Partial Module modImpact
         is_indicator_selected = False
         Dim db As DAO.Database
         Dim rsA As DAO.Recordset
-        Dim CrtFC As String
+        Dim SQL As String
         Dim engine As DAO.DBEngine
         engine = New DAO.DBEngine
         db = engine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DATABASE_PASSWORD")
-        CrtFC = "SELECT * from [A01 Indicator List] where [Type] = '" & Replace(tp, "'", "''") & "' And [IID] = " & IID
-        rsA = db.OpenRecordset(CrtFC)
+        SQL = "SELECT * from [A01 Indicator List] where [Type] = '" & Replace(tp, "'", "''") & "' And [IID] = " & IID
+        rsA = db.OpenRecordset(SQL)
         ' A row must exist for this type and IID, because the field is read without checking EOF.
         ' A Null Selected counts as not selected.
         If IsDBNull(rsA.Fields("Selected").Value) = False Then
@@ -173,13 +173,13 @@ Partial Module modImpact
         is_indicator_selected_user_data = False
         Dim db As DAO.Database
         Dim rsA As DAO.Recordset
-        Dim CrtFC As String
+        Dim SQL As String
         Dim engine As DAO.DBEngine
         Dim u_sel As Object
         engine = New DAO.DBEngine
         db = engine.OpenDatabase(efadb, False, False, "MS Access;PWD=YOUR_DATABASE_PASSWORD")
-        CrtFC = "SELECT * from [A01 Indicator List] where [IID] = " & IID
-        rsA = db.OpenRecordset(CrtFC)
+        SQL = "SELECT * from [A01 Indicator List] where [IID] = " & IID
+        rsA = db.OpenRecordset(SQL)
         ' The IID is read from the matched row, so an IID that has no row in the indicator list
         ' cannot be looked up.
         u_sel = is_IID_selected_in_user_file(rsA.Fields("IID").Value)

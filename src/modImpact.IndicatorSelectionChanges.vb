@@ -27,7 +27,7 @@ Partial Module modImpact
 
         Dim deng As DAO.DBEngine
         Dim deng2 As DAO.DBEngine
-        Dim UnKeep As Object
+        Dim keep_answer As Object
         Dim OK As Object 'Boolean
         Dim change_type As Object
         Dim bval As Object 'Integer
@@ -38,17 +38,17 @@ Partial Module modImpact
         deng2 = New DAO.DBEngine
         efa_db = deng2.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
 
-        ' UnKeep is local and reset here, so in this single-IID version the keep question is asked
-        ' every time an indicator is switched off.
-        UnKeep = 0
+        ' keep_answer is local and reset here, so in this single-IID version the keep question is
+        ' asked every time an indicator is switched off.
+        keep_answer = 0
         deng = New DAO.DBEngine
         odb = deng.OpenDatabase(current_fmdb, False, False)
         Dim dgv As New ListBox
-        Dim keep_off As Object
+        Dim selection_changed As Object
         Dim Search_String As String
         OK = False
         change_type = -1
-        keep_off = False
+        selection_changed = False
 
         ' The IID sits inside a quoted text literal, so single quotes are doubled; the later
         ' queries pass it through Val() and put the number in unquoted.
@@ -59,7 +59,7 @@ Partial Module modImpact
         ' switching it off does nothing.
         If pick.EOF Then
             If tp = 1 Then
-                keep_off = True
+                selection_changed = True
                 change_type = 1
             End If
         Else
@@ -69,7 +69,7 @@ Partial Module modImpact
                 If pick.Fields("Value").Value = 1 Then
                     'do nothing
                 Else
-                    keep_off = True
+                    selection_changed = True
                     change_type = 1
                 End If
             Else
@@ -77,9 +77,9 @@ Partial Module modImpact
                     'do nothing - already off
                 Else
                     change_type = 0
-                    keep_off = True
-                    If UnKeep = 0 Then UnKeep = MsgBox("Do you wish to keep the calculated data for the indicators you have switched off?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Keep old impact data")
-                    If UnKeep = MsgBoxResult.Yes Then
+                    selection_changed = True
+                    If keep_answer = 0 Then keep_answer = MsgBox("Do you wish to keep the calculated data for the indicators you have switched off?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Keep old impact data")
+                    If keep_answer = MsgBoxResult.Yes Then
                         OK = True
                     Else
                         OK = False
@@ -88,9 +88,9 @@ Partial Module modImpact
             End If
         End If
         pick.Close()
-        ' change_type is -1 (no change), 1 (switched on) or 0 (switched off), and keep_off is True
-        ' exactly when change_type is not -1.
-        If keep_off = True Then
+        ' change_type is -1 (no change), 1 (switched on) or 0 (switched off), and selection_changed
+        ' is True exactly when change_type is not -1.
+        If selection_changed = True Then
             'the IID has been switched on or off - find any features having that IID
             fsql = "SELECT * from [I01 Feature-Impact] where [IID] = " & Val(IID)
 
@@ -300,7 +300,7 @@ dont_use:
 
         Dim deng As DAO.DBEngine
         Dim deng2 As DAO.DBEngine
-        Dim UnKeep As Object
+        Dim keep_answer As Object
         Dim OK As Object 'Boolean
         Dim change_type As Object
         Dim bval As Object 'Integer
@@ -309,12 +309,12 @@ dont_use:
         deng2 = New DAO.DBEngine
         efa_db = deng2.OpenDatabase(efadb, False, False, "MS Access;PWD=<password>")
 
-        ' Set once before the row loop, so after the first answer UnKeep is no longer 0 and the
+        ' Set once before the row loop, so after the first answer keep_answer is no longer 0 and the
         ' question is not shown again in this call.
-        UnKeep = 0
+        keep_answer = 0
         deng = New DAO.DBEngine
         odb = deng.OpenDatabase(current_fmdb, False, False)
-        Dim keep_off As Object
+        Dim selection_changed As Object
         Dim Search_String As String
 
         ' pgr.Value is set to row + 1 after each row, so the bar reaches Maximum on the last row.
@@ -323,7 +323,7 @@ dont_use:
 
         Do
             row += 1
-            ' OK and change_type are reset for every row. keep_off is reset only inside the
+            ' OK and change_type are reset for every row. selection_changed is reset only inside the
             ' non-"G" branch, which is the only place it is read.
             OK = False
             change_type = -1
@@ -331,14 +331,14 @@ dont_use:
             If dgv.Rows(row).Cells("Type").Value <> "G" Then
 
                 i = dgv.Rows(row).Cells("IID").Value
-                keep_off = False
+                selection_changed = False
 
                 Search_String = "SELECT * from [Settings] where [Setting] = 'IIDS-" & Replace(i & "", "'", "''") & "'"
 
                 pick = odb.OpenRecordset(Search_String)
                 If pick.EOF Then
                     If dgv.Rows(row).Cells("Selected").Value = "X" Then
-                        keep_off = True
+                        selection_changed = True
                         change_type = 1
                     End If
                 Else
@@ -347,7 +347,7 @@ dont_use:
                         If pick.Fields("Value").Value = 1 Then
                             'do nothing
                         Else
-                            keep_off = True
+                            selection_changed = True
                             change_type = 1
                         End If
                     Else
@@ -355,9 +355,9 @@ dont_use:
                             'do nothing - already off
                         Else
                             change_type = 0
-                            keep_off = True
-                            If UnKeep = 0 Then UnKeep = MsgBox("Do you wish to keep the calculated data for the indicators you have switched off?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Keep old impact data")
-                            If UnKeep = MsgBoxResult.Yes Then
+                            selection_changed = True
+                            If keep_answer = 0 Then keep_answer = MsgBox("Do you wish to keep the calculated data for the indicators you have switched off?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Keep old impact data")
+                            If keep_answer = MsgBoxResult.Yes Then
                                 OK = True
                             Else
                                 OK = False
@@ -366,7 +366,7 @@ dont_use:
                     End If
                 End If
                 pick.Close()
-                If keep_off = True Then
+                If selection_changed = True Then
                     'the IID has been switched on or off - find any features having that IID
                     fsql = "SELECT * from [I01 Feature-Impact] where [IID] = " & Val(i)
 

@@ -10,19 +10,19 @@ Partial Module modImpact
     Function get_lookup_factor_value(ByVal LID, ByVal FID, ByVal IID, ByVal FactorID, ByVal BestCaseDir, ByVal BestorWorst, ByVal baseline, ByVal bPID, ByVal bCID) As Object
         ' The result is 0 whenever no lookup row or no matching value is found.
         get_lookup_factor_value = 0
-        Dim lkuppgval As Object = 0
+        Dim lookup_value As Object = 0
 
         'get the methodological parameters database and open it
-        Dim efadb As DAO.Database
+        Dim efa_db As DAO.Database
         Dim dbeng As New DAO.DBEngine
         Dim db As DAO.Database
-        efadb = dbeng.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
+        efa_db = dbeng.OpenDatabase(modMain.efadb, False, False, "MS Access;PWD=YOUR_DB_PASSWORD")
         db = dbeng.OpenDatabase(current_fmdb, False, False)
 
         Dim SQL As String
         SQL = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & CLng(FID) & " and [IID] = " & CLng(IID) & " and [Factor ID] = " & CLng(FactorID)
         Dim look_valrs As DAO.Recordset
-        look_valrs = efadb.OpenRecordset(SQL)
+        look_valrs = efa_db.OpenRecordset(SQL)
         If look_valrs.EOF = True Then
             'if nothing found
             look_valrs.Close()
@@ -37,12 +37,12 @@ Partial Module modImpact
             ' With a single row, its value is used whatever the location's classes are.
             If i = 1 Then
                 'if we only get one value in the Lookup Factor Values table
-                lkuppgval = look_valrs.Fields("Value").Value
+                lookup_value = look_valrs.Fields("Value").Value
                 look_valrs.Close()
             Else
                 SQL = "SELECT * from [I05 Impact Feature-Lookup-Factor-Parameters] where [FID] = " & CLng(FID) & " and [IID] = " & CLng(IID) & " and [Factor ID] = " & CLng(FactorID)
                 Dim look_params As DAO.Recordset
-                look_params = efadb.OpenRecordset(SQL)
+                look_params = efa_db.OpenRecordset(SQL)
                 If look_params.EOF = True Then
                     'if nothing found
                     look_params.Close()
@@ -144,13 +144,13 @@ nexti:
                         minvc = 0
                         SQL = "SELECT MAX(Value) AS MaxVal from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & CLng(FID) & " and [IID] = " & CLng(IID) & " and [Factor ID] = " & CLng(FactorID)
                         SQL = SQL & table_codeStr
-                        look_params = efadb.OpenRecordset(SQL)
+                        look_params = efa_db.OpenRecordset(SQL)
                         maxv = look_params.Fields("MaxVal").Value
                         look_params.Close()
 
                         SQL = "SELECT MIN(Value) AS MinVal from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & CLng(FID) & " and [IID] = " & CLng(IID) & " and [Factor ID] = " & CLng(FactorID)
                         SQL = SQL & table_codeStr
-                        look_params = efadb.OpenRecordset(SQL)
+                        look_params = efa_db.OpenRecordset(SQL)
                         minv = look_params.Fields("MinVal").Value
                         look_params.Close()
 
@@ -170,38 +170,38 @@ nexti:
                         ' BestCaseDir 1 means a lower value is better.
                         If US_WorstBestCase = 0 Then
                             If BestCaseDir = 1 Then
-                                lkuppgval = minvc
+                                lookup_value = minvc
                             Else
-                                lkuppgval = maxvc
+                                lookup_value = maxvc
                             End If
                         ElseIf US_WorstBestCase = 1 Then
                             If BestCaseDir = 1 Then
-                                lkuppgval = maxvc
+                                lookup_value = maxvc
                             Else
-                                lkuppgval = minvc
+                                lookup_value = minvc
                             End If
                         Else
                             ' Otherwise, BestorWorst 1 takes the best value and anything else
                             ' takes the midpoint. For example, min 2 and max 8 give 5.
                             If BestorWorst = 1 Then
                                 If BestCaseDir = 1 Then
-                                    lkuppgval = minvc
+                                    lookup_value = minvc
                                 Else
-                                    lkuppgval = maxvc
+                                    lookup_value = maxvc
                                 End If
                             Else
-                                lkuppgval = (minvc + maxvc) / 2
+                                lookup_value = (minvc + maxvc) / 2
                             End If
                         End If
                     Else
                         'the uCODE is a full set of combos so find the best value
                         SQL = "SELECT * from [I06 Impact Feature-Lookup-Factor-Values] where [FID] = " & CLng(FID) & " and [IID] = " & CLng(IID) & " and [Factor ID] = " & CLng(FactorID) & " and [ClassCode] = '" & uCODE & "'"
-                        look_params = efadb.OpenRecordset(SQL)
+                        look_params = efa_db.OpenRecordset(SQL)
                         If look_params.EOF = True Then
                             'if nothing found
                             look_params.Close()
                         Else
-                            lkuppgval = look_params.Fields("Value").Value
+                            lookup_value = look_params.Fields("Value").Value
                             look_params.Close()
                         End If
                     End If
@@ -210,10 +210,10 @@ nexti:
         End If
 
         look_valrs = Nothing
-        get_lookup_factor_value = lkuppgval
+        get_lookup_factor_value = lookup_value
         ' Both databases are closed before the function returns normally.
-        efadb.Close()
-        efadb = Nothing
+        efa_db.Close()
+        efa_db = Nothing
         db.Close()
         db = Nothing
     End Function

@@ -12,7 +12,7 @@ Partial Module modImpact
         Dim sAddress, fname, new_val_add As Object
         Dim IID As Object
 
-        Dim Add_version As Object
+        Dim base_value As Object
         Dim Aggregation_type As Object
 
         ' Aggregation_type follows the management coefficient setting and is passed to the max/min
@@ -80,23 +80,23 @@ Partial Module modImpact
                                     Source_fmdb = vbNullString
                                 End If
 
-                                Dim source_LID As Object
-                                Dim source_LID_fmdb As Object
-                                source_LID = get_map_layer_details(FileID, 14)
-                                If IsDBNull(source_LID) = False Then
-                                    If source_LID <> 0 Then
-                                        source_LID_fmdb = get_project_file_details_using_FileID(source_LID, 1)
+                                Dim Baseline_FileID As Object
+                                Dim Baseline_fmdb As Object
+                                Baseline_FileID = get_map_layer_details(FileID, 14)
+                                If IsDBNull(Baseline_FileID) = False Then
+                                    If Baseline_FileID <> 0 Then
+                                        Baseline_fmdb = get_project_file_details_using_FileID(Baseline_FileID, 1)
                                     Else
-                                        source_LID_fmdb = ""
+                                        Baseline_fmdb = ""
                                     End If
                                 Else
-                                    source_LID_fmdb = vbNullString
+                                    Baseline_fmdb = vbNullString
                                 End If
 
-                                ' Only map entries whose source or LID source is the current
+                                ' Only map entries whose source or baseline is the current
                                 ' scenario are rewritten. A null or zero source leaves no project
                                 ' file to match.
-                                If Source_fmdb = current_fmdb Or source_LID_fmdb = current_fmdb Then
+                                If Source_fmdb = current_fmdb Or Baseline_fmdb = current_fmdb Then
 
                                     Dim Add_adopt As Object = 1 ' add data to either scenario impact or adoption
                                     Dim Add_unit As Object
@@ -187,20 +187,20 @@ Partial Module modImpact
                                             new_val_add = 0
                                         End If
 
-                                        Dim change_perc As Object
+                                        Dim change_value As Object
                                         If Add_unit = 1 Then
 
                                             new_val_add = new_val_add
                                             If Add_the_data = True Then
-                                                Dim LID_add As Object
-                                                LID_add = current_fmdb
-                                                ' When the current scenario is the layer's LID
-                                                ' source, the grid value is the base and the new
+                                                Dim saved_fmdb As Object
+                                                saved_fmdb = current_fmdb
+                                                ' When the current scenario is the layer's
+                                                ' baseline, the grid value is the base and the new
                                                 ' value comes from Source_fmdb. Otherwise the grid
                                                 ' value is the new value and the base comes from
-                                                ' source_LID_fmdb.
-                                                If current_fmdb = source_LID_fmdb Then
-                                                    Add_version = new_val_add
+                                                ' Baseline_fmdb.
+                                                If current_fmdb = Baseline_fmdb Then
+                                                    base_value = new_val_add
                                                     ' current_fmdb is swapped for the lookup only and
                                                     ' restored right after, so later rows and layers see
                                                     ' the original scenario.
@@ -208,25 +208,25 @@ Partial Module modImpact
                                                     new_val_add = get_impact_data_for_map(LID, IID, Add_adopt)
 
                                                 Else
-                                                    current_fmdb = source_LID_fmdb
-                                                    Add_version = get_impact_data_for_map(LID, IID, Add_adopt)
+                                                    current_fmdb = Baseline_fmdb
+                                                    base_value = get_impact_data_for_map(LID, IID, Add_adopt)
                                                 End If
                                                 ' Restore the scenario name before any other use of
                                                 ' current_fmdb.
-                                                current_fmdb = LID_add
+                                                current_fmdb = saved_fmdb
 
-                                                change_perc = new_val_add - Add_version
+                                                change_value = new_val_add - base_value
                                                 ' A zero base writes 0 instead of dividing.
-                                                If Add_version = 0 Then
+                                                If base_value = 0 Then
                                                     new_val_add = 0
-                                                ElseIf Add_version < 0 Then
-                                                    ' Percentage change from the base Add_version. With
+                                                ElseIf base_value < 0 Then
+                                                    ' Percentage change from base_value. With
                                                     ' base 20 and new 30 the change is 10, giving 50. A
                                                     ' negative base (time to adopt) flips the sign: base
                                                     ' -20 and new -30 gives -1 * -10 / -20 * 100 = -50.
-                                                    new_val_add = -1 * change_perc / Add_version * 100 ' change in maturity time (time to adopt is negative)
+                                                    new_val_add = -1 * change_value / base_value * 100 ' change in maturity time (time to adopt is negative)
                                                 Else
-                                                    new_val_add = change_perc / Add_version * 100
+                                                    new_val_add = change_value / base_value * 100
                                                 End If
 
                                             Else
@@ -239,28 +239,28 @@ Partial Module modImpact
                                             ' 2. Value -5 against -20 gives -25. A value of
                                             ' exactly 0 is left at 0.
                                             If new_val_add < 0 Then
-                                                Add_version = get_impact_maxmin_for_feature_impact(0, IID, 1, US_WorstBestCase, QuESSA_SE_Baseline, Aggregation_type)
-                                                new_val_add = Math.Abs(new_val_add) / Math.Abs(Add_version) * 100
+                                                base_value = get_impact_maxmin_for_feature_impact(0, IID, 1, US_WorstBestCase, QuESSA_SE_Baseline, Aggregation_type)
+                                                new_val_add = Math.Abs(new_val_add) / Math.Abs(base_value) * 100
                                                 ' Negative impacts keep their sign after scaling by
                                                 ' magnitudes.
                                                 new_val_add = -1 * new_val_add
                                             ElseIf new_val_add > 0 Then
-                                                Add_version = get_impact_maxmin_for_feature_impact(0, IID, 2, US_WorstBestCase, QuESSA_SE_Baseline, Aggregation_type)
+                                                base_value = get_impact_maxmin_for_feature_impact(0, IID, 2, US_WorstBestCase, QuESSA_SE_Baseline, Aggregation_type)
                                                 If IID = 135 Then
                                                     Dim tot_pas, tot_crops As Double
-                                                    Dim prop_total_land As Double
+                                                    Dim total_land As Double
                                                     tot_pas = get_land_details(LID, -10)
                                                     tot_crops = get_land_details(LID, -12)
-                                                    prop_total_land = tot_pas + tot_crops
-                                                    Add_version = Add_version / 20000
+                                                    total_land = tot_pas + tot_crops
+                                                    base_value = base_value / 20000
 
-                                                    If prop_total_land <> 0 Then
-                                                        new_val_add = new_val_add / prop_total_land
+                                                    If total_land <> 0 Then
+                                                        new_val_add = new_val_add / total_land
                                                     Else
                                                         new_val_add = 0
                                                     End If
                                                 End If
-                                                new_val_add = Math.Abs(new_val_add) / Math.Abs(Add_version) * 100
+                                                new_val_add = Math.Abs(new_val_add) / Math.Abs(base_value) * 100
                                             End If
                                         End If
 

@@ -28,11 +28,11 @@ Partial Module modImpact
         If rst.EOF Then
             rst.Close()
         Else
-            Dim FactorWeight As Object
+            Dim WeightedScoreSum As Object
             Dim PID, PropWeight, ScoreMax, vPID, vCID, ScoreMin As Object
             Dim i, RFCount, ParamCount As Object
             Dim RFscore As Object
-            Dim RFscoreSum, RFscoreSumMin, RFscoreSumMax, RFscoreCount, ICM_Rcount As Object
+            Dim RFscoreSum, RFscoreMax, RFscoreMin, RFscoreCount, ICM_Rcount As Object
             Dim MultiSelectAllowed As Object
             Dim Factor_ICM_Sql As String
             Dim ScoreSql As String
@@ -63,9 +63,9 @@ Partial Module modImpact
                     ParamCount = rst4.RecordCount
                     rst4.MoveFirst()
 
-                    FactorWeight = 0
+                    WeightedScoreSum = 0
                     i = 0
-Check_Next_Factor:
+Check_Next_Parameter:
                     i = i + 1
                     RFvalue2 = 0
                     PID = rst4.Fields("PID").Value
@@ -182,8 +182,8 @@ no_record:
                                 ICM_Rcount = rst5.RecordCount
                                 rst5.MoveFirst()
                                 RFscoreSum = 0
-                                RFscoreSumMin = 0
-                                RFscoreSumMax = 0
+                                RFscoreMax = 0
+                                RFscoreMin = 0
                                 RFscoreCount = 0
 ICM_Check_Next:
                                 RFscoreCount = RFscoreCount + 1
@@ -192,17 +192,17 @@ ICM_Check_Next:
                                 ' The first row seeds both extremes, so comparisons start from a
                                 ' real score and not from 0.
                                 If RFscoreCount = 1 Then
-                                    RFscoreSumMin = RFscore
-                                    RFscoreSumMax = RFscore
+                                    RFscoreMax = RFscore
+                                    RFscoreMin = RFscore
                                 End If
-                                ' Option 1 keeps the highest score in RFscoreSumMin and option 2
-                                ' keeps the lowest in RFscoreSumMax. Other options add up the
+                                ' Option 1 keeps the highest score in RFscoreMax and option 2
+                                ' keeps the lowest in RFscoreMin. Other options add up the
                                 ' scores. For scores 2, 4 and 6 this gives 6, 2, or an average of
                                 ' 4 under option 3.
                                 If MultiSelectOption = 1 Then ' 1 = max
-                                    If RFscore > RFscoreSumMin Then RFscoreSumMin = RFscore
+                                    If RFscore > RFscoreMax Then RFscoreMax = RFscore
                                 ElseIf MultiSelectOption = 2 Then ' 2= min
-                                    If RFscore < RFscoreSumMax Then RFscoreSumMax = RFscore
+                                    If RFscore < RFscoreMin Then RFscoreMin = RFscore
                                 Else
                                     RFscoreSum = RFscoreSum + RFscore
                                 End If
@@ -216,9 +216,9 @@ ICM_Check_Next:
 ICM_Exit_Next:
                                 rst5.Close()
                                 If MultiSelectOption = 1 Then ' 1 = max
-                                    RFscore = RFscoreSumMin
+                                    RFscore = RFscoreMax
                                 ElseIf MultiSelectOption = 2 Then ' 2= min
-                                    RFscore = RFscoreSumMax
+                                    RFscore = RFscoreMin
                                 ElseIf MultiSelectOption = 3 Then ' 3= avg
                                     RFscore = RFscoreSum / ICM_Rcount
 
@@ -232,19 +232,19 @@ no_ICM_RF_Score:
                         RFvalue2 = RFscore * PropWeight
                     End If
 
-                    FactorWeight = FactorWeight + RFvalue2
+                    WeightedScoreSum = WeightedScoreSum + RFvalue2
                     ' The loop stops after ParamCount weight rows, so every parameter is visited
                     ' once.
                     If i = ParamCount Then GoTo Exit_next
                     rst4.MoveNext()
-                    GoTo Check_Next_Factor
+                    GoTo Check_Next_Parameter
 
 Exit_next:
                     rst4.Close()
 
                     ' The weighted sum replaces any fallback value assigned to RFvalue inside the
                     ' loop.
-                    RFvalue = FactorWeight
+                    RFvalue = WeightedScoreSum
                 End If
             End If
 

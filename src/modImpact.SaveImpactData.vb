@@ -35,11 +35,11 @@ Partial Module modImpact
             rst.MoveLast()
             Dim rec_count = rst.RecordCount
             rst.MoveFirst()
-            Dim row_count_foo = 0
+            Dim row_count2 = 0
             ' The loop ends on a count, not on EOF, so every original row is visited once even
             ' when some are deleted along the way.
             Do
-                row_count_foo += 1
+                row_count2 += 1
                 Dim type = IID_Type_data_dictionary.Item(rst.Fields("IID").Value)
                 If type = "S" Then
                     Dim spatial_igid = IID_IGID_data_dictionary.Item(rst.Fields("IID").Value)
@@ -65,7 +65,7 @@ Partial Module modImpact
                 End If
 
 
-                If row_count_foo = rec_count Then
+                If row_count2 = rec_count Then
                     Exit Do
                 End If
                 rst.MoveNext()

@@ -33,7 +33,6 @@ Partial Module modImpact
         Dim SQL As String
         Dim dbsNWind As DAO.Database
         Dim dao_Start As DAO.DBEngine
-        Dim ans = Nothing
 
         dao_Start = New DAO.DBEngine
 
@@ -53,7 +52,6 @@ Partial Module modImpact
         Dim SQL As String
         Dim dbsNWind As DAO.Database
         Dim dao_Start As DAO.DBEngine
-        Dim ans = Nothing
 
         dao_Start = New DAO.DBEngine
 
@@ -73,7 +71,6 @@ Partial Module modImpact
         Dim SQL As String
         Dim dbsNWind As DAO.Database
         Dim dao_Start As DAO.DBEngine
-        Dim ans = Nothing
         Dim type = DBF_name.Substring(0, 1)
 
         dao_Start = New DAO.DBEngine
@@ -293,7 +290,7 @@ Partial Module modImpact
             Dim num = ts6.RecordCount
             ts6.MoveFirst()
             Dim count = 0
-            Dim item, i2, IGID, PID, PID_type
+            Dim item, i2, IGID, IID, IID_type
 
             Do
                 count += 1
@@ -302,7 +299,7 @@ Partial Module modImpact
                 ' dictionaries.
                 i2 = Replace(item, "IIDS-", "")      'leaves just the number
                 i2 = CInt(i2)
-                PID_type = IID_Type_data_dictionary.Item(i2)
+                IID_type = IID_Type_data_dictionary.Item(i2)
                 ' Indicators without a group get IGID 0 and add nothing.
                 If IID_IGID_data_dictionary.ContainsKey(i2) Then
                     IGID = IID_IGID_data_dictionary.Item(i2)
@@ -319,18 +316,18 @@ Partial Module modImpact
                         Dim count3 = 0
                         Do
                             count3 += 1
-                            PID = ts10.Fields.Item("IID").Value
+                            IID = ts10.Fields.Item("IID").Value
 
 
-                            SQL = "SELECT * from [Settings] where [Setting] = " & "'IIDS-" & PID & "'"
+                            SQL = "SELECT * from [Settings] where [Setting] = " & "'IIDS-" & IID & "'"
 
                             ts11 = dbsCurrent.OpenRecordset(SQL)
                             If ts11.EOF OrElse IsDBNull(ts11.Fields.Item("Value").Value) OrElse ts11.Fields.Item("Value").Value <> 1 Then
                                 ' Logging happens before the setting is written, and only for
                                 ' indicators not already on.
-                                log_features_impacted_by_user_indicator_selection_changed_single_IID(PID, 1)
+                                log_features_impacted_by_user_indicator_selection_changed_single_IID(IID, 1)
                                 If ts11.EOF Then ts11.AddNew() Else ts11.Edit()
-                                ts11.Fields.Item("Setting").Value = "IIDS-" & PID
+                                ts11.Fields.Item("Setting").Value = "IIDS-" & IID
                                 ts11.Fields.Item("Value").Value = 1
                                 ts11.Update()
                             End If
@@ -454,13 +451,13 @@ Partial Module modImpact
                             Dim num1 = ts2.RecordCount
                             ts2.MoveFirst()
                             Dim count1 = 0
-                            Dim item, i2, PID_type
+                            Dim i2, IID_type
                             Do
                                 count1 += 1
                                 IID_setting = ts2.Fields.Item("Setting").Value
                                 IID_number = Replace(IID_setting, "IIDS-", "")      'leaves just the number
                                 i2 = CInt(IID_number)
-                                PID_type = IID_Type_data_dictionary.Item(i2)
+                                IID_type = IID_Type_data_dictionary.Item(i2)
 
                                 'first check whether there is a feature user impact fro this feature / IID combo
                                 'if there is a new row to add that determines the feature/impact
