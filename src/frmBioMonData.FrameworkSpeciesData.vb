@@ -56,7 +56,7 @@ Partial Public Class frmBioMonData
     ''' species group) are added where the workbook has none.
     ''' </summary>
     Public Sub FW_open_excel_data(ByVal sFile As String, ByVal source As String)
-        Dim LGE, s, x, c, sp_col, ncols, rc, hd
+        Dim sheet, s, x, c, sp_col, ncols, rc, hd
 
         import_source = source
         setup_ImportProcessGrid()
@@ -69,8 +69,8 @@ Partial Public Class frmBioMonData
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sFile)
 
         For s = 1 To xlBook.Worksheets.Count
-            LGE = xlBook.Worksheets(s)
-            LGE.Activate()
+            sheet = xlBook.Worksheets(s)
+            sheet.Activate()
 
             'the headings run along row 1 to the first empty cell
             sp_col = 0
@@ -580,10 +580,10 @@ Partial Public Class frmBioMonData
         Try
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sfile)
 
-        Dim LGE
-        LGE = xlBook.Worksheets("sampl_points_transects")
+        Dim sheet
+        sheet = xlBook.Worksheets("sampl_points_transects")
 
-        LGE.Activate()
+        sheet.Activate()
 
         ' Row 1 is the header. Sites are read from rows 2 to 13, column 2 holds the name and
         ' columns 5 and 6 hold the coordinates.
@@ -624,28 +624,28 @@ Partial Public Class frmBioMonData
 
     End Sub
     Private Sub temp_add_coordinates(sfile)
-        Dim latit
+        Dim loc_name
         Dim xlApp As Excel.Application = CreateObject("Excel.Application")
         Try
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(sfile)
 
-        Dim LGE
-        LGE = xlBook.Worksheets("Butterflies")
+        Dim sheet
+        sheet = xlBook.Worksheets("Butterflies")
 
-        LGE.Activate()
+        sheet.Activate()
 
         ' Pass 1 handles the Butterflies sheet and pass 2 the Bees sheet.
         Dim i = 0
         Do
             i = i + 1
             If i = 1 Then
-                LGE = xlBook.Worksheets("Butterflies")
+                sheet = xlBook.Worksheets("Butterflies")
             End If
             If i = 2 Then
-                LGE = xlBook.Worksheets("Bees")
+                sheet = xlBook.Worksheets("Bees")
             End If
 
-            LGE.Activate()
+            sheet.Activate()
 
             Dim x = 1
             Do
@@ -654,11 +654,11 @@ Partial Public Class frmBioMonData
                 If IsNothing(xlApp.Cells(x, 5).value) Then
                     Exit Do
                 End If
-                latit = xlApp.Cells(x, 5).value
+                loc_name = xlApp.Cells(x, 5).value
 
                 ' Parts 1 and 2 of the pan-trap location go into columns 2 and 3 of the same row.
-                xlApp.Cells(x, 2).value = get_FW_lat_long_pantrap("", latit, 1)
-                xlApp.Cells(x, 3).value = get_FW_lat_long_pantrap("", latit, 2)
+                xlApp.Cells(x, 2).value = get_FW_lat_long_pantrap("", loc_name, 1)
+                xlApp.Cells(x, 3).value = get_FW_lat_long_pantrap("", loc_name, 2)
 
             Loop
             If i = 2 Then

@@ -34,7 +34,6 @@ Partial Public Class frmBioMonData
         If import_source = "Framework_poll" Or import_source = "Framework_pantrap" Or import_source = "Framework_generic" Then
 
             'CREATE DAO OBJECT
-            Dim clsid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
             Dim dbEngine As DAO.DBEngine = New DAO.DBEngine
             Dim daoDB As DAO.Database
 
@@ -261,7 +260,6 @@ Partial Public Class frmBioMonData
         Application.DoEvents()
 
         'CREATE DAO OBJECT
-        Dim clsid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
         Dim dbEngine As DAO.DBEngine = New DAO.DBEngine
         Dim daoDB As DAO.Database
         daoDB = dbEngine.OpenDatabase(current_BMDB)

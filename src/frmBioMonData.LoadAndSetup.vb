@@ -10,15 +10,15 @@ Partial Public Class frmBioMonData
         Dim err_num, err_msg, err_detail As Object
         err_num = 0
         err_detail = ""
-        Dim resultString As Integer = Nothing
+        Dim hresult As Integer = Nothing
         ' Exception.HResult is not public on .NET Framework 4.0, so it is read through the private
         ' _HResult field. If that field is not found, err_num stays 0.
-        Dim regexResult As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Dim hresult_field As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
 
-        If regexResult IsNot Nothing Then
-            resultString = CInt(regexResult.GetValue(e.Exception))
+        If hresult_field IsNot Nothing Then
+            hresult = CInt(hresult_field.GetValue(e.Exception))
         End If
-        err_num = resultString
+        err_num = hresult
         err_msg = "Form level: Exception: " + e.Exception.Message
 
         Dim err_stack As Object
@@ -35,14 +35,14 @@ Partial Public Class frmBioMonData
     ' Event handler for Current Domain Unhandled Exceptions
     Private Sub CurrentDomain_UnhandledException(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
         Dim ex As Exception = DirectCast(e.ExceptionObject, Exception)
-        Dim resultString As Integer = Nothing
+        Dim hresult As Integer = Nothing
         ' Same reflection read of _HResult as the UI-thread handler, with 0 when the field is
         ' absent.
-        Dim regexResult As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        If regexResult IsNot Nothing Then
-            resultString = CInt(regexResult.GetValue(ex))
+        Dim hresult_field As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        If hresult_field IsNot Nothing Then
+            hresult = CInt(hresult_field.GetValue(ex))
         End If
-        Dim err_num As Integer = resultString
+        Dim err_num As Integer = hresult
         Dim err_msg As String
         Dim err_detail As String
         Dim stack As String = ex.StackTrace.ToString

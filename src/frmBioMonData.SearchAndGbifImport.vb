@@ -155,7 +155,7 @@ Partial Public Class frmBioMonData
         Dim pagen As Object
         Dim newrow As Object
         Dim pg As Object
-        Dim tcycle As Object
+        Dim first_row As Object
         Dim filesize As Object
         Dim ct As Object
         '
@@ -194,11 +194,11 @@ Partial Public Class frmBioMonData
         Do
             ct += 1
             pg = ImportSplitGrid.Rows(ct).Cells("Page").Value
-            tcycle = ImportSplitGrid.Rows(ct).Cells("Rowstart").Value
+            first_row = ImportSplitGrid.Rows(ct).Cells("Rowstart").Value
             filesize = ImportSplitGrid.Rows(ct).Cells("Rowend").Value
             ' The text shows the line range, and ItemData holds the page number, which the change
             ' handler turns back into row pg - 1 of ImportSplitGrid.
-            ToolStripComboBox6.Items.Add(New clsItemData(tcycle & " - " & filesize, pg))
+            ToolStripComboBox6.Items.Add(New clsItemData(first_row & " - " & filesize, pg))
             If ct = ImportSplitGrid.Rows.Count - 1 Then Exit Do
         Loop
         ' The flag stops the change handler from loading page 1 when the index is set here. The

@@ -9,18 +9,18 @@ Partial Public Class frmDataSync
         'Check whether the landname is different between the two tables and if it is - select the box that is different
 
         'First - find LID in datagridview
-        Dim lh As Object
+        Dim lid_row As Object
 
-        lh = 0
+        lid_row = 0
         Dim k As Object
         k = -1
-        ' Rows are scanned from 0 for a matching LID, and the scan stops at the last row. lh
+        ' Rows are scanned from 0 for a matching LID, and the scan stops at the last row. lid_row
         ' starts at 0 and only changes when a match is found.
         Do
             k = k + 1
 
             If dgv_source.Rows(k).Cells("LID").Value = LID Then
-                lh = k
+                lid_row = k
                 Exit Do
             End If
 
@@ -33,7 +33,7 @@ Partial Public Class frmDataSync
         land_name_previous = get_land_name(LID)
 
         Dim land_name As Object
-        land_name = dgv_source.Rows(lh).Cells("Land name").Value
+        land_name = dgv_source.Rows(lid_row).Cells("Land name").Value
 
         Dim check1 As Object
         check1 = check_and_save_landname(LID, land_name_previous, land_name)
@@ -41,8 +41,8 @@ Partial Public Class frmDataSync
         ' A result of -1 means the new name was not saved. The old name is put back and the cell
         ' is selected so the user can see which entry was refused.
         If check1 = -1 Then
-            dgv_source.Rows(lh).Cells("Land name").Value = land_name_previous
-            dgv_source.Rows(lh).Cells("Land name").Selected = True
+            dgv_source.Rows(lid_row).Cells("Land name").Value = land_name_previous
+            dgv_source.Rows(lid_row).Cells("Land name").Selected = True
         Else
             'find corresponding row in datagridview copy and copy the new name
 
@@ -97,10 +97,9 @@ Partial Public Class frmDataSync
     End Sub
     Public Sub open_project_files(ByVal load_map_layers As Boolean)
         Dim SQL As String
-        Dim lh As Object = -1
 
         Dim exists As Object
-        Dim pos As Object, filename As Object
+        Dim layer_name As Object, filename As Object
         Dim rstT As Recordset
         Dim MyDB As Database
         Dim objDBEngine As DBEngine
@@ -135,10 +134,10 @@ Partial Public Class frmDataSync
                         shp_type = get_shapefile_type_without_opening_file(filename)
                         If shp_type = 1 Then
                             'only handle polygon layers
-                            pos = Path.GetFileNameWithoutExtension(filename)
+                            layer_name = Path.GetFileNameWithoutExtension(filename)
                             ' Each item keeps the layer's FileID, which later code reads back
                             ' through ItemData.
-                            ToolStripComboBox5.Items.Add(New clsItemData(pos, rstT.Fields("FileID").Value))
+                            ToolStripComboBox5.Items.Add(New clsItemData(layer_name, rstT.Fields("FileID").Value))
 
                         End If
 
@@ -217,21 +216,21 @@ Partial Public Class frmDataSync
 
         Dim indt
 
-        Dim case_area As Object
+        Dim feature_filter As Object
 
         indt = ToolStripComboBox16.SelectedIndex
-        case_area = CInt(DirectCast(ToolStripComboBox16.Items(indt), clsItemData).ItemData)
+        feature_filter = CInt(DirectCast(ToolStripComboBox16.Items(indt), clsItemData).ItemData)
 
         indt = ToolStripComboBox5.SelectedIndex
         ' With no layer selected the grid is left as it is, but the wait cursor is still reset at
         ' line11.
         If indt = -1 Then GoTo line11
 
-        Dim shapefile_field As Object
-        Dim FID As Object
+        Dim shapefile_name As Object
+        Dim file_id As Object
 
-        FID = CInt(DirectCast(ToolStripComboBox5.Items(indt), clsItemData).ItemData)
-        shapefile_field = get_layer_details_from_db(0, FID, 1) 'FieldID
+        file_id = CInt(DirectCast(ToolStripComboBox5.Items(indt), clsItemData).ItemData)
+        shapefile_name = get_layer_details_from_db(0, file_id, 1) 'File name
 
 
         ' The grid stays hidden while rows are added and coloured, and is shown again at the end.
@@ -274,16 +273,16 @@ Partial Public Class frmDataSync
                 LID = rstT1.Fields("LID").Value
                 Include = True
 
-                ' case_area 2 leaves out LIDs already on the selected layer, and 3 leaves out LIDs
+                ' feature_filter 2 leaves out LIDs already on the selected layer, and 3 leaves out LIDs
                 ' found on any layer. Any other value keeps every record.
-                If case_area = 2 Then
+                If feature_filter = 2 Then
                     Dim test As Object
-                    test = is_LID_on_map(LID, shapefile_field)
+                    test = is_LID_on_map(LID, shapefile_name)
                     If test = True Then
                         Include = False
                     End If
 
-                ElseIf case_area = 3 Then
+                ElseIf feature_filter = 3 Then
                     Dim is_LID_on_any_layervar As Object
                     is_LID_on_any_layervar = is_LID_on_any_layers(LID)
                     If is_LID_on_any_layervar = True Then
@@ -375,15 +374,15 @@ line11:
     Private Function is_LID_in_shapefile(ByVal LID As Object) As Object
         Dim is_LID_in_shapefilevar As Object
         is_LID_in_shapefilevar = False
-        Dim FID As Object
+        Dim file_id As Object
         Dim index As Object
         index = ToolStripComboBox5.SelectedIndex
-        FID = CInt(DirectCast(ToolStripComboBox5.Items(index), clsItemData).ItemData)
-        Dim shapefile_field As Object
-        shapefile_field = get_layer_details_from_db(0, FID, 1) 'FieldID
+        file_id = CInt(DirectCast(ToolStripComboBox5.Items(index), clsItemData).ItemData)
+        Dim shapefile_name As Object
+        shapefile_name = get_layer_details_from_db(0, file_id, 1) 'File name
 
 
-        is_LID_in_shapefilevar = is_LID_on_map(LID, shapefile_field)
+        is_LID_in_shapefilevar = is_LID_on_map(LID, shapefile_name)
 
         Return is_LID_in_shapefilevar
 
@@ -393,18 +392,18 @@ line11:
         'Add check for whether on map//
         Dim is_LID_in_shapefilevar As Object
         is_LID_in_shapefilevar = False
-        Dim FID As Object
+        Dim file_id As Object
         Dim index As Object
         index = ToolStripComboBox5.SelectedIndex
-        FID = CInt(DirectCast(ToolStripComboBox5.Items(index), clsItemData).ItemData)
-        Dim shapefile_field As Object
-        shapefile_field = get_layer_details_from_db(0, FID, 1) 'FieldID
+        file_id = CInt(DirectCast(ToolStripComboBox5.Items(index), clsItemData).ItemData)
+        Dim shapefile_name As Object
+        shapefile_name = get_layer_details_from_db(0, file_id, 1) 'File name
 
 
         Dim SQL As Object
-        Dim pth As Object, fname As Object, ty As Object
+        Dim pth As Object, fname As Object
         Dim ifname As Object
-        ifname = GetShortName(shapefile_field)
+        ifname = GetShortName(shapefile_name)
 
         pth = Path.GetDirectoryName(ifname)
 
@@ -451,10 +450,9 @@ line11:
         shp = AxMap1.Shapefile(LH)
 
         Dim lname As Object
-        Dim _min As Object, _max As Object, num As Object, ctr As Object
+        Dim _min As Object, _max As Object, ctr As Object
         _min = 0
         _max = shp.NumFields - 1
-        num = _min
         ' ItemData holds the field's index in the shapefile table, starting at 0.
         For ctr = _min To _max
 
@@ -474,12 +472,10 @@ line11:
 
         'Initial check for projection
 
-        Dim sfile_P As Object
-        sfile_P = sfile
 
 
         Dim i As Integer
-        Dim iHandle, ix
+        Dim iHandle, answer
         Dim shpX As MapWinGIS.Shapefile
         Dim ShpY As MapWinGIS.Shapefile
 
@@ -508,15 +504,15 @@ line11:
         If Proj_Mismatch = True Then
 
             ' Only Yes leads to reprojection, and No or Cancel both drop the layer.
-            ix = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & ShpY.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", vbInformation + vbYesNoCancel, "Projection mismatch")
+            answer = MsgBox("Projection is not ESPG 3857 so it may not display correctly. It is: " & ShpY.GeoProjection.Name & ". Do you want to change the projection to ESPG 3857?", vbInformation + vbYesNoCancel, "Projection mismatch")
 
-            If ix = vbYes Then
-                Dim exists As Object
-                exists = save_shp_dialog(SaveFileDialog1, 2, sfile, False)
+            If answer = vbYes Then
+                Dim save_path As Object
+                save_path = save_shp_dialog(SaveFileDialog1, 2, sfile, False)
 
                 ' An empty path means the save dialog was cancelled. The layer just added is
                 ' removed again and Nothing is returned.
-                If exists = "" Then
+                If save_path = "" Then
                     'Cancel
                     If removealllayers Then
                         Amap.RemoveAllLayers()
@@ -542,11 +538,11 @@ line11:
                     AxMap2.AddLayer(shpX, False)
 
                     ShpY.Close()
-                    shpX.SaveAs(exists)
+                    shpX.SaveAs(save_path)
                     shpX.Close()
 
                     'rewrite the projection file:
-                    rewrite_projection_file_3857(exists)
+                    rewrite_projection_file_3857(save_path)
 
                     'remove all the previously projected layers
                     If removealllayers Then
@@ -558,7 +554,7 @@ line11:
                     ' The reprojected copy is reopened in AxMap2 and goes through the same
                     ' projection check. The caller gets back that copy's path, not the original
                     ' one.
-                    Return OpenShapeFile(exists, AxMap2, removealllayers)
+                    Return OpenShapeFile(save_path, AxMap2, removealllayers)
                 End If
 
             Else

@@ -15,57 +15,57 @@ Partial Public Class frmDataSync
     Private Sub Import_translate_attributes()
         If ImportSchemaGrid.Rows.Count = 0 Then Exit Sub
 
-        Dim new_value, pos, old_value, old_length, new_length, delimiter_pos, parameter_name, value As Object
-        Dim row_count, current_row As Object
+        Dim new_value, pos, old_value, old_length, new_length, delimiter_pos, pid_text, value As Object
+        Dim row, attributes As Object
 
-        row_count = -1
+        row = -1
         Do
-            row_count = row_count + 1
+            row = row + 1
 
-            current_row = ImportSchemaGrid.Rows(row_count).Cells("PID").Value
+            attributes = ImportSchemaGrid.Rows(row).Cells("PID").Value
 
             new_value = ""
 
-            If IsNothing(current_row) = False Then
+            If IsNothing(attributes) = False Then
                 Do
                     ' InStr is 1-based and Substring is 0-based. For "<12-3><7-1>", pos = 6 and
                     ' Substring(1, 4) gives "12-3", dropping the leading character and the ">".
-                    pos = InStr(current_row, ">")
+                    pos = InStr(attributes, ">")
                     If pos = 0 Then Exit Do
-                    old_value = current_row.substring(1, pos - 2)
+                    old_value = attributes.substring(1, pos - 2)
 
                     ' Every entry must contain "-" with whole numbers on both sides. Otherwise the
                     ' Substring or CInt calls below throw. For "12-3", delimiter_pos = 3,
                     ' parameter "12", value "3".
                     delimiter_pos = InStr(old_value, "-")
-                    parameter_name = old_value.substring(0, delimiter_pos - 1)
+                    pid_text = old_value.substring(0, delimiter_pos - 1)
 
                     old_length = CInt(old_value.length)
                     value = old_value.substring(delimiter_pos, old_length - delimiter_pos)
 
-                    Dim Test = CInt(parameter_name)
-                    Dim Test2 = CInt(value)
+                    Dim pid = CInt(pid_text)
+                    Dim cid = CInt(value)
 
                     If new_value <> "" Then
                         new_value = new_value & "; "
                     End If
-                    new_value = new_value & get_parameter_name_fromID(Test) & ": " & parameter_class_from_ID(Test, Test2, 1)
+                    new_value = new_value & get_parameter_name_fromID(pid) & ": " & parameter_class_from_ID(pid, cid, 1)
 
                     ' Stops after the last ">". Otherwise the rest starts at 0-based index pos, so
                     ' "<7-1>" is left for the next pass.
-                    If pos = current_row.length Then
+                    If pos = attributes.length Then
                         Exit Do
                     Else
-                        new_length = current_row.length
-                        current_row = current_row.substring(pos, new_length - pos)
+                        new_length = attributes.length
+                        attributes = attributes.substring(pos, new_length - pos)
                     End If
                 Loop
 
-                ImportSchemaGrid.Rows(row_count).Cells("Attributes").Value = new_value
+                ImportSchemaGrid.Rows(row).Cells("Attributes").Value = new_value
             End If
 
 
-            If row_count = ImportSchemaGrid.Rows.Count - 1 Then
+            If row = ImportSchemaGrid.Rows.Count - 1 Then
                 Exit Do
             End If
         Loop
@@ -78,7 +78,7 @@ Partial Public Class frmDataSync
     ''' </summary>
     Private Sub import_05_merge_identify_polygons()
 
-        Dim row, col, current_shape, test1, selected_shape, parid, colid, current_row As Object
+        Dim row, grid_row, sid, selected_shape, parid, colid, merge_id As Object
         Dim search_result
 
         Dim shpfile = AxMap2.Shapefile(current_layer)
@@ -103,7 +103,7 @@ Partial Public Class frmDataSync
         Application.DoEvents()
 
         ToolStripProgressBar2.Maximum = MapDataImportGrid.Rows.Count - 1
-        current_row = 0
+        merge_id = 0
         MergeCount = 0
 
 
@@ -125,25 +125,25 @@ Partial Public Class frmDataSync
                     ' A row gets an ID only when the search selected something. The start shape is
                     ' then added to the selection so its own row is numbered too.
                     If original_shpfile.NumSelected > 0 Then
-                        current_row = current_row + 1
+                        merge_id = merge_id + 1
                         MergeCount = MergeCount + 1
                         original_shpfile.ShapeSelected(selected_shape) = True
-                        MapDataImportGrid.Rows(row).Cells("MergeID").Value = current_row
+                        MapDataImportGrid.Rows(row).Cells("MergeID").Value = merge_id
 
-                        col = -1
+                        grid_row = -1
                         Do
-                            col = col + 1
+                            grid_row = grid_row + 1
                             ' Every selected row gets the current ID, whatever its import action.
                             ' The same shapes are also selected on the displayed layer.
-                            test1 = MapDataImportGrid.Rows(col).Cells("SID").Value
+                            sid = MapDataImportGrid.Rows(grid_row).Cells("SID").Value
 
-                            search_result = original_shpfile.ShapeSelected(test1)
+                            search_result = original_shpfile.ShapeSelected(sid)
                             If search_result = True Then
-                                shpfile.ShapeSelected(test1) = True
-                                MapDataImportGrid.Rows(col).Cells("MergeID").Value = current_row
+                                shpfile.ShapeSelected(sid) = True
+                                MapDataImportGrid.Rows(grid_row).Cells("MergeID").Value = merge_id
                             End If
 
-                            search_result = col = MapDataImportGrid.Rows.Count - 1
+                            search_result = grid_row = MapDataImportGrid.Rows.Count - 1
                             If search_result = True Then
                                 Exit Do
                             End If
@@ -244,10 +244,10 @@ Partial Public Class frmDataSync
 
     Private Sub import_08_add_data()
 
-        Dim feast_feature_ID, current_row, feast_feature_name, gid, test1, test2, parid, colid As Object
+        Dim feast_feature_ID, current_row, feast_feature_name, gid, group_name, parid, colid, group_index, answer As Object
         Dim search_result
         Dim attribute_name, current_attribute, feast_feature_group, feast_pid As Object
-        Dim shape, shp, shpfile, proj_layer As Object
+        Dim sid, shp, shpfile, proj_layer As Object
         Dim area As Double
 
         shpfile = AxMap2.Shapefile(current_layer)
@@ -275,13 +275,13 @@ Partial Public Class frmDataSync
         ' FEAST feature name, creating missing ones. Any other value makes one new group for all
         ' rows.
         If US_Shape_Import_Grouping = 1 Then
-            current_row = ToolStripComboBox3.SelectedIndex
-            gid = CInt(CType(ToolStripComboBox3.Items(current_row), clsItemData).ItemData)
+            group_index = ToolStripComboBox3.SelectedIndex
+            gid = CInt(CType(ToolStripComboBox3.Items(group_index), clsItemData).ItemData)
             ' An ItemData of 0 means no group was chosen.
             If gid = 0 Then
                 ' Yes falls through to create a group.
-                current_row = MsgBox("No group has been selected. Do you want to create a new group?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Group for imported features")
-                If current_row = MsgBoxResult.Cancel OrElse current_row = MsgBoxResult.No Then
+                answer = MsgBox("No group has been selected. Do you want to create a new group?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Group for imported features")
+                If answer = MsgBoxResult.Cancel OrElse answer = MsgBoxResult.No Then
                     remove_layer_by_name("3035", AxMap2)
                     MapDataImportGrid.Columns.Remove("FID")
                     MapDataImportGrid.Columns.Remove("Feature name")
@@ -290,8 +290,8 @@ Partial Public Class frmDataSync
                     MapDataImportGrid.Columns.Remove("CID")
                     ImportSchemaGrid.Columns.Remove("GID")
                 End If
-                If current_row = MsgBoxResult.Cancel Then Exit Sub
-                If current_row = MsgBoxResult.No Then
+                If answer = MsgBoxResult.Cancel Then Exit Sub
+                If answer = MsgBoxResult.No Then
                     MsgBox("Please select a group for the import", MsgBoxStyle.Information, "Group for imported features")
                     Exit Sub
                 End If
@@ -316,21 +316,21 @@ Partial Public Class frmDataSync
             Do
                 current_row = current_row + 1
 
-                test2 = ImportSchemaGrid.Rows(current_row).Cells("FEAST feature").Value
+                group_name = ImportSchemaGrid.Rows(current_row).Cells("FEAST feature").Value
 
                 ' Uses the same "Unknown" default as the feature name below, so unnamed features
                 ' land in a group of that name.
-                If IsNothing(test2) Then
-                    test2 = "Unknown"
+                If IsNothing(group_name) Then
+                    group_name = "Unknown"
                 End If
 
-                search_result = does_group_exist(test2)
+                search_result = does_group_exist(group_name)
                 If search_result = False Then
-                    add_new_group_withname(test2)
+                    add_new_group_withname(group_name)
                     gid = get_new_group_details(1)
                     save_group_level(gid, 1, 0)
                 Else
-                    gid = get_group_ID_from_name(test2)
+                    gid = get_group_ID_from_name(group_name)
                 End If
                 ImportSchemaGrid.Rows(current_row).Cells("GID").Value = gid
 
@@ -397,8 +397,8 @@ Partial Public Class frmDataSync
                     MapDataImportGrid.Rows(current_attribute).Cells("CID").Value = colid
                     MapDataImportGrid.Rows(current_attribute).Cells("Feature name").Value = feast_feature_name
 
-                    shape = MapDataImportGrid.Rows(current_attribute).Cells("SID").Value
-                    current_shape = shape
+                    sid = MapDataImportGrid.Rows(current_attribute).Cells("SID").Value
+                    current_shape = sid
 
                     shp = original_shpfile.Shape(current_shape)
                     ' Recomputed from the projected copy, so it also overwrites any area from

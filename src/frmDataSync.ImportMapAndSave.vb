@@ -27,18 +27,18 @@ Partial Public Class frmDataSync
     End Sub
     Private Sub ToolStripButton24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton24.Click
         'flip between vertical and horizontal spliter
-        Dim orientation_temp
+        Dim splitter_ratio
         If SplitContainer4.Orientation = Orientation.Vertical Then
             ' The splitter position is kept as a fraction and must be read before the orientation
             ' flips, because SplitterDistance then refers to the other axis. For example, 300 of a
             ' 600 wide panel gives 0.5, which becomes 200 on a 400 high panel.
-            orientation_temp = SplitContainer4.SplitterDistance / SplitContainer4.Width
+            splitter_ratio = SplitContainer4.SplitterDistance / SplitContainer4.Width
             SplitContainer4.Orientation = Orientation.Horizontal
-            SplitContainer4.SplitterDistance = SplitContainer4.Height * orientation_temp
+            SplitContainer4.SplitterDistance = SplitContainer4.Height * splitter_ratio
         Else
-            orientation_temp = SplitContainer4.SplitterDistance / SplitContainer4.Height
+            splitter_ratio = SplitContainer4.SplitterDistance / SplitContainer4.Height
             SplitContainer4.Orientation = Orientation.Vertical
-            SplitContainer4.SplitterDistance = SplitContainer4.Width * orientation_temp
+            SplitContainer4.SplitterDistance = SplitContainer4.Width * splitter_ratio
         End If
     End Sub
     Private Sub ToolStripButton48_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton48.Click
@@ -226,8 +226,8 @@ Partial Public Class frmDataSync
             ElseIf lastThree = "set" Then
                 ' For "set" links the file name without extension carries the ID handed to the
                 ' input box, and the report is rebuilt only when that box was not cancelled.
-                Dim ID_LID = System.IO.Path.GetFileNameWithoutExtension(str_url)
-                current_OPID = ID_LID
+                Dim option_id = System.IO.Path.GetFileNameWithoutExtension(str_url)
+                current_OPID = option_id
                 myinputbox_Type = 5
                 Dim myinputbox As New frmMyInputBox
                 myinputbox.Location = Me.Location
@@ -273,16 +273,16 @@ Partial Public Class frmDataSync
     Private Sub save_imported_data_to_new_shapefile()
         Dim shp = AxMap2.get_Shapefile(current_layer)
         ' An empty name means the save dialog was cancelled, and nothing is written.
-        Dim tempfilename = save_shp_dialog(SaveFileDialog1, 1, "", True)
-        If tempfilename = "" Then
+        Dim new_filename = save_shp_dialog(SaveFileDialog1, 1, "", True)
+        If new_filename = "" Then
             Exit Sub
         Else
-            shp.SaveAs(tempfilename)
-            add_file_to_FEAST_project(3, tempfilename)
+            shp.SaveAs(new_filename)
+            add_file_to_FEAST_project(3, new_filename)
             Import_file_Save_Status = 2
             ' This runs after SaveAs, so the saved file set already exists when its projection
             ' file is rewritten.
-            rewrite_projection_file_3857(tempfilename)
+            rewrite_projection_file_3857(new_filename)
         End If
     End Sub
     ''' <summary>
@@ -381,8 +381,8 @@ Partial Public Class frmDataSync
         AxMap2.Visible = True
         'update status information and progress bar
         current_layer = 0
-        Dim shp = OpenShapeFile(filename, AxMap2, True)
-        ToolStripStatusLabel7.Text = shp
+        Dim opened_file = OpenShapeFile(filename, AxMap2, True)
+        ToolStripStatusLabel7.Text = opened_file
         'update layer transparency to 50%
         set_layer_trans(AxMap2, ToolStripComboBox10, current_layer)
         ToolStripStatusLabel8.Text = "Loading source data (1/3)..."
@@ -503,8 +503,8 @@ Partial Public Class frmDataSync
     ''' US_BackgroundMap falls back to 13 when no setting exists.
     ''' </summary>
     Private Sub change_background_map()
-        Dim ID_LID As Object = 28
-        current_OPID = ID_LID
+        Dim option_id As Object = 28
+        current_OPID = option_id
         myinputbox_Type = 5
         Dim myinputbox As New frmMyInputBox
         myinputbox.Location = Me.Location

@@ -11,14 +11,11 @@ Partial Public Class frmDataSync
         ImportValidityCheck = True
 
         'If the report thinks the data has been imported then there is a land name in one of the cell in the MapDataImportGrid in its first column
-        Dim SquareMapInGrid, SpatialMapInGrid, ShapefileMapInGrid, PDmapInGrid, ImportedMapInGrid, ProfileMapInGrid As Object
-        Dim gridrowcount, LandInGrid, SquarePDTotalAvailArea, GridCurrentLandAvailArea As Object
-        Dim MissingColNo, MissingVegCovTypeColNo, MissingVegStructTypeColNo, MissingVegHeightTypeColNo, MissingVegHeightColNo, MissingSoilType, MissingSoilFertility, MissingEFGNo As Object
-        Dim NoErrorMessageCountNo, ErrorMessageCountNo, LastRowCheck, RowError As Object
-        Dim ShowParishWarning, ShowRoughColError, ShowSAColError, ShowErrorMessage, Apostrophe As Object
-        Dim MissingColString As String
-        Dim ProfileLevelCode As Object
-        Dim NoBordersNo As Object
+        Dim SchemaHasFeature, ImportedMapInGrid As Object
+        Dim GridRow, FeatureCount As Object
+        Dim HasUnknownFeature, GroupIndex As Object
+        Dim FIDValue, HasMergeAction, HasDeleteAction As Object
+        Dim GroupID As Object
         Dim Message As Object
 
         'define shapefile
@@ -54,19 +51,19 @@ Partial Public Class frmDataSync
                 ' Row 0 is read before the count is compared, so this loop relies on
                 ' MapDataImportGrid holding at least one row. Starting at -1 and adding 1 first
                 ' lets the exit test sit at the bottom and stop on the last index.
-                LandInGrid = -1
+                GridRow = -1
                 Do
-                    LandInGrid = LandInGrid + 1
-                    If Not IsNothing(MapDataImportGrid.Rows(LandInGrid).Cells("Land name").Value) Then
+                    GridRow = GridRow + 1
+                    If Not IsNothing(MapDataImportGrid.Rows(GridRow).Cells("Land name").Value) Then
                         ' A cell that is Nothing or an empty string does not count as imported.
                         ' The first non-empty land name is enough.
-                        If MapDataImportGrid.Rows(LandInGrid).Cells("Land name").Value <> "" Then
+                        If MapDataImportGrid.Rows(GridRow).Cells("Land name").Value <> "" Then
                             ImportedMapInGrid = True
                             Exit Do
                         End If
                     End If
 
-                    If LandInGrid = MapDataImportGrid.Rows.Count - 1 Then Exit Do
+                    If GridRow = MapDataImportGrid.Rows.Count - 1 Then Exit Do
                 Loop
 
             End If
@@ -117,21 +114,21 @@ Partial Public Class frmDataSync
                 Else
 
                     'Does the import schema have a landscape feature classification field chosen by the user?
-                    SquareMapInGrid = False
-                    LandInGrid = -1
+                    SchemaHasFeature = False
+                    GridRow = -1
                     Do
-                        LandInGrid = LandInGrid + 1
+                        GridRow = GridRow + 1
                         ' Any single row with a FEAST feature value passes this check. This loop
                         ' is reached only when the grid has rows, so Rows(0) exists.
-                        If Not IsNothing(ImportSchemaGrid.Rows(LandInGrid).Cells("FEAST feature").Value) Then
-                            SquareMapInGrid = True
+                        If Not IsNothing(ImportSchemaGrid.Rows(GridRow).Cells("FEAST feature").Value) Then
+                            SchemaHasFeature = True
                             Exit Do
                         End If
 
-                        If LandInGrid = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
+                        If GridRow = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
                     Loop
 
-                    If SquareMapInGrid = False Then
+                    If SchemaHasFeature = False Then
                         ImportValidityCheck = False
                         'Show the check box and the cross and the comment here
                         objWriter.WriteLine("<tr>")
@@ -193,31 +190,31 @@ Partial Public Class frmDataSync
 
                 'Is there any other issue to bring to the attention of the user
                 'Will any polygons be deleted or merged?
-                Apostrophe = False
-                ShowRoughColError = False
-                ' Apostrophe becomes True when any row's Action is Delete, and ShowRoughColError
+                HasDeleteAction = False
+                HasMergeAction = False
+                ' HasDeleteAction becomes True when any row's Action is Delete, and HasMergeAction
                 ' when any row's Action is Merge. The scan has no early exit because both flags
                 ' must see every row.
                 If ImportSchemaGrid.Rows.Count > 0 Then
 
-                    LandInGrid = -1
+                    GridRow = -1
                     Do
-                        LandInGrid = LandInGrid + 1
-                        If ImportSchemaGrid.Rows(LandInGrid).Cells("Action").Value = "Delete" Then
-                            Apostrophe = True
+                        GridRow = GridRow + 1
+                        If ImportSchemaGrid.Rows(GridRow).Cells("Action").Value = "Delete" Then
+                            HasDeleteAction = True
                         End If
 
-                        If ImportSchemaGrid.Rows(LandInGrid).Cells("Action").Value = "Merge" Then
-                            ShowRoughColError = True
+                        If ImportSchemaGrid.Rows(GridRow).Cells("Action").Value = "Merge" Then
+                            HasMergeAction = True
                         End If
 
-                        If LandInGrid = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
+                        If GridRow = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
                     Loop
 
                 End If
                 ' Deletion and merging are shown with the OK icon. They are notes, not critical
                 ' issues, and leave ImportValidityCheck alone.
-                If Apostrophe = True Then
+                If HasDeleteAction = True Then
                     objWriter.WriteLine("<tr>")
                     Message = "The import schema indicates that some feature polygons will be deleted. <a href=" & LH & "sch" & ">Change schema</a>."
                     objWriter.WriteLine("<td class=s1>" & Message & "</td>")
@@ -235,7 +232,7 @@ Partial Public Class frmDataSync
                 objWriter.WriteLine("<td class=s1 style=" & Chr(34) & "text-align: center;" & Chr(34) & "><img title=" & Chr(34) & "OK" & Chr(34) & " style=" & Chr(34) & "border: 0px; width: 32px; height: 32px" & Chr(34) & " src=" & Chr(34) & "graphics/tickbox_yes_32.png" & Chr(34) & "></td>")
                 objWriter.WriteLine("</tr>")
 
-                If ShowRoughColError = True Then
+                If HasMergeAction = True Then
                     objWriter.WriteLine("<tr>")
                     ' US_ConnDirectConTol is shown in metres as the distance within which polygons
                     ' of the same feature type are merged.
@@ -262,16 +259,16 @@ Partial Public Class frmDataSync
                 'Will selected data groups only be imported
                 If US_Shape_Import_Grouping = 1 Then
                     'Is a data group selected
-                    RowError = ToolStripComboBox3.SelectedIndex
+                    GroupIndex = ToolStripComboBox3.SelectedIndex
                     ' SelectedIndex is used directly as the item index, so a group entry must be
                     ' selected here, because an index of -1 gives no item. ItemData 0 means no
                     ' group, and features then go into a new group.
-                    NoBordersNo = CInt(CType(ToolStripComboBox3.Items(RowError), clsItemData).ItemData)
+                    GroupID = CInt(CType(ToolStripComboBox3.Items(GroupIndex), clsItemData).ItemData)
 
-                    If NoBordersNo = 0 Then
+                    If GroupID = 0 Then
                         Message = "No group is seleted, so features will be imported into a new group in the data file (<a href=" & Chr(34) & 40 & ".set" & Chr(34) & ">Change setting</a>)."
                     Else
-                        Message = "Features will be imported into the group " & get_group_name(NoBordersNo) & " in the data file (<a href=" & Chr(34) & 40 & ".set" & Chr(34) & ">Change setting</a>)."
+                        Message = "Features will be imported into the group " & get_group_name(GroupID) & " in the data file (<a href=" & Chr(34) & 40 & ".set" & Chr(34) & ">Change setting</a>)."
                     End If
                 Else
                     ' US_Shape_Import_Grouping 1 uses the chosen group and 2 groups by feature
@@ -308,40 +305,40 @@ Partial Public Class frmDataSync
 
                 'Are the any other issues that the user needs to be made aware of
                 'Do have a data file with landscape features defined?
-                SquarePDTotalAvailArea = get_number_of_features()
-                NoErrorMessageCountNo = False
+                FeatureCount = get_number_of_features()
+                HasUnknownFeature = False
                 If ImportSchemaGrid.Rows.Count > 0 Then
-                    LandInGrid = -1
+                    GridRow = -1
                     Do
-                        LandInGrid = LandInGrid + 1
+                        GridRow = GridRow + 1
                         'Check to see if there is a FID number in the grid
-                        If Not IsNumeric(ImportSchemaGrid.Rows(LandInGrid).Cells("FID").Value) Then
+                        If Not IsNumeric(ImportSchemaGrid.Rows(GridRow).Cells("FID").Value) Then
                             ' This writes back into the grid. A non-numeric, empty FID cell is set
                             ' to Nothing so the IsNothing test below treats a blank cell the same
                             ' as an unset one. Building the report therefore changes
                             ' ImportSchemaGrid, and because the loop stops at the first unknown
                             ' row, rows after it are left as they were.
-                            If ImportSchemaGrid.Rows(LandInGrid).Cells("FID").Value = "" Then ImportSchemaGrid.Rows(LandInGrid).Cells("FID").Value = Nothing
+                            If ImportSchemaGrid.Rows(GridRow).Cells("FID").Value = "" Then ImportSchemaGrid.Rows(GridRow).Cells("FID").Value = Nothing
                         End If
                         'Does the import schema show that the shapefile landscape feature is to be imported as an unknown landscape feature
-                        ShowParishWarning = ImportSchemaGrid.Rows(LandInGrid).Cells("FID").Value
+                        FIDValue = ImportSchemaGrid.Rows(GridRow).Cells("FID").Value
                         ' A row with no FID is imported as the 'Unknown' feature type unless its
                         ' Action is Delete. One such row is enough for the warning, so the scan
                         ' stops there.
-                        If IsNothing(ShowParishWarning) Then
-                            If ImportSchemaGrid.Rows(LandInGrid).Cells("Action").Value <> "Delete" Then
-                                NoErrorMessageCountNo = True
+                        If IsNothing(FIDValue) Then
+                            If ImportSchemaGrid.Rows(GridRow).Cells("Action").Value <> "Delete" Then
+                                HasUnknownFeature = True
                                 Exit Do
                             End If
                         End If
-                        If LandInGrid = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
+                        If GridRow = ImportSchemaGrid.Rows.Count - 1 Then Exit Do
                     Loop
                 End If
 
                 ' The warnings table is written only when the data file already has features or an
                 ' unknown feature type was found. It comes after the start-import link and does
                 ' not affect ImportValidityCheck.
-                If SquarePDTotalAvailArea <> 0 Or NoErrorMessageCountNo = True Then
+                If FeatureCount <> 0 Or HasUnknownFeature = True Then
                     'Add the start of the warning report table
                     objWriter.WriteLine("<h2>Warnings and notes</h2>")
 
@@ -354,9 +351,9 @@ Partial Public Class frmDataSync
                     objWriter.WriteLine("</tr>")
                     objWriter.WriteLine("</thead>")
 
-                    ' SquarePDTotalAvailArea holds the count from get_number_of_features. Any
+                    ' FeatureCount holds the count from get_number_of_features. Any
                     ' non-zero count means the imported features will be added to existing ones.
-                    If SquarePDTotalAvailArea <> 0 Then
+                    If FeatureCount <> 0 Then
                         Message = "The current data file already has landscape features defined. Importing the data will add to these. If you only want the imported features in your data file please do one of the following: (1) delete the existing features within the current data file; (2) add a new empty data file to the project (and set it to the current data file within the project explorer); or (3) create a new project."
                         objWriter.WriteLine("<tr>")
                         objWriter.WriteLine("<td class=s1 style=" & Chr(34) & "text-align: center;" & Chr(34) & "><img title=" & Chr(34) & "Alert" & Chr(34) & " style=" & Chr(34) & "border: 0px; width: 32px; height: 32px" & Chr(34) & " src=" & Chr(34) & "graphics/alert_warning_48.png" & Chr(34) & "></td>")
@@ -364,7 +361,7 @@ Partial Public Class frmDataSync
                         objWriter.WriteLine("</tr>")
                     End If
 
-                    If NoErrorMessageCountNo = True Then
+                    If HasUnknownFeature = True Then
                         Message = "Using the current import schema, some polygons will be imported with an 'Unknown' feature type. If you do not want unknown feature types to be imported, please change the schema so that they are either deleted or allocated to a known FEAST feature type - <a href=" & LH & "sch" & ">Change schema</a>."
                         objWriter.WriteLine("<tr>")
                         objWriter.WriteLine("<td class=s1 style=" & Chr(34) & "text-align: center;" & Chr(34) & "><img title=" & Chr(34) & "Alert" & Chr(34) & " style=" & Chr(34) & "border: 0px; width: 32px; height: 32px" & Chr(34) & " src=" & Chr(34) & "graphics/alert_warning_48.png" & Chr(34) & "></td>")

@@ -27,18 +27,18 @@ Partial Public Class frmDataSync
         ToolStripProgressBar2.Visible = True
         Application.DoEvents()
 
-        Dim p_shape_ID, p_shape_name, p_LU_ID As Object
+        Dim p_FID, p_GID, p_land_name As Object
         Dim db As DAO.Database
         Dim oEngine As DAO.DBEngine
-        Dim comma_loc As Object
-        Dim point_loc As Object
+        Dim close_loc As Object
+        Dim dash_loc As Object
         Dim length As Object
         Dim substring_P As Object
         Dim substring_C As Object
         Dim PID As Object
         Dim CIDtest As Object
         Dim length_P As Object
-        Dim LID, PIDtest, i, x, CID_fromtable, p_LU_name, LIDtest As Object
+        Dim LID, PIDtest, i, x, PID_text, p_feature_name, shape_index As Object
         'first check the LID field exists in the shapefile and add it if not
 
 
@@ -106,35 +106,35 @@ Partial Public Class frmDataSync
                 ToolStripProgressBar2.Value = i
                 Application.DoEvents()
 
-                p_shape_ID = MapDataImportGrid.Rows(i).Cells("FID").Value
+                p_FID = MapDataImportGrid.Rows(i).Cells("FID").Value
                 ' An empty FID counts as no feature, and the land is then named "Unknown".
-                If CStr(p_shape_ID) = "" Then p_shape_ID = Nothing
-                If IsNothing(p_shape_ID) Then p_LU_name = "Unknown" Else p_LU_name = MapDataImportGrid.Rows(i).Cells("Feature name").Value
+                If CStr(p_FID) = "" Then p_FID = Nothing
+                If IsNothing(p_FID) Then p_feature_name = "Unknown" Else p_feature_name = MapDataImportGrid.Rows(i).Cells("Feature name").Value
 
-                p_shape_name = MapDataImportGrid.Rows(i).Cells("GID").Value
+                p_GID = MapDataImportGrid.Rows(i).Cells("GID").Value
 
                 'add a "land" to the ulu table
-                p_LU_ID = get_new_feature_name(p_LU_name)
+                p_land_name = get_new_feature_name(p_feature_name)
                 ' The land is added before get_new_land_details is called, and the LID that call
                 ' returns is written to the grid and the shape.
-                add_new_land_withname(p_shape_name, p_LU_ID, p_shape_ID, 1)
+                add_new_land_withname(p_GID, p_land_name, p_FID, 1)
                 LID = get_new_land_details(1)
 
                 'add the lid to the lid field
                 'add the land name to the lid name field
 
                 MapDataImportGrid.Rows(i).Cells("LID").Value = LID
-                ' This cell stores the value returned by get_new_feature_name, not p_LU_name, and
+                ' This cell stores the value returned by get_new_feature_name, not p_feature_name, and
                 ' the same value goes to the shapefile.
-                MapDataImportGrid.Rows(i).Cells("Land name").Value = p_LU_ID
+                MapDataImportGrid.Rows(i).Cells("Land name").Value = p_land_name
 
                 'get the shape number
-                LIDtest = MapDataImportGrid.Rows(i).Cells("SID").Value
+                shape_index = MapDataImportGrid.Rows(i).Cells("SID").Value
                 'save the LID record and the land name to the shapefile
-                .EditCellValue(LIDfield, LIDtest, LID)
+                .EditCellValue(LIDfield, shape_index, LID)
                 ' SID is the shape index for the edits, and LIDfield and LUfield are the LID and
                 ' Land name fields.
-                .EditCellValue(LUfield, LIDtest, p_LU_ID)
+                .EditCellValue(LUfield, shape_index, p_land_name)
 
 
                 If i = MapDataImportGrid.Rows.Count - 1 Then Exit Do
@@ -171,16 +171,16 @@ Partial Public Class frmDataSync
                     ' ">" at 6, substring_P to "12-3" and "-" at 3, which gives 12 and 3. The rest
                     ' becomes "&7-1>", which gives 7 and 1, and the loop stops because ">" is the
                     ' last character.
-                    comma_loc = InStr(PID, ">")
-                    If comma_loc = 0 Then Exit Do
-                    substring_P = PID.substring(1, comma_loc - 2) 'skip the first &
-                    point_loc = InStr(substring_P, "-")
+                    close_loc = InStr(PID, ">")
+                    If close_loc = 0 Then Exit Do
+                    substring_P = PID.substring(1, close_loc - 2) 'skip the first &
+                    dash_loc = InStr(substring_P, "-")
                     ' Each entry needs a "-" with numbers on both sides, or the Substring or CInt
                     ' calls throw.
-                    CID_fromtable = substring_P.substring(0, point_loc - 1)
+                    PID_text = substring_P.substring(0, dash_loc - 1)
                     length_P = substring_P.length
-                    substring_C = substring_P.substring(point_loc, length_P - point_loc)
-                    PIDtest = CInt(CID_fromtable)
+                    substring_C = substring_P.substring(dash_loc, length_P - dash_loc)
+                    PIDtest = CInt(PID_text)
                     CIDtest = CInt(substring_C)
                     'load the LID
                     LID = MapDataImportGrid.Rows(i).Cells("LID").Value
@@ -189,9 +189,9 @@ Partial Public Class frmDataSync
                     save_parameter_for_LID(LID, PIDtest, CIDtest, db)
 
 
-                    If comma_loc = PID.length Then Exit Do
+                    If close_loc = PID.length Then Exit Do
                     length = PID.length
-                    PID = PID.substring(comma_loc, length - comma_loc)
+                    PID = PID.substring(close_loc, length - close_loc)
                 Loop
             End If
             If i = MapDataImportGrid.Rows.Count - 1 Then Exit Do
@@ -360,14 +360,13 @@ Partial Public Class frmDataSync
 
     Private Sub ImportSchemaGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ImportSchemaGrid.KeyDown
 
-        Dim p_current_row, p_current_column, current_item, nullvalue As Object
+        Dim p_current_row, p_current_column, current_item As Object
         If IsNothing(ImportSchemaGrid.CurrentCell) Then Exit Sub
 
 
         p_current_column = ImportSchemaGrid.CurrentCell.ColumnIndex
         p_current_row = ImportSchemaGrid.CurrentCell.RowIndex
         current_item = ImportSchemaGrid.Rows(p_current_row).Cells(p_current_column).Value
-        nullvalue = -3
 
 
         ' Delete clears the schema cells of the whole row, whichever column is selected, and the
@@ -437,17 +436,17 @@ Partial Public Class frmDataSync
             MsgBox("Please create an import schema first", vbInformation, "Save import schema")
             Exit Sub
         End If
-        Dim uspatext As Object
+        Dim schema_title As Object
         Dim file_name_out As String
-        Dim test_string As Object
-        Dim current_datbase As Object
-        uspatext = ""
+        Dim line_text As Object
+        Dim import_field As Object
+        schema_title = ""
 
-        uspatext = "FEAST import schema"
+        schema_title = "FEAST import schema"
 
-        ' A database must be selected in the combo box, or SelectedItem is Nothing and this line
+        ' A field must be selected in the combo box, or SelectedItem is Nothing and this line
         ' throws.
-        current_datbase = ToolStripComboBox7.SelectedItem.ToString
+        import_field = ToolStripComboBox7.SelectedItem.ToString
 
         Dim SaveFileDialog1 As New SaveFileDialog
         ' The filter says CSV, but the fields are written separated by tabs.
@@ -459,7 +458,7 @@ Partial Public Class frmDataSync
         Else
             SaveFileDialog1.InitialDirectory = lastpath_csv
         End If
-        SaveFileDialog1.FileName = uspatext
+        SaveFileDialog1.FileName = schema_title
         dlgResult = SaveFileDialog1.ShowDialog()
         If dlgResult = DialogResult.Cancel Then Exit Sub
 
@@ -472,40 +471,40 @@ Partial Public Class frmDataSync
         ' The folder is saved to the registry before the file is written.
         SaveSetting(Application.ProductName, "Settings", "lastpath_csv", lastpath_csv)
 
-        ' File layout: a title line, then the database name, then the headers of columns 0, 2, 3
+        ' File layout: a title line, then the import field, then the headers of columns 0, 2, 3
         ' and 4, then one line per row. Column 1 is never written.
         Using sw As StreamWriter = New StreamWriter(file_name_out)
-            sw.WriteLine(uspatext)
-            sw.WriteLine(current_datbase)
+            sw.WriteLine(schema_title)
+            sw.WriteLine(import_field)
 
-            test_string = ""
+            line_text = ""
 
-            ' test_string starts empty, so no tab is added before the first header.
-            If test_string <> "" Then test_string = test_string & vbTab
+            ' line_text starts empty, so no tab is added before the first header.
+            If line_text <> "" Then line_text = line_text & vbTab
 
-            test_string = test_string & ImportSchemaGrid.Columns(0).HeaderText
-            If test_string <> "" Then test_string = test_string & vbTab
+            line_text = line_text & ImportSchemaGrid.Columns(0).HeaderText
+            If line_text <> "" Then line_text = line_text & vbTab
 
-            test_string = test_string & ImportSchemaGrid.Columns(2).HeaderText
-            If test_string <> "" Then test_string = test_string & vbTab
-            test_string = test_string & ImportSchemaGrid.Columns(3).HeaderText
-            If test_string <> "" Then test_string = test_string & vbTab
-            test_string = test_string & ImportSchemaGrid.Columns(4).HeaderText
+            line_text = line_text & ImportSchemaGrid.Columns(2).HeaderText
+            If line_text <> "" Then line_text = line_text & vbTab
+            line_text = line_text & ImportSchemaGrid.Columns(3).HeaderText
+            If line_text <> "" Then line_text = line_text & vbTab
+            line_text = line_text & ImportSchemaGrid.Columns(4).HeaderText
 
-            sw.WriteLine(test_string)
+            sw.WriteLine(line_text)
 
             For i As Integer = 0 To ImportSchemaGrid.Rows.Count - 1
 
-                test_string = ""
+                line_text = ""
                 ' An empty cell still gets its tab, so every row line has four fields.
-                test_string = test_string & ImportSchemaGrid.Rows(i).Cells(0).Value
-                test_string = test_string & vbTab
-                test_string = test_string & ImportSchemaGrid.Rows(i).Cells(2).Value
-                test_string = test_string & vbTab
-                test_string = test_string & ImportSchemaGrid.Rows(i).Cells(3).Value
-                test_string = test_string & vbTab
-                test_string = test_string & ImportSchemaGrid.Rows(i).Cells(4).Value
-                sw.WriteLine(test_string)
+                line_text = line_text & ImportSchemaGrid.Rows(i).Cells(0).Value
+                line_text = line_text & vbTab
+                line_text = line_text & ImportSchemaGrid.Rows(i).Cells(2).Value
+                line_text = line_text & vbTab
+                line_text = line_text & ImportSchemaGrid.Rows(i).Cells(3).Value
+                line_text = line_text & vbTab
+                line_text = line_text & ImportSchemaGrid.Rows(i).Cells(4).Value
+                sw.WriteLine(line_text)
             Next
         End Using
 

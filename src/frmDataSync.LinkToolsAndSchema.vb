@@ -15,16 +15,16 @@ Partial Class frmDataSync
         ' AxMap1.Shapefile(0).
         AxMap1.RemoveLayer(0)
 
-        'get LID which represents the land group
+        'get the FileID of the layer chosen
         Dim idx As Object
         idx = ToolStripComboBox5.SelectedIndex
-        Dim LID As Object
-        LID = CInt(CType(ToolStripComboBox5.Items(idx), clsItemData).ItemData)
+        Dim FileID As Object
+        FileID = CInt(CType(ToolStripComboBox5.Items(idx), clsItemData).ItemData)
 
         'get layer path as this is the index in the layers table
         Dim linkpath As Object
         ' The layer path is the key used in the layers table.
-        linkpath = get_layer_details_from_db(0, LID, 1)
+        linkpath = get_layer_details_from_db(0, FileID, 1)
         ToolStripStatusLabel3.Text = linkpath
 
         linkpath = OpenShapeFile(linkpath, AxMap1, True)
@@ -409,7 +409,7 @@ gotnext:
 
         'fill the first column with all the values of a source shapefile
         'doesn't need to be a subroutine because too specific.
-        Dim val As Object
+        Dim rowidx As Object
         Dim field_val() As String
 
         ' Only rows not yet linked (LID = 0) are offered for the schema, and each distinct value
@@ -426,9 +426,9 @@ gotnext:
             ' Empty values get no schema row.
             If field_val(fv) <> "" Then
                 ImportSchemaGrid.Rows.Add()
-                val = ImportSchemaGrid.Rows.Count - 1
-                ImportSchemaGrid.Rows(val).Cells("Import data").Value = field_val(fv)
-                ImportSchemaGrid.Rows(val).Cells("Action").Value = "Import as is"
+                rowidx = ImportSchemaGrid.Rows.Count - 1
+                ImportSchemaGrid.Rows(rowidx).Cells("Import data").Value = field_val(fv)
+                ImportSchemaGrid.Rows(rowidx).Cells("Action").Value = "Import as is"
             End If
         Next
 
@@ -471,12 +471,12 @@ gotnext:
         Dim val As Object
         Dim tbl As Object
 
-        Dim fld As Object
-        fld = ToolStripStatusLabel7.Text
+        Dim shp_file As Object
+        shp_file = ToolStripStatusLabel7.Text
         Dim tempName As Object
         ' The DAO dBASE driver opens the folder as the database and the .dbf file as a table. The
         ' short name keeps the folder and file name in the form that driver accepts.
-        tempName = GetShortName(fld)
+        tempName = GetShortName(shp_file)
         Dim sFolderName As Object
         sFolderName = Path.GetDirectoryName(tempName)
         tbl = Path.GetFileNameWithoutExtension(tempName)

@@ -9,30 +9,30 @@ Partial Public Class frmDataSync
 
 #Region "Error handling"
     Private Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
-        Dim msg = "", eline = 0
+        Dim err_detail = "", err_num = 0
         ' In .NET 4.0 the HResult property cannot be read from outside the exception, so the
         ' private field is read by reflection. If the field is not found, 0 is used.
         Dim hr As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim er As Integer = If(hr Is Nothing, 0, CInt(hr.GetValue(e.Exception)))
-        ' The HResult is passed in the slot the reporting routine takes as the error line.
-        eline = er
-        Dim calling_proc = "Form level: Exception: " & e.Exception.Message
-        Dim stackTraceStr As New System.Diagnostics.StackTrace(e.Exception, True)
-        Dim stackTraceData = stackTraceStr.ToString()
-        msg = "Exception:" & vbNewLine & stackTraceData
-        unhandled_error_reporting(calling_proc, "Data sync", eline, msg, False)
+        ' The HResult is passed as the error number.
+        err_num = er
+        Dim err_msg = "Form level: Exception: " & e.Exception.Message
+        Dim trace As New System.Diagnostics.StackTrace(e.Exception, True)
+        Dim stackTraceData = trace.ToString()
+        err_detail = "Exception:" & vbNewLine & stackTraceData
+        unhandled_error_reporting(err_msg, "Data sync", err_num, err_detail, False)
         Me.Close()
     End Sub
     Private Sub CurrentDomain_UnhandledException(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
         Dim ex As Exception = CType(e.ExceptionObject, Exception)
         Dim hr As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim er As Integer = If(hr Is Nothing, 0, CInt(hr.GetValue(ex)))
-        Dim at As Object = ex.StackTrace.ToString
-        Dim it As Object = If(ex.InnerException Is Nothing, "", ex.InnerException.StackTrace.ToString)
-        Dim msg = "Exception:" & vbNewLine & at & vbNewLine & vbNewLine & "Inner exception:" & vbNewLine & it
-        Dim eline = er
-        Dim calling_proc = "Form level: Exception: " & ex.Message & "; Inner exception: " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message)
-        unhandled_error_reporting(calling_proc, "Data sync", eline, msg, False)
+        Dim stack As Object = ex.StackTrace.ToString
+        Dim inner_stack As Object = If(ex.InnerException Is Nothing, "", ex.InnerException.StackTrace.ToString)
+        Dim err_detail = "Exception:" & vbNewLine & stack & vbNewLine & vbNewLine & "Inner exception:" & vbNewLine & inner_stack
+        Dim err_num = er
+        Dim err_msg = "Form level: Exception: " & ex.Message & "; Inner exception: " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message)
+        unhandled_error_reporting(err_msg, "Data sync", err_num, err_detail, False)
         Me.Close()
     End Sub
 #End Region
@@ -136,14 +136,14 @@ Partial Public Class frmDataSync
         If Me.ToolStripComboBox5.Items.Count > 0 Then
             Me.ToolStripComboBox5.SelectedIndex = 0
             Dim idx = Me.ToolStripComboBox5.SelectedIndex
-            ' The combo item's ItemData holds the LID, which is used to look up the layer file to
+            ' The combo item's ItemData holds the FileID, which is used to look up the layer file to
             ' open.
-            Dim LID = CInt(CType(ToolStripComboBox5.Items(idx), clsItemData).ItemData)
-            Dim t2 = get_layer_details_from_db(0, LID, 1)
-            Me.ToolStripStatusLabel3.Text = CStr(t2)
+            Dim FileID = CInt(CType(ToolStripComboBox5.Items(idx), clsItemData).ItemData)
+            Dim layer_file = get_layer_details_from_db(0, FileID, 1)
+            Me.ToolStripStatusLabel3.Text = CStr(layer_file)
             Me.ToolStripStatusLabel2.Text = current_fmdb
 
-            t2 = OpenShapeFile(CStr(t2), Me.AxMap1, True)
+            layer_file = OpenShapeFile(CStr(layer_file), Me.AxMap1, True)
             shp_fields_combobox_list(Me.ToolStripComboBox1, 0)
             ShapeList()
 
@@ -200,8 +200,6 @@ Partial Public Class frmDataSync
         Dim layerhandle, sIndex As Integer
         With Me.AxMap2
             If .IdentifiedShapes.Count > 0 Then
-                Dim bnd = CInt(0)
-                Dim r = True
                 ' When the map has no layers, the loop body never runs and only the report refresh
                 ' below happens.
                 Dim i = .NumLayers()
@@ -243,11 +241,11 @@ Partial Public Class frmDataSync
         ' Split the text into rows
         rows = pastedData.TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(New String() {Environment.NewLine}, StringSplitOptions.None)
 
-        Dim onecell = False
+        Dim multiCell = False
         ' When more than one cell is selected, each pasted value is written into every selected
         ' cell. The last value pasted is what remains in them.
         If dgv.SelectedCells.Count > 1 Then
-            onecell = True
+            multiCell = True
         End If
         ' Any exception ends the paste with a message. This includes having no selected cell or
         ' writing past the last row or column, and cells written before the error keep their new
@@ -264,7 +262,7 @@ Partial Public Class frmDataSync
 
                 For j As Integer = 0 To cells.Length - 1
 
-                    If onecell = False Then 'cannot assign multiple values to one cell!
+                    If multiCell = False Then 'cannot assign multiple values to one cell!
                         With dgv.Item(colIndex, rowIndex)
                             .Value = cells(j).TrimStart
                         End With

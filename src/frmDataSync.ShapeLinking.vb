@@ -13,10 +13,10 @@ Partial Public Class frmDataSync
     '********************************************************************************************
     Private Sub ShapeList()
         Cursor.Current = Cursors.WaitCursor : Me.UseWaitCursor = True
-        Dim fname, LH, sindex, numshps, check_sid, linkchk As Object
+        Dim fname, LH, sindex, idx, rowidx, linkchk As Object
         Dim shp As MapWinGIS.Shape
-        numshps = ToolStripComboBox6.SelectedIndex
-        linkchk = CType(ToolStripComboBox6.Items(numshps), clsItemData).ItemData
+        idx = ToolStripComboBox6.SelectedIndex
+        linkchk = CType(ToolStripComboBox6.Items(idx), clsItemData).ItemData
         MapDataGrid.Visible = False
         MapDataGrid.Rows.Clear()
         MapDataGrid.Columns.Clear()
@@ -45,20 +45,20 @@ Partial Public Class frmDataSync
                     sindex = sindex + 1
                     shp = .Shape(sindex)
                     MapDataGrid.Rows.Add()
-                    check_sid = MapDataGrid.Rows.Count - 1
-                    MapDataGrid.Rows.Item(check_sid).Cells("SID").Value = sindex
+                    rowidx = MapDataGrid.Rows.Count - 1
+                    MapDataGrid.Rows.Item(rowidx).Cells("SID").Value = sindex
                     For j = 0 To .NumFields - 1
                         fname = .Table.Field(j).Name
                         If (fname = "LID" Or fname = "Land name") Then
-                            MapDataGrid.Rows.Item(check_sid).Cells(fname).Value = .CellValue(j, sindex)
+                            MapDataGrid.Rows.Item(rowidx).Cells(fname).Value = .CellValue(j, sindex)
                         End If
                     Next
                     ' In link mode 2, shapes with a nonzero LID count as already linked and their
                     ' rows are hidden.
                     If (linkchk = 2) Then
-                        If (MapDataGrid.Rows.Item(check_sid).Cells("LID").Value <> 0) Then
+                        If (MapDataGrid.Rows.Item(rowidx).Cells("LID").Value <> 0) Then
                             'hide rows that have already been linked
-                            MapDataGrid.Rows.Item(check_sid).Visible = False
+                            MapDataGrid.Rows.Item(rowidx).Visible = False
                         End If
                     End If
                     If (sindex = .NumShapes - 1) Then
@@ -79,10 +79,10 @@ Partial Public Class frmDataSync
     End Sub
 
     Private Sub Load_MapDataGrid(ByVal LH As Integer, ByVal dgv As DataGridView, ByVal TSlabel As ToolStripStatusLabel)
-        Dim fname, sindex, numshps, check_sid, linkchk As Object
+        Dim fname, sindex, idx, rowidx, linkchk As Object
 
-        numshps = ToolStripComboBox6.SelectedIndex
-        linkchk = CType(ToolStripComboBox6.Items(numshps), clsItemData).ItemData
+        idx = ToolStripComboBox6.SelectedIndex
+        linkchk = CType(ToolStripComboBox6.Items(idx), clsItemData).ItemData
 
         dgv.Visible = False
         dgv.Rows.Clear()
@@ -112,12 +112,12 @@ Partial Public Class frmDataSync
                     sindex = sindex + 1
                     ToolStripProgressBar2.Value = sindex
                     dgv.Rows.Add()
-                    check_sid = dgv.Rows.Count - 1
-                    dgv.Rows.Item(check_sid).Cells("SID").Value = sindex
+                    rowidx = dgv.Rows.Count - 1
+                    dgv.Rows.Item(rowidx).Cells("SID").Value = sindex
                     'put data 
                     For j = 0 To .NumFields - 1
                         fname = .Table.Field(j).Name
-                        dgv.Rows.Item(check_sid).Cells(fname).Value = .CellValue(j, sindex)
+                        dgv.Rows.Item(rowidx).Cells(fname).Value = .CellValue(j, sindex)
                     Next
                     If (sindex = .NumShapes - 1) Then
                         Exit Do
@@ -201,7 +201,7 @@ Partial Public Class frmDataSync
         ' to the LID field of the shapefile
         ' or with LID blank
         ' based on matching Land names
-        Dim i, j, LID_index_Shpfl, Landname_index_Shpfl, LID, Landname, fvlid, fvlandname, fvj, reply, procp
+        Dim i, j, LID_index_Shpfl, Landname_index_Shpfl, LID, Landname, fvlid, fvlandname, fvj, reply
         Dim linkprocname
         If (LinkBy = 1) Then
             linkprocname = "using Land names"
@@ -219,7 +219,6 @@ Partial Public Class frmDataSync
             .StartEditingTable()
             LID_index_Shpfl = get_shape_index_from_name(AxMap1.Shapefile(0), "LID")
             Landname_index_Shpfl = get_shape_index_from_name(AxMap1.Shapefile(0), "Land name")
-            procp = 0
             i = -1
             ' Both grids must hold at least one row, since row 0 is read before any count check.
             Do
@@ -338,11 +337,11 @@ Partial Public Class frmDataSync
         Dim shp As MapWinGIS.Shapefile
         Dim FieldName As String
         Dim LabelField As String
-        Dim rowid As Integer
+        Dim idx As Integer
         shp = Amap.Shapefile(current_layer)
         FieldName = ""
-        rowid = tscbo.SelectedIndex()
-        LabelField = tscbo.Items(rowid).ToString
+        idx = tscbo.SelectedIndex()
+        LabelField = tscbo.Items(idx).ToString
         ' Square brackets make the label expression take the field value, such as "[Land name]".
         FieldName = FieldName & "[" & LabelField & "]"
         ' Numeric labels show two decimals, so 3.14159 shows as "3.14".

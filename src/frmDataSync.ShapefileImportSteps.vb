@@ -17,12 +17,11 @@ Partial Public Class frmDataSync
         Dim UQS_line_count As Int32 = File.ReadAllLines(csvfile).Length
 
         Dim csvline As Object
-        Dim i As Object = 0
         Dim linenumber As Object = 0
         Dim tab As Char = vbTab
 
-        Dim columncount As Object = 0
-        Dim contents As Object = 0
+        Dim rowidx As Object = 0
+        Dim cellidx As Object = 0
 
         'go into file
         For Each line In System.IO.File.ReadAllLines(csvfile)
@@ -60,30 +59,30 @@ Partial Public Class frmDataSync
 
             Else
                 ImportSchemaGrid.Rows.Add()
-                columncount = ImportSchemaGrid.Rows.Count - 1
+                rowidx = ImportSchemaGrid.Rows.Count - 1
                 Dim words As String() = line.Split(tab)
 
                 For w As Integer = 0 To words.GetUpperBound(0)
                     If w = 0 Then
-                        contents = 0
+                        cellidx = 0
                     Else
                         ' Schema column w goes to grid cell w+1, except the first, which goes to
                         ' cell 0; cell 1 is kept for the feature type name. Example: words a, b, c
                         ' fill cells 0, 2 and 3.
-                        contents = w + 1
+                        cellidx = w + 1
                     End If
-                    ImportSchemaGrid.Rows(columncount).Cells.Item(contents).Value = words(w)
+                    ImportSchemaGrid.Rows(rowidx).Cells.Item(cellidx).Value = words(w)
 
                     ' The third word holds a feature type code. When it is empty the name is shown
                     ' as "Unknown"; otherwise the code is looked up in the feature type
                     ' dictionary.
                     If w = 2 Then
                         If words(w) = "" Then
-                            ImportSchemaGrid.Rows(columncount).Cells(1).Value = "Unknown"
+                            ImportSchemaGrid.Rows(rowidx).Cells(1).Value = "Unknown"
                         Else
-                            Dim gh As Object = CInt(words(w))
-                            If Not IsNothing(gh) = True Then
-                                ImportSchemaGrid.Rows(columncount).Cells(1).Value = Feature_Type_Name_data_dictionary(gh)
+                            Dim feature_code As Object = CInt(words(w))
+                            If Not IsNothing(feature_code) = True Then
+                                ImportSchemaGrid.Rows(rowidx).Cells(1).Value = Feature_Type_Name_data_dictionary(feature_code)
                             End If
                         End If
                     End If
@@ -157,7 +156,7 @@ Partial Public Class frmDataSync
         Me.ToolStripProgressBar2.Maximum = MergeCount
         Me.ToolStripProgressBar2.Visible = True
         Me.ToolStripStatusLabel8.Visible = True
-        Dim gob As New ListBox
+        Dim merged_sids As New ListBox
         Application.DoEvents()
 
         Dim c As Object = 0
@@ -176,7 +175,7 @@ Partial Public Class frmDataSync
                 If MapDataImportGrid.Rows(i2).Cells("MergeID").Value = ids Then
                     i3 = MapDataImportGrid.Rows(i2).Cells("SID").Value
                     shapefile_layer.ShapeSelected(i3) = True
-                    gob.Items.Add(i3)
+                    merged_sids.Items.Add(i3)
                 End If
                 If i2 = MapDataImportGrid.Rows.Count - 1 Then Exit Do
             Loop
@@ -202,9 +201,9 @@ Partial Public Class frmDataSync
         ' grid still point at the same shapes while later groups are being selected.
         Do
             ind = ind + 1
-            Dim i As Object = CInt(gob.Items.Item((ind)).ToString)
+            Dim i As Object = CInt(merged_sids.Items.Item((ind)).ToString)
             shapefile_layer.ShapeSelected(i) = True
-            If ind = gob.Items.Count - 1 Then Exit Do
+            If ind = merged_sids.Items.Count - 1 Then Exit Do
         Loop
 
         Aggregate_Features_central_02_delete_selected(AxMap2)
@@ -402,9 +401,9 @@ Partial Public Class frmDataSync
         Dim shapefile_layer As MapWinGIS.Shapefile = AxMap2.Shapefile(current_layer)
 
         'make sure both shapefiles are in the same projection
-        Dim code_13035 As Object = reproject_3857_to_3035(current_layer, "3035", False, AxMap2)
+        Dim proj_layer As Object = reproject_3857_to_3035(current_layer, "3035", False, AxMap2)
 
-        Dim shapefile_layer_3035 As MapWinGIS.Shapefile = AxMap2.Shapefile(code_13035)
+        Dim shapefile_layer_3035 As MapWinGIS.Shapefile = AxMap2.Shapefile(proj_layer)
 
         'get ids for shapes to delete
         Dim al_del As New Collections.Generic.List(Of Integer)
@@ -414,12 +413,12 @@ Partial Public Class frmDataSync
             ToolStripProgressBar2.Value = c
             ' Grid row c is read as the row for shape c, so the grid order must match the shape
             ' order of the layer.
-            Dim x_def As Object = MapDataImportGrid.Rows(c).Cells("SID").Value
+            Dim sid As Object = MapDataImportGrid.Rows(c).Cells("SID").Value
             Dim shape_y As MapWinGIS.Shape = shapefile_layer_3035.Shape(c)
 
             'get featuid(s) to check
             Dim fieldind As Object = ToolStripComboBox7.SelectedIndex
-            Dim dval As Object = shapefile_layer_3035.CellValue(fieldind, x_def)
+            Dim dval As Object = shapefile_layer_3035.CellValue(fieldind, sid)
 
             ' A shape already marked for deletion is not used as an outer shape, so two identical
             ' shapes cannot delete each other.
@@ -431,10 +430,10 @@ Partial Public Class frmDataSync
                 If c = b Then Continue For
                 If al_del.Contains(b) Then Continue For
                 Dim shape_x As MapWinGIS.Shape = shapefile_layer_3035.Shape(b)
-                Dim lal As String = shapefile_layer_3035.CellValue(fieldind, b).ToString
+                Dim other_val As String = shapefile_layer_3035.CellValue(fieldind, b).ToString
                 ' Containment is only tested between shapes with the same value in the selected
                 ' import field.
-                If Not dval = lal Then Continue For
+                If Not dval = other_val Then Continue For
 
                 Dim is_cont As Boolean = IsShapeContained(shape_x, shape_y)
                 If is_cont = True Then
@@ -453,12 +452,12 @@ Partial Public Class frmDataSync
         Dim ind As Object = -1
         Do
             ind = ind + 1
-            Dim x_def As Object = MapDataImportGrid.Rows(ind).Cells("SID").Value
+            Dim sid As Object = MapDataImportGrid.Rows(ind).Cells("SID").Value
             If MapDataImportGrid.Rows(ind).Cells("Import action").Value = "Delete" Then
                 MapDataImportGrid.Rows(ind).Cells("SID").Style.BackColor = Color.Orange
-                shapefile_layer.ShapeSelected(x_def) = True
+                shapefile_layer.ShapeSelected(sid) = True
             Else
-                shapefile_layer.ShapeSelected(x_def) = False
+                shapefile_layer.ShapeSelected(sid) = False
             End If
 
             If ind = MapDataImportGrid.Rows.Count - 1 Then Exit Do

@@ -3,9 +3,9 @@ Partial Public Class frmGISGen
 
     Sub cat_load(LH, dbid)
 
-        Dim col_class_name, col_class_num, col_var_type, col_past_grid
-        col_var_type = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 13)
-        If col_var_type = 0 Then
+        Dim cat_number, cat_exclude, cat_range_type, field_no
+        cat_range_type = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 13)
+        If cat_range_type = 0 Then
             Exit Sub
         End If
 
@@ -19,9 +19,9 @@ Partial Public Class frmGISGen
         KeyGrid.Rows.Clear()
         KeyGrid.Columns.Clear()
 
-        Dim field_index, col_catfield_name, var_indic
+        Dim field_name, var_indic
         Dim atr_field, var_cat_type, col_col_ramp
-        Dim cat_field_idx, cat_field_ramp, var_bounds, var_rast_buff
+        Dim cat_field_idx, excl_vals, range_min, range_max
 
         var_cat_type = modGetDataUser.get_layer_details_from_db(Nothing, dbid, 17) 'get the map layer category type from the db
 
@@ -32,44 +32,42 @@ Partial Public Class frmGISGen
         If IsNothing(var_indic) Then
             Exit Sub
         End If
-        col_past_grid = 0
-        col_catfield_name = ""
+        field_no = 0
 
         ' A negative indicator holds a shapefile field position, so -3 means field 3. The name is
         ' read from the shapefile now, not from the stored settings.
         If var_indic < 0 Then
-            col_past_grid = Math.Abs(var_indic)
+            field_no = Math.Abs(var_indic)
 
             'ensure we are grabbing the correct field name, in case the shapefile has changed since the sqlite was last accessed
-            atr_field = sf.Field(col_past_grid).Name
-            col_catfield_name = atr_field
+            atr_field = sf.Field(field_no).Name
         Else
             atr_field = modGetDataCore.get_indicator_details(var_indic, 1)
         End If
 
         col_col_ramp = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 10)
-        col_class_name = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 11)
-        col_class_num = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 12)
-        var_bounds = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 14)
-        var_rast_buff = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 15)
-        cat_field_ramp = col_class_num
+        cat_number = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 11)
+        cat_exclude = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 12)
+        range_min = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 14)
+        range_max = modGetDataUser.get_layer_details_from_db(current_user_map, dbid, 15)
+        excl_vals = cat_exclude
         cat_field_idx = var_indic
 
         var_cat_type = modGetDataUser.get_layer_details_from_db(Nothing, dbid, 17) 'get the map layer category type from the db
 
         If var_cat_type = 1 Then    'means it is an attribute-based category
             If var_indic < 0 Then
-                field_index = atr_field 'get the field name
+                field_name = atr_field 'get the field name
             Else
-                field_index = modGetDataGIS.get_DBF_name(cat_field_idx)
+                field_name = modGetDataGIS.get_DBF_name(cat_field_idx)
             End If
 
         Else    'it is a raster based category type
-            field_index = sf.Field(cat_field_idx).Name
-            atr_field = field_index
+            field_name = sf.Field(cat_field_idx).Name
+            atr_field = field_name
         End If
 
-        modGISCore.cat_categorise(field_index, col_col_ramp, cat_field_ramp, LH, col_var_type, var_bounds, var_rast_buff, col_class_name, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
+        modGISCore.cat_categorise(field_name, col_col_ramp, excl_vals, LH, cat_range_type, range_min, range_max, cat_number, AxMap1, KeyGrid, CatTempGrid, ToolStripProgressBar1, ToolStripStatusLabel6)
 
         ' For category type 3, the legend's first column is blanked and the second is numbered 1,
         ' 2, 3 and so on.
@@ -86,14 +84,14 @@ Partial Public Class frmGISGen
         End If
 
         ' The report text builds up over successive calls, one legend per categorised layer.
-        map_prop_report_layers = map_prop_report_layers & modHTML.map_print_key(AxMap1, KeyGrid, ChartData, atr_field, cat_field_idx, col_class_num, var_cat_type, col_past_grid, Layerfilename)
+        map_prop_report_layers = map_prop_report_layers & modHTML.map_print_key(AxMap1, KeyGrid, ChartData, atr_field, cat_field_idx, cat_exclude, var_cat_type, field_no, Layerfilename)
 
     End Sub
     Private Sub open_shapefile(ByVal sfile As String, ByVal layervis As Boolean)
-        Dim sf As New MapWinGIS.Shapefile, add_scalebar
+        Dim sf As New MapWinGIS.Shapefile, layer_index
         sf.Open(sfile)
         AxMap1.AddLayer(sf, layervis)
-        add_scalebar = AxMap1.NumLayers - 1
+        layer_index = AxMap1.NumLayers - 1
         ' An empty shapefile has no extent to zoom to, so the view falls back to the defaults. A
         ' default scale of -1000 selects europe_view.
         If sf.NumShapes = 0 Then
@@ -105,7 +103,7 @@ Partial Public Class frmGISGen
                 AxMap1.Latitude = US_DefaultLat
             End If
         Else
-            AxMap1.ZoomToLayer(add_scalebar)
+            AxMap1.ZoomToLayer(layer_index)
         End If
 
     End Sub
@@ -177,15 +175,15 @@ Partial Public Class frmGISGen
             ' Each class matches one value. With fn "LU" and a GeoData value of 5, the expression
             ' is "[LU] = 5".
             newCategory.Expression = "[" & fn & "] = " & con_val
-            Dim collinetype As Object
-            collinetype = System.Drawing.ColorTranslator.FromHtml(con_col)
+            Dim fill_colour As Object
+            fill_colour = System.Drawing.ColorTranslator.FromHtml(con_col)
 
-            newCategory.DrawingOptions.FillColor = collinetype
+            newCategory.DrawingOptions.FillColor = fill_colour
 
             sf.Categories.ApplyExpressions()
 
             KeyGrid.Rows(cur_row).Cells("Value").Value = con_class_nm
-            KeyGrid.Rows(cur_row).Cells("Colour").Style.BackColor = collinetype
+            KeyGrid.Rows(cur_row).Cells("Colour").Style.BackColor = fill_colour
 
             ToolStripProgressBar1.Value = lll
 

@@ -10,7 +10,7 @@ Partial Class frmGISGen
     ''' </summary>
     Private Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
         Dim err_number As Object = 0
-        Dim err_icon As Object
+        Dim err_msg As Object
         Dim err_stack As Object = ""
 
         ' Exception.HResult has no public getter on .NET Framework 4.0, so the private backing
@@ -19,7 +19,7 @@ Partial Class frmGISGen
         Dim err_no As Integer = If(fi Is Nothing, 0, CInt(fi.GetValue(e.Exception)))
         err_number = err_no
 
-        err_icon = "Form level: Exception: " & e.Exception.Message
+        err_msg = "Form level: Exception: " & e.Exception.Message
 
         Dim rstack As Object
         ' Passing True asks for file and line numbers, which appear only where debug symbols are
@@ -28,7 +28,7 @@ Partial Class frmGISGen
         rstack = st.ToString
 
         err_stack = "Exception:" & vbCrLf & rstack
-        unhandled_error_reporting(CStr(err_icon), "Map viewer: " & MapViewer_Mode, CInt(err_number), CStr(err_stack), False)
+        unhandled_error_reporting(CStr(err_msg), "Map viewer: " & MapViewer_Mode, CInt(err_number), CStr(err_stack), False)
         ' Close runs only after the report is written, so the report still reaches the log if
         ' closing fails.
         Close()
@@ -41,7 +41,7 @@ Partial Class frmGISGen
     ''' </summary>
     Private Sub CurrentDomain_UnhandledException(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
         Dim err_number As Object
-        Dim err_icon As Object
+        Dim err_msg As Object
 
         Dim ex As Exception = DirectCast(e.ExceptionObject, Exception)
         Dim fi As System.Reflection.FieldInfo = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -55,9 +55,9 @@ Partial Class frmGISGen
         Dim err_stack2 As Object = If(ex.InnerException Is Nothing, "", ex.InnerException.StackTrace)
         err_stack = "Exception:" & vbCrLf & err_stack1 & vbCrLf & vbCrLf & "Inner exception:" & vbCrLf & err_stack2
         err_number = err_no
-        err_icon = "Form level: Exception: " & ex.Message & "; Inner exception: " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message)
+        err_msg = "Form level: Exception: " & ex.Message & "; Inner exception: " & If(ex.InnerException Is Nothing, "", ex.InnerException.Message)
 
-        unhandled_error_reporting(CStr(err_icon), "Map viewer: " & MapViewer_Mode, CInt(err_number), CStr(err_stack), False)
+        unhandled_error_reporting(CStr(err_msg), "Map viewer: " & MapViewer_Mode, CInt(err_number), CStr(err_stack), False)
         Close()
 
     End Sub

@@ -19,29 +19,29 @@ Partial Public Class frmGISGen
         Me.KeyGrid.Columns.Add("CatVal", "CatVal")
 
 
-        Dim newCat, r, g, b, c, row, step_, max, numCats, catVals
+        Dim newCat, r, g, b, c, row, step_, band_count, numCats, colour_scheme
 
 
         Dim shp As Object = AxMap1.Shapefile(LH)
         AxMap1.ShapeLayerFillTransparency(LH) = 100
         AxMap1.Redraw()
         numCats = 3
-        Dim catAmount, maxMin
-        maxMin = 0
-        catAmount = 0
+        Dim top_value, bottom_value
+        bottom_value = 0
+        top_value = 0
         ' The mode 1 result is used as the top of the range and the mode 2 result as the bottom.
-        catAmount = cat_get_max_and_min(fn, 1, LH, shp, numCats)
-        maxMin = cat_get_max_and_min(fn, 2, LH, shp, numCats)
-        max = 10
+        top_value = cat_get_max_and_min(fn, 1, LH, shp, numCats)
+        bottom_value = cat_get_max_and_min(fn, 2, LH, shp, numCats)
+        band_count = 10
         ' step_ is a tenth of the span between the two values. With a bottom of 0 and a top of 100
         ' it is 10, giving bands "<= 10", "10 to 20" ... "80 to 90" and "> 90". If both values are
         ' equal, step_ is 0 and the eight middle bands match nothing.
-        step_ = (catAmount - maxMin) / max
+        step_ = (top_value - bottom_value) / band_count
         ' The bar advances once per band and reaches 10 on the last pass.
-        ToolStripProgressBar1.Maximum = max
-        ' catVals picks the colour scheme. It is set to 3 here, so only the green-to-red branches
+        ToolStripProgressBar1.Maximum = band_count
+        ' colour_scheme picks the colours. It is set to 3 here, so only the green-to-red branches
         ' run, with band 1 pure green and band 10 pure red.
-        catVals = 3
+        colour_scheme = 3
         ToolStripProgressBar1.Value = 0
         ToolStripStatusLabel4.Text = "Categorising..."
         ' Lets the status text paint before the loop, which does not yield.
@@ -53,20 +53,20 @@ Partial Public Class frmGISGen
             If c = 1 Then
                 KeyGrid.Rows.Add()
                 row = KeyGrid.Rows.Count - 1
-                KeyGrid.Rows(row).Cells("Value").Value = "Less than " & Round_By_Size(maxMin + step_)
-                newCat = shp.Categories.Add("Less than " & maxMin + step_)
+                KeyGrid.Rows(row).Cells("Value").Value = "Less than " & Round_By_Size(bottom_value + step_)
+                newCat = shp.Categories.Add("Less than " & bottom_value + step_)
                 newCat.ValueType = tkCategoryValue.cvRange
-                newCat.Expression = "[" & fn & "] <= " & maxMin + step_
-                If catVals = 1 Then
+                newCat.Expression = "[" & fn & "] <= " & bottom_value + step_
+                If colour_scheme = 1 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
-                ElseIf catVals = 2 Then
+                ElseIf colour_scheme = 2 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
-                ElseIf catVals = 3 Then
+                ElseIf colour_scheme = 3 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
-                ElseIf catVals = 4 Then
+                ElseIf colour_scheme = 4 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 255, 255))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(255, 255, 255)
                 Else
@@ -76,23 +76,23 @@ Partial Public Class frmGISGen
 
                 shp.Categories.ApplyExpressions()
 
-            ElseIf c = max Then
+            ElseIf c = band_count Then
                 KeyGrid.Rows.Add()
                 row = KeyGrid.Rows.Count - 1
-                KeyGrid.Rows(row).Cells("Value").Value = "Greater than " & Round_By_Size(catAmount - step_)
-                newCat = shp.Categories.Add("Greater than " & catAmount - step_)
+                KeyGrid.Rows(row).Cells("Value").Value = "Greater than " & Round_By_Size(top_value - step_)
+                newCat = shp.Categories.Add("Greater than " & top_value - step_)
                 newCat.ValueType = tkCategoryValue.cvRange
-                newCat.Expression = "[" & fn & "] > " & catAmount - step_
-                If catVals = 1 Then
+                newCat.Expression = "[" & fn & "] > " & top_value - step_
+                If colour_scheme = 1 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(50, 90, 50))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(50, 90, 50)
-                ElseIf catVals = 2 Then
+                ElseIf colour_scheme = 2 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 255, 0))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(0, 255, 0)
-                ElseIf catVals = 3 Then
+                ElseIf colour_scheme = 3 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(255, 0, 0))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(255, 0, 0)
-                ElseIf catVals = 4 Then
+                ElseIf colour_scheme = 4 Then
                     newCat.DrawingOptions.FillColor = Convert.ToUInt32(RGB(0, 0, 90))
                     KeyGrid.Rows(row).Cells(0).Style.BackColor = Color.FromArgb(0, 0, 90)
                 Else
@@ -103,47 +103,47 @@ Partial Public Class frmGISGen
             Else
                 KeyGrid.Rows.Add()
                 row = KeyGrid.Rows.Count - 1
-                KeyGrid.Rows(row).Cells("Value").Value = Round_By_Size(maxMin + step_ * (c - 1)) & " to " & Round_By_Size(maxMin + step_ * c)
+                KeyGrid.Rows(row).Cells("Value").Value = Round_By_Size(bottom_value + step_ * (c - 1)) & " to " & Round_By_Size(bottom_value + step_ * c)
                 ' Category names and expressions keep the unrounded bounds; only the legend text
                 ' is rounded.
-                newCat = shp.Categories.Add(maxMin + step_ * (c - 1) & " to " & maxMin + step_ * c)
+                newCat = shp.Categories.Add(bottom_value + step_ * (c - 1) & " to " & bottom_value + step_ * c)
                 newCat.ValueType = tkCategoryValue.cvRange
                 ' Each middle band is open below and closed above. This meets the "<=" of the
                 ' first band and the ">" of the last, so a value falls in exactly one band. &
                 ' binds looser than +, so each bound is summed before it is appended.
-                newCat.Expression = "[" & fn & "] > " & maxMin + step_ * (c - 1) & " AND [" & fn & "] <=" & maxMin + step_ * c
-                If catVals = 1 Then
-                    r = 255 - CInt((c - 1) / max * 205)
-                    g = 255 - CInt((c - 1) / max * 165)
-                    b = 255 - CInt((c - 1) / max * 205)
-                ElseIf catVals = 2 Then
+                newCat.Expression = "[" & fn & "] > " & bottom_value + step_ * (c - 1) & " AND [" & fn & "] <=" & bottom_value + step_ * c
+                If colour_scheme = 1 Then
+                    r = 255 - CInt((c - 1) / band_count * 205)
+                    g = 255 - CInt((c - 1) / band_count * 165)
+                    b = 255 - CInt((c - 1) / band_count * 205)
+                ElseIf colour_scheme = 2 Then
                     b = 0
-                    If c < max / 2 Then
+                    If c < band_count / 2 Then
                         r = 255
-                        g = CInt((c / (max / 2)) * 255)
+                        g = CInt((c / (band_count / 2)) * 255)
                     Else
-                        r = 255 - CInt(((c - (max / 2)) / (max / 2)) * 255)
+                        r = 255 - CInt(((c - (band_count / 2)) / (band_count / 2)) * 255)
                         g = 255
                     End If
-                ElseIf catVals = 3 Then
+                ElseIf colour_scheme = 3 Then
                     b = 0
                     ' Scheme 3 runs from green through yellow to red. Red climbs 102, 153, 204 for
                     ' c = 2 to 4, then green falls 255, 204 ... 51 for c = 5 to 9.
-                    If c < max / 2 Then
+                    If c < band_count / 2 Then
                         g = 255
-                        r = CInt((c / (max / 2)) * 255)
+                        r = CInt((c / (band_count / 2)) * 255)
                     Else
-                        g = 255 - CInt(((c - (max / 2)) / (max / 2)) * 255)
+                        g = 255 - CInt(((c - (band_count / 2)) / (band_count / 2)) * 255)
                         r = 255
                     End If
-                ElseIf catVals = 4 Then
-                    r = 255 - CInt((c - 1) / max * 255)
-                    g = 255 - CInt((c - 1) / max * 255)
-                    b = 255 - CInt((c - 1) / max * 165)
+                ElseIf colour_scheme = 4 Then
+                    r = 255 - CInt((c - 1) / band_count * 255)
+                    g = 255 - CInt((c - 1) / band_count * 255)
+                    b = 255 - CInt((c - 1) / band_count * 165)
                 Else
-                    r = 255 - CInt((c - 1) / max * 0)
-                    g = 255 - CInt((c - 1) / max * 255)
-                    b = 255 - CInt((c - 1) / max * 255)
+                    r = 255 - CInt((c - 1) / band_count * 0)
+                    g = 255 - CInt((c - 1) / band_count * 255)
+                    b = 255 - CInt((c - 1) / band_count * 255)
                 End If
                 ' The map category and its legend cell get the same colour, so the legend matches
                 ' the map.
@@ -152,7 +152,7 @@ Partial Public Class frmGISGen
                 shp.Categories.ApplyExpressions()
             End If
             ToolStripProgressBar1.Value = c
-            If c = max Then
+            If c = band_count Then
                 Exit Do
             End If
         Loop

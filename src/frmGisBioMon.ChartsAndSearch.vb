@@ -384,12 +384,12 @@ Partial Public Class frmGISBioMon
             Loop
 
             Dim Group As Object
-            Dim Natural_Env As Object
+            Dim Taxon As Object
             Dim group_observations As Object
             ' Both combo boxes must have a selection, or SelectedItem.ToString fails.
             Group = ToolStripComboBox2.SelectedItem.ToString
-            Natural_Env = ToolStripComboBox3.SelectedItem.ToString
-            group_observations = get_obs_for_group_and_year(Group, Natural_Env, Year)
+            Taxon = ToolStripComboBox3.SelectedItem.ToString
+            group_observations = get_obs_for_group_and_year(Group, Taxon, Year)
             ' A group with no observations in a year gives 0 instead of dividing by zero.
             If group_observations = 0 Then
                 value = 0

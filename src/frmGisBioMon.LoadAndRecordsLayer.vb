@@ -141,11 +141,11 @@ Partial Public Class frmGISBioMon
     End Function
 
     Private Sub biomon_import_data_to_memory_shapefile()
-        Dim x, lat, [long], Total_Fields As Object
+        Dim x, lat, [long], last_SID As Object
         Dim record_number As Object
         Dim existing_row As Object
         Dim common_name_substring As Object
-        Dim field_to_edit As Object
+        Dim map_row As Object
         Dim ShpMemoryShpfile As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
 
         'Begin the editing session with the new shapefile
@@ -178,7 +178,7 @@ Partial Public Class frmGISBioMon
         ' SIDs continue from the current row count. With 3 rows already in the grid this starts at
         ' 2 and the next new row gets SID 3. On an empty grid the first SID is 0, so each SID
         ' equals its row index.
-        Total_Fields = BioMonMapDataGrid.Rows.Count - 1
+        last_SID = BioMonMapDataGrid.Rows.Count - 1
         record_number = -1
         Do
             record_number = record_number + 1
@@ -195,7 +195,7 @@ Partial Public Class frmGISBioMon
                     ElseIf BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Latitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value Then
                         If BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Longitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value Then
                             If BioMonMapDataGrid.Rows.Item(existing_row).Cells.Item("Species").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Species").Value Then
-                                field_to_edit = existing_row
+                                map_row = existing_row
                                 GoTo add_year
                             End If
                         End If
@@ -214,7 +214,7 @@ Partial Public Class frmGISBioMon
 
             'Add a new row for this record
             BioMonMapDataGrid.Rows.Add()
-            field_to_edit = BioMonMapDataGrid.Rows.Count - 1
+            map_row = BioMonMapDataGrid.Rows.Count - 1
 
             lat = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value
             [long] = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value
@@ -223,46 +223,46 @@ Partial Public Class frmGISBioMon
             create_circle_hub([long], lat, AxMap1, 50)
 
             'Assign SID to BioMonMapDataGrid
-            Total_Fields = Total_Fields + 1
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("SID").Value = Total_Fields
+            last_SID = last_SID + 1
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("SID").Value = last_SID
 
             'Assign the Species (scientific as well as common name, BID to the new BioMonMapDataGrid
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("BID").Value = BioMonResults.Rows.Item(record_number).Cells.Item("BID").Value
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Species").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Species").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("BID").Value = BioMonResults.Rows.Item(record_number).Cells.Item("BID").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Species").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Species").Value
 
             x = InStr(BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value, ";") 'find out if there are multiple names
             If x = 0 Then
-                BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Common name").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value 'only 1 name
+                BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Common name").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value 'only 1 name
             Else
                 common_name_substring = BioMonResults.Rows.Item(record_number).Cells.Item("Common name").Value 'more than one name so discard everyting except the first name
                 ' InStr is 1-based and Substring is 0-based, so x - 1 is the length before the
                 ' first semicolon. For example "Robin; European robin" gives x = 6 and keeps
                 ' "Robin".
                 common_name_substring = common_name_substring.substring(0, x - 1)
-                BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Common name").Value = common_name_substring
+                BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Common name").Value = common_name_substring
             End If
 
 
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("IUCN Status").Value = BioMonResults.Rows.Item(record_number).Cells.Item("IUCN Status").Value
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Latitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Longitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value
-            BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("nubkey").Value = BioMonResults.Rows.Item(record_number).Cells.Item("nubkey").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("IUCN Status").Value = BioMonResults.Rows.Item(record_number).Cells.Item("IUCN Status").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Latitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Latitude").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Longitude").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Longitude").Value
+            BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("nubkey").Value = BioMonResults.Rows.Item(record_number).Cells.Item("nubkey").Value
 
 add_year:
             ' Records with no year still get a row and a circle; only the year merge is skipped.
             If Not IsDBNull(BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value) Then
                 'both new and old rows can be in edit mode, so edit value accordingly
-                If Not IsNothing(BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value) Then
+                If Not IsNothing(BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value) Then
                     'check for duplicates
-                    x = InStr(BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value, BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value)
+                    x = InStr(BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value, BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value)
                     If x = 0 Then
-                        BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value & "; "
-                        BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value & BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
+                        BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value & "; "
+                        BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value = BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value & BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
                     Else
                         GoTo skip
                     End If
                 Else
-                    BioMonMapDataGrid.Rows.Item(field_to_edit).Cells.Item("Year").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
+                    BioMonMapDataGrid.Rows.Item(map_row).Cells.Item("Year").Value = BioMonResults.Rows.Item(record_number).Cells.Item("Year").Value
                 End If
 
             End If

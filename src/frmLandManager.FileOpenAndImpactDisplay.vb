@@ -10,15 +10,15 @@ Partial Public Class frmLandManager
         ' Drops only the first character of the node name, so a node named "L12" gives 12. CInt
         ' throws if the rest is not numeric.
         Dim value As Object = str.substring(tkey.length - (tkey.length - 1))
-        Dim lag As Object = CInt(value)
+        Dim LID As Object = CInt(value)
 
-        Dim Sidx As Object = DGV_Single.CurrentCell.ColumnIndex
+        Dim cidx As Object = DGV_Single.CurrentCell.ColumnIndex
         Dim ridx As Object = DGV_Single.CurrentCell.RowIndex
-        Dim valu As Object = DGV_Single.Rows(ridx).Cells.Item(Sidx).Value
+        Dim valu As Object = DGV_Single.Rows(ridx).Cells.Item(cidx).Value
 
         ' The code in column 0 of the row decides how pasted text is checked: -1, -3, -4 or below,
         ' or any other code, which is checked as a class.
-        Dim fret As Object = CInt(DGV_Single.Rows(ridx).Cells(0).Value)
+        Dim sPID As Object = CInt(DGV_Single.Rows(ridx).Cells(0).Value)
 
 
         ' Delete acts only on a non-empty cell. With autosave the row is written at once;
@@ -26,74 +26,74 @@ Partial Public Class frmLandManager
         If e.KeyCode = Keys.Delete Then
             If IsNothing(valu) = False Then
                 saveflag = 1
-                DGV_Single.Rows(ridx).Cells.Item(Sidx).Value = Nothing
+                DGV_Single.Rows(ridx).Cells.Item(cidx).Value = Nothing
                 If US_AutoSave = True Then
-                    save_land_data_single_local(lag, fret, 1)
+                    save_land_data_single_local(LID, sPID, 1)
                 Else
-                    impact_save_report(get_land_name(lag))
+                    impact_save_report(get_land_name(LID))
                 End If
             End If
         ElseIf (e.Control And e.KeyCode = Keys.C) Then
-            If IsNothing(DGV_Single.Rows(ridx).Cells.Item(Sidx).Value) = False Then
-                Clipboard.SetText(DGV_Single.Rows(ridx).Cells.Item(Sidx).Value)
+            If IsNothing(DGV_Single.Rows(ridx).Cells.Item(cidx).Value) = False Then
+                Clipboard.SetText(DGV_Single.Rows(ridx).Cells.Item(cidx).Value)
             End If
 
         ElseIf (e.Control And e.KeyCode = Keys.V) Then
 
             ' This paste is written to the cell before any check, and
             ' check_and_save_landname_DGV_Single handles it from there.
-            If fret = -1 Then
-                DGV_Single.Rows(ridx).Cells.Item(Sidx).Value = Clipboard.GetText
+            If sPID = -1 Then
+                DGV_Single.Rows(ridx).Cells.Item(cidx).Value = Clipboard.GetText
                 check_and_save_landname_DGV_Single()
-            ElseIf fret <= -4 Then
+            ElseIf sPID <= -4 Then
 
-                Dim ev As Object = Clipboard.GetText
+                Dim pasted_value As Object = Clipboard.GetText
                 ' Non-numeric clipboard text leaves the cell unchanged and nothing is saved or
                 ' reported.
-                If IsNumeric(ev) = True Then
-                    DGV_Single.Rows(ridx).Cells.Item(Sidx).Value = ev
+                If IsNumeric(pasted_value) = True Then
+                    DGV_Single.Rows(ridx).Cells.Item(cidx).Value = pasted_value
                 Else
                     Exit Sub
                 End If
                 If US_AutoSave = True Then
-                    save_land_data_single_local(lag, fret, 1)
+                    save_land_data_single_local(LID, sPID, 1)
                 Else
                     saveflag = 1
-                    impact_save_report(get_land_name(lag))
+                    impact_save_report(get_land_name(LID))
                 End If
 
-            ElseIf fret = -3 Then
-                Dim rez As Object
-                rez = Clipboard.GetText
-                Dim vez As Object = is_feature_name_valid(rez)
-                If vez = True Then
-                    DGV_Single.Rows(ridx).Cells.Item(Sidx).Value = rez
+            ElseIf sPID = -3 Then
+                Dim pasted_name As Object
+                pasted_name = Clipboard.GetText
+                Dim name_valid As Object = is_feature_name_valid(pasted_name)
+                If name_valid = True Then
+                    DGV_Single.Rows(ridx).Cells.Item(cidx).Value = pasted_name
                     If US_AutoSave = True Then
-                        save_land_data_single_local(lag, fret, 1)
+                        save_land_data_single_local(LID, sPID, 1)
                     Else
                         saveflag = 1
-                        impact_save_report(get_land_name(lag))
+                        impact_save_report(get_land_name(LID))
                     End If
                 End If
 
             Else
-                Dim value_lid As Object
-                value_lid = Clipboard.GetText
+                Dim pasted_class As Object
+                pasted_class = Clipboard.GetText
                 Dim flag As Object
                 ' Codes 59 and 105 are both checked against the class list for 59.
-                If fret = 59 Or fret = 105 Then
-                    flag = is_class_name_valid(59, value_lid)
+                If sPID = 59 Or sPID = 105 Then
+                    flag = is_class_name_valid(59, pasted_class)
                 Else
-                    flag = is_class_name_valid(fret, value_lid)
+                    flag = is_class_name_valid(sPID, pasted_class)
                 End If
 
                 If flag = True Then
-                    DGV_Single.Rows(ridx).Cells.Item(Sidx).Value = value_lid
+                    DGV_Single.Rows(ridx).Cells.Item(cidx).Value = pasted_class
                     If US_AutoSave = True Then
-                        save_land_data_single_local(lag, fret, 1)
+                        save_land_data_single_local(LID, sPID, 1)
                     Else
                         saveflag = 1
-                        impact_save_report(get_land_name(lag))
+                        impact_save_report(get_land_name(LID))
                     End If
 
                 End If

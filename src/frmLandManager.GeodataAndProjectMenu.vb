@@ -41,12 +41,12 @@ Partial Public Class frmLandManager
 
     Sub geobutton()
 
-        Dim LID As Object
-        Dim var_num As Object = 0
+        Dim sPID As Object
+        Dim grid_row As Object = 0
         Dim column As Object
         Dim row As Object
         Dim feat_name As Object
-        Dim current_landuseLID As Object
+        Dim LID As Object
 
         If DGV_Single.Visible = True Then
 
@@ -55,24 +55,24 @@ Partial Public Class frmLandManager
             row = DGV_Single.CurrentCell.RowIndex
 
             feat_name = DGV_Single.Rows(row).Cells.Item(column).Value
-            LID = CInt(DGV_Single.Rows(row).Cells(0).Value)
+            sPID = CInt(DGV_Single.Rows(row).Cells(0).Value)
 
             Dim current_land_use_name As Object = TreeView.SelectedNode.Name
             ' Drops the one-character prefix of the node name, e.g. "L12" gives "12" and so land
             ' use 12.
             Dim current_landuse As Object = current_land_use_name.substring(current_land_use_name.length - (current_land_use_name.length - 1))
-            current_landuseLID = CInt(current_landuse)
+            LID = CInt(current_landuse)
 
         Else
 
             column = DGV_Group.CurrentCell.ColumnIndex
             row = DGV_Group.CurrentCell.RowIndex
 
-            ' In the group grid each column is named by its feature LID, the row index is the
-            ' variable number, and column 0 holds the land use LID.
-            LID = CInt(DGV_Group.Columns.Item(column).Name)
-            var_num = row
-            current_landuseLID = DGV_Group.Rows(row).Cells(0).Value
+            ' In the group grid each column is named by its parameter ID (sPID), the row index is
+            ' the grid row saved, and column 0 holds the LID.
+            sPID = CInt(DGV_Group.Columns.Item(column).Name)
+            grid_row = row
+            LID = DGV_Group.Rows(row).Cells(0).Value
 
         End If
 
@@ -101,26 +101,26 @@ Partial Public Class frmLandManager
         Cursor.Current = Cursors.WaitCursor
 
         If DGV_Single.Visible = True Then
-            convert_geodata_to_classes(1, DGV_Single, DGV_Group, LID)
+            convert_geodata_to_classes(1, DGV_Single, DGV_Group, sPID)
         Else
-            convert_geodata_to_classes(2, DGV_Single, DGV_Group, LID)
+            convert_geodata_to_classes(2, DGV_Single, DGV_Group, sPID)
         End If
 
         If DGV_Single.Visible = True Then
             If US_AutoSave = True Then
-                Call save_land_data_single_local(current_landuseLID, LID, 1)
+                Call save_land_data_single_local(LID, sPID, 1)
             Else
 
                 ' Without auto-save the change is only flagged and reported, not written.
                 saveflag = 1
-                impact_save_report(get_land_name(current_landuseLID))
+                impact_save_report(get_land_name(LID))
             End If
         Else
             If US_AutoSave = True Then
-                Call save_land_data_group(current_landuseLID, var_num, LID, 1)
+                Call save_land_data_group(LID, grid_row, sPID, 1)
             Else
                 saveflag = 1
-                impact_save_report(get_land_name(current_landuseLID))
+                impact_save_report(get_land_name(LID))
             End If
         End If
 

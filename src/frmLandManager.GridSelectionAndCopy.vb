@@ -3,7 +3,7 @@ Partial Public Class frmLandManager
 
     Public Sub save_land_data_single_local(ByVal LID, ByVal sPID, ByVal tp)
         save_land_data_single_central(LID, sPID, tp, DGV_Single, QuESSA_Impact, ImpactGrid, True, False, False)
-        Dim group_id = get_land_details(LID, -4)
+        Dim land_area = get_land_details(LID, -4)
         Dim land_name = get_land_name(LID)
         impact_report(land_name, LID, ImpactLIDGrid, ListBox4, US_DisplayImpactsLFM, True)
         report_display()
@@ -95,7 +95,7 @@ Partial Public Class frmLandManager
     ''' </summary>
     Public Sub copy_land(ByVal LID, ByVal GID)
         Dim strSQL As String
-        Dim cLID, x, nLID
+        Dim copy_no, x, new_name
         Dim DBLocal As DAO.Database
         Dim rs, rs2 As DAO.Recordset
         Dim dbe As New DAO.DBEngine
@@ -105,16 +105,16 @@ Partial Public Class frmLandManager
         'find a suitable new land name
         strSQL = "SELECT * from [Land] where [LID] = " & CInt(LID)
         rs = DBLocal.OpenRecordset(strSQL)
-        cLID = 1
+        copy_no = 1
         ' Tries " - Copy 1", " - Copy 2", ... until no land has that name. For example, if "Field
         ' A - Copy 1" exists, the copy becomes "Field A - Copy 2". Single quotes are doubled for
         ' the SQL literal.
         Do
-            nLID = rs.Fields("Land name").Value & " - Copy " & cLID
-            strSQL = "SELECT * from [Land] where [Land name] = '" & Replace(nLID, "'", "''") & "'"
+            new_name = rs.Fields("Land name").Value & " - Copy " & copy_no
+            strSQL = "SELECT * from [Land] where [Land name] = '" & Replace(new_name, "'", "''") & "'"
             rs2 = DBLocal.OpenRecordset(strSQL)
             If rs2.EOF = True Then Exit Do
-            cLID = cLID + 1
+            copy_no = copy_no + 1
             rs2.Close()
         Loop
 
@@ -124,7 +124,7 @@ Partial Public Class frmLandManager
         strSQL = "SELECT * from [Land]"
         rs2 = DBLocal.OpenRecordset(strSQL)
         rs2.AddNew()
-        rs2.Fields("Land name").Value = nLID
+        rs2.Fields("Land name").Value = new_name
         rs2.Fields("GID").Value = GID
         rs2.Update()
         ' The new LID is read from the last row, so this relies on the added row sorting last.
@@ -268,7 +268,7 @@ Partial Public Class frmLandManager
     Public Sub check_and_save_landname_DGV_Group()
         Dim active_column = DGV_Group.CurrentCell.ColumnIndex
         Dim active_row = DGV_Group.CurrentCell.RowIndex
-        Dim nName, LID, in_group, new_landname, treename, check, cgroupname, group_land_is_in
+        Dim nName, LID, new_landname, check, old_landname, group_land_is_in
         nName = DGV_Group.Rows(active_row).Cells.Item(active_column).Value
         LID = DGV_Group.Rows(active_row).Cells(0).Value
         group_land_is_in = get_group_land_is_in(LID)
@@ -277,23 +277,23 @@ Partial Public Class frmLandManager
         Select_TV_node("L" & LID)
         ' The node text holds the current name and is written back to the cell if the new name is
         ' rejected.
-        cgroupname = TreeView.SelectedNode.Text
+        old_landname = TreeView.SelectedNode.Text
 
         new_landname = DGV_Group.Rows(active_row).Cells.Item(active_column).Value 'get new land name
 
         If new_landname = "" Then
             MsgBox("The name cannot be blank. Please enter a different name.", vbCritical, "Land name")
-            DGV_Group.Rows(active_row).Cells.Item(active_column).Value = cgroupname
+            DGV_Group.Rows(active_row).Cells.Item(active_column).Value = old_landname
             DGV_Group.Rows(active_row).Cells.Item(active_column).Selected = True
             skip_land_display = False
             Exit Sub
         Else
             check = 0
-            check = save_land_name(CInt(LID), cgroupname, new_landname)
+            check = save_land_name(CInt(LID), old_landname, new_landname)
             ' -1 means another land already has this name.
             If check = -1 Then
                 MsgBox("This name already exists. Please enter a different name.", vbCritical, "Name already exists")
-                DGV_Group.Rows(active_row).Cells.Item(active_column).Value = cgroupname
+                DGV_Group.Rows(active_row).Cells.Item(active_column).Value = old_landname
                 DGV_Group.Rows(active_row).Cells.Item(active_column).Selected = True
                 skip_land_display = False
                 Exit Sub

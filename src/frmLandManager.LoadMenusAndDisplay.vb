@@ -735,7 +735,7 @@ Partial Public Class frmLandManager
             Open_File_Generic(url)
             Exit Sub
         End If
-        Dim ans As Object = System.IO.Path.GetFileNameWithoutExtension(url)
+        Dim link_id As Object = System.IO.Path.GetFileNameWithoutExtension(url)
         Select Case url.Substring(url.Length - 3)
             Case "sss"
                 ' save the data to update the impacts
@@ -756,13 +756,13 @@ Partial Public Class frmLandManager
             Case "fea"
                 e.Cancel = True
                 current_group = Nothing
-                current_feature = "L" & CInt(ans)
+                current_feature = "L" & CInt(link_id)
                 find_item()
             Case "iii"
                 ' the indicator explorer for the indicator of the icon
                 e.Cancel = True
                 Dim indictor_form As New frmIndExp
-                indictor_form.Label1.Text = CStr(CInt(ans))
+                indictor_form.Label1.Text = CStr(CInt(link_id))
                 indictor_form.ShowDialog()
         End Select
     End Sub

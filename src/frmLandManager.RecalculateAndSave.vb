@@ -9,7 +9,7 @@ Partial Public Class frmLandManager
     ''' </summary>
     Private Sub recalculate_impact_all(ByVal flagged_only) '2.0.10
         Dim msgText ' 2.0.14.7
-        Dim rtime, rest, result, total_rows, flag
+        Dim rtime, estimate_text, result, total_rows, flag
         Dim myDB As DAO.Database
         Dim RS As DAO.Recordset
         Dim sSQL As String
@@ -18,14 +18,12 @@ Partial Public Class frmLandManager
         Else ' 2.0.11.6
             rtime = estimation_features_recalculation_time(True, True, Nothing) ' 2.0.11.6
         End If ' 2.0.11.6
-        rest = "Estimated calculation time: " & rtime & " (based on recent calculations)" ' 2.0.11.6
+        estimate_text = "Estimated calculation time: " & rtime & " (based on recent calculations)" ' 2.0.11.6
         If flagged_only = True Then msgText = "flagged" Else msgText = "ALL" ' 2.0.10.3
-        result = MsgBox("This will require recalculating the impact values for " & msgText & " features. " & rest & vbNewLine & vbNewLine & "Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Recalculate impacts") ' 2.0.14.7
+        result = MsgBox("This will require recalculating the impact values for " & msgText & " features. " & estimate_text & vbNewLine & vbNewLine & "Do you want to proceed?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Recalculate impacts") ' 2.0.14.7
         If (result = vbNo) Or (result = vbCancel) Then Exit Sub ' 2.0.14.7
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor ' allows user notification
         Dim myDBEngine As DAO.DBEngine
-        ' The DAO engine is created from its COM class ID instead of with New.
-        Dim guid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
         myDBEngine = New DAO.DBEngine
         myDB = myDBEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Land]"
@@ -68,12 +66,12 @@ Partial Public Class frmLandManager
                 If land_feature_ID = -1 Then ' # 2.0.12.6
                     ' skip deal with no feature
                 Else ' # 2.0.12.6
-                    Dim land_impact_neighbours As Object = get_land_details(LID, -4)
+                    Dim land_size As Object = get_land_details(LID, -4)
                     ' The grid is set up again for every LID before that feature's data is loaded
                     ' into it.
                     setup_impact_grid(QuESSA_Impact)
                     Call load_impact_data(LID, QuESSA_Impact)
-                    assess_impact_ALL(LID, land_feature_ID, land_impact_neighbours, QuESSA_Impact, CBool(flagged_only)) ' 2.0.7.2 + 2.0.10.3
+                    assess_impact_ALL(LID, land_feature_ID, land_size, QuESSA_Impact, CBool(flagged_only)) ' 2.0.7.2 + 2.0.10.3
                     save_impact_data_ALL(LID, QuESSA_Impact, True, CBool(flagged_only)) ' 2.0.10.3
                 End If ' # 2.0.12.6
 noflag:
@@ -88,13 +86,13 @@ noflag:
             ToolStripStatusLabel2.Visible = False  ' 2.0.15
             ' 2.0.11.7 time processing
             Dim end_time As DateTime = DateTime.Now
-            Dim uptime_start As String = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Feature Count Total", CStr(0))
+            Dim feature_count_total As String = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Feature Count Total", CStr(0))
             Dim IndicatorCount As Object = number_of_indicators_on()
-            Dim uptime_indi As String = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Indi Count Total", CStr(0))
+            Dim indi_count_total As String = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Indi Count Total", CStr(0))
             Dim esplased_timeInSeconds As Object
             ' This is the wall-clock time for the whole loop, including skipped rows.
             esplased_timeInSeconds = end_time.Subtract(start_time).TotalSeconds
-            add_to_indicator_processing_times(uptime_start, IndicatorCount, uptime_indi, esplased_timeInSeconds)
+            add_to_indicator_processing_times(feature_count_total, IndicatorCount, indi_count_total, esplased_timeInSeconds)
         End If
         '
         ' display the impact data
@@ -154,9 +152,8 @@ noflag:
         Dim myDB As DAO.Database
         Dim RS As DAO.Recordset
         Dim sSQL As String
-        Dim total_rows, PriKey, answer
+        Dim total_rows, PriKey, group_name
         Dim myDBEngine As DAO.DBEngine
-        Dim guid As New Guid("00000100-0000-0010-8000-00AA006D2EA4")
         myDBEngine = New DAO.DBEngine
         myDB = myDBEngine.OpenDatabase(current_fmdb, False, False)
         sSQL = "SELECT * from [Groups]"
@@ -261,13 +258,13 @@ Assign:
             Dim LID = RS.Fields("LID").Value
             Dim stat = get_existing_new(LID)
             If stat = -1 Then
-                answer = "Unknown"
+                group_name = "Unknown"
             ElseIf stat = 1 Then
-                answer = "Existing"
+                group_name = "Existing"
             Else
-                answer = "New"
+                group_name = "New"
             End If
-            PriKey = get_group_ID_from_name(answer)
+            PriKey = get_group_ID_from_name(group_name)
             RS.Edit()
             RS.Fields("GID").Value = PriKey
             RS.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
@@ -296,13 +293,13 @@ NextStep:
         '
         ' handles a request for an end user hyperlink input.
         '
-        Dim msg As String
-        Dim msg2, Ext
-        msg = e.Url.ToString()
+        Dim link As String
+        Dim link_name, item_id
+        link = e.Url.ToString()
         ' The last three characters of the URL choose the action. For example, ".../12.fea" gives
         ' "fea", and its file name "12" selects tree key "L12".
-        msg = msg.Substring(msg.Length - 3)
-        Select Case msg
+        link = link.Substring(link.Length - 3)
+        Select Case link
             Case "fea"
                 ' Cancelling keeps the browser on the current report. URLs with no matching suffix
                 ' are not cancelled and navigate normally.
@@ -310,16 +307,16 @@ NextStep:
                 ' find_item prefers current_feature over current_group, so the other one is
                 ' cleared for this link to take effect.
                 current_group = Nothing
-                msg2 = Path.GetFileNameWithoutExtension(e.Url.ToString)
-                Ext = CInt(msg2)
-                current_feature = "L" & Ext
+                link_name = Path.GetFileNameWithoutExtension(e.Url.ToString)
+                item_id = CInt(link_name)
+                current_feature = "L" & item_id
                 Call find_item()
             Case "grp"
                 e.Cancel = True ' 2.0.13.8
                 current_feature = Nothing
-                msg2 = Path.GetFileNameWithoutExtension(e.Url.ToString)
-                Ext = CInt(msg2)
-                current_group = "G" & Ext
+                link_name = Path.GetFileNameWithoutExtension(e.Url.ToString)
+                item_id = CInt(link_name)
+                current_group = "G" & item_id
                 Call find_item()
             Case "wfd"
                 e.Cancel = True ' 2.0.13.8

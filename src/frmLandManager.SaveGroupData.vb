@@ -15,10 +15,10 @@ Partial Public Class frmLandManager
     Sub save_land_data_group(ByVal LID, ByVal RIND, ByVal sPID, ByVal tp)
         Dim SQL As String
         Dim rstLanduse As DAO.Recordset
-        Dim i, n, j, col_PID, data_val_ind, a, sPIDe, area, prop_area, str_DC
+        Dim i, n, j, col_PID, feature_ID, a, rain_erosivity, area, gradient, slope_length
         Dim feat_width, feat_length, no_trees, feat_height, dist_SNH
         Dim edge_arable_nb, dist_arable_nb, edge_arable_wb, dist_arable_wb
-        Dim veh_type, list_impact
+        Dim land_size
 
         'Finish edit of cell
         Me.DGV_Group.EndEdit()
@@ -36,10 +36,9 @@ Partial Public Class frmLandManager
         Dim list_DC As New ListBox
 
         ' Values not set by a matching column stay Nothing. For example, with no crop column,
-        ' data_val_ind reaches assess_impact_ALL as Nothing.
-        data_val_ind = Nothing
-        veh_type = Nothing
-        list_impact = Nothing
+        ' feature_ID reaches assess_impact_ALL as Nothing.
+        feature_ID = Nothing
+        land_size = Nothing
         area = Nothing
         feat_width = Nothing
         feat_length = Nothing
@@ -50,9 +49,9 @@ Partial Public Class frmLandManager
         edge_arable_wb = Nothing
         dist_arable_nb = Nothing
         dist_arable_wb = Nothing
-        prop_area = Nothing
-        str_DC = Nothing
-        sPIDe = Nothing
+        gradient = Nothing
+        slope_length = Nothing
+        rain_erosivity = Nothing
 
         'Clear the list box
         list_DC.Items.Clear()
@@ -65,9 +64,9 @@ Partial Public Class frmLandManager
         If col_PID = 0 Or col_PID = -1 Then
         Else
             If col_PID = -3 Then 'If we have a crop (which needs to be handled differently)
-                ' The crop ID is looked up before the tp filter. This way data_val_ind is set for
+                ' The crop ID is looked up before the tp filter. This way feature_ID is set for
                 ' the assessment even when only another column is being saved.
-                data_val_ind = get_feature_ID_from_name(DGV_Group.Rows.Item(RIND).Cells.Item(i).Value, 2)
+                feature_ID = get_feature_ID_from_name(DGV_Group.Rows.Item(RIND).Cells.Item(i).Value, 2)
             End If
             If tp = 1 Then
                 ' GoTo 3 skips to the end-of-loop check, so the column is not written.
@@ -75,9 +74,8 @@ Partial Public Class frmLandManager
             End If
             If col_PID = 59 Then 'If we have a vehicle type (which is a string whit possibly multiple top leval values)
                 If DGV_Group.Rows.Item(RIND).Cells.Item(i).Value <> "" Then
-                    Dim veh_name, t_val, veh_rename, stop_ind
+                    Dim veh_name, t_val, stop_ind
                     veh_name = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
-                    veh_rename = ""
 1:                  t_val = InStr(veh_name, "; ")
                     If t_val = 0 Then
                         a = veh_name
@@ -163,7 +161,7 @@ Partial Public Class frmLandManager
                 ElseIf col_PID = -3 Then 'If we have a crop (which needs to be handled differently)
                     rstLanduse.Fields("Parameter name").Value = DGV_Group.Columns.Item(i).HeaderText
                     If DGV_Group.Rows.Item(RIND).Cells.Item(i).Value <> "" Then
-                        rstLanduse.Fields("Value ID").Value = data_val_ind
+                        rstLanduse.Fields("Value ID").Value = feature_ID
                     Else
                         rstLanduse.Fields("Value ID").Value = Nothing
                     End If
@@ -229,17 +227,17 @@ Partial Public Class frmLandManager
                     rstLanduse.Fields("Parameter name").Value = "Gradient"
                     rstLanduse.Fields("Value").Value = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                     rstLanduse.Fields("Value ID").Value = -14
-                    prop_area = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
+                    gradient = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                 ElseIf col_PID = -15 Then
                     rstLanduse.Fields("Parameter name").Value = "Slope length"
                     rstLanduse.Fields("Value").Value = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                     rstLanduse.Fields("Value ID").Value = -15
-                    str_DC = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
+                    slope_length = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                 ElseIf col_PID = -16 Then
                     rstLanduse.Fields("Parameter name").Value = "Rainfall erosivity"
                     rstLanduse.Fields("Value").Value = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                     rstLanduse.Fields("Value ID").Value = -16
-                    sPIDe = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
+                    rain_erosivity = DGV_Group.Rows.Item(RIND).Cells.Item(i).Value
                 End If
                 rstLanduse.Update()
                 rstLanduse.Close()
@@ -301,7 +299,7 @@ Partial Public Class frmLandManager
         db.Close()
         db = Nothing
 
-        list_impact = get_land_details(LID, -4)
+        land_size = get_land_details(LID, -4)
 
         'Update the impact assessment
         SaveSetting(Application.ProductName, "Processing", "Impact Processing Time Feature Count Total", 0)
@@ -312,7 +310,7 @@ Partial Public Class frmLandManager
         ' The impact grid is set up before the assessment fills it and before the results are
         ' saved from it.
         setup_impact_grid(TeltaFen_Impact)
-        assess_impact_ALL(LID, data_val_ind, list_impact, TeltaFen_Impact, False)
+        assess_impact_ALL(LID, feature_ID, land_size, TeltaFen_Impact, False)
         save_impact_data_ALL(LID, TeltaFen_Impact, True, False)
         t2 = DateTime.Now()
         t1d = GetSetting(Application.ProductName, "Processing", "Impact Processing Time Feature Count Total", 0)

@@ -322,13 +322,13 @@ Partial Public Class frmLandManager
         saveflag = 1
 
 
-        Dim us_cell, current_value, land_idx, thisrow, paramID, UnIt, last_sorted As Object
+        Dim thiscol, current_value, land_idx, thisrow, paramID, LID, last_sorted As Object
         Dim comboxBoxCell As DataGridViewComboBoxCell
-        us_cell = DGV_Group.CurrentCell.ColumnIndex
+        thiscol = DGV_Group.CurrentCell.ColumnIndex
         thisrow = DGV_Group.CurrentCell.RowIndex
-        current_value = DGV_Group.Rows(CType(thisrow, Integer)).Cells(us_cell).Value
+        current_value = DGV_Group.Rows(CType(thisrow, Integer)).Cells(thiscol).Value
         land_idx = thisrow
-        UnIt = DGV_Group.Rows(CType(thisrow, Integer)).Cells(0).Value
+        LID = DGV_Group.Rows(CType(thisrow, Integer)).Cells(0).Value
         ' Every grid column name must parse as an integer parameter id, or CInt throws. Negative
         ' ids other than -3 and -2 return without cancelling, so the grid's default editor opens.
         paramID = CInt(DGV_Group.Columns(DGV_Group.CurrentCell.ColumnIndex).Name)
@@ -343,7 +343,6 @@ Partial Public Class frmLandManager
         ' a cell that is a list already is edited as it is
         If TypeOf DGV_Group.CurrentCell Is DataGridViewComboBoxCell Then Exit Sub
 
-        Dim ilen As Integer = 100 'length of list
         comboxBoxCell = New DataGridViewComboBoxCell()
         last_sorted = False
 
@@ -365,11 +364,11 @@ Partial Public Class frmLandManager
                 f.Text = "Select crop species"
                 f.ShowDialog()
                 If myinputbox_Cancel = False Then
-                    DGV_Group.Rows(thisrow).Cells(us_cell).Value = myinputbox_Text
+                    DGV_Group.Rows(thisrow).Cells(thiscol).Value = myinputbox_Text
                     If US_AutoSave = True Then
-                        save_land_data_group(UnIt, land_idx, paramID, 1)
+                        save_land_data_group(LID, land_idx, paramID, 1)
                     Else
-                        impact_save_report(modGetDataUser.get_land_name(UnIt))
+                        impact_save_report(modGetDataUser.get_land_name(LID))
                     End If
                 End If
                 ' The value has already been written directly, so the cell's own editor is
@@ -378,7 +377,7 @@ Partial Public Class frmLandManager
             Catch ex As Exception
                 ' Any failure in the dialog or in the save restores the previous value, reports
                 ' the error and cancels the edit.
-                DGV_Group.Rows(thisrow).Cells(us_cell).Value = current_value
+                DGV_Group.Rows(thisrow).Cells(thiscol).Value = current_value
                 MsgBox(ex.Message)
                 e.Cancel = True
                 Exit Sub
@@ -394,11 +393,11 @@ Partial Public Class frmLandManager
         ' Style Nothing hides its button outside editing.
         comboxBoxCell.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
         e.Cancel = True
-        DGV_Group.Item(us_cell, thisrow) = comboxBoxCell
+        DGV_Group.Item(thiscol, thisrow) = comboxBoxCell
         DGV_Group.CurrentCell = comboxBoxCell
         DGV_Group.BeginInvoke(New MethodInvoker(Sub() DGV_Group.BeginEdit(False)))
 
-        comboxBoxCell = DGV_Group.Rows(CType(thisrow, Integer)).Cells(us_cell)
+        comboxBoxCell = DGV_Group.Rows(CType(thisrow, Integer)).Cells(thiscol)
         comboxBoxCell.Sorted = last_sorted
         ' The current value is matched by its text. If it is not found, the first item is chosen.
         ' An empty list leaves the value unset.

@@ -102,9 +102,9 @@ Partial Public Class frmMain
                             ' current_group and "grp" clears current_feature. The number is stored
                             ' with an "L" prefix, so "7.fea" gives "L7".
                             current_group = Nothing
-                            Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                            Dim screen As Integer = screen_no
-                            current_feature = "L" & screen
+                            Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                            Dim feature_id As Integer = id_text
+                            current_feature = "L" & feature_id
                             Dim lma As New frmLandManager
                             Dim location As Point
                             location.X = Me.Location.X
@@ -121,9 +121,9 @@ Partial Public Class frmMain
                         Else
                             Try
                                 current_group = Nothing
-                                Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                                Dim screen As Integer = screen_no
-                                current_feature = "L" & screen
+                                Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                                Dim feature_id As Integer = id_text
+                                current_feature = "L" & feature_id
                                 Dim lma As New frmLandManager
                                 Dim location As Point
                                 location.X = Me.Location.X
@@ -141,14 +141,14 @@ Partial Public Class frmMain
 
                     Case "def"
                         current_group = Nothing
-                        Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                        Dim screen As Integer = screen_no
+                        Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                        Dim definition_id As Integer = id_text
                         e.Cancel = True
                         ' definition_html must write the page before the shell opens this path.
                         ' The file is opened by the default handler for .htm files, outside the
                         ' embedded browser.
                         Dim doc_path As String = LAD_path & "\definition.htm"
-                        definition_html(screen)
+                        definition_html(definition_id)
                         Dim wbPop As Process
                         wbPop = New Process
                         Dim wbPopstartinfo As ProcessStartInfo
@@ -162,19 +162,19 @@ Partial Public Class frmMain
                         'this is a link to a group
                         If HQ_flag = 1 Then
                             current_feature = Nothing
-                            Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                            Dim screen As Integer = screen_no
+                            Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                            Dim group_id As Integer = id_text
                             ' Group numbers take a "G" prefix, so "3.grp" gives "G3".
-                            current_group = "G" & screen
+                            current_group = "G" & group_id
                             ToolStripButton4_Click(sender, New System.EventArgs)
                             e.Cancel = True
                             AfterOtherScreens()
                         Else
                             Try
                                 current_feature = Nothing
-                                Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                                Dim screen As Integer = screen_no
-                                current_group = "G" & screen
+                                Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                                Dim group_id As Integer = id_text
+                                current_group = "G" & group_id
                                 ToolStripButton4_Click(sender, New System.EventArgs)
                                 e.Cancel = True
                                 AfterOtherScreens()
@@ -189,11 +189,11 @@ Partial Public Class frmMain
                         'this is a link to a recent file (starts ff)
 
                         file_already_opened_flag = False
-                        Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                        Dim screen As Integer = screen_no
+                        Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                        Dim file_index As Integer = id_text
                         ' The number indexes recent_files. An index outside the list throws, and
                         ' nothing here catches it.
-                        open_recent_file(recent_files(screen))
+                        open_recent_file(recent_files(file_index))
                         e.Cancel = True
 
                     ' Clears the open data file, project and database names and sets layer and
@@ -225,9 +225,9 @@ Partial Public Class frmMain
                     Case "fnd"
                         'this is to set the file name in the project files options (fnd)
                         e.Cancel = True
-                        Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                        Dim screennumber As Integer = screen_no
-                        update_project_files(screennumber)
+                        Dim id_text As String = Path.GetFileNameWithoutExtension(main_url)
+                        Dim file_id As Integer = id_text
+                        update_project_files(file_id)
                         project_file_report(WebBrowser1, True, True, True)
 
                     Case "del"
@@ -364,13 +364,13 @@ Partial Public Class frmMain
                         'this one opens the landcover map viewer
                         e.Cancel = True
                         If HQ_flag = 1 Then
-                            Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
+                            Dim layer_id As String = Path.GetFileNameWithoutExtension(main_url)
                             ' The file name is passed on as a string ID, not converted to a
                             ' number. It looks the layer up in current_user_map, which the "map"
                             ' case sets.
-                            Dim layer_name As String = get_layer_details_from_db(current_user_map, screen_no, 1)
+                            Dim layer_name As String = get_layer_details_from_db(current_user_map, layer_id, 1)
                             layertoview = layer_name
-                            layertoviewID = screen_no
+                            layertoviewID = layer_id
                             MapViewer_Mode = 2
                             MapViewer_Source = 1
                             Dim gisgen_form As New frmGISGen
@@ -384,10 +384,10 @@ Partial Public Class frmMain
                             layertoview = ""
                         Else
                             Try
-                                Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
-                                Dim layer_name As String = get_layer_details_from_db(current_user_map, screen_no, 1)
+                                Dim layer_id As String = Path.GetFileNameWithoutExtension(main_url)
+                                Dim layer_name As String = get_layer_details_from_db(current_user_map, layer_id, 1)
                                 layertoview = layer_name
-                                layertoviewID = screen_no
+                                layertoviewID = layer_id
                                 MapViewer_Mode = 2
                                 MapViewer_Source = 1
                                 Dim gisgen_form As New frmGISGen
@@ -412,11 +412,11 @@ Partial Public Class frmMain
                         'this one opens the user map
                         e.Cancel = True
                         If HQ_flag = 1 Then
-                            Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
+                            Dim map_id As String = Path.GetFileNameWithoutExtension(main_url)
                             MapViewer_Mode = 5
                             MapViewer_Source = 1
                             ' Sets the map that later "lmv" links look their layers up in.
-                            current_user_map = screen_no
+                            current_user_map = map_id
                             Dim gisgen_form As New frmGISGen
                             Dim location As Point
                             location.X = Me.Location.X
@@ -428,10 +428,10 @@ Partial Public Class frmMain
 
                         Else
                             Try
-                                Dim screen_no As String = Path.GetFileNameWithoutExtension(main_url)
+                                Dim map_id As String = Path.GetFileNameWithoutExtension(main_url)
                                 MapViewer_Mode = 5
                                 MapViewer_Source = 1
-                                current_user_map = screen_no
+                                current_user_map = map_id
                                 Dim gisgen_form As New frmGISGen
                                 Dim location As Point
                                 location.X = Me.Location.X

@@ -139,7 +139,7 @@ Partial Public Class frmMain
     End Sub
     Public Sub unzip_project()
         Dim FolderBrowser1 As System.Windows.Forms.FolderBrowserDialog
-        Dim curr_project As Object = Nothing
+        Dim zip_file As Object = Nothing
         Dim extracted_project As Object = Nothing
         Dim odloc As New OpenFileDialog
         odloc.Filter = "Zip file (*.zip)|*.zip"
@@ -157,13 +157,13 @@ Partial Public Class frmMain
         odloc.ShowDialog()
 
         If odloc.FileName <> "" Then
-            curr_project = odloc.FileName
-            lastpath_zip_open = System.IO.Path.GetDirectoryName(curr_project)
-            Dim proj_guid As Object = curr_project
+            zip_file = odloc.FileName
+            lastpath_zip_open = System.IO.Path.GetDirectoryName(zip_file)
+            Dim zip_path As Object = zip_file
             SaveSetting(Application.ProductName, "Settings", "lastpath_zip_open", lastpath_zip_open)
 
             ' A False result ends the routine before the folder dialog is shown.
-            Dim IsProject_file As Object = find_project_file_in_zip(proj_guid)
+            Dim IsProject_file As Object = find_project_file_in_zip(zip_path)
 
             If IsProject_file = False Then
                 Exit Sub
@@ -184,7 +184,7 @@ Partial Public Class frmMain
                 End If
             End With
 
-            extracted_project = project_unzip(proj_guid, nPath)
+            extracted_project = project_unzip(zip_path, nPath)
 
             ' Nothing means no project was extracted, so there is nothing to offer to open.
             If Not IsNothing(extracted_project) Then
