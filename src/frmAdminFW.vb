@@ -72,7 +72,6 @@ Public Class frmAdminFW
         Dim col_ind As Object = Nothing
         Dim value As Object = Nothing
         Dim row_ind As Object = Nothing
-        Dim response As Object = Nothing
 
         Try
             'delete - if delete key pressed
@@ -84,7 +83,6 @@ Public Class frmAdminFW
 
                 If Not IsNothing(value) Then
                     dgv.Rows.Item(row_ind).Cells.Item(col_ind).Value = Nothing
-                    response = 1
                 End If
 
                 Exit Sub
@@ -103,7 +101,6 @@ Public Class frmAdminFW
 
             'paste - if ctrl-v pressed
             ElseIf e.Control And e.KeyCode = Keys.V Then
-                response = 1
                 PasteData(dgv)
             End If
 
@@ -153,8 +150,8 @@ Public Class frmAdminFW
         ' "0. All" turns the group filter off; any other choice must match the column E text
         ' exactly.
         Dim sp_group As Object = Me.ToolStripComboBox6.Items.Item(Me.ToolStripComboBox6.SelectedIndex).ToString
-        Dim sp_group_flag As Object
-        sp_group_flag = False
+        Dim values_written As Object
+        values_written = False
 
         Dim i As Object
         Dim next_row_index As Object
@@ -162,8 +159,8 @@ Public Class frmAdminFW
         i = 5
         While 1
             i = i + 1
-            Dim xlcurrent_row As Object
-            xlcurrent_row = xlSheet.Cells(i, col_number_val).value
+            Dim cell_value As Object
+            cell_value = xlSheet.Cells(i, col_number_val).value
 
             If sp_group <> "0. All" Then
                 If sp_group <> xlSheet.Cells(i, col_sp_name).value Then
@@ -172,25 +169,25 @@ Public Class frmAdminFW
             End If
 
             ' Cells that are not numeric are never listed, whatever the qualifier.
-            If IsNumeric(xlcurrent_row) Then
+            If IsNumeric(cell_value) Then
 
                 Dim data_found As Object = False
 
                 'apply filters to check value on spreadsheet
                 If ToolStripComboBox1.SelectedIndex = 0 Then
-                    If xlcurrent_row = CDbl(ToolStripTextBox6.Text) Then data_found = True
+                    If cell_value = CDbl(ToolStripTextBox6.Text) Then data_found = True
                 End If
                 If ToolStripComboBox1.SelectedIndex = 1 Then
-                    If xlcurrent_row > CDbl(ToolStripTextBox6.Text) Then data_found = True
+                    If cell_value > CDbl(ToolStripTextBox6.Text) Then data_found = True
                 End If
                 If ToolStripComboBox1.SelectedIndex = 2 Then
-                    If xlcurrent_row < CDbl(ToolStripTextBox6.Text) Then data_found = True
+                    If cell_value < CDbl(ToolStripTextBox6.Text) Then data_found = True
                 End If
                 If ToolStripComboBox1.SelectedIndex = 3 Then
-                    If xlcurrent_row >= CDbl(ToolStripTextBox6.Text) Then data_found = True
+                    If cell_value >= CDbl(ToolStripTextBox6.Text) Then data_found = True
                 End If
                 If ToolStripComboBox1.SelectedIndex = 4 Then
-                    If xlcurrent_row <= CDbl(ToolStripTextBox6.Text) Then data_found = True
+                    If cell_value <= CDbl(ToolStripTextBox6.Text) Then data_found = True
                 End If
 
                 If data_found = True Then
@@ -236,9 +233,9 @@ Public Class frmAdminFW
                         End If
 
                         DWXLGrid.Rows.Item(next_row_index).Cells(ToolStripComboBox5.SelectedItem.ToString).Value = xlSheet.Cells(i, col_number_val).value
-                        ' sp_group_flag is only set in multispecies mode and records that this
+                        ' values_written is only set in multispecies mode and records that this
                         ' pass wrote at least one value.
-                        sp_group_flag = True
+                        values_written = True
                     End If
                 End If
             End If
@@ -249,7 +246,7 @@ next_loop:
         ' A column with no matches is removed again, so the grid's column count is unchanged when
         ' nothing was found; ToolStripButton4 relies on this.
         If multispecies = True Then 'check for any blank columns
-            If sp_group_flag = False Then
+            If values_written = False Then
                 DWXLGrid.Columns.RemoveAt(DWXLGrid.Columns.Count - 1)
             End If
         End If
@@ -346,12 +343,12 @@ nextrecord:
     End Sub
 
     Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
-        Dim z As Object
-        z = modLists.get_details_from_node(Me.TreeView1.SelectedNode, 1)
+        Dim node_type As Object
+        node_type = modLists.get_details_from_node(Me.TreeView1.SelectedNode, 1)
 
         ' For a group node, detail 2 goes into the status label; ToolStripButton26 reads the
         ' parent ID back from that label text.
-        If z = "G" Then ' if a group is selected
+        If node_type = "G" Then ' if a group is selected
             Dim val As Object
             val = modLists.get_details_from_node(Me.TreeView1.SelectedNode, 2)
             Me.ToolStripStatusLabel1.Text = val
@@ -414,7 +411,7 @@ nextrecord:
 
         'DB connection
         Dim DBE As DBEngine
-        Dim EFADB As Database
+        Dim dbf_db As Database
         Dim DBPath As Object
         Dim rs As Recordset
 
@@ -422,9 +419,9 @@ nextrecord:
 
         DBE = New DBEngine
         ' For dBASE IV the database is the folder, and each .dbf file in it is a table.
-        EFADB = DBE.OpenDatabase(DBPath, False, False, "dBASE IV;")
+        dbf_db = DBE.OpenDatabase(DBPath, False, False, "dBASE IV;")
 
-        rs = EFADB.OpenRecordset("Select * From demo.dbf")
+        rs = dbf_db.OpenRecordset("Select * From demo.dbf")
 
 
         Dim i As Object
@@ -450,14 +447,14 @@ nextrecord:
 
         rs.Close()
 
-        EFADB.Close()
+        dbf_db.Close()
 
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         'DB connection
         Dim DBE As DBEngine
-        Dim EFADB As Database
+        Dim dbf_db As Database
         Dim DBPath As Object
         Dim rs As Recordset
         Dim FieldsCount As Object
@@ -467,10 +464,10 @@ nextrecord:
 
 
         DBE = New DBEngine
-        EFADB = DBE.OpenDatabase(DBPath, False, False, "dBASE IV;")
+        dbf_db = DBE.OpenDatabase(DBPath, False, False, "dBASE IV;")
 
 
-        rs = EFADB.OpenRecordset("Select * From demo.dbf")
+        rs = dbf_db.OpenRecordset("Select * From demo.dbf")
 
         ' MoveLast is needed for a full RecordCount; it raises on an empty table.
         rs.MoveLast()
@@ -514,7 +511,7 @@ nextrecord:
 
         rs.Close()
 
-        EFADB.Close()
+        dbf_db.Close()
 
 
 
@@ -871,7 +868,7 @@ loopend:
         i = 5
         While 1
             i = i + 1
-            Dim xlcurrent_row As Object
+            Dim cell_value As Object
 
             If sp_group <> "0. All" Then
                 If sp_group <> xlSheet.Cells(i, col_sp_name).value Then
@@ -880,12 +877,12 @@ loopend:
             End If
 
             If multicolumn = MsgBoxResult.No Then
-                xlcurrent_row = xlSheet.Cells(i, col_number_val).value
+                cell_value = xlSheet.Cells(i, col_number_val).value
 
-                If IsNumeric(xlcurrent_row) Then
+                If IsNumeric(cell_value) Then
                     ' This search always uses >= against the threshold and ignores the qualifier
                     ' list.
-                    If xlcurrent_row >= CDbl(Me.ToolStripTextBox6.Text) Then
+                    If cell_value >= CDbl(Me.ToolStripTextBox6.Text) Then
                         Me.DWXLGrid.Rows.Add() 'add a new row
                         Dim next_row_index As Object
                         next_row_index = Me.DWXLGrid.Rows.Count - 1
@@ -966,7 +963,7 @@ next_loop:
         Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(modMain.DW_XL_data)
         Dim xlSheet As Excel.Worksheet = xlBook.Worksheets(1)
 
-        Dim a, b, fname
+        Dim a, b
         Dim n As Object
 
         Cursor.Current = Cursors.WaitCursor

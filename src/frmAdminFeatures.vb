@@ -47,7 +47,7 @@ Public Class frmAdminFeatures
 
 
             Me.ListBox3.Items.Clear()
-            Dim PID, i
+            Dim IID, i
             Call indi_explore_feature_indicators(sw, FID, Me.ListBox3, False)
 
             ' indi_explore_paramaters_html is handed BiblioList for each indicator ID collected in
@@ -57,8 +57,8 @@ Public Class frmAdminFeatures
                 i = -1
                 Do
                     i = i + 1
-                    PID = CInt(CType(Me.ListBox3.Items.Item(i), clsItemData).ItemData)
-                    Call indi_explore_paramaters_html(sw, CInt(PID), CInt(FID), Me.BiblioList, 2)
+                    IID = CInt(CType(Me.ListBox3.Items.Item(i), clsItemData).ItemData)
+                    Call indi_explore_paramaters_html(sw, CInt(IID), CInt(FID), Me.BiblioList, 2)
                     If i = Me.ListBox3.Items.Count - 1 Then Exit Do
                 Loop
             End If
@@ -221,11 +221,11 @@ Public Class frmAdminFeatures
         pdb = ws.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
         sql = "SELECT * from [F01 Features]"
 
-        Dim imax As Recordset
-        imax = pdb.OpenRecordset(sql)
-        If Not imax.EOF Then imax.MoveLast()
-        Dim lastFID = imax.RecordCount
-        imax.Close()
+        Dim allfeat As Recordset
+        allfeat = pdb.OpenRecordset(sql)
+        If Not allfeat.EOF Then allfeat.MoveLast()
+        Dim feature_count = allfeat.RecordCount
+        allfeat.Close()
 
 
         ' Single quotes are doubled so a name such as O'Brien's Hedge still forms valid SQL.
@@ -375,8 +375,8 @@ add:
     Private Sub ToolStripButton5_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton5.Click
         ' Needs a selected item, because RemoveAt(-1) throws. The database is unchanged until
         ' ToolStripButton3 saves.
-        Dim IID = Me.ListBox2.SelectedIndex
-        Me.ListBox2.Items.RemoveAt(IID)
+        Dim sel_index = Me.ListBox2.SelectedIndex
+        Me.ListBox2.Items.RemoveAt(sel_index)
     End Sub
 
     ''' <summary>
@@ -474,33 +474,33 @@ add:
     End Sub
 
     Private Sub ToolStripButton8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton8.Click
-        Dim PID
+        Dim sel_index
         ' Removing the item changes the selection, and the flag stops that change from triggering
         ' a biblio lookup.
         skipflag = 1
-        PID = Me.ListBox5.SelectedIndex
-        Me.ListBox5.Items.RemoveAt(PID)
+        sel_index = Me.ListBox5.SelectedIndex
+        Me.ListBox5.Items.RemoveAt(sel_index)
         skipflag = 0
     End Sub
 
     ''' <summary>
-    ''' Same delete-then-rewrite pattern for [F04 Feature-Biblio]. INDID holds the selected
-    ''' feature's FID here, and each ListBox5 item supplies a RID.
+    ''' Same delete-then-rewrite pattern for [F04 Feature-Biblio], for the selected feature's FID.
+    ''' Each ListBox5 item supplies a RID.
     ''' </summary>
     Private Sub ToolStripButton9_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton9.Click
         'delete all IDs related to FID and rewrite
 
         Dim sql As String
-        Dim i, count, INDID, PID
+        Dim i, count, FID, RID
         If Me.ListBox1.SelectedItem Is Nothing Then Exit Sub
-        INDID = CInt(CType(Me.ListBox1.SelectedItem, clsItemData).ItemData)
-        If INDID = Nothing Then Exit Sub
+        FID = CInt(CType(Me.ListBox1.SelectedItem, clsItemData).ItemData)
+        If FID = Nothing Then Exit Sub
         Dim pdb As DAO.Database
         Dim ws As DAO.DBEngine = New DAO.DBEngine
         pdb = ws.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD")
 
 
-        sql = "SELECT * from [F04 Feature-Biblio] where [FID] = " & INDID
+        sql = "SELECT * from [F04 Feature-Biblio] where [FID] = " & FID
         Dim GD As Recordset = pdb.OpenRecordset(sql)
         If Not GD.EOF Then
             GD.MoveLast()
@@ -519,9 +519,9 @@ add:
         Do
             i = i + 1
             GD.AddNew()
-            PID = CInt(CType(Me.ListBox5.Items.Item(i), clsItemData).ItemData)
-            GD.Fields("FID").Value = INDID
-            GD.Fields("RID").Value = PID
+            RID = CInt(CType(Me.ListBox5.Items.Item(i), clsItemData).ItemData)
+            GD.Fields("FID").Value = FID
+            GD.Fields("RID").Value = RID
             GD.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
             If i = Me.ListBox5.Items.Count - 1 Then Exit Do
         Loop

@@ -301,7 +301,7 @@ skip_save_IID:
         Dim strsql As String
         Dim db As DAO.Database
         Dim dbEngine As DAO.DBEngine
-        Dim Iname_quoted, lastrow
+        Dim Iname_quoted, rec_count
 
         dbEngine = New DAO.DBEngine
         db = dbEngine.OpenDatabase(efadb, False, False, "MS Access;PWD=DB_PASSWORD_PLACEHOLDER")
@@ -309,11 +309,11 @@ skip_save_IID:
         strsql = "SELECT * from [A01 Indicator List]"
         Dim rs As DAO.Recordset = db.OpenRecordset(strsql)
         If Not rs.EOF Then rs.MoveLast()
-        lastrow = rs.RecordCount
+        rec_count = rs.RecordCount
         rs.Close()
 
-        ' Apostrophes are doubled for the SQL literal, e.g. Bird's -> Bird''s. The field at 1106
-        ' gets the name as typed.
+        ' Apostrophes are doubled for the SQL literal, e.g. Bird's -> Bird''s. The Indicator name
+        ' field gets the name as typed.
         Iname_quoted = Replace(Iname, "'", "''")
 
         strsql = "SELECT * from [A01 Indicator List] where [Indicator name] = '" & Iname_quoted & "'"
@@ -359,7 +359,7 @@ skip_save_IID:
         Dim strsql As String
         Dim db As DAO.Database
         Dim dbEngine As DAO.DBEngine
-        Dim lastrow, row_no
+        Dim rec_count, row_no
 
         Dim IID = CInt(DirectCast(Me.ListBox1.SelectedItem, clsItemData).ItemData)
         ' CInt of the item data makes Nothing compare as 0, so an IID of 0 also stops here.
@@ -372,17 +372,17 @@ skip_save_IID:
         strsql = "SELECT * from [A05 Indicator-Biblio] where [IID] = " & IID
 
         Dim rs As DAO.Recordset = db.OpenRecordset(strsql)
-        ' The record count is only exact after MoveLast, so the loop deletes exactly lastrow
+        ' The record count is only exact after MoveLast, so the loop deletes exactly rec_count
         ' records, moving on after each delete.
         If rs.EOF = False Then
             rs.MoveLast()
-            lastrow = rs.RecordCount
+            rec_count = rs.RecordCount
             rs.MoveFirst()
             row_no = 0
             Do
                 row_no += 1
                 rs.Delete()
-                If row_no = lastrow Then Exit Do
+                If row_no = rec_count Then Exit Do
                 rs.MoveNext()
             Loop
         End If
@@ -504,7 +504,7 @@ proceed_to_add:
     Private Sub highlight_group()
         Dim SGID = Nothing
         Dim ESID = Nothing
-        Dim Node_ID, linknodeID, SGlevel
+        Dim tree_type, linknodeID, group_level
 
         Dim row_no = -1
 
@@ -523,14 +523,14 @@ proceed_to_add:
         If IsNothing(SGID) = True And IsNothing(ESID) = True Then
             Exit Sub
         ElseIf IsNothing(SGID) = False And IsNothing(ESID) = True Then
-            Node_ID = 1
+            tree_type = 1
             linknodeID = SGID
         Else
-            Node_ID = 2
+            tree_type = 2
             linknodeID = ESID
         End If
 
-        If Node_ID = 1 Then
+        If tree_type = 1 Then
             If current_tree <> 1 Then
                 Call SpGH_treeview(Me.TreeView1, "All", "All", True)
             End If
@@ -540,12 +540,12 @@ proceed_to_add:
             End If
         End If
 
-        current_tree = Node_ID
+        current_tree = tree_type
 
         skipflag = 1
         ' This moves the combo to match the tree just loaded. skipflag stops its handler from
         ' loading the tree a second time.
-        Me.ToolStripComboBox3.SelectedIndex = Node_ID - 1
+        Me.ToolStripComboBox3.SelectedIndex = tree_type - 1
         skipflag = 0
 
         Call reset_bold_TV1()
@@ -553,17 +553,17 @@ proceed_to_add:
         If IsNothing(linknodeID) = False Then
             ' A stored value of 0 means the indicator has no group link.
             If linknodeID <> 0 Then 'no link
-                If Node_ID = 1 Then
-                    SGlevel = get_species_group_info(linknodeID, 3)
+                If tree_type = 1 Then
+                    group_level = get_species_group_info(linknodeID, 3)
                 Else
-                    SGlevel = get_es_group_details(linknodeID, 5)
+                    group_level = get_es_group_details(linknodeID, 5)
                 End If
 
                 Try
                     Dim FoundNodes() As TreeNode
                     ' Group node keys take the form "G" & level & "~" & ID, e.g. level 3 and ID 42
                     ' give "G3~42". If several nodes match, the last one found stays selected.
-                    FoundNodes = TreeView1.Nodes.Find("G" & SGlevel & "~" & linknodeID, True)
+                    FoundNodes = TreeView1.Nodes.Find("G" & group_level & "~" & linknodeID, True)
                     If FoundNodes.Length = 0 Then TreeView1.SelectedNode = Me.TreeView1.Nodes(0)
 
                     For intLoop As Integer = 0 To FoundNodes.Length - 1
@@ -610,13 +610,13 @@ proceed_to_add:
     End Sub
     Private Sub ToolStripButton11_Click(sender As Object, e As EventArgs) Handles ToolStripButton11.Click 'link indicator to group
         Dim group_type = get_details_from_node(Me.TreeView1.SelectedNode, 1)
-        Dim node_type, node_id
+        Dim group_id, node_id
         If group_type = "G" Then
             node_id = get_details_from_node(Me.TreeView1.SelectedNode, 2)
-            node_type = CInt(node_id)
+            group_id = CInt(node_id)
         Else
             node_id = get_details_from_node(Me.TreeView1.SelectedNode, 2)
-            node_type = CInt(node_id)
+            group_id = CInt(node_id)
         End If
 
         Dim IID = CInt(DirectCast(Me.ListBox1.SelectedItem, clsItemData).ItemData)
@@ -637,7 +637,7 @@ proceed_to_add:
         Do
             row_no += 1
             If Me.IndiDetailsGrid.Rows(row_no).Cells("Parameter").Value = ParameterName Then
-                Me.IndiDetailsGrid.Rows(row_no).Cells("Value").Value = node_type
+                Me.IndiDetailsGrid.Rows(row_no).Cells("Value").Value = group_id
                 Exit Do
             End If
             If row_no = Me.IndiDetailsGrid.Rows.Count - 1 Then Exit Do
@@ -662,13 +662,13 @@ proceed_to_add:
     Private Sub ToolStripButton12_Click(sender As Object, e As EventArgs) Handles ToolStripButton12.Click 'clear link to group
 
         Dim group_type = get_details_from_node(Me.TreeView1.SelectedNode, 1)
-        Dim node_type, node_id
+        Dim group_id, node_id
         If group_type = "G" Then
             node_id = get_details_from_node(Me.TreeView1.SelectedNode, 2)
-            node_type = CInt(node_id)
+            group_id = CInt(node_id)
         Else
             node_id = get_details_from_node(Me.TreeView1.SelectedNode, 2)
-            node_type = CInt(node_id)
+            group_id = CInt(node_id)
         End If
         Dim IID = CInt(DirectCast(Me.ListBox1.SelectedItem, clsItemData).ItemData)
 
@@ -699,11 +699,11 @@ proceed_to_add:
 
     Private Sub ToolStripButton4_Click(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
         Dim group_type = get_details_from_node(Me.TreeView1.SelectedNode, 1)
-        Dim node_type
+        Dim group_id
         If group_type = "G" Then
-            node_type = CInt(get_details_from_node(Me.TreeView1.SelectedNode, 2))
+            group_id = CInt(get_details_from_node(Me.TreeView1.SelectedNode, 2))
         Else
-            node_type = CInt(get_details_from_node(Me.TreeView1.SelectedNode, 2))
+            group_id = CInt(get_details_from_node(Me.TreeView1.SelectedNode, 2))
         End If
         MsgBox(TreeView1.SelectedNode.Name)
     End Sub

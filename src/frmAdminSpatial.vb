@@ -109,13 +109,13 @@ Public Class frmAdminSpatial
         ' Category 0 means no filter, 1 maps to "B" and 2 maps to "E". Any other value also leaves
         ' the filter empty.
         Dim tmp_cat As Object = CInt(CType(ToolStripComboBox2.SelectedItem, clsItemData).ItemData)
-        Dim tmp_const As Object = 0
+        Dim tmp_FID As Object = 0
         Dim impact_flag As Object = ""
         If tmp_cat = 0 Then impact_flag = ""
         If tmp_cat = 1 Then impact_flag = "B"
         If tmp_cat = 2 Then impact_flag = "E"
 
-        indicator_search_listbox(ListBox1, ToolStripTextBox1.Text, "S", impact_flag, tmp_const, current_indi, False, False)
+        indicator_search_listbox(ListBox1, ToolStripTextBox1.Text, "S", impact_flag, tmp_FID, current_indi, False, False)
 
     End Sub
 
@@ -231,7 +231,7 @@ Public Class frmAdminSpatial
 
         Dim tmp_IID As Object
 
-        Dim recptr As Object
+        Dim rec_count As Object
         Dim i As Object
 
         tmp_IID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
@@ -245,7 +245,7 @@ Public Class frmAdminSpatial
             ' gives the full count, and the loop then stops on the last record instead of moving
             ' past it.
             rs.MoveLast(0)
-            recptr = rs.RecordCount
+            rec_count = rs.RecordCount
             rs.MoveFirst()
 
             i = 0
@@ -262,7 +262,7 @@ Public Class frmAdminSpatial
                 Linked_Indicators_Grid.Rows.Item(rowIndex).Cells("Direct distance").Value = rs.Fields("Direct distance").Value
                 Linked_Indicators_Grid.Rows.Item(rowIndex).Cells("Indirect distance").Value = rs.Fields("Indirect distance").Value
                 Linked_Indicators_Grid.Rows.Item(rowIndex).Cells("Number habs required").Value = rs.Fields("Number habs required").Value
-                If i = recptr Then Exit Do
+                If i = rec_count Then Exit Do
 
                 rs.MoveNext()
             Loop
@@ -290,7 +290,7 @@ Public Class frmAdminSpatial
 
         Dim tmp_IID As Object
         Dim i As Object
-        Dim recptr As Object
+        Dim rec_count As Object
         tmp_IID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
 
         sSource = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & tmp_IID
@@ -299,14 +299,14 @@ Public Class frmAdminSpatial
         If rs.EOF = True Then
         Else
             rs.MoveLast(0)
-            recptr = rs.RecordCount
+            rec_count = rs.RecordCount
             rs.MoveFirst()
             i = 0
             Do
                 i = i + 1
 
                 ListBox5.Items.Add(New clsItemData(get_indicator_details(rs.Fields("Linked IID").Value, 1), rs.Fields("Linked IID").Value))
-                If i = recptr Then Exit Do
+                If i = rec_count Then Exit Do
 
                 rs.MoveNext()
             Loop
@@ -329,8 +329,8 @@ Public Class frmAdminSpatial
 
         Dim tmp_IID As Object
 
-        Dim recptr As Object
-        Dim no_recs As Object
+        Dim rec_count As Object
+        Dim row_no As Object
         Dim j As Object
 
 
@@ -344,7 +344,7 @@ Public Class frmAdminSpatial
 
         If ds.EOF = False Then
             ds.MoveLast(0)
-            recptr = ds.RecordCount
+            rec_count = ds.RecordCount
             ds.MoveFirst()
 
             'delete any existing records for this IID
@@ -352,7 +352,7 @@ Public Class frmAdminSpatial
             Do
                 j = j + 1
                 ds.Delete()
-                If j = recptr Then Exit Do
+                If j = rec_count Then Exit Do
                 ds.MoveNext()
             Loop
         End If
@@ -360,23 +360,23 @@ Public Class frmAdminSpatial
         'the create them again from the grid contents
 
         If Linked_Indicators_Grid.Rows.Count > 0 Then
-            no_recs = -1
+            row_no = -1
             Do
-                no_recs = no_recs + 1
+                row_no = row_no + 1
                 ds.AddNew()
 
                 ds.Fields("IID").Value = tmp_IID
-                ds.Fields("Linked IID").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Linked IID").Value
-                ds.Fields("Setting").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Setting").Value
-                ds.Fields("Min Area").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Min Area").Value
-                ds.Fields("Target proportion").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Target proportion").Value
-                ds.Fields("Direct distance").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Direct distance").Value
-                ds.Fields("Indirect distance").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Indirect distance").Value
-                ds.Fields("Number habs required").Value = Linked_Indicators_Grid.Rows(no_recs).Cells("Number habs required").Value
+                ds.Fields("Linked IID").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Linked IID").Value
+                ds.Fields("Setting").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Setting").Value
+                ds.Fields("Min Area").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Min Area").Value
+                ds.Fields("Target proportion").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Target proportion").Value
+                ds.Fields("Direct distance").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Direct distance").Value
+                ds.Fields("Indirect distance").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Indirect distance").Value
+                ds.Fields("Number habs required").Value = Linked_Indicators_Grid.Rows(row_no).Cells("Number habs required").Value
 
                 ' dbUpdateRegular writes the new record straight away.
                 ds.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
-                If no_recs = Linked_Indicators_Grid.Rows.Count - 1 Then Exit Do
+                If row_no = Linked_Indicators_Grid.Rows.Count - 1 Then Exit Do
             Loop
         End If
 
@@ -446,16 +446,16 @@ Public Class frmAdminSpatial
 
     Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click
         'just do the list search for the secondary list
-        Dim tmp_const As Object = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)
+        Dim tmp_cat As Object = CInt(CType(ToolStripComboBox3.SelectedItem, clsItemData).ItemData)
         ' Both combos must have a selection. The feature combo's ItemData is passed as a filter
         ' for the candidate list in ListBox6.
-        Dim tmp_feat_IID As Object = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)
+        Dim tmp_FID As Object = CInt(CType(ToolStripComboBox4.SelectedItem, clsItemData).ItemData)
         Dim impact_flag As Object = ""
-        If tmp_const = 0 Then impact_flag = ""
-        If tmp_const = 1 Then impact_flag = "B"
-        If tmp_const = 2 Then impact_flag = "E"
+        If tmp_cat = 0 Then impact_flag = ""
+        If tmp_cat = 1 Then impact_flag = "B"
+        If tmp_cat = 2 Then impact_flag = "E"
 
-        indicator_search_listbox(ListBox6, ToolStripTextBox3.Text, "", impact_flag, tmp_feat_IID, current_indi, False, False)
+        indicator_search_listbox(ListBox6, ToolStripTextBox3.Text, "", impact_flag, tmp_FID, current_indi, False, False)
     End Sub
 
     Private Sub ToolStripTextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox3.KeyPress
@@ -520,9 +520,9 @@ Public Class frmAdminSpatial
         Dim w As Object
         Dim tmp_IID As Object
         Dim tmp_IID2 As Object
-        Dim no_recs As Object
+        Dim item_no As Object
 
-        Dim recptr As Object
+        Dim rec_count As Object
 
         tmp_IID = CInt(CType(ListBox1.SelectedItem, clsItemData).ItemData)
 
@@ -536,10 +536,10 @@ Public Class frmAdminSpatial
 
             'Go through all indi in listbox and add any not in table
 
-            no_recs = -1
+            item_no = -1
             Do
-                no_recs = no_recs + 1
-                tmp_IID2 = CInt(CType(ListBox5.Items.Item(no_recs), clsItemData).ItemData)
+                item_no = item_no + 1
+                tmp_IID2 = CInt(CType(ListBox5.Items.Item(item_no), clsItemData).ItemData)
 
                 sSource3 = "SELECT * from [S03 Spatial Metrics IID Links] where [IID] = " & tmp_IID & " and [Linked IID] = " & tmp_IID2
 
@@ -560,7 +560,7 @@ Public Class frmAdminSpatial
 
                 ds.Close()
 
-                If no_recs = ListBox5.Items.Count - 1 Then Exit Do
+                If item_no = ListBox5.Items.Count - 1 Then Exit Do
             Loop
 
         End If
@@ -577,7 +577,7 @@ Public Class frmAdminSpatial
         If ds_final.EOF = False Then
 
             ds_final.MoveLast(0)
-            recptr = ds_final.RecordCount
+            rec_count = ds_final.RecordCount
             ds_final.MoveFirst()
 
             j = 0
@@ -602,7 +602,7 @@ Public Class frmAdminSpatial
                         End If
                     Loop
                 End If
-                If j = recptr Then Exit Do
+                If j = rec_count Then Exit Do
                 ds_final.MoveNext()
             Loop
         End If

@@ -13,19 +13,19 @@ Public Class frmDataEditGen
     ''' the error number stays 0. After reporting, the editor closes.
     ''' </summary>
     Private Sub Application_ThreadException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
-        Dim form_error As Object = 0, msgstring As Object
+        Dim error_number As Object = 0, msgstring As Object
         Dim stack_message As Object = "", err_no As Object, sf As Reflection.FieldInfo
         sf = GetType(Exception).GetField("_HResult", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         err_no = 0
         If Not sf Is Nothing Then err_no = CInt(sf.GetValue(e.Exception))
-        form_error = err_no
+        error_number = err_no
         msgstring = "Form level: Exception: " & e.Exception.Message
-        Dim er As StackTrace
+        Dim stack_trace As StackTrace
         Dim stack As Object
-        er = New StackTrace(e.Exception, True)
-        stack = er.ToString
+        stack_trace = New StackTrace(e.Exception, True)
+        stack = stack_trace.ToString
         stack_message = "Exception:" & vbCrLf & stack
-        unhandled_error_reporting(msgstring, "Bidoversity monitoring data editor", form_error, stack_message, False)
+        unhandled_error_reporting(msgstring, "Bidoversity monitoring data editor", error_number, stack_message, False)
         Me.Close()
     End Sub
 
@@ -44,11 +44,11 @@ Public Class frmDataEditGen
         inner_stack = ""
         If Not exc.InnerException Is Nothing Then inner_stack = exc.InnerException.StackTrace
         stack_message = "Exception:" & vbCrLf & stack & vbCrLf & vbCrLf & "Inner exception:" & vbCrLf & inner_stack
-        Dim form_error As Object = err_no
+        Dim error_number As Object = err_no
         Dim inner_message As String = ""
         If Not exc.InnerException Is Nothing Then inner_message = exc.InnerException.Message
         Dim msgstring As Object = "Form level: Exception: " & exc.Message & "; Inner exception: " & inner_message
-        unhandled_error_reporting(msgstring, "Bidoversity monitoring data editor", form_error, stack_message, False)
+        unhandled_error_reporting(msgstring, "Bidoversity monitoring data editor", error_number, stack_message, False)
         Me.Close()
     End Sub
 
@@ -96,10 +96,10 @@ Public Class frmDataEditGen
         'set all the check box values to false, apart from those required for a parameter required for the selected class
         reset_DGV_Single(1)
         Dim PID As Object, CID As Object, counterID As Object, class_desc As Object
-        Dim all_params As Object
+        Dim any_features As Object
         ' With no features there is nothing to restrict to, so all rows are shown without asking.
-        all_params = are_there_any_features()
-        If all_params = False Then
+        any_features = are_there_any_features()
+        If any_features = False Then
             show_all_whole_farm_parameters()
         Else
             Dim response As Object
@@ -199,7 +199,7 @@ nextrecord3:
         'to start, reset the Value and Visibility columns
         'value 'tp' indicates whether to clear (1) or retain (2) the parameter/data values
 
-        Dim desc As Object, PID As Object, counter As Object
+        Dim PID As Object, counter As Object
 
         counter = -1
         Do
@@ -366,7 +366,6 @@ nextrecord:
     Sub save_whole_farm_parameters()
         'initialised the table ([String Data], [Number Data] or [New/Existing])
         'counterDGV is the row index / PID number
-        'counterSG is the species group index
 
         If DGV_Single.Rows.Count = 0 Then GoTo finished1
 
@@ -567,10 +566,10 @@ finished1:
         'For now, the simplest way to do this is to check whether value is the same as originally set and avoid recalc if it is
         'Problem here is that this will check all directly set parameters (including [Save status]) even if this is on a lower screen
         'at present, if recalc parameter is changed on a screen, [Save status] is updated => should only update if on Data screen
-        Dim sqlstring As String, currentdb As DAO.Database
+        Dim sqlstring As String, efa_db As DAO.Database
         Dim dbEngine1 As DAO.DBEngine
         dbEngine1 = New DAO.DBEngine
-        currentdb = dbEngine1.OpenDatabase(efadb, False, False, "MS Access;PWD=database_password")
+        efa_db = dbEngine1.OpenDatabase(efadb, False, False, "MS Access;PWD=database_password")
         Dim LF_class As Object
         LF_class = Land_Feature_data_dictionary.Item(LID)
         If LF_class = 0 Then
@@ -579,7 +578,7 @@ finished1:
             sqlstring = "SELECT * from [A02 Indicator-Parameters] where [PID] = " & PID & " and [FID] = " & LF_class
         End If
         Dim rs As DAO.Recordset
-        rs = currentdb.OpenRecordset(sqlstring)
+        rs = efa_db.OpenRecordset(sqlstring)
         ' No matching indicator means no status row is written.
         If rs.EOF = False Then
             rs.MoveLast()
@@ -621,10 +620,10 @@ finished1:
             Loop
         End If
         rs.Close()
-        currentdb.Close()
+        efa_db.Close()
 
         rs = Nothing
-        currentdb = Nothing
+        efa_db = Nothing
     End Sub
 
     ''' <summary>
@@ -776,9 +775,9 @@ finished1:
             e.Cancel = True
             Exit Sub
         End If
-        Dim rowindex As Object, items As Object, PID As Object
+        Dim rowindex As Object, cell_value As Object, PID As Object
         rowindex = DGV_Single.CurrentCell.RowIndex
-        items = DGV_Single.Rows(rowindex).Cells(columnindex).Value
+        cell_value = DGV_Single.Rows(rowindex).Cells(columnindex).Value
         PID = CInt(DGV_Single.Rows(rowindex).Cells(0).Value)
         'code based on http://www.vbforums.com/showthread.php?343423-DataGridView-replacing-a-cell-with-a-ComboBox
         Dim cbc As DataGridViewComboBoxCell
@@ -811,7 +810,7 @@ finished1:
                     ' The current text is preselected when it is among the choices. Otherwise the
                     ' first choice is taken, so opening the list on an unmatched value replaces
                     ' it.
-                    If .Items(counterA).ToString = items Then
+                    If .Items(counterA).ToString = cell_value Then
                         .Value = .Items(counterA).ToString
                         GoTo skiploop
                     End If
@@ -838,7 +837,7 @@ skiploop:
                 .Sorted = sorted_flag
                 Dim counterA As Integer
                 For counterA = 0 To .Items.Count - 1
-                    If .Items(counterA).ToString = items Then
+                    If .Items(counterA).ToString = cell_value Then
                         .Value = .Items(counterA).ToString
                         GoTo skiploop2
                     End If
@@ -850,11 +849,11 @@ skiploop2:
     End Sub
     Private Sub DGV_Single_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGV_Single.Click
         If IsNothing(DGV_Single.CurrentCell) = True Then Exit Sub
-        Dim columnindex As Object, items As Object, PID As Object
+        Dim columnindex As Object, cell_value As Object, PID As Object
         columnindex = DGV_Single.CurrentCell.ColumnIndex
         Dim rowindex As Object
         rowindex = DGV_Single.CurrentCell.RowIndex
-        items = DGV_Single.Rows(rowindex).Cells(columnindex).Value
+        cell_value = DGV_Single.Rows(rowindex).Cells(columnindex).Value
         PID = CInt(DGV_Single.Rows(rowindex).Cells(0).Value)
     End Sub
     ''' <summary>
@@ -862,7 +861,7 @@ skiploop2:
     ''' current row, or one whose PID is not filled in yet, e.g. while rows are built or cleared.
     ''' </summary>
     Private Sub DGV_Single_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DGV_Single.CurrentCellChanged
-        Dim columnindex As Object, rowindex As Object, items As Object, PID As Object
+        Dim columnindex As Object, rowindex As Object, cell_value As Object, PID As Object
 
         If Not (DGV_Single Is Nothing) Then
             If DGV_Single.CurrentRow Is Nothing OrElse IsNothing(DGV_Single.CurrentRow.Cells(0).Value) Then
@@ -873,7 +872,7 @@ skiploop2:
         End If
         columnindex = DGV_Single.CurrentCell.ColumnIndex
         rowindex = DGV_Single.CurrentCell.RowIndex
-        items = DGV_Single.Rows(rowindex).Cells(columnindex).Value
+        cell_value = DGV_Single.Rows(rowindex).Cells(columnindex).Value
         PID = CInt(DGV_Single.Rows(rowindex).Cells(0).Value)
 
         If DataEditFlag = 1 Then
@@ -931,23 +930,22 @@ skiprep:
     End Sub
 
     Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
-        Dim s3 As String
-        s3 = e.Url.ToString
+        Dim url As String
+        url = e.Url.ToString
         ' Web links are opened outside the panel through Open_File_Generic. Every other address is
         ' routed by its last three characters: "map" opens the map picker, "spg" the species group
         ' list and "dbs" the species database search. Any other address, such as the report file
         ' itself, loads normally.
-        If s3.Substring(0, 4) = "http" Then
+        If url.Substring(0, 4) = "http" Then
             e.Cancel = True
-            Open_File_Generic(s3)
+            Open_File_Generic(url)
         End If
-        Dim s As Object
-        s = s3.Substring(s3.Length - 3)
-        If s = "map" Then
+        Dim url_end As Object
+        url_end = url.Substring(url.Length - 3)
+        If url_end = "map" Then
             e.Cancel = True
             Dim mapname As Object
-            mapname = System.IO.Path.GetFileNameWithoutExtension(s3)
-            Dim locationIcon As Object
+            mapname = System.IO.Path.GetFileNameWithoutExtension(url)
             Dim counter As Object, lat_flag As Object, long_flag As Object
             map_cancel = False
             ' Whole-farm mode opens the map for assessment without a starting point. Monitoring
@@ -1042,7 +1040,7 @@ skipinitialise:
             End If
             Exit Sub
         End If
-        If s = "spg" Then
+        If url_end = "spg" Then
             e.Cancel = True
             Try
                 Dim f As New FEAST.frmListDialog
@@ -1050,7 +1048,7 @@ skipinitialise:
                 f.Label1.Text = "Please select the species group:"
                 f.Text = "Species group"
                 f.ListBox1.Sorted = True
-                Dim rowindex As Object, currentval As Object, SGID As Object, current_sg As Object
+                Dim rowindex As Object, currentval As Object, SGID As Object
                 rowindex = DGV_Single.CurrentCell.RowIndex
                 currentval = DGV_Single.Rows(rowindex).Cells("Value").Value
                 'get the species group ID for the currently assigned value (if any) and display the rest of the group in the list
@@ -1065,7 +1063,7 @@ skipinitialise:
                 Exit Sub
             End Try
         Else
-            If s = "dbs" Then
+            If url_end = "dbs" Then
                 e.Cancel = True
                 Try
                     ' Mode 2 opens the add form as a search; the results come back in
@@ -1110,11 +1108,10 @@ skipinitialise:
             counterSOE = counterSOE + 1
             Dim BMDI As Object
             BMDI = rs.Fields("Data Item Name").Value
-            Dim counterDGV As Object, valstring As Object
+            Dim counterDGV As Object
             counterDGV = -1
             Do
                 counterDGV = counterDGV + 1
-                valstring = ""
                 Dim pitemname As Object
                 pitemname = DGV_Single.Rows(counterDGV).Cells("Item").Value
                 If BMDI = pitemname Then
@@ -1272,12 +1269,12 @@ skip2:
         Dim rs As DAO.Recordset
         rs = currentdb.OpenRecordset(sqlstring)
         rs.Edit()
-        Dim counterDGV As Object, items As Object
+        Dim counterDGV As Object, item_name As Object
         counterDGV = -1
         Do
             counterDGV = counterDGV + 1
-            items = DGV_Single.Rows(counterDGV).Cells("Item").Value
-            If items <> "BID" Then rs.Fields(items).Value = DGV_Single.Rows(counterDGV).Cells("Value").Value
+            item_name = DGV_Single.Rows(counterDGV).Cells("Item").Value
+            If item_name <> "BID" Then rs.Fields(item_name).Value = DGV_Single.Rows(counterDGV).Cells("Value").Value
             If counterDGV = DGV_Single.Rows.Count - 1 Then
                 Exit Do
             End If
@@ -1294,14 +1291,14 @@ skip2:
     ''' Delete clears the current cell's value.
     ''' </summary>
     Private Sub DGV_Single_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DGV_Single.KeyDown
-        Dim columnindex As Object, rowindex As Object, items As Object, PID As Object
+        Dim columnindex As Object, rowindex As Object, cell_value As Object, PID As Object
 
         columnindex = DGV_Single.CurrentCell.ColumnIndex
         rowindex = DGV_Single.CurrentCell.RowIndex
-        items = DGV_Single.Rows(rowindex).Cells(columnindex).Value
+        cell_value = DGV_Single.Rows(rowindex).Cells(columnindex).Value
         PID = CInt(DGV_Single.Rows(rowindex).Cells(0).Value)
         If e.KeyCode = Keys.Delete Then
-            If IsNothing(items) = False Then
+            If IsNothing(cell_value) = False Then
                 DGV_Single.Rows(rowindex).Cells(columnindex).Value = Nothing
             End If
         End If

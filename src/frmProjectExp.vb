@@ -13,22 +13,22 @@ Public Class frmProjectExp
     Private Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
         ' In here, you decide what sort of error-handling you want to do
 
-        Dim adderrcode As Object = 0
-        Dim err_msg As Object = ""
+        Dim err_code As Object = 0
+        Dim err_details As Object = ""
 
         ' Exception.HResult has no public getter on .NET Framework 4.0, so the private _HResult
         ' field is read by reflection. If the field is not found, the code reported is 0.
         Dim fi As System.Reflection.FieldInfo = GetType(System.Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
-        Dim i As Integer = If(fi IsNot Nothing, CInt(fi.GetValue(e.Exception)), 0)
+        Dim hresult As Integer = If(fi IsNot Nothing, CInt(fi.GetValue(e.Exception)), 0)
 
-        adderrcode = i
+        err_code = hresult
 
-        Dim err_msg1 As Object = "Form level: Exception: " & e.Exception.Message
+        Dim err_desc As Object = "Form level: Exception: " & e.Exception.Message
         Dim trace1 As Object = New Diagnostics.StackTrace(e.Exception, True).ToString
 
-        err_msg = "Exception:" & vbNewLine & trace1
+        err_details = "Exception:" & vbNewLine & trace1
 
-        unhandled_error_reporting(err_msg1, "Project explorer", adderrcode, err_msg, False)
+        unhandled_error_reporting(err_desc, "Project explorer", err_code, err_details, False)
 
         Me.Close()
 
@@ -45,9 +45,9 @@ Public Class frmProjectExp
         Dim exp As Exception = e.ExceptionObject
 
         Dim fi As System.Reflection.FieldInfo = GetType(System.Exception).GetField("_HResult", BindingFlags.Instance Or BindingFlags.NonPublic)
-        Dim i As Integer = If(fi IsNot Nothing, CInt(fi.GetValue(exp)), 0)
+        Dim hresult As Integer = If(fi IsNot Nothing, CInt(fi.GetValue(exp)), 0)
 
-        Dim adderrcode As Object = i
+        Dim err_code As Object = hresult
 
         Dim trace1 As Object = exp.StackTrace.ToString
         Dim trace2 As Object = ""
@@ -57,12 +57,12 @@ Public Class frmProjectExp
             innermsg = exp.InnerException.Message
         End If
 
-        Dim err_msg As Object
-        err_msg = "Exception:" & vbNewLine & trace1 & vbNewLine & vbNewLine & "Inner exception:" & vbNewLine & trace2
+        Dim err_details As Object
+        err_details = "Exception:" & vbNewLine & trace1 & vbNewLine & vbNewLine & "Inner exception:" & vbNewLine & trace2
 
-        Dim err_msg1 As Object = "Form level: Exception: " & exp.Message & "; Inner exception: " & innermsg
+        Dim err_desc As Object = "Form level: Exception: " & exp.Message & "; Inner exception: " & innermsg
 
-        unhandled_error_reporting(err_msg1, "Project explorer", adderrcode, err_msg, False)
+        unhandled_error_reporting(err_desc, "Project explorer", err_code, err_details, False)
 
         Me.Close()
 
@@ -307,8 +307,8 @@ Public Class frmProjectExp
     End Sub
     Private Sub load_project_tree()
         'loads current project into project tree 
-        Dim tabname As String
-        tabname = "SELECT * from [A01 Project files] where [Type] = 'Data'"
+        Dim sql As String
+        sql = "SELECT * from [A01 Project files] where [Type] = 'Data'"
 
         Dim dbengine1 As New DAO.DBEngine
         Dim db As DAO.Database
@@ -320,7 +320,7 @@ Public Class frmProjectExp
         Dim rNode As TreeNode
 
         db = dbengine1.OpenDatabase(current_project)
-        rs = db.OpenRecordset(tabname)
+        rs = db.OpenRecordset(sql)
 
         If Not rs.EOF Then
 
@@ -373,8 +373,8 @@ Public Class frmProjectExp
         rs.Close()
 
 
-        tabname = "SELECT * from [A01 Project files] where [Type] = 'BioMonData'"
-        rs = db.OpenRecordset(tabname)
+        sql = "SELECT * from [A01 Project files] where [Type] = 'BioMonData'"
+        rs = db.OpenRecordset(sql)
 
         If Not rs.EOF Then
 
@@ -428,8 +428,8 @@ Public Class frmProjectExp
         rs.Close()
 
 
-        tabname = "SELECT * from [A01 Project files] where [Type] = 'Layer'"
-        rs = db.OpenRecordset(tabname)
+        sql = "SELECT * from [A01 Project files] where [Type] = 'Layer'"
+        rs = db.OpenRecordset(sql)
 
         If Not rs.EOF Then
             rNode = Nothing
@@ -482,8 +482,8 @@ Public Class frmProjectExp
         End If
         ' Maps come from [M01 Maps]. They are keyed by MapID and labelled with Map name rather
         ' than a file name.
-        tabname = "SELECT * from [M01 Maps]"
-        rs = db.OpenRecordset(tabname)
+        sql = "SELECT * from [M01 Maps]"
+        rs = db.OpenRecordset(sql)
 
         If Not rs.EOF Then
             rNode = Nothing
@@ -543,16 +543,16 @@ Public Class frmProjectExp
 
         'Select the node
         tree.SelectedNode = node
-        Dim idtp, idid As Object
+        Dim node_type, node_id As Object
 
         report_hub()
 
-        idtp = get_details_from_node(TreeView1.SelectedNode, 1)
-        idid = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
+        node_type = get_details_from_node(TreeView1.SelectedNode, 1)
+        node_id = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
 
         ' Current and baseline status apply only to individual feature data and biodiversity
         ' files. They do not apply to group nodes (id 0), layers or maps.
-        If (idtp = "D" Or idtp = "B") And idid <> 0 Then
+        If (node_type = "D" Or node_type = "B") And node_id <> 0 Then
             ToolStripButton1.Enabled = True
             ToolStripButton5.Enabled = True
         Else
@@ -562,8 +562,8 @@ Public Class frmProjectExp
 
         If e.Button = MouseButtons.Right Then
 
-            idtp = get_details_from_node(TreeView1.SelectedNode, 1)
-            If (idtp = "D" Or idtp = "B") And idid <> 0 Then
+            node_type = get_details_from_node(TreeView1.SelectedNode, 1)
+            If (node_type = "D" Or node_type = "B") And node_id <> 0 Then
                 ContextMenuStrip1.Show()
                 ContextMenuStrip1.Left = Cursor.Position.X
                 ContextMenuStrip1.Top = Cursor.Position.Y
@@ -586,22 +586,22 @@ Public Class frmProjectExp
         End If
         ToolStripButton4.Enabled = False
 
-        Dim idtp, idid As Object
-        idtp = get_details_from_node(TreeView1.SelectedNode, 1)
-        idid = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
+        Dim node_type, node_id As Object
+        node_type = get_details_from_node(TreeView1.SelectedNode, 1)
+        node_id = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
 
-        If idtp = "P" Then
+        If node_type = "P" Then
             project_file_report(WebBrowser1, False, False, False)
-        ElseIf idtp = "D" Then
-            If idid = 0 Then
+        ElseIf node_type = "D" Then
+            If node_id = 0 Then
                 Exit Sub
             End If
             ' current_fmdb points at the selected file only for the duration of the report and is
             ' then restored, so the working feature file stays as it was.
             Dim hold As Object = current_fmdb
-            current_fmdb = get_project_file_details_using_FileID(idid, 1)
-            Dim a As Object = IO.File.Exists(current_fmdb)
-            If a = True Then
+            current_fmdb = get_project_file_details_using_FileID(node_id, 1)
+            Dim file_found As Object = IO.File.Exists(current_fmdb)
+            If file_found = True Then
                 efafile_report(WebBrowser1, False, False, False)
             Else
                 Dim ft As Object = get_project_file_details_using_filename(current_fmdb, 1)
@@ -610,29 +610,29 @@ Public Class frmProjectExp
             ' ToolStripButton4 is the Delete file button.
             ToolStripButton4.Enabled = True
             current_fmdb = hold
-        ElseIf idtp = "B" Then
+        ElseIf node_type = "B" Then
 
-            If idid = 0 Then
+            If node_id = 0 Then
                 Exit Sub
             End If
             ' Unlike the feature data branch, current_BMDB is not restored and keeps the selected
             ' file after this call.
-            current_BMDB = get_layer_details_from_db(current_user_map, idid, 1)
-            Dim a As Object = IO.File.Exists(current_BMDB)
-            If a = True Then
+            current_BMDB = get_layer_details_from_db(current_user_map, node_id, 1)
+            Dim file_found As Object = IO.File.Exists(current_BMDB)
+            If file_found = True Then
                 bmdfile_report(WebBrowser1, False)
             Else
                 Dim ft As Object = get_project_file_details_using_filename(current_BMDB, 1)
                 missingfile_report(WebBrowser1, current_BMDB, ft)
             End If
             ToolStripButton4.Enabled = True
-        ElseIf idtp = "L" Then
-            If idid = 0 Then
+        ElseIf node_type = "L" Then
+            If node_id = 0 Then
                 maplayers_report(WebBrowser1)
             Else
-                Dim lr As Object = get_layer_details_from_db(current_user_map, idid, 1)
-                Dim a As Object = IO.File.Exists(lr)
-                If a = True Then
+                Dim lr As Object = get_layer_details_from_db(current_user_map, node_id, 1)
+                Dim file_found As Object = IO.File.Exists(lr)
+                If file_found = True Then
                     Dim flnm As Object = System.IO.Path.GetFileNameWithoutExtension(lr)
                     Dim dr As Object = System.IO.Path.GetDirectoryName(lr)
                     Dim tpe As Object = get_shapefile_type_without_opening_file(dr & "\" & flnm & ".dbf")
@@ -643,11 +643,11 @@ Public Class frmProjectExp
                 End If
                 ToolStripButton4.Enabled = True
             End If
-        ElseIf idtp = "M" Then
+        ElseIf node_type = "M" Then
             ' The Maps group node (id 0) shows no report.
-            If idid = 0 Then
+            If node_id = 0 Then
             Else
-                user_map_report(WebBrowser1, idid)
+                user_map_report(WebBrowser1, node_id)
 
             End If
         End If
@@ -664,18 +664,18 @@ Public Class frmProjectExp
         'checks URL of link that has been clicked before invoking a browser event
         Dim url As String = e.Url.ToString
         ' Substring(0, 4) requires a URL of at least four characters.
-        Dim url5 As Object = url.Substring(0, 4)
-        Dim url3 As Object
+        Dim url_start As Object = url.Substring(0, 4)
+        Dim url_end As Object
         Dim fnid As Object, fn As Object
-        If url5 = "http" Then
+        If url_start = "http" Then
             e.Cancel = True
             Open_File_Generic(url)
 
         End If
 
-        url3 = url.Substring(url.Length - 3)
+        url_end = url.Substring(url.Length - 3)
 
-        If url3 = "lmv" Then
+        If url_end = "lmv" Then
             e.Cancel = True
             'feature layer file - show in LandManager
             Try
@@ -700,7 +700,7 @@ Public Class frmProjectExp
                 Me.Show()
 
             End Try
-        ElseIf url3 = "map" Then
+        ElseIf url_end = "map" Then
             e.Cancel = True
             Try
 
@@ -719,7 +719,7 @@ Public Class frmProjectExp
                 Me.Show()
 
             End Try
-        ElseIf url3 = "fea" Then
+        ElseIf url_end = "fea" Then
             'FEAST feature layer
             Try
                 current_group = Nothing
@@ -745,7 +745,7 @@ Public Class frmProjectExp
                 e.Cancel = True
 
             End Try
-        ElseIf url3 = "lll" Then
+        ElseIf url_end = "lll" Then
             'FEAST project layer
             Try
 
@@ -762,7 +762,7 @@ Public Class frmProjectExp
                 Me.Show()
 
             End Try
-        ElseIf url3 = "msx" Then
+        ElseIf url_end = "msx" Then
             'change member State
 
             e.Cancel = True
@@ -781,11 +781,11 @@ Public Class frmProjectExp
 
             End Try
 
-        ElseIf url3 = "del" Then
+        ElseIf url_end = "del" Then
             'remove file from project
             e.Cancel = True
             delete_data_file_in_project_file()
-        ElseIf url3 = "fnd" Then
+        ElseIf url_end = "fnd" Then
             'file not found - change file location
             e.Cancel = True
             fn = System.IO.Path.GetFileNameWithoutExtension(url)
@@ -799,11 +799,11 @@ Public Class frmProjectExp
     Private Sub AddFeatureDataFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddFeatureDataFileToolStripMenuItem.Click
         Dim sfile As Object
         ' 7 is vbNo. Here it is overwritten by the prompt straight away.
-        Dim ipmt As Object = 7
-        ipmt = MsgBox("Would you like to create a new (blank) feature data file?", vbQuestion + vbYesNoCancel, "Create new file")
-        If ipmt = vbCancel Then
+        Dim response As Object = 7
+        response = MsgBox("Would you like to create a new (blank) feature data file?", vbQuestion + vbYesNoCancel, "Create new file")
+        If response = vbCancel Then
             Exit Sub
-        ElseIf ipmt = vbYes Then
+        ElseIf response = vbYes Then
             sfile = save_User_file_dialog(SaveFileDialog1, 1, False, True)
             If sfile = "" Then
                 Exit Sub
@@ -847,16 +847,16 @@ Public Class frmProjectExp
         Dim sfile As Object
         ' 7 equals vbNo. So when a biodiversity file is already current, the prompt is skipped and
         ' the open dialog is used.
-        Dim ipmt As Object = 7
+        Dim response As Object = 7
 
         If current_BMDB = "" Then
-            ipmt = MsgBox("Would you like to create a new (blank) biodiversity monitoring data file?", vbQuestion + vbYesNoCancel, "Create new file")
-            If ipmt = vbCancel Then
+            response = MsgBox("Would you like to create a new (blank) biodiversity monitoring data file?", vbQuestion + vbYesNoCancel, "Create new file")
+            If response = vbCancel Then
                 Exit Sub
             End If
         End If
 
-        If ipmt = vbYes Then
+        If response = vbYes Then
             sfile = save_User_file_dialog(SaveFileDialog1, 3, False, True)
             If sfile = "" Then
                 Exit Sub
@@ -944,9 +944,9 @@ Public Class frmProjectExp
 
         db = dbengine1.OpenDatabase(current_project)
 
-        Dim tabname As String
-        tabname = "SELECT * from [A01 Project files]"
-        rs = db.OpenRecordset(tabname)
+        Dim sql As String
+        sql = "SELECT * from [A01 Project files]"
+        rs = db.OpenRecordset(sql)
 
         rs.MoveLast()
         Dim fid As Object = rs.Fields("FileID").Value
@@ -989,28 +989,28 @@ Public Class frmProjectExp
         End If
 
         'create a new node in the project tree
-        Dim fileid As Object = 0
+        Dim gis_type As Object = 0
         Dim tname As Object = ""
         Dim iconid As Object = 0
 
         If tp = 1 Then
             tname = "D"
             iconid = 5
-            fileid = 0
+            gis_type = 0
         ElseIf tp = 2 Then
             tname = "B"
             iconid = 6
-            fileid = 0
+            gis_type = 0
 
         ElseIf tp = 3 Then
             tname = "L"
             Dim filenamefull As Object = sfile
             Dim fn1 As Object = System.IO.Path.GetFileNameWithoutExtension(filenamefull)
             Dim dr As Object = System.IO.Path.GetDirectoryName(filenamefull)
-            fileid = get_shapefile_type_without_opening_file(dr & "\" & fn1 & ".dbf")
-            If fileid = 1 Then
+            gis_type = get_shapefile_type_without_opening_file(dr & "\" & fn1 & ".dbf")
+            If gis_type = 1 Then
                 iconid = 7
-            ElseIf fileid = 2 Then
+            ElseIf gis_type = 2 Then
                 iconid = 8
             Else
                 ' Layer shapefiles are accepted only when the .dbf reports type 1 or 2.
@@ -1026,18 +1026,18 @@ Public Class frmProjectExp
 
         db = dbengine1.OpenDatabase(current_project)
 
-        Dim tabname As String
+        Dim sql As String
         ' Single quotes are doubled for the SQL literal, so Mill's Field.shp becomes Mill''s
         ' Field.shp. The match is on the full stored path.
-        tabname = "SELECT * from [A01 Project files] where [File name] = '" & sfile.Replace("'", "''") & "'"
+        sql = "SELECT * from [A01 Project files] where [File name] = '" & sfile.Replace("'", "''") & "'"
 
-        rs = db.OpenRecordset(tabname)
+        rs = db.OpenRecordset(sql)
         If Not rs.EOF Then
             MsgBox("That file has already been added to the project", vbOKOnly + vbInformation, "File already in project")
-            Dim fld As Object = get_layer_dbid_from_filename(sfile)
+            Dim file_dbid As Object = get_layer_dbid_from_filename(sfile)
             Dim rNode As TreeNode = Nothing
             Try
-                For Each rNode In TreeView1.Nodes.Find(tname & "~" & fld, True)
+                For Each rNode In TreeView1.Nodes.Find(tname & "~" & file_dbid, True)
                 Next
             Catch
                 rNode = TreeView1.Nodes(0)
@@ -1057,11 +1057,11 @@ Public Class frmProjectExp
             End If
             ' GIS Type holds the shapefile type for layers and 0 for feature and biodiversity
             ' files.
-            rs.Fields("GIS Type").Value = fileid
+            rs.Fields("GIS Type").Value = gis_type
             rs.Update()
             rs.Close()
-            tabname = "SELECT * from [A01 Project files]"
-            rs = db.OpenRecordset(tabname)
+            sql = "SELECT * from [A01 Project files]"
+            rs = db.OpenRecordset(sql)
             ' As in add_file_to_FEAST_project_tree, the new FileID is read from the last row of
             ' the table.
             rs.MoveLast()
@@ -1109,40 +1109,40 @@ Public Class frmProjectExp
     ''' </summary>
     Private Sub delete_file_from_project()
         'deletes selected file from FEAST project file table tree
-        Dim idtp As Object = get_details_from_node(TreeView1.SelectedNode, 1)
-        Dim idid As Object = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
+        Dim node_type As Object = get_details_from_node(TreeView1.SelectedNode, 1)
+        Dim node_id As Object = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
 
         Dim dbengine1 As New DAO.DBEngine
         Dim db As DAO.Database
         Dim rs, rs2 As DAO.Recordset
-        Dim tabname, tabname2 As String
+        Dim sql, sql2 As String
 
         db = dbengine1.OpenDatabase(current_project)
 
-        tabname = "SELECT * from [A01 Project files] where [FileID] = " & idid
-        rs = db.OpenRecordset(tabname)
+        sql = "SELECT * from [A01 Project files] where [FileID] = " & node_id
+        rs = db.OpenRecordset(sql)
 
-        Dim xx As Object
+        Dim file_kind As Object
         If rs.Fields("Type").Value = "Data" Then
-            xx = "feature data"
+            file_kind = "feature data"
         ElseIf rs.Fields("Type").Value = "BioMonData" Then
-            xx = "biodiversity monitoring data"
+            file_kind = "biodiversity monitoring data"
         Else
-            xx = "Layer"
+            file_kind = "Layer"
         End If
 
         ' Layers skip the Current check, since only data files carry that flag here.
-        If xx <> "Layer" Then
+        If file_kind <> "Layer" Then
             If rs.Fields("Current").Value = "Y" Then
-                MsgBox("This is a current " & xx & " file. Please set another " & xx & " file to the current file before removing this one from the project", vbOKOnly + vbCritical, "Cannot remove a current file")
+                MsgBox("This is a current " & file_kind & " file. Please set another " & file_kind & " file to the current file before removing this one from the project", vbOKOnly + vbCritical, "Cannot remove a current file")
                 GoTo 100
             End If
         End If
 
         Dim exists As Object
 
-        tabname2 = "SELECT * from [M02 Map details] where [Source FileID] = " & idid & " or [Baseline FileID] = " & idid
-        rs2 = db.OpenRecordset(tabname2)
+        sql2 = "SELECT * from [M02 Map details] where [Source FileID] = " & node_id & " or [Baseline FileID] = " & node_id
+        rs2 = db.OpenRecordset(sql2)
         exists = False
         If Not rs2.EOF Then
             exists = True
@@ -1156,8 +1156,8 @@ Public Class frmProjectExp
             If ans = vbYes Then
                 ' The query is reopened because the first recordset was closed after the existence
                 ' test. MoveLast fills RecordCount, as in load_project_tree.
-                tabname2 = "SELECT * from [M02 Map details] where [Source FileID] = " & idid & " or [Baseline FileID] = " & idid
-                rs2 = db.OpenRecordset(tabname2)
+                sql2 = "SELECT * from [M02 Map details] where [Source FileID] = " & node_id & " or [Baseline FileID] = " & node_id
+                rs2 = db.OpenRecordset(sql2)
                 rs2.MoveLast()
                 Dim nrows As Object = rs2.RecordCount
                 rs2.MoveFirst()
@@ -1188,7 +1188,7 @@ Public Class frmProjectExp
 
             Dim rNode As TreeNode = Nothing
             Try
-                For Each rNode In TreeView1.Nodes.Find(idtp & "~" & idid, True)
+                For Each rNode In TreeView1.Nodes.Find(node_type & "~" & node_id, True)
                 Next
             Catch
             End Try
@@ -1530,15 +1530,15 @@ Public Class frmProjectExp
         ' The key is saved before the rebuild, because reset_project_tree discards every node,
         ' including the selected one.
         Dim nd As Object = TreeView1.SelectedNode.Name
-        Dim sfname, fileid As Object
+        Dim file_type, fileid As Object
         fileid = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
-        sfname = get_project_file_details_using_FileID(fileid, 2)
+        file_type = get_project_file_details_using_FileID(fileid, 2)
 
         Dim dt As Object = 0
-        If sfname = "Data" Then
+        If file_type = "Data" Then
             dt = 1
         End If
-        If sfname = "BioMonData" Then
+        If file_type = "BioMonData" Then
             dt = 2
         End If
         set_data_file_status(fileid, dt, 1)
@@ -1566,15 +1566,15 @@ Public Class frmProjectExp
     ''' </summary>
     Private Sub set_as_baseline()
         Dim nd As Object = TreeView1.SelectedNode.Name
-        Dim sfname, fileid As Object
+        Dim file_type, fileid As Object
         fileid = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
-        sfname = get_project_file_details_using_FileID(fileid, 2)
+        file_type = get_project_file_details_using_FileID(fileid, 2)
 
         Dim dt As Object = 0
-        If sfname = "Data" Then
+        If file_type = "Data" Then
             dt = 1
         End If
-        If sfname = "BioMonData" Then
+        If file_type = "BioMonData" Then
             dt = 2
         End If
         set_data_file_status(fileid, dt, 2)
@@ -1603,13 +1603,13 @@ Public Class frmProjectExp
     Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
         Dim sfile As Object
         Dim fileid As Object = CInt(get_details_from_node(TreeView1.SelectedNode, 2))
-        Dim sfname As Object = get_project_file_details_using_FileID(fileid, 2)
+        Dim file_type As Object = get_project_file_details_using_FileID(fileid, 2)
 
         Dim dt As Object = 0
-        If sfname = "Data" Then
+        If file_type = "Data" Then
             dt = 1
         End If
-        If sfname = "BioMonData" Then
+        If file_type = "BioMonData" Then
             dt = 2
         End If
 

@@ -1069,8 +1069,8 @@ skip_method:
 
         Dim counter
         Dim Filter_column_to_add = "" 'This is the column to add
-        Dim rows_to_set, end_year, rowcounter, start_year As Object
-        Dim IUCN_statuses, sources As Object
+        Dim group_code, end_year, rowcounter, start_year As Object
+        Dim IUCN_statuses, sources, node_code As Object
 
 
         'Find out which filter does the user want to search by, depending on which filter tab is active.
@@ -1153,10 +1153,10 @@ skip_method:
         End If
 
         If Filter_column_to_add = "Species group" Then
-            sources = get_details_from_node(TreeView2.SelectedNode, 2) 'getting Codes Count Level 3 and 4 (species groups; e.g. birds); Code (001...999) are incremented for each new group, no matter what levels are above them
-            rows_to_set = CInt(sources)
+            node_code = get_details_from_node(TreeView2.SelectedNode, 2) 'getting Codes Count Level 3 and 4 (species groups; e.g. birds); Code (001...999) are incremented for each new group, no matter what levels are above them
+            group_code = CInt(node_code)
 
-            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = rows_to_set
+            SearchFiltersGrid.Rows.Item(0).Cells.Item(Filter_column_to_add).value = group_code
         End If
 
         If Filter_column_to_add = "Year" Then

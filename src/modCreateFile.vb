@@ -162,7 +162,7 @@ Module modCreateFile
             ' C:\p\Farm.feast gives "Farm\Layers", "Farm\Data" and "Farm\BioMonData", with the
             ' project file itself directly under "Farm".
             Dim project_sfolder = System.IO.Path.GetFileNameWithoutExtension(current_project)
-            Dim k, fname, fullshp, allshp, allshp_name, sfolder2, zipresult
+            Dim k, fullshp, shp_dir, shp_name, file_found
 
             k = 0
             Do
@@ -176,35 +176,35 @@ Module modCreateFile
                     ' Entries keep only the file name under a fixed folder. Two listed files with
                     ' the same name in different folders would share one entry path, and
                     ' project_unzip also relinks by file name alone.
-                    allshp_name = System.IO.Path.GetFileNameWithoutExtension(fullshp)
-                    allshp = System.IO.Path.GetDirectoryName(fullshp)
+                    shp_name = System.IO.Path.GetFileNameWithoutExtension(fullshp)
+                    shp_dir = System.IO.Path.GetDirectoryName(fullshp)
 
                     'first find the shapefile
-                    If System.IO.File.Exists(allshp & "\" & allshp_name & ".shp") = True Then
-                        ZipFile.AddFile(allshp & "\" & allshp_name & ".shp", project_sfolder & "\Layers")
+                    If System.IO.File.Exists(shp_dir & "\" & shp_name & ".shp") = True Then
+                        ZipFile.AddFile(shp_dir & "\" & shp_name & ".shp", project_sfolder & "\Layers")
                     End If
 
-                    If System.IO.File.Exists(allshp & "\" & allshp_name & ".dbf") = True Then
-                        ZipFile.AddFile(allshp & "\" & allshp_name & ".dbf", project_sfolder & "\Layers")
+                    If System.IO.File.Exists(shp_dir & "\" & shp_name & ".dbf") = True Then
+                        ZipFile.AddFile(shp_dir & "\" & shp_name & ".dbf", project_sfolder & "\Layers")
                     End If
 
-                    If System.IO.File.Exists(allshp & "\" & allshp_name & ".shx") = True Then
-                        ZipFile.AddFile(allshp & "\" & allshp_name & ".shx", project_sfolder & "\Layers")
+                    If System.IO.File.Exists(shp_dir & "\" & shp_name & ".shx") = True Then
+                        ZipFile.AddFile(shp_dir & "\" & shp_name & ".shx", project_sfolder & "\Layers")
                     End If
 
-                    If System.IO.File.Exists(allshp & "\" & allshp_name & ".prj") = True Then
-                        ZipFile.AddFile(allshp & "\" & allshp_name & ".prj", project_sfolder & "\Layers")
+                    If System.IO.File.Exists(shp_dir & "\" & shp_name & ".prj") = True Then
+                        ZipFile.AddFile(shp_dir & "\" & shp_name & ".prj", project_sfolder & "\Layers")
                     End If
                 ElseIf RstEmp.Fields("Type").Value = "Data" Then
                     fullshp = RstEmp.Fields("File Name").Value
-                    zipresult = System.IO.File.Exists(fullshp)
-                    If zipresult = True Then
+                    file_found = System.IO.File.Exists(fullshp)
+                    If file_found = True Then
                         ZipFile.AddFile(fullshp, project_sfolder & "\Data")
                     End If
                 ElseIf RstEmp.Fields("Type").Value = "BioMonData" Then
                     fullshp = RstEmp.Fields("File Name").Value
-                    zipresult = System.IO.File.Exists(fullshp)
-                    If zipresult = True Then
+                    file_found = System.IO.File.Exists(fullshp)
+                    If file_found = True Then
                         ZipFile.AddFile(fullshp, project_sfolder & "\BioMonData")
                     End If
                 End If
@@ -277,34 +277,33 @@ Module modCreateFile
         'unzips a copy of the project zip file
         project_unzip = Nothing
         Dim ext
-        Dim stemp
-        Dim fullpath
+        Dim entry_name
 
-        Dim Ftemp1 = ""
+        Dim project_dir = ""
         Dim project_file = ""
 
         Try
             Using zip As Zip.ZipFile = Ionic.Zip.ZipFile.Read(ZipFileToExtract)
                 Dim e As Zip.ZipEntry
                 For Each e In zip
-                    stemp = e.FileName
-                    stemp = Replace(stemp, "/", "\")
+                    entry_name = e.FileName
+                    entry_name = Replace(entry_name, "/", "\")
                     ' Entries whose resolved path would land outside TargetDir, for example
                     ' "..\x.dbf", are skipped and never extracted.
-                    If Not is_entry_inside_folder(CStr(TargetDir), stemp) Then
+                    If Not is_entry_inside_folder(CStr(TargetDir), entry_name) Then
                         Continue For
                     End If
                     e.Extract(TargetDir, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
 
-                    ' stemp already uses backslashes, so project_file is a normal Windows path. If
+                    ' entry_name already uses backslashes, so project_file is a normal Windows path. If
                     ' several .feast entries exist, the last one extracted wins.
-                    ext = stemp.Substring(stemp.Length - 6)
+                    ext = entry_name.Substring(entry_name.Length - 6)
                     If ext = ".feast" Then
                         ' This layout mirrors project_zip. Zipping C:\p\Farm.feast stores
                         ' "Farm/Farm.feast" and "Farm/Layers/a.shp". Unzipping to D:\t then gives
-                        ' project_file D:\t\Farm\Farm.feast and Ftemp1 D:\t\Farm.
-                        project_file = TargetDir & "\" & stemp
-                        Ftemp1 = System.IO.Path.GetDirectoryName(TargetDir & "\" & stemp)
+                        ' project_file D:\t\Farm\Farm.feast and project_dir D:\t\Farm.
+                        project_file = TargetDir & "\" & entry_name
+                        project_dir = System.IO.Path.GetDirectoryName(TargetDir & "\" & entry_name)
                     End If
                 Next
             End Using
@@ -343,15 +342,15 @@ Module modCreateFile
                 Dim fname = System.IO.Path.GetFileName(orig_full_name)
 
                 RstEmp.Edit()
-                ' Only the file name is kept and the folder is rebuilt under Ftemp1. Every type
+                ' Only the file name is kept and the folder is rebuilt under project_dir. Every type
                 ' other than Data and BioMonData is treated as a layer, matching the folders
                 ' project_zip writes to.
                 If RstEmp.Fields("Type").Value = "Data" Then
-                    RstEmp.Fields("File Name").Value = Ftemp1 & "\Data\" & fname
+                    RstEmp.Fields("File Name").Value = project_dir & "\Data\" & fname
                 ElseIf RstEmp.Fields("Type").Value = "BioMonData" Then
-                    RstEmp.Fields("File Name").Value = Ftemp1 & "\BioMonData\" & fname
+                    RstEmp.Fields("File Name").Value = project_dir & "\BioMonData\" & fname
                 Else
-                    RstEmp.Fields("File Name").Value = Ftemp1 & "\Layers\" & fname
+                    RstEmp.Fields("File Name").Value = project_dir & "\Layers\" & fname
                 End If
 
                 RstEmp.Update()
@@ -376,7 +375,7 @@ Module modCreateFile
                         RstEmp2.Edit()
                         ' Map details only reference layer files, so the Layers folder is always
                         ' used here.
-                        RstEmp2.Fields("File Name").Value = Ftemp1 & "\Layers\" & fname
+                        RstEmp2.Fields("File Name").Value = project_dir & "\Layers\" & fname
                         RstEmp2.Update()
 
                         If k2 = RecordCount2 Then
@@ -435,14 +434,12 @@ Module modCreateFile
         DBEngine = New DAO.DBEngine
         DB = DBEngine.OpenDatabase(current_project, False, False)
 
-        Dim lst
-        Dim done As Boolean
+        Dim sfile
         Dim k
         Dim RecordCount
         Dim fexists
 
         Dim RstEmp As DAO.Recordset
-        Dim RstEmp2 As DAO.Recordset
 
         'use openfile dialog to select current location
         Dim OpenFileDialog1 As New OpenFileDialog
@@ -471,19 +468,19 @@ Module modCreateFile
         OpenFileDialog1.ShowDialog()
         ' An empty FileName is treated as Cancel.
         If OpenFileDialog1.FileName <> "" Then
-            lst = OpenFileDialog1.FileName
+            sfile = OpenFileDialog1.FileName
         Else
             GoTo finish
         End If
 
         If RstEmp.Fields("Type").Value = "Data" Then
-            lastpath_efa = System.IO.Path.GetDirectoryName(lst)
+            lastpath_efa = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_efa", lastpath_efa)
         ElseIf RstEmp.Fields("Type").Value = "BioMonData" Then
-            lastpath_bmd = System.IO.Path.GetDirectoryName(lst)
+            lastpath_bmd = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
         Else
-            lastpath_shp = System.IO.Path.GetDirectoryName(lst)
+            lastpath_shp = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_shp", lastpath_shp)
         End If
 
@@ -493,7 +490,7 @@ Module modCreateFile
         Dim resp
 
         fn_project = System.IO.Path.GetFileName(RstEmp.Fields("File name").Value)
-        fn_selected = System.IO.Path.GetFileName(lst)
+        fn_selected = System.IO.Path.GetFileName(sfile)
 
         ' Only file names are compared. The same name in a different folder is accepted without
         ' asking.
@@ -508,7 +505,7 @@ Module modCreateFile
         End If
 
         RstEmp.Edit()
-        RstEmp.Fields("File name").Value = lst
+        RstEmp.Fields("File name").Value = sfile
         RstEmp.Update()
         RstEmp.Close()
 
@@ -524,7 +521,7 @@ Module modCreateFile
             Do
                 k = k + 1
                 RstEmp.Edit()
-                RstEmp.Fields("File name").Value = lst
+                RstEmp.Fields("File name").Value = sfile
                 RstEmp.Update()
 
                 If k = RecordCount Then
@@ -562,14 +559,13 @@ Module modCreateFile
         Loop
         RstEmp.Close()
 
-        Dim sold_dir
         Dim sdir
         Dim sfname
 
         If missing_files = True Then
             resp = MsgBox("Are the other missing files within the same folder as the one just selected?", vbQuestion + vbYesNo, "Missing files")
             If resp = vbYes Then
-                sdir = System.IO.Path.GetDirectoryName(lst)
+                sdir = System.IO.Path.GetDirectoryName(sfile)
 
                 sql = "SELECT * from [A01 Project files]"
                 RstEmp = DB.OpenRecordset(sql)
@@ -665,10 +661,10 @@ finish:
             GIS_type = 0
         ElseIf tp = 3 Then
             Dim fullshp = sfile
-            Dim allshp_name = System.IO.Path.GetFileNameWithoutExtension(fullshp)
-            Dim allshp = System.IO.Path.GetDirectoryName(fullshp)
+            Dim shp_name = System.IO.Path.GetFileNameWithoutExtension(fullshp)
+            Dim shp_dir = System.IO.Path.GetDirectoryName(fullshp)
             ' The GIS type is read from the .dbf beside the chosen file.
-            GIS_type = get_shapefile_type_without_opening_file(allshp & "\" & allshp_name & ".dbf")
+            GIS_type = get_shapefile_type_without_opening_file(shp_dir & "\" & shp_name & ".dbf")
 
             Dim igt
             ' Only GIS types 1 and 2 are accepted. Any other shapefile is rejected and the
@@ -762,16 +758,16 @@ finish:
     End Sub
 
     ''' <summary>
-    ''' tp must be 1 or 2 and ftype must be 1 or 2; other values leave sfld or sender_type empty.
+    ''' tp must be 1 or 2 and ftype must be 1 or 2; other values leave sfld or file_type empty.
     ''' </summary>
-    Public Sub set_data_file_status(ByVal NID, ByVal ftype, ByVal tp)
+    Public Sub set_data_file_status(ByVal fileID, ByVal ftype, ByVal tp)
         'tp = 1 for current file
         'tp = 2 for baseline file
         'ftype = 1 for data file
         'ftype = 2 for biomondata file
 
         Dim sfld = ""
-        Dim sender_type = ""
+        Dim file_type = ""
         If tp = 1 Then
             sfld = "Current"
         End If
@@ -780,11 +776,11 @@ finish:
         End If
 
         If ftype = 1 Then
-            sender_type = "Data"
+            file_type = "Data"
         End If
 
         If ftype = 2 Then
-            sender_type = "BioMonData"
+            file_type = "BioMonData"
         End If
 
         Dim sql As String
@@ -797,7 +793,7 @@ finish:
 
         ' The flag is cleared for every file of this type first, so only the target row carries
         ' 'Y' in that column afterwards.
-        sql = "SELECT * from [A01 Project files] where [Type] = '" & sender_type & "'"
+        sql = "SELECT * from [A01 Project files] where [Type] = '" & file_type & "'"
         RstEmp = DB.OpenRecordset(sql)
         If RstEmp.EOF = False Then
             RstEmp.MoveLast()
@@ -824,7 +820,7 @@ finish:
 
         ' The target row gets opposite Current and Baseline flags, so one file is never both. For
         ' a Baseline choice, the existing Current row keeps its flag.
-        sql = "SELECT * from [A01 Project files] where [FileID] = " & NID
+        sql = "SELECT * from [A01 Project files] where [FileID] = " & fileID
         RstEmp = DB.OpenRecordset(sql)
         RstEmp.Edit()
 
@@ -866,30 +862,30 @@ finish:
 
         'the project file is either a project_template file or a FEAST EFA project file
 
-        Dim resp, fexists, st2
+        Dim resp, fexists, file_path
 
 
-        st2 = get_EFA_file_from_project()
-        fexists = System.IO.File.Exists(st2)
+        file_path = get_EFA_file_from_project()
+        fexists = System.IO.File.Exists(file_path)
         If fexists = True Then
-            If st2 <> "" Then
+            If file_path <> "" Then
                 ' Validation is silent here. An invalid data file simply leaves current_fmdb
                 ' empty.
-                resp = is_EFA_file_valid(st2, True)
+                resp = is_EFA_file_valid(file_path, True)
                 If resp = True Then
-                    current_fmdb = st2
+                    current_fmdb = file_path
                 End If
             End If
         Else
             current_fmdb = ""
         End If
 
-        st2 = get_biomon_file_from_project()
-        fexists = System.IO.File.Exists(st2)
+        file_path = get_biomon_file_from_project()
+        fexists = System.IO.File.Exists(file_path)
         ' The monitoring file is only checked for existence, not validated.
         If fexists = True Then
-            If st2 <> "" Then
-                current_BMDB = st2
+            If file_path <> "" Then
+                current_BMDB = file_path
             End If
         End If
 
@@ -1014,11 +1010,11 @@ redo:
         'saveas = TRUE for SAVEAS
         'delete_existing used for creation of new file and checks whether file should be deleted or not
 
-        Dim lst
-        Dim lst2
+        Dim sfile
+        Dim current_file
 
         save_User_file_dialog = ""
-        lst2 = ""
+        current_file = ""
 
         If tp = 1 Then
             filedlg.Filter = "FEAST Data File (*.efa)|*.efa"
@@ -1027,7 +1023,7 @@ redo:
             Else
                 filedlg.Title = "Save FEAST Data File"
             End If
-            lst2 = current_fmdb
+            current_file = current_fmdb
             lastpath = lastpath_efa
 
         ElseIf tp = 2 Then
@@ -1037,7 +1033,7 @@ redo:
             Else
                 filedlg.Title = "Save FEAST Project File"
             End If
-            lst2 = current_project
+            current_file = current_project
             lastpath = lastpath_project
         ElseIf tp = 3 Then
             filedlg.Filter = "FEAST Biodiversity Monitoring Database (*.bmd)|*.bmd"
@@ -1046,7 +1042,7 @@ redo:
             Else
                 filedlg.Title = "Save FEAST BMD File"
             End If
-            lst2 = current_BMDB
+            current_file = current_BMDB
             lastpath = lastpath_bmd
         End If
 
@@ -1067,7 +1063,7 @@ redo:
         End If
 
         If filedlg.FileName <> "" Then
-            lst = filedlg.FileName
+            sfile = filedlg.FileName
         Else
             GoTo finish
         End If
@@ -1075,21 +1071,21 @@ redo:
         ' Save As copies the open file to the new name. Choosing the same name copies and deletes
         ' nothing.
         If saveas = True Then
-            If lst <> lst2 Then
-                If System.IO.File.Exists(lst) = True Then
-                    System.IO.File.Delete(lst)
+            If sfile <> current_file Then
+                If System.IO.File.Exists(sfile) = True Then
+                    System.IO.File.Delete(sfile)
                 End If
-                System.IO.File.Copy(lst2, lst)
+                System.IO.File.Copy(current_file, sfile)
             End If
         Else
             ' A plain save deletes any existing target so the caller can create the database from
             ' scratch.
-            If System.IO.File.Exists(lst) = True Then
-                System.IO.File.Delete(lst)
+            If System.IO.File.Exists(sfile) = True Then
+                System.IO.File.Delete(sfile)
             End If
         End If
 
-        save_User_file_dialog = lst
+        save_User_file_dialog = sfile
 
 finish:
     End Function
@@ -1102,7 +1098,7 @@ finish:
 
         open_User_file_dialog = ""
 
-        Dim lst
+        Dim sfile
 
         If tp = 1 Then
             filedlg.Filter = "FEAST Data File (*.efa)|*.efa"
@@ -1141,24 +1137,24 @@ finish:
         End If
 
         If filedlg.FileName <> "" Then
-            lst = filedlg.FileName
+            sfile = filedlg.FileName
         Else
             Exit Function
         End If
 
-        open_User_file_dialog = lst
+        open_User_file_dialog = sfile
 
         If tp = 1 Then
-            lastpath_efa = System.IO.Path.GetDirectoryName(lst)
+            lastpath_efa = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_efa", lastpath_efa)
         ElseIf tp = 2 Then
-            lastpath_bmd = System.IO.Path.GetDirectoryName(lst)
+            lastpath_bmd = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_bmd", lastpath_bmd)
         ElseIf tp = 3 Then
-            lastpath_shp = System.IO.Path.GetDirectoryName(lst)
+            lastpath_shp = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_shp", lastpath_shp)
         Else
-            lastpath_project = System.IO.Path.GetDirectoryName(lst)
+            lastpath_project = System.IO.Path.GetDirectoryName(sfile)
             SaveSetting(Application.ProductName, "Settings", "lastpath_project", lastpath_project)
         End If
 
@@ -1183,8 +1179,7 @@ finish:
 
     Public Sub create_new_FEAST_project(ByVal filedlg As SaveFileDialog)
         Dim resp
-        Dim stemp
-        Dim k
+        Dim fexists
 
         'get the project file name
         Dim fname
@@ -1217,8 +1212,8 @@ finish:
             ' existing .efa file is kept and still registered in the project.
             current_fmdb = fname3
 
-            k = System.IO.File.Exists(fname3)
-            If k = True Then
+            fexists = System.IO.File.Exists(fname3)
+            If fexists = True Then
                 'check whether user wants to overwrite file
 
                 resp = MsgBox("The data file already exists. Do you want to overwrite it?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "File exists")
@@ -1255,9 +1250,9 @@ projectfile:
 
             fname3 = project_directory & "\" & project_fname_only & ".bmd"
             current_BMDB = fname3
-            k = System.IO.File.Exists(fname3)
+            fexists = System.IO.File.Exists(fname3)
 
-            If k = True Then
+            If fexists = True Then
                 'check whether user wants to overwrite file
 
                 resp = MsgBox("The biodiversity monitoring data file already exists. Do you want to overwrite it?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "File exists")
@@ -1445,60 +1440,60 @@ finish:
         DB = DBEngine.OpenDatabase((sFile), False, False)
 
         ' Declare variables.
-        Dim fldBirthDate As DAO.Field
+        Dim fldNew As DAO.Field
         Dim tdfNew As DAO.TableDef
 
         ' Insert the biodiversity monitoring table into the database.
         tdfNew = DB.CreateTableDef("BioMonData")
         With tdfNew
             ' The field list here must match update_bmd_dbstructure.
-            fldBirthDate = .CreateField("BID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Latitude", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Longitude", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Institution", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Kingdom", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Phylum", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Class", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Order", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Family", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Genus", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Species", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Species group", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("SGID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("IUCN Status", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Year", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Common name", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("nubkey", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("BID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Latitude", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Longitude", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Institution", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Kingdom", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Phylum", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Class", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Order", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Family", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Genus", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Species", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Species group", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("SGID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("IUCN Status", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Year", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Common name", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("nubkey", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
 
         End With
 
@@ -1507,15 +1502,15 @@ finish:
         'create the version table
         tdfNew = DB.CreateTableDef("Version")
         With tdfNew
-            fldBirthDate = .CreateField("Version", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Version", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
 
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         DB.Close()
-        fldBirthDate = Nothing
+        fldNew = Nothing
         tdfNew = Nothing
         DB = Nothing
 
@@ -1530,10 +1525,8 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
         Dim fld_name As String
-        Dim fld_int As Integer
+        Dim fld_type As Integer
         Dim fld_size As Integer
         Dim field_attributes As Integer
 
@@ -1607,18 +1600,18 @@ finish:
             ' existing field names exactly in case.
             For Each fldtuple As Tuple(Of String, Integer, Integer, Integer) In database_structure.Item(tableName)
                 fld_name = fldtuple.Item1
-                fld_int = fldtuple.Item2
+                fld_type = fldtuple.Item2
                 fld_size = fldtuple.Item3
                 field_attributes = fldtuple.Item4
 
                 'Check if the current field, as defined in database_structure, exists
                 If Not fieldNames.Contains(fld_name) Then
                     'Create the field if it doesn't exist
-                    Field = TableDef.CreateField(fld_name, fld_int)
+                    Field = TableDef.CreateField(fld_name, fld_type)
                     ' Size applies only to text fields. Memo and numeric fields keep the engine
                     ' default. Fields added here keep DAO's default AllowZeroLength rather than
                     ' the True set by create_feast_BMDB_structure.
-                    If fld_int = dbText And fld_size > 0 Then Field.Size = fld_size
+                    If fld_type = dbText And fld_size > 0 Then Field.Size = fld_size
                     If field_attributes = 1 Then Field.Attributes = dbAutoIncrField
                     'Add the new field to the current table object
                     TableDef.Fields.Append(Field)
@@ -1654,30 +1647,30 @@ finish:
         DB = DBEngine.OpenDatabase((sFile), False, False)
 
         ' Declare variables.
-        Dim fldBirthDate As DAO.Field
+        Dim fldNew As DAO.Field
         Dim tdfNew As DAO.TableDef
 
         ' Insert the project files table into the database.
         tdfNew = DB.CreateTableDef("A01 Project files")
         With tdfNew
             ' FileID is the key that M02 Map details rows use to point at project files.
-            fldBirthDate = .CreateField("FileID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("File name", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Type", DAO.DataTypeEnum.dbText, 30)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("GIS Type", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Current", DAO.DataTypeEnum.dbText, 30)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Baseline", DAO.DataTypeEnum.dbText, 30)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FileID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("File name", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Type", DAO.DataTypeEnum.dbText, 30)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("GIS Type", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Current", DAO.DataTypeEnum.dbText, 30)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Baseline", DAO.DataTypeEnum.dbText, 30)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
 
         End With
 
@@ -1686,19 +1679,19 @@ finish:
         'add a maps entry table
         tdfNew = DB.CreateTableDef("M01 Maps")
         With tdfNew
-            fldBirthDate = .CreateField("MapID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Map name", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Current", DAO.DataTypeEnum.dbText, 5)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Date created", DAO.DataTypeEnum.dbDate)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Date modified", DAO.DataTypeEnum.dbDate)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("MapID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Map name", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Current", DAO.DataTypeEnum.dbText, 5)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Date created", DAO.DataTypeEnum.dbDate)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Date modified", DAO.DataTypeEnum.dbDate)
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
@@ -1725,59 +1718,59 @@ finish:
 
         tdfNew = DB.CreateTableDef("M02 Map details")
         With tdfNew
-            fldBirthDate = .CreateField("MapID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("MapID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
             ' M02 holds both the FileID and a copy of the file name. project_unzip and
             ' update_project_files rewrite the copy whenever a path changes.
-            fldBirthDate = .CreateField("FileID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("File name", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("GIS Type", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Order", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Visible", DAO.DataTypeEnum.dbText, 5)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Current", DAO.DataTypeEnum.dbText, 5)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("FillColour", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Transparency", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("LineColour", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("LineWidth", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Labels", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("IID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Map data", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Source FileID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Baseline FileID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Colour", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Number", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Exclude NA", DAO.DataTypeEnum.dbText, 5)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Range Type", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Range Min", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Cat Range Max", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FileID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("File name", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("GIS Type", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Order", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Visible", DAO.DataTypeEnum.dbText, 5)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Current", DAO.DataTypeEnum.dbText, 5)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("FillColour", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Transparency", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("LineColour", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("LineWidth", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Labels", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("IID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Map data", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Source FileID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Baseline FileID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Colour", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Number", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Exclude NA", DAO.DataTypeEnum.dbText, 5)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Range Type", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Range Min", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Cat Range Max", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
@@ -1785,15 +1778,15 @@ finish:
         'create the version table
         tdfNew = DB.CreateTableDef("Version")
         With tdfNew
-            fldBirthDate = .CreateField("Version", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Version", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
 
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         DB.Close()
-        fldBirthDate = Nothing
+        fldNew = Nothing
         tdfNew = Nothing
         DB = Nothing
 
@@ -1807,10 +1800,8 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
         Dim fld_name As String
-        Dim fld_int As Integer
+        Dim fld_type As Integer
         Dim fld_size As Integer
         Dim field_attributes As Integer
 
@@ -1902,15 +1893,15 @@ finish:
 
             For Each fldtuple As Tuple(Of String, Integer, Integer, Integer) In database_structure.Item(tableName)
                 fld_name = fldtuple.Item1
-                fld_int = fldtuple.Item2
+                fld_type = fldtuple.Item2
                 fld_size = fldtuple.Item3
                 field_attributes = fldtuple.Item4
 
                 'Check if the current field, as defined in database_structure, exists
                 If Not fieldNames.Contains(fld_name) Then
                     'Create the field if it doesn't exist
-                    Field = TableDef.CreateField(fld_name, fld_int)
-                    If fld_int = dbText And fld_size > 0 Then Field.Size = fld_size
+                    Field = TableDef.CreateField(fld_name, fld_type)
+                    If fld_type = dbText And fld_size > 0 Then Field.Size = fld_size
                     If field_attributes = 1 Then Field.Attributes = dbAutoIncrField
                     'Add the new field to the current table object
                     TableDef.Fields.Append(Field)
@@ -1961,8 +1952,6 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -1990,8 +1979,6 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -2054,8 +2041,6 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -2101,8 +2086,6 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -2200,48 +2183,48 @@ finish:
         DB = DBEngine.OpenDatabase((sFile), False, False)
 
         ' Declare variables.
-        Dim fldBirthDate As DAO.Field
+        Dim fldNew As DAO.Field
         Dim tdfNew As DAO.TableDef
 
         ' Insert the options table into the database.
         tdfNew = DB.CreateTableDef("Options")
         With tdfNew
-            fldBirthDate = .CreateField("Option", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Setting", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Option", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Setting", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Features")
         With tdfNew
-            fldBirthDate = .CreateField("FID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Data items")
         With tdfNew
-            fldBirthDate = .CreateField("DID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("DID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Parameters")
         With tdfNew
-            fldBirthDate = .CreateField("PID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("PID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
         End With
 
         DB.TableDefs.Append(tdfNew)
 
         DB.Close()
-        fldBirthDate = Nothing
+        fldNew = Nothing
         tdfNew = Nothing
         DB = Nothing
     End Sub
@@ -2257,140 +2240,140 @@ finish:
         DB = DBEngine.OpenDatabase((sFile), False, False)
 
         ' Declare variables.
-        Dim fldBirthDate As DAO.Field
+        Dim fldNew As DAO.Field
         Dim tdfNew As DAO.TableDef
 
         'settings - mixed data table
         tdfNew = DB.CreateTableDef("Settings")
         With tdfNew
-            fldBirthDate = .CreateField("Setting", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Setting", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
 
         tdfNew = DB.CreateTableDef("Groups")
         With tdfNew
-            fldBirthDate = .CreateField("GID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Group name", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Description", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Level", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("GID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Group name", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Description", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Level", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
 
-            fldBirthDate = .CreateField("Parent ID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Parent ID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
 
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Land")
         With tdfNew
-            fldBirthDate = .CreateField("LID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Land name", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("GID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("LID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Land name", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("GID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
 
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Data")
         With tdfNew
-            fldBirthDate = .CreateField("LID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("PID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Parameter name", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value ID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("LID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("PID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Parameter name", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value ID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Impact")
         With tdfNew
-            fldBirthDate = .CreateField("LID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("FID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("IType", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("IID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Range1", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Range2", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Scaled", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("LID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("FID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("IType", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("IID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Range1", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Range2", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Scaled", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Whole Farm Parameters")
         With tdfNew
-            fldBirthDate = .CreateField("PID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("CID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("PID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("CID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Version")
         With tdfNew
-            fldBirthDate = .CreateField("Version", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("Version", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
         ' add field activity tables
         tdfNew = DB.CreateTableDef("Field activity list")
         With tdfNew
-            fldBirthDate = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Activity name", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Activity name", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
         tdfNew = DB.CreateTableDef("Field activity record")
         With tdfNew
-            fldBirthDate = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Activity date", DAO.DataTypeEnum.dbDate)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Substance type", DAO.DataTypeEnum.dbText, 255)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Substance ID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Amount", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Amount DFP", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Activity date", DAO.DataTypeEnum.dbDate)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Substance type", DAO.DataTypeEnum.dbText, 255)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Substance ID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Amount", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Amount DFP", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
@@ -2398,20 +2381,20 @@ finish:
 
         tdfNew = DB.CreateTableDef("Field activity impact")
         With tdfNew
-            fldBirthDate = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Substance ID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("IID", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("FAID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Substance ID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("IID", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
 
 
         DB.Close()
-        fldBirthDate = Nothing
+        fldNew = Nothing
         tdfNew = Nothing
         DB = Nothing
     End Sub
@@ -2424,10 +2407,8 @@ finish:
         Dim DB As DAO.Database
         Dim Field As DAO.Field
         Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
         Dim fld_name As String
-        Dim fld_int As Integer
+        Dim fld_type As Integer
         Dim fld_size As Integer
         Dim field_attributes As Integer
 
@@ -2535,15 +2516,15 @@ finish:
 
             For Each fldtuple As Tuple(Of String, Integer, Integer, Integer) In database_structure.Item(tableName)
                 fld_name = fldtuple.Item1
-                fld_int = fldtuple.Item2
+                fld_type = fldtuple.Item2
                 fld_size = fldtuple.Item3
                 field_attributes = fldtuple.Item4
 
                 'Check if the current field, as defined in database_structure, exists
                 If Not fieldNames.Contains(fld_name) Then
                     'Create the field if it doesn't exist
-                    Field = TableDef.CreateField(fld_name, fld_int)
-                    If fld_int = dbText And fld_size > 0 Then Field.Size = fld_size
+                    Field = TableDef.CreateField(fld_name, fld_type)
+                    If fld_type = dbText And fld_size > 0 Then Field.Size = fld_size
                     If field_attributes = 1 Then Field.Attributes = dbAutoIncrField
                     'Add the new field to the current table object
                     TableDef.Fields.Append(Field)
@@ -2559,10 +2540,6 @@ finish:
     Public Sub change_MSID(ByVal sFile, ByVal MSID)
         Dim DBEngine As DAO.DBEngine
         Dim DB As DAO.Database
-        Dim Field As DAO.Field
-        Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -2594,10 +2571,6 @@ finish:
     Public Sub FS_to_AA(ByVal sFile)
         Dim DBEngine As DAO.DBEngine
         Dim DB As DAO.Database
-        Dim Field As DAO.Field
-        Dim TableDef As DAO.TableDef
-        Dim Group As DAO.Group
-        Dim User As DAO.User
 
         ' Create database workspace
         DBEngine = New DAO.DBEngine
@@ -2632,15 +2605,15 @@ finish:
     End Sub
 
     Public Sub load_BMD_file_central()
-        Dim resp, fexists, st2
+        Dim fexists, file_path
 
-        st2 = get_biomon_file_from_project()
-        fexists = System.IO.File.Exists(st2)
+        file_path = get_biomon_file_from_project()
+        fexists = System.IO.File.Exists(file_path)
         If fexists = True Then
-            If st2 <> "" Then
-                current_BMDB = st2
+            If file_path <> "" Then
+                current_BMDB = file_path
                 ' The monitoring file's structure is upgraded every time it is loaded.
-                update_bmd_dbstructure(st2)
+                update_bmd_dbstructure(file_path)
             End If
         Else
             current_BMDB = ""
@@ -2703,8 +2676,8 @@ finish:
     ''' </summary>
     Public Sub harmonise_settings_in_data_files(ByVal new_data_file, ByVal old_data_file)
         Dim DBEngine As DAO.DBEngine
-        Dim DB_baseline As DAO.Database
-        Dim DB_current As DAO.Database
+        Dim DB_old As DAO.Database
+        Dim DB_new As DAO.Database
 
         Dim RstEmp As DAO.Recordset
         Dim Rst_update As DAO.Recordset
@@ -2713,18 +2686,18 @@ finish:
         'Create database workspace
         DBEngine = New DAO.DBEngine
 
-        'Open the current database
-        DB_baseline = DBEngine.OpenDatabase((old_data_file), False, False)
+        'Open the old data file
+        DB_old = DBEngine.OpenDatabase((old_data_file), False, False)
 
         DBEngine = New DAO.DBEngine
-        DB_current = DBEngine.OpenDatabase((new_data_file), False, False)
+        DB_new = DBEngine.OpenDatabase((new_data_file), False, False)
 
         Dim k, rec_count
 
         'delete all setting entries in the current database
         sql = "SELECT * from [Settings]"
         ' All rows are deleted first, so the copy below does not leave duplicate Setting names.
-        Rst_update = DB_current.OpenRecordset(sql)
+        Rst_update = DB_new.OpenRecordset(sql)
         If Rst_update.EOF = False Then
             Rst_update.MoveLast()
             rec_count = Rst_update.RecordCount
@@ -2742,7 +2715,7 @@ finish:
 
 
         sql = "SELECT * from [Settings]"
-        RstEmp = DB_baseline.OpenRecordset(sql)
+        RstEmp = DB_old.OpenRecordset(sql)
         If RstEmp.EOF = False Then
             RstEmp.MoveLast()
             rec_count = RstEmp.RecordCount
@@ -2767,11 +2740,11 @@ finish:
         Rst_update.Close()
 
         RstEmp = Nothing
-        DB_baseline.Close()
-        DB_baseline = Nothing
+        DB_old.Close()
+        DB_old = Nothing
         Rst_update = Nothing
-        DB_current.Close()
-        DB_current = Nothing
+        DB_new.Close()
+        DB_new = Nothing
 
     End Sub
 
@@ -3153,33 +3126,33 @@ finish:
         DB = DBEngine.OpenDatabase((sFile), False, False)
 
         ' Declare variables.
-        Dim fldBirthDate As DAO.Field
+        Dim fldNew As DAO.Field
         Dim tdfNew As DAO.TableDef
 
         ' Insert a test table into the database.
         tdfNew = DB.CreateTableDef("Test Table")
         With tdfNew
-            fldBirthDate = .CreateField("ID (autonumber)", DAO.DataTypeEnum.dbLong)
-            fldBirthDate.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value (long integer)", DAO.DataTypeEnum.dbLong)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value (single)", DAO.DataTypeEnum.dbSingle)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value (double)", DAO.DataTypeEnum.dbDouble)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Value (date)", DAO.DataTypeEnum.dbDate)
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Name (text)", DAO.DataTypeEnum.dbText, 30)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
-            fldBirthDate = .CreateField("Description (memo)", DAO.DataTypeEnum.dbMemo)
-            fldBirthDate.AllowZeroLength = True
-            .Fields.Append(fldBirthDate)
+            fldNew = .CreateField("ID (autonumber)", DAO.DataTypeEnum.dbLong)
+            fldNew.Attributes = DAO.FieldAttributeEnum.dbAutoIncrField
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value (long integer)", DAO.DataTypeEnum.dbLong)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value (single)", DAO.DataTypeEnum.dbSingle)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value (double)", DAO.DataTypeEnum.dbDouble)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Value (date)", DAO.DataTypeEnum.dbDate)
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Name (text)", DAO.DataTypeEnum.dbText, 30)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
+            fldNew = .CreateField("Description (memo)", DAO.DataTypeEnum.dbMemo)
+            fldNew.AllowZeroLength = True
+            .Fields.Append(fldNew)
         End With
         DB.TableDefs.Append(tdfNew)
         DB.Close()
-        fldBirthDate = Nothing
+        fldNew = Nothing
         tdfNew = Nothing
         DB = Nothing
     End Sub

@@ -22,46 +22,28 @@ Module modDataInput
 
         Dim strSQL As String
         Dim VID As Object
-        Dim iloop As Object
-        Dim strSQLsplit As Object
+        Dim sep_pos As Object
+        Dim value_part As Object
         Dim xpos As Object
         Dim dcount As Object
 
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
         Dim pid As Object
-        Dim val_Area_ha As Object
-        Dim val_Planting_year As Object
-        Dim val_PG_ID As Object
-        Dim plc As Object
+        Dim val_Area_m2 As Object
         Dim val_Distance_to_SNH As Object
-        Dim val_Length_of_boundary As Object
         Dim val_Height As Object
-        Dim val_Width As Object
-        Dim val_Length As Object
         Dim val_Number_of_trees As Object
         Dim val_Gradient As Object
         Dim val_Slope_length As Object
         Dim val_Rainfall_erosivity As Object
-        Dim val_D As Object
-        Dim val_F As Object
-        Dim val_E As Object
-        Dim lid_id As Object
-        Dim fid_id As Object
-        Dim val_act As Object
-        Dim val_lid_C As Object
-        Dim i As Object
         Dim fid As Object
-        Dim vfl As Object
-        Dim eid As Object
-        Dim sow As Object
-        Dim lst_fid As System.Windows.Forms.ListBox
+        Dim item_no As Object
+        Dim lst_vid As System.Windows.Forms.ListBox
         Dim data_rs As DAO.Recordset
 
-        Dim val_Parameter As Object
         Dim tempname As Object
         Dim count As Object
-        Dim tempid_guid As Integer
         Dim val_Distance_to_SNH_other As Object
         Dim val_Length_of_boundary_arable_land As Object
         Dim val_Distance_to_arable_land As Object
@@ -70,17 +52,17 @@ Module modDataInput
         Dim val_Area_ha_a As Object
         Dim val_Length_m As Object
         Dim val_Width_m As Object
-        Dim val_Data As Object
+        Dim listed_vid As Object
 
         DB_DAO_eng = New DAO.DBEngine
         db = DB_DAO_eng.OpenDatabase(FEAST.current_fmdb)
 
-        lst_fid = New System.Windows.Forms.ListBox
+        lst_vid = New System.Windows.Forms.ListBox
 
         val_Gradient = Nothing
         val_Slope_length = Nothing
         fid = Nothing
-        val_Area_ha = Nothing
+        val_Area_m2 = Nothing
         val_Rainfall_erosivity = Nothing
         val_Distance_to_SNH = Nothing
         val_Height = Nothing
@@ -102,7 +84,7 @@ Module modDataInput
 
             dcount = dcount + 1
 
-            lst_fid.Items.Clear()
+            lst_vid.Items.Clear()
 
             pid = CInt(dgv_input_single.Rows(dcount).Cells(0).Value)
 
@@ -130,26 +112,26 @@ Module modDataInput
             End If
 
             If pid = 59 Then    'Data
-                ' An empty cell adds nothing to lst_fid. The delete pass below then removes every
+                ' An empty cell adds nothing to lst_vid. The delete pass below then removes every
                 ' stored PID 59 row for this land.
                 If dgv_input_single.Rows(dcount).Cells(2).Value <> "" Then  'this is for multiple ones
                     tempname = dgv_input_single.Rows(dcount).Cells(2).Value
-                    sow = ""
+                    item_no = ""
                     Do While 1 = 1
 
                         'deal with items that have 2 values first:
                         'sowing:
-                        iloop = InStr(tempname, "; ")
+                        sep_pos = InStr(tempname, "; ")
 
-                        If iloop = 0 Then
-                            strSQLsplit = tempname
+                        If sep_pos = 0 Then
+                            value_part = tempname
                         Else
-                            ' InStr is 1-based, so iloop - 1 is the zero-based position of ';'.
+                            ' InStr is 1-based, so sep_pos - 1 is the zero-based position of ';'.
                             ' For "a; b", InStr gives 2 and Substring(0, 1) gives "a".
-                            strSQLsplit = tempname.substring(0, iloop - 1)
+                            value_part = tempname.substring(0, sep_pos - 1)
                         End If
 
-                        VID = parameter_class_convert_toID(strSQLsplit, pid)
+                        VID = parameter_class_convert_toID(value_part, pid)
 
                         ' Rows are matched on LID, PID and Value ID. A value named twice in the
                         ' cell updates the same row instead of adding a second one.
@@ -167,23 +149,23 @@ Module modDataInput
 
                         data_rs("Parameter name").Value = dgv_input_single.Rows(dcount).Cells(1).Value
                         data_rs("Value ID").Value = VID
-                        data_rs("Value").Value = strSQLsplit
+                        data_rs("Value").Value = value_part
 
                         data_rs.Update()
 
                         data_rs.Close()
 
 
-                        lst_fid.Items.Add(New clsItemData(VID, VID))
+                        lst_vid.Items.Add(New clsItemData(VID, VID))
 
                         xpos = InStr(tempname, "; ")
 
                         ' break inside the loop when the second item has no terminate.
 
                         If xpos <> 0 Then
-                            ' This skips the "; " pair. For "a; b", iloop is 2 and Substring(3, 4
+                            ' This skips the "; " pair. For "a; b", sep_pos is 2 and Substring(3, 4
                             ' - 3) gives "b". The loop ends when no separator is left.
-                            tempname = tempname.substring(iloop + 1, tempname.length - (iloop + 1))
+                            tempname = tempname.substring(sep_pos + 1, tempname.length - (sep_pos + 1))
                         Else
                             Exit Do
                         End If
@@ -212,24 +194,24 @@ Module modDataInput
                         count = count + 1
 
 
-                        ' Any stored PID 59 row whose Value ID is not in lst_fid is deleted. When
-                        ' lst_fid is empty, every row is deleted.
-                        If lst_fid.Items.Count > 0 Then
+                        ' Any stored PID 59 row whose Value ID is not in lst_vid is deleted. When
+                        ' lst_vid is empty, every row is deleted.
+                        If lst_vid.Items.Count > 0 Then
 
-                            sow = -1
+                            item_no = -1
 
                             Do While 1 = 1
 
-                                sow = sow + 1
-                                val_Data = CInt(CType(lst_fid.Items(sow), clsItemData).ItemData)
+                                item_no = item_no + 1
+                                listed_vid = CInt(CType(lst_vid.Items(item_no), clsItemData).ItemData)
 
                                 If Not IsDBNull(data_rs("Value ID").Value) Then
-                                    If data_rs("Value ID").Value = val_Data Then
-                                        GoTo ddd
+                                    If data_rs("Value ID").Value = listed_vid Then
+                                        GoTo keep_record
                                     End If
                                 End If
 
-                                If sow = lst_fid.Items.Count - 1 Then
+                                If item_no = lst_vid.Items.Count - 1 Then
                                     Exit Do
                                 End If
                             Loop
@@ -240,7 +222,7 @@ Module modDataInput
                         ' reaches the next one.
                         data_rs.Delete()
 
-ddd:
+keep_record:
 
 
                         ' Deleted records still count toward xpos. The loop therefore visits each
@@ -570,7 +552,7 @@ skip2:
         ' + end of save status
 
 
-        val_Area_ha = get_land_details(LID, -4)
+        val_Area_m2 = get_land_details(LID, -4)
 
         ' + ASSESS IMPACTS OF THIS FEATURE ON ALL INDICATOR TYPES (including function).
 
@@ -588,12 +570,11 @@ skip2:
         setup_impact_grid(dgv_Q_impact)
 
         ' fid stays Nothing when the grid has no -3 row.
-        assess_impact_ALL(LID, fid, val_Area_ha, dgv_Q_impact, Recalc_only)
+        assess_impact_ALL(LID, fid, val_Area_m2, dgv_Q_impact, Recalc_only)
 
         save_impact_data_ALL(LID, dgv_Q_impact, add_impact_data_to_DBF_file, False)
 
         Dim ddthen As Object
-        Dim cc As Object
         Dim tot_n_ind As Object
         Dim res As Object
         Dim Total_indi_count As Object
@@ -635,7 +616,7 @@ skip2:
 
 
         Dim dcount As Object
-        Dim vr As Object
+        Dim rec_count As Object
 
 
         ' + read whether the platform is set to include this feature in the basic column (cell value True then included in HabConStan
@@ -651,7 +632,7 @@ skip2:
         ' With no feature flagged the count stays 0.
         If Not data_rs.EOF Then
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         ' For flagged FIDs 3 and 7 this builds "... where [PID] = -3 and ([Value ID] = 3 OR [Value
@@ -671,7 +652,7 @@ skip2:
 
             strSQL = strSQL & "[Value ID] = " & data_rs("FID").Value
 
-            If dcount = vr Then
+            If dcount = rec_count Then
                 Exit Do
             End If
 
@@ -714,7 +695,7 @@ skip2:
     Public Sub data_coherence_check_single(ByVal dgv_input_single As DataGridView)
 
 
-        Dim tempname As Object
+        Dim row_pid As Object
         Dim val_Area_ha As Object
         Dim datanum As Object
         Dim i As Object
@@ -730,9 +711,9 @@ skip2:
 
             datanum = datanum + 1
 
-            tempname = CInt(dgv_input_single.Rows(datanum).Cells(0).Value)
+            row_pid = CInt(dgv_input_single.Rows(datanum).Cells(0).Value)
 
-            If tempname = -4 Then
+            If row_pid = -4 Then
                 If Not IsDBNull(dgv_input_single.Rows(datanum).Cells(2).Value) Then
                     If CStr(dgv_input_single.Rows(datanum).Cells(2).Value) <> "" Then
                         ' The area is entered in m² and converted to ha here. For example, 25000
@@ -750,7 +731,7 @@ skip2:
         ' An area of 0 also compares equal to Nothing. In that case, as when no area was entered,
         ' row 46 is left unchanged.
         If val_Area_ha = Nothing Then
-            GoTo s3
+            GoTo check_barriers
         End If
 
         ' reset FB:
@@ -762,16 +743,16 @@ skip2:
 
             datanum = datanum + 1
 
-            tempname = CInt(dgv_input_single.Rows(datanum).Cells(0).Value)
+            row_pid = CInt(dgv_input_single.Rows(datanum).Cells(0).Value)
 
-            If tempname = 46 Then  '46 Abundance of farmland Biodiversity
+            If row_pid = 46 Then  '46 Abundance of farmland Biodiversity
 
                 ' Row 46 is overwritten whatever the user chose. 100000 m² (10 ha) gives class
                 ' 165, and 99999 m² gives class 164.
                 If val_Area_ha >= 10 Then
-                    dgv_input_single.Rows(datanum).Cells(2).Value = parameter_class_from_ID(tempname, 165, 1)
+                    dgv_input_single.Rows(datanum).Cells(2).Value = parameter_class_from_ID(row_pid, 165, 1)
                 Else
-                    dgv_input_single.Rows(datanum).Cells(2).Value = parameter_class_from_ID(tempname, 164, 1)
+                    dgv_input_single.Rows(datanum).Cells(2).Value = parameter_class_from_ID(row_pid, 164, 1)
                 End If
 
             End If
@@ -783,7 +764,7 @@ skip2:
         Loop
 
 
-s3:
+check_barriers:
 
         ' + o_width/length
 
@@ -795,10 +776,10 @@ s3:
 
             i = i + 1
 
-            tempname = CInt(dgv_input_single.Rows(i).Cells(0).Value)
+            row_pid = CInt(dgv_input_single.Rows(i).Cells(0).Value)
 
             ' CDbl means a non-numeric entry in row -12 raises here.
-            If tempname = -12 Then
+            If row_pid = -12 Then
                 If Not IsDBNull(dgv_input_single.Rows(i).Cells(2).Value) Then
                     If CStr(dgv_input_single.Rows(i).Cells(2).Value) <> "" Then
                         val_o_width_length = CDbl(dgv_input_single.Rows(i).Cells(2).Value)
@@ -821,9 +802,9 @@ s3:
 
                 i = i + 1
 
-                tempname = CInt(dgv_input_single.Rows(i).Cells(0).Value)
+                row_pid = CInt(dgv_input_single.Rows(i).Cells(0).Value)
 
-                If tempname = 144 Then
+                If row_pid = 144 Then
                     If dgv_input_single.Rows(i).Cells(2).Value = "None" Then 'in this case, barriers above must be None
 
                         MsgBox("You have entered a value for the length of edge adjacent/parallel to arable land (with barriers)," & _
@@ -865,10 +846,10 @@ s3:
         Dim data_rs As DAO.Recordset
         Dim skip As Object
         Dim num As Object
-        Dim tempname As Object
-        Dim vp As Object
-        Dim vfl As Object
-        Dim vr As Object
+        Dim row_index As Object
+        Dim pid As Object
+        Dim pname As Object
+        Dim rec_count As Object
 
         ' set up data items:
 
@@ -880,12 +861,12 @@ s3:
         data_rs = db.OpenRecordset(strSQL)
 
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         ' The parameter Order values are shifted by the number of data items so they sort after
         ' them. With 12 data items, parameter Order 3 becomes 15.
-        skip = vr
+        skip = rec_count
 
         num = 0
 
@@ -895,15 +876,15 @@ s3:
             num = num + 1
 
             dgv_input_single.Rows.Add(data_rs("DID").Value, data_rs("Data Item Name").Value)
-            tempname = dgv_input_single.Rows.Count - 1
+            row_index = dgv_input_single.Rows.Count - 1
 
-            dgv_input_single.Rows(tempname).Cells(0).Value = data_rs("DID").Value
-            dgv_input_single.Rows(tempname).Cells(1).Value = data_rs("Data Item Name").Value
+            dgv_input_single.Rows(row_index).Cells(0).Value = data_rs("DID").Value
+            dgv_input_single.Rows(row_index).Cells(1).Value = data_rs("Data Item Name").Value
 
-            dgv_input_single.Rows(tempname).Cells(2).Value = ""
-            dgv_input_single.Rows(tempname).Cells(3).Value = data_rs("Order").Value
+            dgv_input_single.Rows(row_index).Cells(2).Value = ""
+            dgv_input_single.Rows(row_index).Cells(3).Value = data_rs("Order").Value
 
-            If num = vr Then
+            If num = rec_count Then
                 Exit Do
             End If
 
@@ -918,7 +899,7 @@ s3:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         num = 0
@@ -927,20 +908,20 @@ s3:
 
             num = num + 1
 
-            vp = data_rs("PID").Value
+            pid = data_rs("PID").Value
 
-            vfl = data_rs("Parameter name").Value
+            pname = data_rs("Parameter name").Value
 
             dgv_input_single.Rows.Add()
-            tempname = dgv_input_single.Rows.Count - 1
+            row_index = dgv_input_single.Rows.Count - 1
 
-            dgv_input_single.Rows(tempname).Cells(0).Value = vp
-            dgv_input_single.Rows(tempname).Cells(1).Value = vfl
+            dgv_input_single.Rows(row_index).Cells(0).Value = pid
+            dgv_input_single.Rows(row_index).Cells(1).Value = pname
 
-            dgv_input_single.Rows(tempname).Cells(2).Value = ""
-            dgv_input_single.Rows(tempname).Cells(3).Value = data_rs("Order").Value + skip
+            dgv_input_single.Rows(row_index).Cells(2).Value = ""
+            dgv_input_single.Rows(row_index).Cells(3).Value = data_rs("Order").Value + skip
 
-            If num = vr Then
+            If num = rec_count Then
                 Exit Do
 
             End If
@@ -1033,7 +1014,6 @@ s3:
         dgv_input_group.Columns.Clear()
         dgv_input_group.Rows.Clear()
 
-        Dim ColCount As Object
         Dim id As Object
         ' copy values in input single to input grid and add fields to group grid.
 
@@ -1070,7 +1050,7 @@ s3:
         Dim strSQL As String
 
         Dim db As DAO.Database
-        Dim vr As Object
+        Dim rec_count As Object
         Dim DB_DAO_eng As DAO.DBEngine
         Dim data_rs As DAO.Recordset
 
@@ -1083,13 +1063,13 @@ s3:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
 
         data_rs.Close()
 
 
         Dim i As Object
-        Dim tempname As Object
+        Dim row_index As Object
 
         i = 0
 
@@ -1101,22 +1081,22 @@ s3:
 
             data_rs = db.OpenRecordset(strSQL)
             dgv_input_single.Rows.Add(data_rs("DID").Value, data_rs("Data Item Name").Value)
-            tempname = dgv_input_single.Rows.Count - 1
+            row_index = dgv_input_single.Rows.Count - 1
 
-            dgv_input_single.Rows(tempname).Cells(0).Value = data_rs("DID").Value
-            dgv_input_single.Rows(tempname).Cells(1).Value = data_rs("Data Item Name").Value
+            dgv_input_single.Rows(row_index).Cells(0).Value = data_rs("DID").Value
+            dgv_input_single.Rows(row_index).Cells(1).Value = data_rs("Data Item Name").Value
 
-            dgv_input_single.Rows(tempname).Cells(2).Value = ""
+            dgv_input_single.Rows(row_index).Cells(2).Value = ""
 
             ' Items marked "Y" in Hidden are added but kept invisible, so their PIDs still exist
             ' as rows.
             If data_rs("Hidden").Value = "Y" Then
-                dgv_input_single.Rows(tempname).Visible = False
+                dgv_input_single.Rows(row_index).Visible = False
             End If
 
             data_rs.Close()
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -1147,10 +1127,9 @@ s3:
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
         Dim data_rs As DAO.Recordset
-        Dim r As Object
-        Dim vr As Object
-        Dim vp As Object
-        Dim vfl As Object
+        Dim rec_count As Object
+        Dim pid As Object
+        Dim pname As Object
 
         ' set up data items:
 
@@ -1161,12 +1140,12 @@ s3:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
 
         data_rs.Close()
 
         Dim i As Object
-        Dim tempname As Object
+        Dim row_index As Object
 
         i = 0
 
@@ -1180,22 +1159,22 @@ s3:
             ' For a whole farm, data items flagged False in "Whole farm" are left out.
             If whole_farm = True Then
                 If data_rs("Whole farm").Value = False Then
-                    GoTo S1
+                    GoTo skip_item
                 End If
             End If
 
             dgv_input_single.Rows.Add(data_rs("DID").Value, data_rs("Data Item Name").Value)
-            tempname = dgv_input_single.Rows.Count - 1
+            row_index = dgv_input_single.Rows.Count - 1
 
-            dgv_input_single.Rows(tempname).Cells(0).Value = data_rs("DID").Value
-            dgv_input_single.Rows(tempname).Cells(1).Value = data_rs("Data Item Name").Value
+            dgv_input_single.Rows(row_index).Cells(0).Value = data_rs("DID").Value
+            dgv_input_single.Rows(row_index).Cells(1).Value = data_rs("Data Item Name").Value
 
-            dgv_input_single.Rows(tempname).Cells(2).Value = ""
+            dgv_input_single.Rows(row_index).Cells(2).Value = ""
 
-S1:
+skip_item:
             data_rs.Close()
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -1208,7 +1187,7 @@ S1:
         data_rs = db.OpenRecordset(strSQL)
         If Not data_rs.EOF Then
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         data_rs.Close()
@@ -1226,35 +1205,35 @@ S1:
             ' For a whole farm, parameters whose "Whole farm" is null or False are left out.
             If whole_farm = True Then
                 If IsDBNull(data_rs("Whole farm").Value) Then
-                    GoTo skkk
+                    GoTo skip_parameter
                 ElseIf data_rs("Whole farm").Value = False Then
-                    GoTo skkk
+                    GoTo skip_parameter
                 End If
             End If
 
             ' Parameters with Parameter SEI 3 appear only when include_hidden is True.
             If include_hidden = False Then
                 If data_rs("Parameter SEI").Value = 3 Then
-                    GoTo skkk
+                    GoTo skip_parameter
                 End If
             End If
 
-            vp = data_rs("PID").Value
+            pid = data_rs("PID").Value
 
-            vfl = data_rs("Parameter name").Value
+            pname = data_rs("Parameter name").Value
 
             dgv_input_single.Rows.Add()
-            tempname = dgv_input_single.Rows.Count - 1
+            row_index = dgv_input_single.Rows.Count - 1
 
-            dgv_input_single.Rows(tempname).Cells(0).Value = vp
-            dgv_input_single.Rows(tempname).Cells(1).Value = vfl
+            dgv_input_single.Rows(row_index).Cells(0).Value = pid
+            dgv_input_single.Rows(row_index).Cells(1).Value = pname
 
-            dgv_input_single.Rows(tempname).Cells(2).Value = ""
+            dgv_input_single.Rows(row_index).Cells(2).Value = ""
 
-skkk:
+skip_parameter:
             data_rs.Close()
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -1278,7 +1257,7 @@ skkk:
 
         ' called to either clear or reset the input grid
         Dim i As Object
-        Dim vFID As Object
+        Dim pid As Object
 
         i = -1
 
@@ -1286,17 +1265,17 @@ skkk:
 
             i = i + 1
 
-            vFID = CInt(dgv_input_single.Rows(i).Cells("PID").Value)
+            pid = CInt(dgv_input_single.Rows(i).Cells("PID").Value)
 
             If tp = 1 Then
                 dgv_input_single.Rows(i).Cells("Value").Value = Nothing
             End If
 
-            If vFID > 0 Then
+            If pid > 0 Then
                 dgv_input_single.Rows(i).Visible = False
             End If
 
-            If vFID <= -4 Then
+            If pid <= -4 Then
 
                 dgv_input_single.Rows(i).Visible = False
 
@@ -1365,12 +1344,9 @@ skkk:
 
 
         Dim i As Object
-        Dim VID As Object
-        Dim vp As Object
-        Dim val_ As Object
-        Dim val_C As Object
-        Dim vr As Object
-        Dim val_Slope_length As Object
+        Dim class_text As Object
+        Dim pid As Object
+        Dim rec_count As Object
 
         DB_DAO_eng = New DAO.DBEngine
         db = DB_DAO_eng.OpenDatabase(current_fmdb)
@@ -1382,15 +1358,13 @@ skkk:
 
             i = i + 1
 
-            vp = CInt(dgv_input_single.Rows(i).Cells(0).Value)
+            pid = CInt(dgv_input_single.Rows(i).Cells(0).Value)
 
-            strSQL = "SELECT * from [Data] where [LID] = " & LID & " and [PID] = " & vp
+            strSQL = "SELECT * from [Data] where [LID] = " & LID & " and [PID] = " & pid
 
             data_rs = db.OpenRecordset(strSQL)
 
-            Dim conflict_col As Object
-            Dim sow1 As Object
-            Dim sreb As Object
+            Dim counter As Object
 
             If data_rs.EOF Then
 
@@ -1401,56 +1375,56 @@ skkk:
                 'feature ID:
 
 
-                If vp = 59 Then
+                If pid = 59 Then
 
                     data_rs.MoveLast()
-                    val_ = data_rs.RecordCount
+                    rec_count = data_rs.RecordCount
                     data_rs.MoveFirst()
 
-                    VID = ""
+                    class_text = ""
 
-                    sreb = 0
+                    counter = 0
 
                     Do While 1 = 1
 
 
-                        sreb = sreb + 1
+                        counter = counter + 1
 
                         If Not IsDBNull(data_rs("Value ID").Value) Then
                             ' The values are joined with "; ", the same separator the save splits
                             ' on. For example, two stored classes load as "a; b".
-                            If VID <> "" Then
+                            If class_text <> "" Then
                                 ' if not already integrated: to deal with duplicate sowing values in a single field.
 
-                                VID = VID & "; "
+                                class_text = class_text & "; "
                             End If
 
-                            VID = VID & parameter_class_from_ID(vp, data_rs("Value ID").Value, 1)
+                            class_text = class_text & parameter_class_from_ID(pid, data_rs("Value ID").Value, 1)
 
                         End If
 
-                        If sreb = val_ Then
+                        If counter = rec_count Then
                             Exit Do
                         End If
 
                         data_rs.MoveNext()
                     Loop
 
-                    dgv_input_single.Rows(i).Cells(2).Value = VID
+                    dgv_input_single.Rows(i).Cells(2).Value = class_text
 
-                ElseIf vp <= -4 Then   'ONLY SKIP LOADING the top 4 default items for the whole land feature.
+                ElseIf pid <= -4 Then   'ONLY SKIP LOADING the top 4 default items for the whole land feature.
                     ' Data item rows hold raw text in Value, with no ID lookup, matching what the
                     ' save writes.
                     dgv_input_single.Rows(i).Cells(2).Value = data_rs("Value").Value
 
 
-                ElseIf vp = -3 Then
+                ElseIf pid = -3 Then
 
                     If Not IsDBNull(data_rs("Value ID").Value) Then
                         dgv_input_single.Rows(i).Cells(2).Value = Feature_Type_Name_data_dictionary(data_rs("Value ID").Value)
                     End If
 
-                ElseIf vp = -2 Then
+                ElseIf pid = -2 Then
                     If Not IsDBNull(data_rs("Value ID").Value) Then
                         If data_rs("Value ID").Value = 1 Then
                             dgv_input_single.Rows(i).Cells(2).Value = "Existing"
@@ -1462,7 +1436,7 @@ skkk:
                         dgv_input_single.Rows(i).Cells(2).Value = "Existing"
                     End If
 
-                ElseIf vp = 206 Then    'field ops; or other things to come afterwards.
+                ElseIf pid = 206 Then    'field ops; or other things to come afterwards.
                     If Not IsDBNull(data_rs("Value ID").Value) Then
                         dgv_input_single.Rows(i).Cells(2).Value = get_field_activity_name_from_ID(data_rs("Value ID").Value)
                     End If
@@ -1471,7 +1445,7 @@ skkk:
                     'other hab related parameters (not field operations/something came afterwards).
 
                     If Not IsDBNull(data_rs("Value ID").Value) Then
-                        dgv_input_single.Rows(i).Cells(2).Value = parameter_class_from_ID(vp, data_rs("Value ID").Value, 1)
+                        dgv_input_single.Rows(i).Cells(2).Value = parameter_class_from_ID(pid, data_rs("Value ID").Value, 1)
 
                     End If
 
@@ -1505,25 +1479,21 @@ skkk:
         Dim strSQL As String
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
-        Dim op As Object
+        Dim show_pid As Object
         Dim i As Object
-        Dim sow As Object
+        Dim counter As Object
         Dim data_rs As DAO.Recordset
-        Dim val_Data As Object
-        Dim PID As Object
-        Dim FID_string As String
+        Dim item_fid As Object
         Dim temp_FID_string As String
 
-        Dim vr As Object
         Dim r As Object
         Dim indicator_rs As DAO.Recordset
         Dim dcount As Object
-        Dim iil As Object
-        Dim vuse As Object
+        Dim selected_flag As Object
         Dim IID As Object
-        Dim ml As Object
+        Dim indicator_count As Object
 
-        op = -4
+        show_pid = -4
 
         With dgv_input_group
 
@@ -1534,7 +1504,7 @@ skkk:
 
                 i = i + 1
 
-                If CInt(.Columns.Item(i).name) = op Then
+                If CInt(.Columns.Item(i).name) = show_pid Then
 
                     .Columns.Item(i).visible = True
 
@@ -1554,27 +1524,27 @@ skkk:
 
         temp_FID_string = ""
 
-        sow = -1
+        counter = -1
 
         Do While 1 = 1
 
-            sow = sow + 1
+            counter = counter + 1
 
-            val_Data = CInt(CType(lst.Items(sow), clsItemData).ItemData)
+            item_fid = CInt(CType(lst.Items(counter), clsItemData).ItemData)
 
 
             ' An FID is skipped when the text "[FID] = n" already occurs in the filter string.
-            r = InStr(" OR " & temp_FID_string & " OR ", " OR [FID] = " & val_Data & " OR ")
+            r = InStr(" OR " & temp_FID_string & " OR ", " OR [FID] = " & item_fid & " OR ")
 
             If r = 0 Then
                 If temp_FID_string = "" Then
-                    temp_FID_string = temp_FID_string & "[FID] = " & val_Data
+                    temp_FID_string = temp_FID_string & "[FID] = " & item_fid
                 Else
-                    temp_FID_string = temp_FID_string & " OR [FID] = " & val_Data
+                    temp_FID_string = temp_FID_string & " OR [FID] = " & item_fid
                 End If
             End If
 
-            If sow = lst.Items.Count - 1 Then
+            If counter = lst.Items.Count - 1 Then
                 Exit Do
             End If
         Loop
@@ -1590,25 +1560,25 @@ skkk:
         If Not data_rs.EOF Then
 
             data_rs.MoveLast()
-            ml = data_rs.RecordCount
+            indicator_count = data_rs.RecordCount
 
             data_rs.MoveFirst()
 
-            sow = 0
+            counter = 0
 
             Do While 1 = 1
 
-                sow = sow + 1
+                counter = counter + 1
 
                 IID = data_rs("IID").Value
-                vuse = is_IID_selected_in_user_file(IID)
+                selected_flag = is_IID_selected_in_user_file(IID)
 
-                If vuse = "X" Then
+                If selected_flag = "X" Then
 
                     strSQL = "SELECT * from [A02 Indicator-Parameters] where [IID] = " & IID
-                    ' val_Data holds the last item of lst at this point. The FID filter is
+                    ' item_fid holds the last item of lst at this point. The FID filter is
                     ' therefore left off only when that item is 0.
-                    If val_Data <> 0 Then
+                    If item_fid <> 0 Then
 
                         strSQL = strSQL & " and (" & temp_FID_string & ")"
 
@@ -1634,7 +1604,7 @@ skkk:
 
                             dcount = dcount + 1
 
-                            op = indicator_rs("PID").Value
+                            show_pid = indicator_rs("PID").Value
 
                             i = -1
 
@@ -1642,7 +1612,7 @@ skkk:
 
                                 i = i + 1
 
-                                If CInt(dgv_input_group.Columns.Item(i).name) = op Then
+                                If CInt(dgv_input_group.Columns.Item(i).name) = show_pid Then
 
                                     dgv_input_group.Columns.Item(i).visible = True
 
@@ -1667,7 +1637,7 @@ skkk:
 
                 End If
 
-                If sow = ml Then
+                If counter = indicator_count Then
                     Exit Do
                 End If
 
@@ -1694,18 +1664,17 @@ skkk:
         Dim strSQL As String
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
-        Dim op As Object
+        Dim show_pid As Object
         Dim i As Object
-        Dim sow As Object
-        Dim vr As Object
+        Dim counter As Object
+        Dim rec_count As Object
         Dim indicator_rs As DAO.Recordset
         Dim dcount As Object
-        Dim iil As Object
-        Dim vuse As Object
+        Dim selected_flag As Object
         Dim IID As Object
-        Dim ml As Object
+        Dim indicator_count As Object
 
-        op = -4
+        show_pid = -4
 
         With dgv_input_group
 
@@ -1715,7 +1684,7 @@ skkk:
 
                 i = i + 1
 
-                If CInt(.Columns.Item(i).name) = op Then
+                If CInt(.Columns.Item(i).name) = show_pid Then
 
                     .Columns.Item(i).Visible = True
 
@@ -1745,20 +1714,20 @@ skkk:
         If Not data_rs.EOF Then
 
             data_rs.MoveLast()
-            ml = data_rs.RecordCount
+            indicator_count = data_rs.RecordCount
 
             data_rs.MoveFirst()
 
-            sow = 0
+            counter = 0
 
             Do While 1 = 1
 
-                sow = sow + 1
+                counter = counter + 1
 
                 IID = data_rs("IID").Value
-                vuse = is_IID_selected_in_user_file(IID)
+                selected_flag = is_IID_selected_in_user_file(IID)
 
-                If vuse = "X" Then
+                If selected_flag = "X" Then
 
                     strSQL = "SELECT * from [A02 Indicator-Parameters] where [IID] = " & IID
                     If FID <> 0 Then
@@ -1776,7 +1745,7 @@ skkk:
                     If Not indicator_rs.EOF Then
 
                         indicator_rs.MoveLast()
-                        vr = indicator_rs.RecordCount
+                        rec_count = indicator_rs.RecordCount
                         indicator_rs.MoveFirst()
 
 
@@ -1786,7 +1755,7 @@ skkk:
 
                             dcount = dcount + 1
 
-                            op = indicator_rs("PID").Value
+                            show_pid = indicator_rs("PID").Value
 
                             i = -1
 
@@ -1794,7 +1763,7 @@ skkk:
 
                                 i = i + 1
 
-                                If CInt(dgv_input_group.Columns.Item(i).name) = op Then
+                                If CInt(dgv_input_group.Columns.Item(i).name) = show_pid Then
 
                                     dgv_input_group.Columns.Item(i).Visible = True
 
@@ -1807,7 +1776,7 @@ skkk:
                                 End If
 
                             Loop
-                            If dcount = vr Then
+                            If dcount = rec_count Then
                                 Exit Do
                             End If
 
@@ -1819,7 +1788,7 @@ skkk:
 
                 End If
 
-                If sow = ml Then
+                If counter = indicator_count Then
                     Exit Do
                 End If
 
@@ -1850,22 +1819,21 @@ skkk:
         Dim DB_DAO_eng As DAO.DBEngine
         Dim data_rs As DAO.Recordset
         Dim indicator_rs As DAO.Recordset
-        Dim VID As Object
-        Dim vfl As Object
+        Dim pid As Object
+        Dim selected_flag As Object
         Dim i As Object
-        Dim op As Object
-        Dim vr As Object
-        Dim r As Object
-        Dim val_Data As Object
+        Dim counter As Object
+        Dim rec_count As Object
+        Dim area_pid As Object
         Dim IID As Object
-        Dim ml As Object
-        Dim a As Object
+        Dim indicator_count As Object
+        Dim row As Object
 
         ' Only the area row is shown here. Width, length and the other data items appear only when
         ' an indicator uses them.
         If showarea = True Then
 
-            val_Data = -4
+            area_pid = -4
 
             i = -1
 
@@ -1874,7 +1842,7 @@ skkk:
 
                 i = i + 1
 
-                If CInt(dgv_input_single.Rows(i).Cells(0).Value) = val_Data Then
+                If CInt(dgv_input_single.Rows(i).Cells(0).Value) = area_pid Then
                     dgv_input_single.Rows(i).Visible = True
 
                     Exit Do
@@ -1901,27 +1869,27 @@ skkk:
         If Not data_rs.EOF Then
 
             data_rs.MoveLast()
-            ml = data_rs.RecordCount
+            indicator_count = data_rs.RecordCount
 
             data_rs.MoveFirst()
 
-            op = 0
+            counter = 0
 
             Do While 1 = 1
 
-                op = op + 1
+                counter = counter + 1
 
                 IID = data_rs("IID").Value
 
                 ' With relevant_to_IID False, every indicator counts, not just those selected in
                 ' the user file.
                 If relevant_to_IID = True Then
-                    vfl = is_IID_selected_in_user_file(IID)
+                    selected_flag = is_IID_selected_in_user_file(IID)
                 Else
-                    vfl = "X"
+                    selected_flag = "X"
                 End If
 
-                If vfl = "X" Then
+                If selected_flag = "X" Then
 
 
                     strSQL = "SELECT * from [A02 Indicator-Parameters] where [IID] = " & IID
@@ -1941,7 +1909,7 @@ skkk:
                     If Not indicator_rs.EOF Then
 
                         indicator_rs.MoveLast()
-                        vr = indicator_rs.RecordCount
+                        rec_count = indicator_rs.RecordCount
                         indicator_rs.MoveFirst()
 
 
@@ -1951,46 +1919,46 @@ skkk:
 
                             i = i + 1
 
-                            VID = indicator_rs("PID").Value
+                            pid = indicator_rs("PID").Value
 
                             ' When showdataitems is False, negative PIDs are not shown here.
                             If showdataitems = False Then
-                                If VID < 0 Then
-                                    GoTo skkk
+                                If pid < 0 Then
+                                    GoTo skip_pid
                                 End If
                             End If
 
                             ' PID 139 is shown only when QuESSA_SE_Baseline is 2.
-                            If VID = 139 Then   'do not show this parameter if not a wild conn problem
+                            If pid = 139 Then   'do not show this parameter if not a wild conn problem
                                 If QuESSA_SE_Baseline <> 2 Then
-                                    GoTo skkk
+                                    GoTo skip_pid
                                 End If
                             End If
 
-                            a = -1
+                            row = -1
 
                             Do While 1 = 1
 
-                                a = a + 1
+                                row = row + 1
 
-                                If CInt(dgv_input_single.Rows(a).Cells(0).Value) = VID Then
+                                If CInt(dgv_input_single.Rows(row).Cells(0).Value) = pid Then
 
-                                    dgv_input_single.Rows(a).Visible = True
+                                    dgv_input_single.Rows(row).Visible = True
 
-                                    GoTo ff1
+                                    GoTo row_search_done
 
                                 End If
 
-                                If a = dgv_input_single.Rows.Count - 1 Then
+                                If row = dgv_input_single.Rows.Count - 1 Then
 
-                                    GoTo ff1
+                                    GoTo row_search_done
                                 End If
 
                             Loop
 
-ff1:
-skkk:
-                            If i = vr Then
+row_search_done:
+skip_pid:
+                            If i = rec_count Then
                                 Exit Do
                             End If
 
@@ -2003,7 +1971,7 @@ skkk:
 
                 End If
 
-                If op = ml Then
+                If counter = indicator_count Then
                     Exit Do
                 End If
 
@@ -2022,19 +1990,19 @@ skkk:
         ' This pass hides every negative-PID row, including the feature, management and area rows,
         ' even when showarea was True.
         If showdataitems = False Then
-            a = -1
+            row = -1
 
             Do While 1 = 1
 
-                a = a + 1
+                row = row + 1
 
-                If CInt(dgv_input_single.Rows(a).Cells(0).Value) < 0 Then
+                If CInt(dgv_input_single.Rows(row).Cells(0).Value) < 0 Then
 
-                    dgv_input_single.Rows(a).Visible = False
+                    dgv_input_single.Rows(row).Visible = False
 
                 End If
 
-                If a = dgv_input_single.Rows.Count - 1 Then
+                If row = dgv_input_single.Rows.Count - 1 Then
                     Exit Do
 
                 End If
@@ -2060,8 +2028,8 @@ skkk:
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
         Dim data_rs As DAO.Recordset
-        Dim vr As Object
-        Dim vp As Object
+        Dim rec_count As Object
+        Dim pid As Object
         Dim i As Object
 
         ' get the total number of rows
@@ -2073,7 +2041,7 @@ skkk:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         ' initialise data items:
@@ -2086,7 +2054,7 @@ skkk:
 
             dgv_input_group.Columns.Add(data_rs("DID").Value, data_rs("Data Item Name").Value)
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2102,7 +2070,7 @@ skkk:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         ' initialise parameters:
@@ -2115,16 +2083,16 @@ skkk:
             i = i + 1
 
             If data_rs("Parameter SEI").Value = 3 Then
-                GoTo pp3
+                GoTo skip_parameter
             End If
 
-            vp = data_rs("PID").Value
+            pid = data_rs("PID").Value
 
-            dgv_input_group.Columns.Add(vp, data_rs("Parameter name").Value)
+            dgv_input_group.Columns.Add(pid, data_rs("Parameter name").Value)
 
-pp3:
+skip_parameter:
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2158,8 +2126,8 @@ pp3:
         Dim db As DAO.Database
         Dim DB_DAO_eng As DAO.DBEngine
         Dim data_rs As DAO.Recordset
-        Dim vr As Object
-        Dim vp As Object
+        Dim rec_count As Object
+        Dim pid As Object
         Dim i As Object
 
         ' get the total number of rows
@@ -2171,7 +2139,7 @@ pp3:
 
         data_rs = db.OpenRecordset(strSQL)
         data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
 
         data_rs.Close()
 
@@ -2192,7 +2160,7 @@ pp3:
 
             data_rs.Close()
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
         Loop
@@ -2204,7 +2172,7 @@ pp3:
 
         data_rs = db.OpenRecordset(strSQL)
         If Not data_rs.EOF Then data_rs.MoveLast()
-        vr = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         If Not data_rs.EOF Then data_rs.MoveFirst()
 
         data_rs.Close()
@@ -2214,7 +2182,7 @@ pp3:
         i = 0
 
 
-        Do While i < vr
+        Do While i < rec_count
 
             i = i + 1
 
@@ -2224,18 +2192,18 @@ pp3:
 
             ' Parameters with Parameter SEI 3 never get a column in the group grid.
             If data_rs("Parameter SEI").Value = 3 Then
-                GoTo pp3
+                GoTo skip_parameter
             End If
 
-            vp = data_rs("PID").Value
+            pid = data_rs("PID").Value
 
-            dgv_input_group.Columns.Add(vp, data_rs("Parameter name").Value)
+            dgv_input_group.Columns.Add(pid, data_rs("Parameter name").Value)
 
-pp3:
+skip_parameter:
             data_rs.Close()
 
 
-            If i = vr Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2254,8 +2222,8 @@ pp3:
     ''' </summary>
     Public Sub reset_dgv_input_group(ByVal dgv_input_group As DataGridView, ByVal tp As Integer)
 
-        Dim vcount As Object
-        Dim vr As Object
+        Dim pid As Object
+        Dim col As Object
 
         ' called to either clear or reset the input grid
 
@@ -2263,27 +2231,27 @@ pp3:
             dgv_input_group.Rows.Clear()
         End If
 
-        vr = -1
+        col = -1
 
         Do While 1 = 1
 
-            vr = vr + 1
+            col = col + 1
 
-            vcount = CInt(dgv_input_group.Columns.Item(vr).name)
+            pid = CInt(dgv_input_group.Columns.Item(col).name)
 
-            If vcount > 0 Then
+            If pid > 0 Then
 
-                dgv_input_group.Columns.Item(vr).visible = False
-
-            End If
-
-            If vcount <= -4 Then
-
-                dgv_input_group.Columns.Item(vr).visible = False
+                dgv_input_group.Columns.Item(col).visible = False
 
             End If
 
-            If vr = dgv_input_group.Columns.Count - 1 Then
+            If pid <= -4 Then
+
+                dgv_input_group.Columns.Item(col).visible = False
+
+            End If
+
+            If col = dgv_input_group.Columns.Count - 1 Then
                 Exit Do
             End If
 
@@ -2313,11 +2281,9 @@ pp3:
 
 
         Dim i As Object
-        Dim ds As Object
-        Dim lid_id As Object
-        Dim numcount As Object
+        Dim rec_count As Object
+        Dim fid As Object
         Dim lst_fid As System.Windows.Forms.ListBox
-        Dim PID As Object
 
 
         DB_DAO_eng = New DAO.DBEngine
@@ -2339,7 +2305,7 @@ pp3:
             Exit Sub
         End If
         data_rs.MoveLast()
-        ds = data_rs.RecordCount
+        rec_count = data_rs.RecordCount
         data_rs.MoveFirst()
 
         i = 0
@@ -2355,7 +2321,7 @@ pp3:
 
             data_rs.MoveNext()
 
-            If i = ds Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2375,17 +2341,17 @@ pp3:
 
             i = i + 1
 
-            lid_id = get_land_feature_ID(data_rs("LID").Value)
+            fid = get_land_feature_ID(data_rs("LID").Value)
 
             ' Parcels without a feature add no FID. If none has one, no parameter columns are
             ' shown.
-            If lid_id <> -1 Then
-                lst_fid.Items.Add(New clsItemData(lid_id, lid_id))
+            If fid <> -1 Then
+                lst_fid.Items.Add(New clsItemData(fid, fid))
             End If
 
             data_rs.MoveNext()
 
-            If i = ds Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2414,7 +2380,7 @@ pp3:
 
             data_rs.MoveNext()
 
-            If i = ds Then
+            If i = rec_count Then
                 Exit Do
             End If
 
@@ -2452,26 +2418,25 @@ pp3:
         Dim data_rs As DAO.Recordset
 
 
-        Dim val_C As Object
         Dim i As Object
         Dim LID As Object
-        Dim VCol As Object
-        Dim sh As Object
-        Dim vid As Object
-        Dim vr As Object
+        Dim pid As Object
+        Dim row As Object
+        Dim pid_col As Object
+        Dim rec_count As Object
 
         DB_DAO_eng = New DAO.DBEngine
         db = DB_DAO_eng.OpenDatabase(current_fmdb)
 
-        sh = -1
+        row = -1
 
         Do While 1 = 1
 
-            sh = sh + 1
+            row = row + 1
 
             ' for this row take the eid (cid) from the first 4 rows
 
-            LID = dgv_input_group.Rows.Item(sh).Cells(0).Value
+            LID = dgv_input_group.Rows.Item(row).Cells(0).Value
 
             strSQL = "SELECT * from [Data] where [LID] = " & LID
 
@@ -2484,7 +2449,7 @@ pp3:
             Else
 
                 data_rs.MoveLast()
-                vr = data_rs.RecordCount
+                rec_count = data_rs.RecordCount
                 data_rs.MoveFirst()
 
                 i = 0
@@ -2492,62 +2457,62 @@ pp3:
 
                     i = i + 1
 
-                    vid = CStr(data_rs("PID").Value)
-                    VCol = CInt(data_rs("PID").Value)
+                    pid_col = CStr(data_rs("PID").Value)
+                    pid = CInt(data_rs("PID").Value)
 
                     ' Any PID of -100 or below, such as the -999 save-status row, is left out of
                     ' the grid.
-                    If VCol <= -100 Or VCol <= -200 Then
-                    ElseIf VCol = 59 Then
+                    If pid <= -100 Or pid <= -200 Then
+                    ElseIf pid = 59 Then
 
 
                         If Not IsDBNull(data_rs("Value ID").Value) Then
                             ' An unset cell holds Nothing, which equals "". The first value
                             ' therefore gets no leading "; ".
-                            If dgv_input_group.Rows.Item(sh).Cells.Item(vid).value <> "" Then
-                                dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = dgv_input_group.Rows.Item(sh).Cells.Item(vid).value & "; "
+                            If dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value <> "" Then
+                                dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value & "; "
                             End If
 
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = dgv_input_group.Rows.Item(sh).Cells.Item(vid).value & parameter_class_from_ID(VCol, data_rs("Value ID").Value, 1)
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value & parameter_class_from_ID(pid, data_rs("Value ID").Value, 1)
                         End If
 
-                    ElseIf VCol <= -4 Then
+                    ElseIf pid <= -4 Then
                         If Not IsDBNull(data_rs("Value").Value) Then
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = data_rs("Value").Value
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = data_rs("Value").Value
                         End If
-                    ElseIf VCol = -3 Then
+                    ElseIf pid = -3 Then
 
                         If Not IsDBNull(data_rs("Value ID").Value) Then
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = Feature_Type_Name_data_dictionary(data_rs("Value ID").Value)
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = Feature_Type_Name_data_dictionary(data_rs("Value ID").Value)
                         End If
 
-                    ElseIf VCol = -2 Then
+                    ElseIf pid = -2 Then
 
                         If Not IsDBNull(data_rs("Value ID").Value) Then
                             If data_rs("Value ID").Value = 1 Then
-                                dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = "Existing"
+                                dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = "Existing"
                             ElseIf data_rs("Value ID").Value = 2 Then
-                                dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = "New"
+                                dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = "New"
                             End If
                         Else
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = "Existing"
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = "Existing"
                         End If
 
 
-                    ElseIf VCol = 206 Then
+                    ElseIf pid = 206 Then
                         If Not IsDBNull(data_rs("Value ID").Value) Then
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = get_field_activity_name_from_ID(data_rs("Value ID").Value)
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = get_field_activity_name_from_ID(data_rs("Value ID").Value)
                         End If
 
                     Else
 
                         If Not IsDBNull(data_rs("Value ID").Value) Then
-                            dgv_input_group.Rows.Item(sh).Cells.Item(vid).value = parameter_class_from_ID(VCol, data_rs("Value ID").Value, 1)
+                            dgv_input_group.Rows.Item(row).Cells.Item(pid_col).value = parameter_class_from_ID(pid, data_rs("Value ID").Value, 1)
 
                         End If
                     End If
 
-                    If i = vr Then
+                    If i = rec_count Then
                         Exit Do
                     End If
 
@@ -2560,7 +2525,7 @@ pp3:
                 data_rs = Nothing
             End If
 
-            If sh = dgv_input_group.Rows.Count - 1 Then
+            If row = dgv_input_group.Rows.Count - 1 Then
                 Exit Do
             End If
 

@@ -73,7 +73,7 @@ Module modExcelRoutines
         Dim efa As New DAO.DBEngine
         Dim db As DAO.Database = efa.OpenDatabase(efadb, False, False, "MS Access;PWD=<db-password>")
         Dim rs As DAO.Recordset
-        Dim r, DIcol, parameter_name, PID, pmcol, image, DVrange1, DVrange2, col, rng1, rng2 As Object
+        Dim r, DIcol, parameter_name, PID, prow, list_col, DVrange1, DVrange2, cell_row, rng1, rng2 As Object
 
 
         ' Row 1 is skipped, and the loop ends at the first blank in column A. Names are read from
@@ -99,8 +99,8 @@ Module modExcelRoutines
                     xlApp.Selection.NumberFormat = "General"
                     With xlApp.Selection.Validation
                         .Delete()
-                        col = r
-                        rng1 = "C" & col
+                        cell_row = r
+                        rng1 = "C" & cell_row
                         ' The custom rule checks the cell itself, e.g. row 7 gives
                         ' "=ISNUMBER(C7)".
                         rng2 = "=ISNUMBER(" & rng1 & ")" & ""
@@ -128,14 +128,14 @@ Module modExcelRoutines
             With xlApp.Selection.Validation
                 .Delete()
 
-                pmcol = rowstart + 10
+                prow = rowstart + 10
                 DIcol = 0
                 ' Scans the PID row from column A; the matching column holds this parameter's
                 ' list.
                 Do
                     DIcol += 1
-                    If CSng(xlSheet.Cells(pmcol, DIcol).value) = PID Then
-                        image = DIcol
+                    If CSng(xlSheet.Cells(prow, DIcol).value) = PID Then
+                        list_col = DIcol
                         Exit Do
                     End If
                 Loop
@@ -145,7 +145,7 @@ Module modExcelRoutines
                 DVrange1 = rowstart + 11
                 Do
                     DVrange1 += 1
-                    If xlSheet.Cells(DVrange1, image).value = Nothing Then
+                    If xlSheet.Cells(DVrange1, list_col).value = Nothing Then
                         DVrange2 = DVrange1 - 1
                         Exit Do
                     End If
@@ -154,7 +154,7 @@ Module modExcelRoutines
                 DVrange1 = rowstart + 11
 
                 ' Absolute range, e.g. column 3 with rows 16 to 20 gives "$C$16:$C$20".
-                rng1 = formula_convert(image, DVrange1, DVrange2)
+                rng1 = formula_convert(list_col, DVrange1, DVrange2)
 
                 ' A list source needs the leading "=" to be read as a cell range rather than as
                 ' literal items.
@@ -176,14 +176,14 @@ exitloop:
         'create sorted pick lists for the data dictionary sheets at and below given rowstart
         Dim sqlstr As String
         Dim i As Object
-        Dim sorted, x, y, col, col_letter As Object
+        Dim sorted, x, y, col, item_text As Object
         Dim classnames() As String
-        Dim plcount, data_item_type, PID As Object
+        Dim plcount, PID As Object
         ' Row rowstart + 10 holds one PID per column, and that parameter's list starts in the row
         ' below. data_validation_rules reads this same layout, so the offsets must change
         ' together.
         Dim prow As Object = rowstart + 10
-        Dim col_no As Object = 0
+        Dim longest_list As Object = 0
         pgbar.Value = 0
         Dim parameter_count, rec_count As Object
 
@@ -213,12 +213,11 @@ exitloop:
                 PID = rsparams.Fields("PID").Value
                 xlSheet.Cells(prow, plcount) = PID
 
-                sorted = False
                 ' When Sorted is false the class names keep the table order.
                 If rsparams.Fields("Sorted").Value = False Then
-                    data_item_type = False
+                    sorted = False
                 Else
-                    data_item_type = True
+                    sorted = True
                 End If
 
 
@@ -232,8 +231,8 @@ exitloop:
                     rsclasses.MoveLast(0)
                     rec_count = rsclasses.RecordCount
                     rsclasses.MoveFirst()
-                    ' col_no keeps the longest list so the hide step below covers every list row.
-                    If rec_count > col_no Then col_no = rec_count
+                    ' longest_list keeps the longest list length so the hide step below covers every list row.
+                    If rec_count > longest_list Then longest_list = rec_count
                     x = 0
                     y = 0
                     Do
@@ -259,7 +258,7 @@ exitloop:
 
                     ' Slot 0 is left Nothing and sorts ahead of every string, so the names stay in
                     ' slots 1 to x after sorting.
-                    If data_item_type = True Then Array.Sort(Of String)(classnames)
+                    If sorted = True Then Array.Sort(Of String)(classnames)
 
                     'insert the picklist items into the block starting 1 row under prow
                     i = prow - 1
@@ -291,10 +290,10 @@ exitloop:
         Do
             y += 1
             i += 1
-            col_letter = ""
-            If y = 1 Then col_letter = "Existing"
-            If y = 2 Then col_letter = "New"
-            xlSheet.Cells(i + 1, plcount) = col_letter
+            item_text = ""
+            If y = 1 Then item_text = "Existing"
+            If y = 2 Then item_text = "New"
+            xlSheet.Cells(i + 1, plcount) = item_text
             If y = 2 Then Exit Do
         Loop
 
@@ -306,7 +305,7 @@ exitloop:
         rsclasses.MoveLast(0)
         rec_count = rsclasses.RecordCount
         rsclasses.MoveFirst()
-        If rec_count > col_no Then col_no = rec_count
+        If rec_count > longest_list Then longest_list = rec_count
         x = 0
         y = 0
         Do
@@ -345,9 +344,9 @@ exitloop:
         rsclasses = Nothing
         db.Close()
 
-        ' Hides the PID row and the longest list, e.g. prow 15 and col_no 8 give rows 15:23.
+        ' Hides the PID row and the longest list, e.g. prow 15 and longest_list 8 give rows 15:23.
         ' Validation lists still read hidden cells.
-        xlApp.Rows(prow & ":" & prow + col_no).Select()
+        xlApp.Rows(prow & ":" & prow + longest_list).Select()
         xlApp.Selection.EntireRow.Hidden = True
 
 

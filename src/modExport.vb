@@ -17,11 +17,11 @@ Module modExport
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim farm_tot_area, SNH_Type, unit_conv_type, length_adjacent As Object
-        Dim value, value2, i, IID_worstcase, IID_worstcase2 As Object
-        Dim normalise, init_count, IID_max, area_factor, IID_maxmin, feature_impact_norm As Object
-        Dim unit_type, NumRec, SNHDistance, PrimaryHabitatType, fgid As Object
-        Dim ownland_val, pubrail_val, pubroad_val, LinearSum, NLTOwnLand As Object
+        Dim land_area, LID, unit_conv_type As Object
+        Dim value2, IID_worstcase, IID_worstcase2 As Object
+        Dim init_count, feature_impact_norm As Object
+        Dim unit_type, NumRec, row_index As Object
+        Dim ownland_val, pubrail_val, LinearSum, NLTOwnLand As Object
 
         work_DBEngine = New DAO.DBEngine
         ' The database is opened shared and writable, and closed at the end of the sub.
@@ -51,13 +51,13 @@ Module modExport
                 NLTOwnLand = 0
                 value2 = 0
 
-                'Get SNH type
+                'Get LID
 
-                SNH_Type = work_Rowset.Fields("LID").Value
+                LID = work_Rowset.Fields("LID").Value
 
                 ''''''''''''''''''''
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
+                row_index = EGrid.Rows.Count - 1
 
                 '''''''''''''''
 
@@ -94,12 +94,12 @@ Module modExport
 
 
                 'Get total land area of land class
-                farm_tot_area = get_land_details(SNH_Type, -4) / 10000 'Get land class total area
+                land_area = get_land_details(LID, -4) / 10000 'Get land class total area
 
 
                 'Collect Natural Land suface type coverage
-                ownland_val = get_land_details(SNH_Type, -10)
-                pubrail_val = get_land_details(SNH_Type, -12)
+                ownland_val = get_land_details(LID, -10)
+                pubrail_val = get_land_details(LID, -12)
 
 
                 ' PID -10 is the length of edge adjacent to arable land in metres, as labelled in
@@ -142,24 +142,24 @@ Module modExport
                 End If
 
 
-                EGrid.Rows.Item(fgid).Cells("LID").Value = SNH_Type
-                EGrid.Rows.Item(fgid).Cells("Land name").Value = get_land_name(SNH_Type)
-                EGrid.Rows.Item(fgid).Cells("Value").Value = Math.Round(value2, 4)
+                EGrid.Rows.Item(row_index).Cells("LID").Value = LID
+                EGrid.Rows.Item(row_index).Cells("Land name").Value = get_land_name(LID)
+                EGrid.Rows.Item(row_index).Cells("Value").Value = Math.Round(value2, 4)
 
                 'we also want to record impacts relative to metres from edge of arable crop for woodland
                 If IID = 135 Then
                     If LinearSum <> 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Value2").Value = Math.Round(NLTOwnLand, 4)
+                        EGrid.Rows.Item(row_index).Cells("Value2").Value = Math.Round(NLTOwnLand, 4)
                     Else
-                        EGrid.Rows.Item(fgid).Cells("Value2").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Value2").Value = 0
                     End If
                 Else
                     ' Value2 holds the text "NA" for every indicator except 135, so the column
                     ' mixes numbers and strings.
-                    EGrid.Rows.Item(fgid).Cells("Value2").Value = "NA"
+                    EGrid.Rows.Item(row_index).Cells("Value2").Value = "NA"
                 End If
 
-                EGrid.Rows.Item(fgid).Cells("Unit").Value = get_indicator_details(IID, 6)
+                EGrid.Rows.Item(row_index).Cells("Unit").Value = get_indicator_details(IID, 6)
 
                 If value2 < 0 Then
 
@@ -168,36 +168,36 @@ Module modExport
                     ' restored after taking magnitudes, so value2 -3 with IID_worstcase 12 or -12
                     ' gives -25.
                     If IID_worstcase = 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = 0
                     Else
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
                     End If
                 Else
                     ' A zero reference gives 0 for non-negative values instead of a division by
                     ' zero.
                     If IID_worstcase2 = 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = 0
                     Else
                         If IID = 135 Then
 
                             ' For IID 135 the normalised figure uses the per-metre value
                             ' NLTOwnLand, while the Scaled column below still uses the per-hectare
                             ' value2.
-                            EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round((NLTOwnLand / IID_worstcase2) * 100, 2)
+                            EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round((NLTOwnLand / IID_worstcase2) * 100, 2)
 
                         Else
 
                             ' The result is a percentage of the worst case, rounded to 2 places:
                             ' value2 12 against IID_worstcase2 48 gives 25.
-                            EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round((value2 / IID_worstcase2) * 100, 2)
+                            EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round((value2 / IID_worstcase2) * 100, 2)
                         End If
                     End If
 
                 End If
-                EGrid.Rows.Item(fgid).Cells("Area").Value = farm_tot_area
+                EGrid.Rows.Item(row_index).Cells("Area").Value = land_area
                 ' Scaled impact is the per-hectare value times the area in hectares. For example,
                 ' 1.5 per ha over 2.5 ha gives 3.75.
-                EGrid.Rows.Item(fgid).Cells("Scaled").Value = Math.Round(value2 * farm_tot_area, 2)
+                EGrid.Rows.Item(row_index).Cells("Scaled").Value = Math.Round(value2 * land_area, 2)
                 '''''''''''
 
 
@@ -227,7 +227,6 @@ next_IID_A:
     'Here is a module that exports a data table for the FEAST (BAP) outputs
 
     Public Sub Export_icon_report_table_view_ALL_impacts(ByVal EGrid As DataGridView, ByVal LID As Integer, ByVal lst As ListBox)
-        Dim fn_return As Decimal
 
 
         EGrid.Columns.Add("IID", "IID")
@@ -245,11 +244,11 @@ next_IID_A:
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim farm_tot_area, SNH_Type, unit_conv_type, length_adjacent As Object
-        Dim value, value2, i, IID_worstcase, IID_worstcase2 As Object
-        Dim normalise, init_count, IID_max, area_factor, IID_maxmin, feature_impact_norm As Object
-        Dim unit_type, NumRec, SNHDistance, PrimaryHabitatType, fgid As Object
-        Dim ownland_val, pubrail_val, pubroad_val, LinearSum, NLTOwnLand As Object
+        Dim land_area, SNH_Type, unit_conv_type As Object
+        Dim value2, IID, IID_worstcase, IID_worstcase2 As Object
+        Dim init_count, feature_impact_norm As Object
+        Dim unit_type, NumRec, row_index As Object
+        Dim ownland_val, pubrail_val, LinearSum, NLTOwnLand As Object
 
         work_DBEngine = New DAO.DBEngine
         work_db =
@@ -284,12 +283,12 @@ next_IID_A:
 
                 ''''''''''''''''''''
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
+                row_index = EGrid.Rows.Count - 1
 
                 '''''''''''''''
                 'Get IID
 
-                i = work_Rowset.Fields("IID").Value
+                IID = work_Rowset.Fields("IID").Value
                 'Collect Value
                 If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
                     value2 = work_Rowset.Fields("Value").Value
@@ -305,7 +304,7 @@ next_IID_A:
                 '''''''''''''''''''''''
                 'Check the impact can be converted using this metric ie worst case scenario possible (otherwise move on to next impact)
 
-                unit_type = get_indicator_details(i, 11)
+                unit_type = get_indicator_details(IID, 11)
 
                 'Uses Distance Factors - Can not be scaled
                 If unit_type = "N" Then
@@ -320,11 +319,11 @@ next_IID_A:
                 feature_impact_norm = 0
 
                 'Normalise data within each SNH_Type/impact intersection
-                unit_type = get_indicator_details(i, 4)
+                unit_type = get_indicator_details(IID, 4)
                 
 
                 'Get total land area of land class
-                farm_tot_area = get_land_details(LID, -4) / 10000 'Get land class total area
+                land_area = get_land_details(LID, -4) / 10000 'Get land class total area
 
 
                 'Collect Natural Land suface type coverage
@@ -347,12 +346,12 @@ next_IID_A:
                 Else
                     'Measured as averages
                     'Find maximum/minimum value (Either IID max or (if negative), IID min)
-                    IID_worstcase = get_impact_maxmin_for_feature_impact(feature_impact_norm, i, 1, US_WorstBestCase, QuESSA_SE_Baseline, unit_conv_type)
+                    IID_worstcase = get_impact_maxmin_for_feature_impact(feature_impact_norm, IID, 1, US_WorstBestCase, QuESSA_SE_Baseline, unit_conv_type)
                     'find overall worst value (IID max or min value * area of land class)
-                    IID_worstcase2 = get_impact_maxmin_for_feature_impact(feature_impact_norm, i, 2, US_WorstBestCase, QuESSA_SE_Baseline, unit_conv_type)
+                    IID_worstcase2 = get_impact_maxmin_for_feature_impact(feature_impact_norm, IID, 2, US_WorstBestCase, QuESSA_SE_Baseline, unit_conv_type)
 
                     'Convert value for IID 135 - Floristic diversity - to m adjacent to crop
-                    If i = 135 Then
+                    If IID = 135 Then
                         IID_worstcase2 = IID_worstcase2 / 20000
                         If LinearSum <> 0 Then
                             ' Same per-metre rule as in Export_IID_Impact_report_data_table: a
@@ -366,43 +365,43 @@ next_IID_A:
                 End If
 
 
-                EGrid.Rows.Item(fgid).Cells("IID").Value = i
-                EGrid.Rows.Item(fgid).Cells("Cat01").Value = get_indicator_details(i, 7)
-                EGrid.Rows.Item(fgid).Cells("Impact").Value = get_indicator_details(i, 1)
-                EGrid.Rows.Item(fgid).Cells("Value").Value = Math.Round(value2, 4)
+                EGrid.Rows.Item(row_index).Cells("IID").Value = IID
+                EGrid.Rows.Item(row_index).Cells("Cat01").Value = get_indicator_details(IID, 7)
+                EGrid.Rows.Item(row_index).Cells("Impact").Value = get_indicator_details(IID, 1)
+                EGrid.Rows.Item(row_index).Cells("Value").Value = Math.Round(value2, 4)
 
                 'we also want to record impacts relative to metres from edge of arable crop for woodland
-                If i = 135 Then
+                If IID = 135 Then
                     If LinearSum <> 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Value2").Value = Math.Round(NLTOwnLand, 4)
+                        EGrid.Rows.Item(row_index).Cells("Value2").Value = Math.Round(NLTOwnLand, 4)
                     Else
-                        EGrid.Rows.Item(fgid).Cells("Value2").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Value2").Value = 0
                     End If
                 Else
-                    EGrid.Rows.Item(fgid).Cells("Value2").Value = "NA"
+                    EGrid.Rows.Item(row_index).Cells("Value2").Value = "NA"
                 End If
 
-                EGrid.Rows.Item(fgid).Cells("Unit").Value = get_indicator_details(i, 6)
+                EGrid.Rows.Item(row_index).Cells("Unit").Value = get_indicator_details(IID, 6)
 
                 If value2 < 0 Then
 
                     ' Same sign rule as the indicator export: negatives use IID_worstcase, and the
                     ' sign is restored.
                     If IID_worstcase = 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = 0
                     Else
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round(0 - (Math.Abs(value2) / Math.Abs(IID_worstcase)) * 100, 2)
                     End If
                 Else
                     If IID_worstcase2 = 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Normalised").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Normalised").Value = 0
                     Else
-                        If i = 135 Then
+                        If IID = 135 Then
 
-                            EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round((NLTOwnLand / IID_worstcase2) * 100, 2)
+                            EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round((NLTOwnLand / IID_worstcase2) * 100, 2)
 
                         Else
-                            EGrid.Rows.Item(fgid).Cells("Normalised").Value = Math.Round((value2 / IID_worstcase2) * 100, 2)
+                            EGrid.Rows.Item(row_index).Cells("Normalised").Value = Math.Round((value2 / IID_worstcase2) * 100, 2)
 
                         End If
 
@@ -410,9 +409,9 @@ next_IID_A:
                     End If
 
                 End If
-                EGrid.Rows.Item(fgid).Cells("Area").Value = farm_tot_area
+                EGrid.Rows.Item(row_index).Cells("Area").Value = land_area
                 ' Per-hectare value times hectares, rounded to 2 places.
-                EGrid.Rows.Item(fgid).Cells("Scaled").Value = Math.Round(value2 * farm_tot_area, 2)
+                EGrid.Rows.Item(row_index).Cells("Scaled").Value = Math.Round(value2 * land_area, 2)
                 '''''''''''
 
 next_feature_validB:
@@ -489,7 +488,6 @@ next_feature_validB:
     'Here is a module that exports a data table for the FEAST (BAP) outputs
 
     Public Sub Export_icon_report_table_view_NEW(ByVal EGrid As DataGridView, ByVal GIDorLID As Integer, ByVal tp2 As Integer, ByVal lst As ListBox)
-        Dim fn_return As Decimal
 
 
         EGrid.Columns.Add("Impact", "Impact category")
@@ -504,19 +502,19 @@ next_feature_validB:
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim LID, farm_tot_area, SNH_Type, IID, unit_conv_type, length_adjacent As Object
-        Dim value, value2, i, IID_worstcase, IID_worstcase2 As Object
-        Dim normalise, init_count, IID_max, area_factor, IID_maxmin, feature_impact_norm As Object
-        Dim unit_type, NumRec, SNHDistance, PrimaryHabitatType, fgid As Object
+        Dim LID, land_area As Object
+        Dim value2 As Object
+        Dim init_count, area_factor As Object
+        Dim NumRec, row_index As Object
 
 
         LID = GIDorLID
 
-        farm_tot_area = 0
+        land_area = 0
 
         'Collect Land class area from sewn table**
         'This should be the total habitat area
-        farm_tot_area = get_land_details(LID, -4)
+        land_area = get_land_details(LID, -4)
 
 
         work_DBEngine = New DAO.DBEngine
@@ -549,36 +547,36 @@ next_feature_validB:
 
                     ''''''''''''''''''''
                     EGrid.Rows.Add()
-                    fgid = EGrid.Rows.Count - 1
+                    row_index = EGrid.Rows.Count - 1
 
                     '''''''''''''''
                     'Get IID
 
-                    EGrid.Rows.Item(fgid).Cells("Impact").Value = get_indicator_details(work_Rowset.Fields("IID").Value, 1)
+                    EGrid.Rows.Item(row_index).Cells("Impact").Value = get_indicator_details(work_Rowset.Fields("IID").Value, 1)
 
                     ' With area_factor = area * 100, the score works out to value2 / area: 50 over
                     ' 200 m² gives 50 / 20000 * 100 = 0.25.
-                    area_factor = farm_tot_area * 100
+                    area_factor = land_area * 100
                     value2 = 0
                     If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
                         value2 = work_Rowset.Fields("Value").Value
                     End If
-                    EGrid.Rows.Item(fgid).Cells("Value").Value = value2
+                    EGrid.Rows.Item(row_index).Cells("Value").Value = value2
 
 
-                    EGrid.Rows.Item(fgid).Cells("Area").Value = farm_tot_area
+                    EGrid.Rows.Item(row_index).Cells("Area").Value = land_area
                     ''''''''''''''''''''''
                     'Calculate Score
                     If area_factor = 0 Then
-                        EGrid.Rows.Item(fgid).Cells("Score").Value = 0
+                        EGrid.Rows.Item(row_index).Cells("Score").Value = 0
                     ElseIf value2 < 0 Then
 
                         ' For a positive area this branch and the one below give the same signed
                         ' result.
-                        EGrid.Rows.Item(fgid).Cells("Score").Value = 0 - ((Math.Abs(value2) / area_factor) * 100)
+                        EGrid.Rows.Item(row_index).Cells("Score").Value = 0 - ((Math.Abs(value2) / area_factor) * 100)
 
                     Else
-                        EGrid.Rows.Item(fgid).Cells("Score").Value = (value2 / area_factor) * 100
+                        EGrid.Rows.Item(row_index).Cells("Score").Value = (value2 / area_factor) * 100
                     End If
 
                    
@@ -608,7 +606,6 @@ next_feature_validB:
     'Here is a module that exports a data table for the FEAST (BAP) outputs
 
     Public Sub Export_feature_details(ByVal EGrid As DataGridView, ByVal LID As Integer, ByVal tp As Integer)
-        Dim fn_return As Decimal
         ' With tp other than 1, the grid must already have Parameter and Value columns.
         If tp = 1 Then
             EGrid.Columns.Add("Parameter", "Parameter")
@@ -620,8 +617,8 @@ next_feature_validB:
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim GID, FTypeName, LIDName, LIDDist, LenAdj As Object
-        Dim value, value2, cid, fgid As Object
+        Dim FTypeName As Object
+        Dim row_index As Object
 
         work_DBEngine = New DAO.DBEngine
         work_db =
@@ -635,8 +632,8 @@ next_feature_validB:
         EGrid.Rows.Add()
         ' The feature type and Existing or New rows are always added, showing Unknown when no
         ' record exists. Size rows below appear only for non-zero values.
-        fgid = EGrid.Rows.Count - 1
-        EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Feature type"
+        row_index = EGrid.Rows.Count - 1
+        EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Feature type"
         ' [Data] PID codes used below: -3 feature type, -2 existing/new, -4 area (m²), -5 width,
         ' -6 length, -7 number, -8 height, -9 distance to SNH, -10 edge adjacent to arable land.
         ' All are in metres except area and number.
@@ -650,14 +647,14 @@ next_feature_validB:
             FTypeName = Feature_Type_Name_data_dictionary(work_Rowset.Fields("Value ID").Value)
         End If
 
-        EGrid.Rows.Item(fgid).Cells("Value").Value = FTypeName
+        EGrid.Rows.Item(row_index).Cells("Value").Value = FTypeName
 
         work_Rowset.Close()
         '''''''''''NEW OR EXISTING (if existing woodland)
 
         EGrid.Rows.Add()
-        fgid = EGrid.Rows.Count - 1
-        EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Existing or New"
+        row_index = EGrid.Rows.Count - 1
+        EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Existing or New"
         sql = "SELECT * from [Data] where [LID] = " & LID & " and [PID] = -2"
         work_Rowset = work_db.OpenRecordset(sql)
         'Get the existing/new impact (might be a red herring)
@@ -673,7 +670,7 @@ next_feature_validB:
             End If
 
         End If
-        EGrid.Rows.Item(fgid).Cells("Value").Value = FTypeName
+        EGrid.Rows.Item(row_index).Cells("Value").Value = FTypeName
         work_Rowset.Close()
 
         '''''''''''AREA
@@ -683,10 +680,10 @@ next_feature_validB:
         If work_Rowset.EOF = False Then
             If work_Rowset.Fields("Value").Value <> 0 Then
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
-                EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Area (m" & "²" & ")"
+                row_index = EGrid.Rows.Count - 1
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Area (m" & "²" & ")"
 
-                EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
             End If
         End If
@@ -697,10 +694,10 @@ next_feature_validB:
         If work_Rowset.EOF = False Then
             If work_Rowset.Fields("Value").Value <> 0 Then
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
-                EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Width (m)"
+                row_index = EGrid.Rows.Count - 1
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Width (m)"
 
-                EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
             End If
         End If
@@ -711,10 +708,10 @@ next_feature_validB:
         If work_Rowset.EOF = False Then
             If work_Rowset.Fields("Value").Value <> 0 Then
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
-                EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Length (m)"
+                row_index = EGrid.Rows.Count - 1
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Length (m)"
 
-                EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
             End If
         End If
@@ -725,10 +722,10 @@ next_feature_validB:
         If work_Rowset.EOF = False Then
             If work_Rowset.Fields("Value").Value <> 0 Then
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
-                EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Number"
+                row_index = EGrid.Rows.Count - 1
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Number"
 
-                EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
             End If
         End If
@@ -739,10 +736,10 @@ next_feature_validB:
         If work_Rowset.EOF = False Then
             If work_Rowset.Fields("Value").Value <> 0 Then
                 EGrid.Rows.Add()
-                fgid = EGrid.Rows.Count - 1
-                EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Height (m)"
+                row_index = EGrid.Rows.Count - 1
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Height (m)"
 
-                EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
             End If
         End If
@@ -756,10 +753,10 @@ next_feature_validB:
             If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
                 If work_Rowset.Fields("Value").Value <> 0 Then
                     EGrid.Rows.Add()
-                    fgid = EGrid.Rows.Count - 1
-                    EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Distance to SNH (m)"
+                    row_index = EGrid.Rows.Count - 1
+                    EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Distance to SNH (m)"
 
-                    EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                    EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
                 End If
             End If
@@ -773,10 +770,10 @@ next_feature_validB:
             If IsDBNull(work_Rowset.Fields("Value").Value) = False Then
                 If work_Rowset.Fields("Value").Value <> 0 Then
                     EGrid.Rows.Add()
-                    fgid = EGrid.Rows.Count - 1
-                    EGrid.Rows.Item(fgid).Cells("Parameter").Value = "Length of edge adjacent to arable land (m)"
+                    row_index = EGrid.Rows.Count - 1
+                    EGrid.Rows.Item(row_index).Cells("Parameter").Value = "Length of edge adjacent to arable land (m)"
 
-                    EGrid.Rows.Item(fgid).Cells("Value").Value = work_Rowset.Fields("Value").Value
+                    EGrid.Rows.Item(row_index).Cells("Value").Value = work_Rowset.Fields("Value").Value
 
                 End If
             End If
@@ -803,7 +800,7 @@ next_feature_validB:
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim init_count, PID, CID, value, name_wf, NumRec, FGID As Object
+        Dim init_count, PID, CID, name_wf, NumRec, row_index As Object
         work_DBEngine = New DAO.DBEngine
         work_db =
             work_DBEngine.OpenDatabase(current_fmdb, False, False)
@@ -825,13 +822,13 @@ next_feature_validB:
                 init_count = init_count + 1
 
                 EGrid.Rows.Add()
-                FGID = EGrid.Rows.Count - 1
+                row_index = EGrid.Rows.Count - 1
 
                 'Adds whole farm parameters values to BAP
                 PID = work_Rowset.Fields("PID").Value
                 CID = work_Rowset.Fields("CID").Value
                 name_wf = get_parameter_name_fromID(PID)
-                EGrid.Rows.Item(FGID).Cells("Parameter").Value = name_wf
+                EGrid.Rows.Item(row_index).Cells("Parameter").Value = name_wf
 
                 'find the parameter v alue or classification
                 If PID > 0 Then
@@ -849,7 +846,7 @@ next_feature_validB:
                     End If
 
                 End If
-                EGrid.Rows.Item(FGID).Cells("Value").Value = name_wf
+                EGrid.Rows.Item(row_index).Cells("Value").Value = name_wf
 
                 If init_count = NumRec Then
 
@@ -872,9 +869,9 @@ next_feature_validB:
         Dim db As DAO.Database
         Dim DBEngine As DAO.DBEngine
         Dim Rowset, Rowset2 As DAO.Recordset
-        Dim GID, GName, LID, NumRec, FGID, FName, FTName As Object
-        Dim ONuseID, PTFeatureID, Widthm, Heightm, Lengthm, Distancem, AdjHabm As Object
-        Dim Areaha, Numberofim, GID_init, NumRec3, LID_init As Object
+        Dim GID, GName, LID, NumRec, row_index, size_text, FTName As Object
+        Dim PTFeatureID, Widthm, Heightm, Lengthm, Distancem, AdjHabm As Object
+        Dim Aream, Numberofim, GID_init, NumRec3, LID_init As Object
 
         DBEngine = New DAO.DBEngine
         db =
@@ -932,19 +929,19 @@ next_feature_validB:
                         LID = Rowset2.Fields("LID").Value
                         'Adds in LIDs/LIDnames/PTFeatureIDs & PTFeatureTypes
                         EGrid.Rows.Add()
-                        FGID = EGrid.Rows.Count - 1
+                        row_index = EGrid.Rows.Count - 1
                         If sGID = 0 Then
-                            EGrid.Rows.Item(FGID).Cells("Group").Value = GName
+                            EGrid.Rows.Item(row_index).Cells("Group").Value = GName
                         End If
 
-                        EGrid.Rows.Item(FGID).Cells("Name").Value = Rowset2.Fields("Land Name").Value
+                        EGrid.Rows.Item(row_index).Cells("Name").Value = Rowset2.Fields("Land Name").Value
 
                         PTFeatureID = get_land_feature_ID(LID)
                         If Feature_Type_Name_data_dictionary.ContainsKey(PTFeatureID) Then FTName = Feature_Type_Name_data_dictionary(PTFeatureID) Else FTName = ""
-                        EGrid.Rows.Item(FGID).Cells("Type of feature").Value = FTName
+                        EGrid.Rows.Item(row_index).Cells("Type of feature").Value = FTName
 
 
-                        Areaha = Nothing
+                        Aream = Nothing
 
                         Widthm = Nothing
 
@@ -958,7 +955,7 @@ next_feature_validB:
 
                         AdjHabm = Nothing
 
-                        Areaha = get_land_size(Rowset2.Fields("LID").Value, -4)
+                        Aream = get_land_size(Rowset2.Fields("LID").Value, -4)
 
                         Widthm = get_land_size(Rowset2.Fields("LID").Value, -5)
 
@@ -982,83 +979,83 @@ next_feature_validB:
                         ' Parts are joined in a fixed order (length, area, trees, width, height,
                         ' distance, edge) with "; " between them. Length 120 and width 3 give
                         ' "Length: 120m; Width: 3m".
-                        FName = ""
+                        size_text = ""
 
                         ' And evaluates both sides. A Nothing size compares as 0, so both Nothing
                         ' and zero leave the part out.
                         If Not IsNothing(Lengthm) And Lengthm <> 0 Then
-                            FName = FName & "Length: " & Lengthm & "m"
+                            size_text = size_text & "Length: " & Lengthm & "m"
                         End If
 
-                        If Not IsNothing(Areaha) And Areaha <> 0 Then
+                        If Not IsNothing(Aream) And Aream <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
 
                             ' Area is shown in m² here, not hectares.
-                            FName = FName & "Area: " & Areaha & "m" & "²"
+                            size_text = size_text & "Area: " & Aream & "m" & "²"
 
                         End If
 
                        
                         If Not IsNothing(Numberofim) And Numberofim <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
-                            FName = FName & "Trees: " & Numberofim
+                            size_text = size_text & "Trees: " & Numberofim
 
                         End If
 
                         If Not IsNothing(Widthm) And Widthm <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
 
 
-                            FName = FName & "Width: " & Widthm & "m"
+                            size_text = size_text & "Width: " & Widthm & "m"
 
                         End If
                         If Not IsNothing(Heightm) And Heightm <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
 
 
-                            FName = FName & "Height: " & Heightm & "m"
+                            size_text = size_text & "Height: " & Heightm & "m"
 
                         End If 'Heightm
 
                         If Not IsNothing(Distancem) And Distancem <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
 
 
-                            FName = FName & "Distance to SNH: " & Distancem & "m"
+                            size_text = size_text & "Distance to SNH: " & Distancem & "m"
 
                         End If
 
                         If Not IsNothing(AdjHabm) And AdjHabm <> 0 Then
 
-                            If FName <> "" Then
-                                FName = FName & "; "
+                            If size_text <> "" Then
+                                size_text = size_text & "; "
                             End If
 
 
-                            FName = FName & "Length of edge adjacent to arable land: " & AdjHabm & "m"
+                            size_text = size_text & "Length of edge adjacent to arable land: " & AdjHabm & "m"
 
                         End If
                         ' When every size is missing or zero, the cell holds an Enter data anchor
                         ' built from the LID instead of size text.
-                        If FName = "" Then
-                            FName = "<a href=" & LID & ".fea>Enter data</a>"
+                        If size_text = "" Then
+                            size_text = "<a href=" & LID & ".fea>Enter data</a>"
                         End If
-                        EGrid.Rows.Item(FGID).Cells("Size").Value = FName
+                        EGrid.Rows.Item(row_index).Cells("Size").Value = size_text
 
                         ' MoveNext comes before the count check here, so after the last record the
                         ' recordset sits at EOF but is not read again.
@@ -1094,7 +1091,6 @@ next_feature_validB:
     End Sub
     'Here is a module that exports a data table
     Public Sub Export_feature_parameters(ByVal LID As Integer, ByVal EGrid As DataGridView, ByVal tp As Integer)
-        Dim fn_return As Decimal
         Dim PName As Object
         ' With tp other than 1, the grid must already have Parameter and Value columns.
         If tp = 1 Then
@@ -1107,8 +1103,8 @@ next_feature_validB:
         Dim work_db As DAO.Database
         Dim work_DBEngine As DAO.DBEngine
         Dim work_Rowset As DAO.Recordset
-        Dim PID, cid, value As Object
-        Dim value2, i, x, NumRec, init_count As Object
+        Dim PID, cid As Object
+        Dim x, NumRec, init_count As Object
         'Open the database
         work_DBEngine = New DAO.DBEngine
         work_db =
