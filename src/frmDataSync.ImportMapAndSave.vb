@@ -318,10 +318,10 @@ Partial Public Class frmDataSync
             ' True also starts editing of the attribute table, which the EditCellValue calls below
             ' rely on.
             sfMerge.StartEditingShapes(True)
-            Dim LIDfield = get_shape_index_from_name(FinalShp, "LID")
-            Dim landnamefield = get_shape_index_from_name(FinalShp, "Land name")
-            Dim LIDfield_shpmerge = get_shape_index_from_name(sfMerge, "LID")
-            Dim landnamefield_shpmerge = get_shape_index_from_name(sfMerge, "Land name")
+            Dim LIDfield = get_field_index_from_name(FinalShp, "LID")
+            Dim landnamefield = get_field_index_from_name(FinalShp, "Land name")
+            Dim LIDfield_shpmerge = get_field_index_from_name(sfMerge, "LID")
+            Dim landnamefield_shpmerge = get_field_index_from_name(sfMerge, "Land name")
             ' Loop through each feature of the shape file.
             Dim j
             j = -1

@@ -158,9 +158,9 @@ Partial Class frmDataSync
         SHP = AxMap1.Shapefile(0)
         SHP.StartEditingTable()
         Dim shp_LID_index As Object
-        shp_LID_index = get_shape_index_from_name(SHP, "LID")
+        shp_LID_index = get_field_index_from_name(SHP, "LID")
         Dim shp_LN_index As Object
-        shp_LN_index = get_shape_index_from_name(SHP, "Land name")
+        shp_LN_index = get_field_index_from_name(SHP, "Land name")
 
         'get LID from feature grid
         Dim LID As Object
@@ -200,9 +200,9 @@ Partial Class frmDataSync
         SHP = AxMap1.Shapefile(0)
         SHP.StartEditingTable()
         Dim shp_LID_index As Object
-        shp_LID_index = get_shape_index_from_name(SHP, "LID")
+        shp_LID_index = get_field_index_from_name(SHP, "LID")
         Dim shp_LN_index As Object
-        shp_LN_index = get_shape_index_from_name(SHP, "Land name")
+        shp_LN_index = get_field_index_from_name(SHP, "Land name")
 
         'set at point in shapelayer table where table hasn't been updated yet
         Dim sid = MapDataGrid.Rows(MR).Cells("SID").Value

@@ -217,8 +217,8 @@ Partial Public Class frmDataSync
             ' Cell edits on the layer table must fall between StartEditingTable and
             ' StopEditingTable.
             .StartEditingTable()
-            LID_index_Shpfl = get_shape_index_from_name(AxMap1.Shapefile(0), "LID")
-            Landname_index_Shpfl = get_shape_index_from_name(AxMap1.Shapefile(0), "Land name")
+            LID_index_Shpfl = get_field_index_from_name(AxMap1.Shapefile(0), "LID")
+            Landname_index_Shpfl = get_field_index_from_name(AxMap1.Shapefile(0), "Land name")
             i = -1
             ' Both grids must hold at least one row, since row 0 is read before any count check.
             Do

@@ -236,8 +236,8 @@ Partial Public Class frmGIS
         Dim LID_index As Object
         Dim name_index As Object
 
-        LID_index = get_shape_index_from_name(shapefile2, "LID")
-        name_index = get_shape_index_from_name(shapefile2, "Land name")
+        LID_index = get_field_index_from_name(shapefile2, "LID")
+        name_index = get_field_index_from_name(shapefile2, "Land name")
 
 
         ' Cell edits come between StartEditingTable and StopEditingTable. Save then writes them to
@@ -258,7 +258,7 @@ Partial Public Class frmGIS
             name = DGV_DataMerge.Columns.Item(i).name
             val = DGV_DataMerge.Rows(DGV_DataMerge.Rows.Count - 1).Cells.Item(i).Value
 
-            j = get_shape_index_from_name(shapefile2, name)
+            j = get_field_index_from_name(shapefile2, name)
             shapefile2.EditCellValue(j, SID, val)
 
             If i = DGV_DataMerge.Columns.Count - 1 Then Exit Do

@@ -70,7 +70,7 @@ Partial Public Class frmGIS
         Else
             barrier_DBF_name = get_DBF_name(barrier_IID)
             ' If the barrier field is not found, buffering goes ahead without barriers.
-            index_of_barrier = get_shape_index_from_name(reproject_sf, barrier_DBF_name)
+            index_of_barrier = get_field_index_from_name(reproject_sf, barrier_DBF_name)
             barriers_selected_boolean = False
             If index_of_barrier = -1 Then
                 GoTo skip_barrier_intersection

@@ -135,7 +135,7 @@ Partial Public Class frmGIS
         If Qresult <> -1 Then
             CurShape = AxMap1.Shapefile(current_layer)
             sID = get_SID_using_LID_in_ShapeGrid(LID)
-            Land_name_field_index = get_shape_index_from_name(CurShape, "Land name")
+            Land_name_field_index = get_field_index_from_name(CurShape, "Land name")
 
             CurShape.StartEditingTable()
             CurShape.EditCellValue(Land_name_field_index, sID, newname)

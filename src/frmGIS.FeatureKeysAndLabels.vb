@@ -305,7 +305,7 @@ Partial Public Class frmGIS
 
         Dim HSI_index As Object
         HSI_index = -1
-        HSI_index = get_shape_index_from_name(sf, DBFName)
+        HSI_index = get_field_index_from_name(sf, DBFName)
 
         Dim layer_handle As Object
         layer_handle = current_layer

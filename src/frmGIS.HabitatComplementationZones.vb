@@ -115,7 +115,7 @@ Partial Public Class frmGIS
 				If rs.Fields("Linked IID").Value <> linked_IID Then
 					hab_count = hab_count + 1 ' Count the number of habitats found linked to the focal habitat
 					Dim dbf_name As Object = get_DBF_name(rs.Fields("Linked IID").Value)
-					Dim field_index As Object = get_shape_index_from_name(AxMap1.Shapefile(modGISCore.current_layer), dbf_name)
+					Dim field_index As Object = get_field_index_from_name(AxMap1.Shapefile(modGISCore.current_layer), dbf_name)
 					Dim shape_index As Object = -1
 					For ii = 0 To 2000000000
 						shape_index = shape_index + 1
@@ -223,7 +223,7 @@ Partial Public Class frmGIS
 			Dim LHmerged1 As Object = TargetGrid.Rows(0).Cells("Merged LH").Value
 
 			Dim MergedLayer1 As MapWinGIS.Shapefile = AxMap1.Shapefile(LHmerged1)
-			Dim CoverHabsFldIndex As Object = get_shape_index_from_name(MergedLayer1, "Hab count")
+			Dim CoverHabsFldIndex As Object = get_field_index_from_name(MergedLayer1, "Hab count")
 			MergedLayer1.StartEditingTable(Nothing)
 			' Sets the habitat count of the first zone to zero before it seeds the running result.
 			MergedLayer1.EditCellValue(CoverHabsFldIndex, MergedLayer1.NumShapes - 1, 0)
@@ -320,7 +320,7 @@ Partial Public Class frmGIS
 					AxMap1.ShapeLayerFillColor(merged_LH_layer_index) = linefillbackcolor
 					AxMap1.ShapeLayerLineColor(merged_LH_layer_index) = linefillbackcolor
 					Dim MergedLayer As MapWinGIS.Shapefile = AxMap1.Shapefile(merged_LH_layer_index)
-					CoverHabsFldIndex = get_shape_index_from_name(MergedLayer, "Land name")
+					CoverHabsFldIndex = get_field_index_from_name(MergedLayer, "Land name")
 					MergedLayer.StartEditingTable()
 					MergedLayer.EditCellValue(CoverHabsFldIndex, 0, "Target zone")
 					MergedLayer.StartEditingTable()
@@ -340,7 +340,7 @@ Partial Public Class frmGIS
 
 						Dim interlayer As MapWinGIS.Shapefile = AxMap1.Shapefile(inter2_LH)
 						Dim uniqueCats As MapWinGIS.ShapefileCategories = interlayer.Categories
-						CoverHabsFldIndex = get_shape_index_from_name(interlayer, "Hab count")
+						CoverHabsFldIndex = get_field_index_from_name(interlayer, "Hab count")
 						Dim j As Object = -1
 						Dim HabNumText As Object
 						For Z = 0 To 2000000000
@@ -351,7 +351,7 @@ Partial Public Class frmGIS
 							If zoneval >= buffered_count Then all_overlap = True
 							If zoneval = 1 Then HabNumText = " habitat" Else HabNumText = " habitats"
 							Dim MergedLayer As MapWinGIS.Shapefile = AxMap1.Shapefile(inter2_LH)
-							Dim CoverHabsFldIndex1 As Object = get_shape_index_from_name(MergedLayer, "Land name")
+							Dim CoverHabsFldIndex1 As Object = get_field_index_from_name(MergedLayer, "Land name")
 							interlayer.StartEditingTable()
 							' Labels each zone with its count, e.g. "1 habitat" or "3 habitats".
 							interlayer.EditCellValue(CoverHabsFldIndex1, j, zoneval & HabNumText)
@@ -366,7 +366,7 @@ Partial Public Class frmGIS
 
 						Dim interlayer1 As MapWinGIS.Shapefile = AxMap1.Shapefile(inter1_LH)
 						Dim uniqueCats1 As MapWinGIS.ShapefileCategories = interlayer1.Categories
-						CoverHabsFldIndex = get_shape_index_from_name(interlayer1, "Hab count")
+						CoverHabsFldIndex = get_field_index_from_name(interlayer1, "Hab count")
 						Dim j As Object = -1
 						Dim HabNumText As Object
 						For Z = 0 To 2000000000
@@ -375,7 +375,7 @@ Partial Public Class frmGIS
 							If zoneval >= buffered_count Then all_overlap = True
 							If zoneval = 1 Then HabNumText = " habitat" Else HabNumText = " habitats"
 							Dim MergedLayer As MapWinGIS.Shapefile = AxMap1.Shapefile(inter1_LH)
-							Dim CoverHabsFldIndex1 As Object = get_shape_index_from_name(MergedLayer, "Land name")
+							Dim CoverHabsFldIndex1 As Object = get_field_index_from_name(MergedLayer, "Land name")
 							interlayer1.StartEditingTable()
 							interlayer1.EditCellValue(CoverHabsFldIndex1, j, zoneval & HabNumText)
 							interlayer1.StartEditingTable()

@@ -98,7 +98,7 @@ Partial Public Class frmGIS
         ' A cancelled input box returns an empty string, and nothing is renamed.
         If new_name = "" Or new_name = old_name Then Exit Sub
         Dim sf As MapWinGIS.Shapefile = AxMap1.Shapefile(current_layer)
-        Dim field_index As Object = get_shape_index_from_name(sf, old_name)
+        Dim field_index As Object = get_field_index_from_name(sf, old_name)
         If field_index = -1 Then Exit Sub
         sf.StartEditingTable()
         sf.Field(field_index).Name = new_name
@@ -419,8 +419,8 @@ Partial Public Class frmGIS
         LID_original = Nothing
         Land_name_original = Nothing
 
-        orig_LID_index = get_shape_index_from_name(sf_original, "LID")
-        orig_Land_name_index = get_shape_index_from_name(sf_original, "Land name")
+        orig_LID_index = get_field_index_from_name(sf_original, "LID")
+        orig_Land_name_index = get_field_index_from_name(sf_original, "Land name")
 
         ' Read before any editing so that the values can be moved onto the new shape afterwards.
         LID_original = sf_original.CellValue(orig_LID_index, current_shape)

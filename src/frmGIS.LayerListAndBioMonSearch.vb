@@ -138,7 +138,7 @@ Partial Public Class frmGIS
             ' The circle is pasted as the layer's last shape.
             s = sf.NumShapes - 1
             For k = 0 To fields.Length - 1
-                fidx = get_shape_index_from_name(sf, fields(k))
+                fidx = get_field_index_from_name(sf, fields(k))
                 If fidx <> -1 And BioMonResults.Columns.Contains(columns(k)) Then
                     cv = BioMonResults.Rows(r).Cells(columns(k)).Value
                     If Not IsDBNull(cv) Then sf.EditCellValue(fidx, s, cv)
@@ -160,7 +160,7 @@ Partial Public Class frmGIS
         ' Looks up the shapefile of the current layer. The match below runs on ShapeGrid rows, not
         ' on this shapefile.
         fileShape = AxMap1.get_Shapefile(current_layer)
-        lid_index = get_shape_index_from_name((fileShape), "LID") 'name coded column
+        lid_index = get_field_index_from_name((fileShape), "LID") 'name coded column
 
         'set data grid selected cell if map feature clicked or Dropdown box chosen
         If ShapeGrid.Rows.Count > 0 Then 'ensures not trying to set a cell when columns are not set up

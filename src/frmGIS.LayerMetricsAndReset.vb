@@ -172,7 +172,7 @@ CleanUpAndExit:
             If IsDBNull(dbf_name) Or IsNothing(dbf_name) Then
                 CheckedListBox2.SetItemChecked(c, False)
             Else
-                CheckedListBox2.SetItemChecked(c, get_shape_index_from_name(sf, dbf_name) <> -1)
+                CheckedListBox2.SetItemChecked(c, get_field_index_from_name(sf, dbf_name) <> -1)
             End If
         Loop Until c = CheckedListBox2.Items.Count - 1
     End Sub
@@ -199,7 +199,7 @@ CleanUpAndExit:
             IID = CInt(CType(itm, clsItemData).ItemData)
             dbf_name = get_indicator_details(IID, 5)
             If IsDBNull(dbf_name) Then Continue For
-            If get_shape_index_from_name(sf, dbf_name) = -1 Then
+            If get_field_index_from_name(sf, dbf_name) = -1 Then
                 Add_Field_to_DBF(dbf_name, 2, current_layer, AxMap1)
             End If
             add_impact_data_to_map_layer_NEW(IID, sf)

@@ -286,7 +286,7 @@ Partial Public Class frmGIS
 
         With TargetShapefile
 
-            FieldIndex = get_shape_index_from_name(TargetShapefile, DBFName)
+            FieldIndex = get_field_index_from_name(TargetShapefile, DBFName)
 
             ' FieldAdded is True only when the field was newly added. The field
             ' lists are rebuilt only in that case.
@@ -339,7 +339,7 @@ Partial Public Class frmGIS
 
                 ' The index is looked up after the field may have been added, so it points at the
                 ' target field.
-                FieldIndex = get_shape_index_from_name(TargetShapefile, DBFName)
+                FieldIndex = get_field_index_from_name(TargetShapefile, DBFName)
 
                 .EditCellValue(FieldIndex, CInt(ShapeNo), CalcResult)
 
@@ -571,7 +571,7 @@ Partial Public Class frmGIS
 
         With TargetShapefile
 
-            FieldID = get_shape_index_from_name(TargetShapefile, DBFName)
+            FieldID = get_field_index_from_name(TargetShapefile, DBFName)
 
             OLField = New MapWinGIS.Field
 

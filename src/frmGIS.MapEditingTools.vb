@@ -532,7 +532,7 @@ reset_edit_state:
     Private Sub delete_polygons_OLD()
 
         Dim iSf As Shapefile = AxMap1.Shapefile(current_layer)
-        Dim lid_index = get_shape_index_from_name(iSf, "LID")
+        Dim lid_index = get_field_index_from_name(iSf, "LID")
 
 ' Deleting a shape shifts the indices of the ones after it, so the scan starts again from the
 ' first shape after each deletion until no selected shape is left.

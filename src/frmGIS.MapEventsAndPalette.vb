@@ -395,7 +395,7 @@ Partial Public Class frmGIS
                 t = AttributeTableGrid.CurrentCell.RowIndex
                 i = AttributeTableGrid.Rows(t).Cells("LID").Value
                 n = 0
-                n = get_shape_index_from_name(sf, "LID")
+                n = get_field_index_from_name(sf, "LID")
                 ' Only cursor mode 2 also selects the matching shape on the map.
                 If current_cursor = 2 Then
                     z = -1

@@ -392,7 +392,7 @@ Partial Public Class frmGIS
                     CatSettingsGrid.Rows(row_index).Cells("Value hidden").Value = indID
                 ElseIf current_layer_SFT = 3 Then 'reference
                     sf = AxMap1.get_Shapefile(current_layer)
-                    shp_index = get_shape_index_from_name(sf, value2)
+                    shp_index = get_field_index_from_name(sf, value2)
                     CatSettingsGrid.Rows(row_index).Cells("Value hidden").Value = shp_index
                 End If
             ElseIf row_index = 1 Then 'range type

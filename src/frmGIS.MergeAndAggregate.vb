@@ -112,8 +112,8 @@ skip:
         load_feature_data_local(x)
 
         num = TempID
-        LID_field = get_shape_index_from_name(Shapefile_Merged, "LID")
-        Dim land_name_field = get_shape_index_from_name(Shapefile_Merged, "Land name")
+        LID_field = get_field_index_from_name(Shapefile_Merged, "LID")
+        Dim land_name_field = get_field_index_from_name(Shapefile_Merged, "Land name")
         Shapefile_Merged.StartEditingTable() '( Optional eventHandler As ICallback) 
         Shapefile_Merged.EditCellValue(LID_field, num, x)
         Shapefile_Merged.EditCellValue(land_name_field, num, New_land_name)
@@ -127,7 +127,7 @@ skip:
             column_name = Me.DGV_DataMerge.Columns.Item(column).name
             cell_value = Me.DGV_DataMerge.Rows.Item(Me.DGV_DataMerge.Rows.Count - 1).Cells.Item(column).Value
 
-            field_index = get_shape_index_from_name(Shapefile_Merged, column_name)
+            field_index = get_field_index_from_name(Shapefile_Merged, column_name)
 
             Shapefile_Merged.EditCellValue(field_index, TempID, cell_value)
         Loop Until column = Me.DGV_DataMerge.Columns.Count - 1
@@ -255,8 +255,8 @@ skip:
 
         copy_LID = 0
         FID = 0
-        LID_field = get_shape_index_from_name(Shapefile1, "LID")
-        land_name_field = get_shape_index_from_name(Shapefile1, "Land name")
+        LID_field = get_field_index_from_name(Shapefile1, "LID")
+        land_name_field = get_field_index_from_name(Shapefile1, "Land name")
 
         'check to see if all of the features selected are the same feature type 
         oldFID = 0

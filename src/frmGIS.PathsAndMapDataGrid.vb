@@ -109,8 +109,8 @@ Partial Public Class frmGIS
         feature_label_index = 0
         hsi_index = 0
 
-        feature_label_index = get_shape_index_from_name(sf_features, "Land name")
-        hsi_index = get_shape_index_from_name(sf_features, "B Birds")
+        feature_label_index = get_field_index_from_name(sf_features, "Land name")
+        hsi_index = get_field_index_from_name(sf_features, "B Birds")
 
         Dim template_index As Object
         Dim templ_sf As Shapefile
@@ -271,7 +271,7 @@ Partial Public Class frmGIS
             rown = MapDataGrid.CurrentCell.RowIndex
             lid = MapDataGrid.Rows(rown).Cells("LID").Value
             keyfi = 0
-            keyfi = get_shape_index_from_name(thisshapefile, "LID")
+            keyfi = get_field_index_from_name(thisshapefile, "LID")
 
             ' Per the mode list above, cursor 2 is select mode. If several shapes share the LID,
             ' the last one wins. If none match, current_shape keeps its old value.
@@ -506,7 +506,7 @@ Partial Public Class frmGIS
             i = MapDataGrid.Rows(row_index).Cells("Land name").Value
 
             thisshapefile = AxMap1.Shapefile(current_layer)
-            targ_field_index = get_shape_index_from_name(thisshapefile, "Land name")
+            targ_field_index = get_field_index_from_name(thisshapefile, "Land name")
 
             ' Edits to the attribute table must happen between Start and Stop. True keeps the
             ' change.

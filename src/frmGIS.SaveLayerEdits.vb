@@ -139,7 +139,7 @@ Partial Public Class frmGIS
                                 ' unlinked.
                                 If myinputbox_Cancel Then
                                     zeroc = False
-                                    LID_index = get_shape_index_from_name(shpfile, "LID")
+                                    LID_index = get_field_index_from_name(shpfile, "LID")
                                     ee = -1
                                     Do
                                         ee += 1
@@ -175,8 +175,8 @@ add_automatically:
                             add_new_land_withname(GID, FT_name, new_FID, 1)
                             lid = get_new_land_details(1)
                             shape = ShapeGrid.Rows(Row).Cells("SID").Value
-                            LID_index = get_shape_index_from_name(shpfile, "LID")
-                            land_name_index = get_shape_index_from_name(shpfile, "Land name")
+                            LID_index = get_field_index_from_name(shpfile, "LID")
+                            land_name_index = get_field_index_from_name(shpfile, "Land name")
                             ' The new record's id goes into the LID column and its name into Land
                             ' name. The LID column is what links a shape to its feature data.
                             shpfile.StartEditingTable()

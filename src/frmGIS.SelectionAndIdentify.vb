@@ -111,7 +111,7 @@ exiting:
                 Dim attname As Object
                 attname = CatSettingsGrid.Rows(0).Cells("Value").Value
                 Dim n As Object
-                n = get_shape_index_from_name(sf, attname)
+                n = get_field_index_from_name(sf, attname)
                 ' With no hidden value, the field index is stored negated, so field 3 is stored as
                 ' -3.
                 Cfield_ID = 0 - n
@@ -197,8 +197,8 @@ exiting:
         newlayer = reproject_3857_to_3035(current_layer, "3035", False, AxMap1)
         sf3 = AxMap1.Shapefile(CInt(newlayer))
         dbf_name = get_indicator_details(IID, 5)
-        Z = get_shape_index_from_name(sf, dbf_name)
-        LID_index = get_shape_index_from_name(sf, "LID")
+        Z = get_field_index_from_name(sf, dbf_name)
+        LID_index = get_field_index_from_name(sf, "LID")
         matchcount = 0
         focal_shape = sf3.Shape(current_shape)
         area3035 = focal_shape.Area
@@ -504,7 +504,7 @@ exiting:
                         ' shape the click has just deselected is not loaded.
                         If ID = current_layer And (ID_Select = False Or S.ShapeSelected(CInt(idx)) = True) Then
                             current_shape = idx
-                            lid_index = get_shape_index_from_name(S, "LID")
+                            lid_index = get_field_index_from_name(S, "LID")
                             LID = S.CellValue(lid_index, CInt(idx))
                             current_LID = LID
                             ' skipflag stays 1 while the grids are filled, so their selection

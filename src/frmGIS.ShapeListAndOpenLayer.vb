@@ -56,8 +56,8 @@ Partial Public Class frmGIS
                 ' are in.
                 ShapeGrid.Visible = False
 
-                Dim land_name_idx As Object = get_shape_index_from_name(sf, "Land name")
-                Dim LID_idx As Object = get_shape_index_from_name(sf, "LID")
+                Dim land_name_idx As Object = get_field_index_from_name(sf, "Land name")
+                Dim LID_idx As Object = get_field_index_from_name(sf, "LID")
 
                 ' This guard is needed because the Do loop always reads shape 0 before its exit
                 ' test. With 3 shapes, i runs 0, 1, 2 and then stops.
@@ -114,9 +114,9 @@ Partial Public Class frmGIS
                 Dim idx_Species As Object = -1
                 Dim idx_Common As Object = -1
 
-                idx_BID = get_shape_index_from_name(sf, "BID")
-                idx_Species = get_shape_index_from_name(sf, "Species")
-                idx_Common = get_shape_index_from_name(sf, "Com name")
+                idx_BID = get_field_index_from_name(sf, "BID")
+                idx_Species = get_field_index_from_name(sf, "Species")
+                idx_Common = get_field_index_from_name(sf, "Com name")
 
                 If sf.NumShapes > 0 Then
 
@@ -162,8 +162,8 @@ Partial Public Class frmGIS
                 ' setup ShapeGrid
                 setup_ShapeGrid(current_layer_SFT)
 
-                Dim idx_HCID As Object = get_shape_index_from_name(sf, "HCID")
-                Dim idx_Land As Object = get_shape_index_from_name(sf, "Land name")
+                Dim idx_HCID As Object = get_field_index_from_name(sf, "HCID")
+                Dim idx_Land As Object = get_field_index_from_name(sf, "Land name")
 
                 If sf.NumShapes > 0 Then
 

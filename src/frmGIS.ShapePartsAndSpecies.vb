@@ -402,7 +402,7 @@ Partial Public Class frmGIS
                     create_circle_hub(l_rs_bmdb.Fields("Longitude").Value, l_rs_bmdb.Fields("Latitude").Value, AxMap1, 50)
                     s = sf.NumShapes - 1
                     For k = 0 To fields.Length - 1
-                        fidx = get_shape_index_from_name(sf, fields(k))
+                        fidx = get_field_index_from_name(sf, fields(k))
                         cv = l_rs_bmdb.Fields(columns(k)).Value
                         If fidx <> -1 And Not IsDBNull(cv) Then sf.EditCellValue(fidx, s, cv)
                     Next

@@ -125,9 +125,9 @@ Partial Public Class frmGIS
             Dim LID_index, land_name_index, feature_LID, habitat_column_name
 
             habitat_column_name = get_indicator_details(IID, 5)
-            LID_index = get_shape_index_from_name(shpfile, "LID")
-            land_name_index = get_shape_index_from_name(shpfile, "Land name")
-            habitat_column_index = get_shape_index_from_name(shpfile, habitat_column_name)
+            LID_index = get_field_index_from_name(shpfile, "LID")
+            land_name_index = get_field_index_from_name(shpfile, "Land name")
+            habitat_column_index = get_field_index_from_name(shpfile, habitat_column_name)
 
             'Check whether there are any flagged impacts
 
@@ -211,7 +211,7 @@ Partial Public Class frmGIS
                     Dim met
                     ' If the habitat result column is missing, the metric has never been written
                     ' to this layer and must be recalculated.
-                    V = get_shape_index_from_name(shpfile, habitat_column_name)
+                    V = get_field_index_from_name(shpfile, habitat_column_name)
 
                     If V = -1 Then
                         met = "Recalc"
@@ -439,7 +439,7 @@ endpre:
                 shpfile = AxMap1.get_Shapefile(current_layer)
 
                 habitat_column_name = get_indicator_details(IID, 5)
-                habitat_column_index = get_shape_index_from_name(shpfile, habitat_column_name)
+                habitat_column_index = get_field_index_from_name(shpfile, habitat_column_name)
 
                 Dim feature_s As Object
                 everything_ready = False

@@ -45,7 +45,7 @@ Partial Public Class frmGIS
             temp_holder = SFtomodify.Field(i).Name
             DGV_DataSplit.Columns.Add(temp_holder, temp_holder)
         Next
-        j = get_shape_index_from_name(SFtomodify, "LID")
+        j = get_field_index_from_name(SFtomodify, "LID")
         newrow = -1
         SFholder.StartEditingShapes()
         SFholder.StartEditingTable()

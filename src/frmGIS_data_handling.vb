@@ -82,7 +82,7 @@ Partial Public Class frmGIS
         field_num = -1
         ' The LID column links each feature to its unit. A feature whose LID is 0 is skipped and
         ' its cells keep their old values.
-        sfldindex = get_shape_index_from_name(sf, "LID")
+        sfldindex = get_field_index_from_name(sf, "LID")
 
         ' This is stored as a 1/0 flag and passed to every max/min lookup below.
         If US_UseMgCoeff = 1 Then
@@ -200,7 +200,7 @@ Partial Public Class frmGIS
 
                             sf.StartEditingTable()
 
-                            fldindex = get_shape_index_from_name(sf, sfield)
+                            fldindex = get_field_index_from_name(sf, sfield)
                             sf.EditCellValue(fldindex, srecord, value)
                             ' Each cell is written and committed inside its own edit session, so
                             ' values already written stay if a later feature fails.
@@ -278,7 +278,7 @@ Partial Public Class frmGIS
 
                             'ENTER DATA INTO SHAPEFILE DBF TABLE
                             sf.StartEditingTable()
-                            fldindex = get_shape_index_from_name(sf, sfield)
+                            fldindex = get_field_index_from_name(sf, sfield)
                             sf.EditCellValue(fldindex, srecord, value)
                             sf.StopEditingTable(True)
                         End If

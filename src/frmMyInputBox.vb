@@ -313,8 +313,8 @@ Public Class frmMyInputBox
     Private Sub load_ShapeGrid()
         ' One row per shape of the layer, with the feature it is linked to. LID 0 is a shape not
         ' yet linked, e.g. one just drawn.
-        Dim LID_idx As Object = get_shape_index_from_name(alloc_sf, "LID")
-        Dim name_idx As Object = get_shape_index_from_name(alloc_sf, "Land name")
+        Dim LID_idx As Object = get_field_index_from_name(alloc_sf, "LID")
+        Dim name_idx As Object = get_field_index_from_name(alloc_sf, "Land name")
         Dim i, j As Object
         ShapeGrid.Rows.Clear()
         For i = 0 To alloc_sf.NumShapes - 1
@@ -400,8 +400,8 @@ Public Class frmMyInputBox
     End Sub
 
     Private Sub set_shapes_LID(ByVal LID As Object, ByVal land_name As String)
-        Dim LID_idx As Object = get_shape_index_from_name(alloc_sf, "LID")
-        Dim name_idx As Object = get_shape_index_from_name(alloc_sf, "Land name")
+        Dim LID_idx As Object = get_field_index_from_name(alloc_sf, "LID")
+        Dim name_idx As Object = get_field_index_from_name(alloc_sf, "Land name")
         Dim r As DataGridViewRow
         Dim sid As Object
         If LID_idx = -1 Or name_idx = -1 Then

@@ -311,8 +311,8 @@ Partial Module modGISCore
         LID = Nothing
         landname = Nothing
 
-        LIDfield = get_shape_index_from_name(sf, "LID")
-        landnamefield = get_shape_index_from_name(sf, "Land name")
+        LIDfield = get_field_index_from_name(sf, "LID")
+        landnamefield = get_field_index_from_name(sf, "Land name")
         ' The attributes are read now because the source shape is deleted before the copy is
         ' pasted.
         LID = sf.CellValue(LIDfield, current_shape)
@@ -354,8 +354,8 @@ Partial Module modGISCore
         x = paste_shape(Amap)
         If Not IsNothing(LID) Then
             sf.StartEditingTable()
-            LIDfield = get_shape_index_from_name(sf, "LID")
-            landnamefield = get_shape_index_from_name(sf, "Land name")
+            LIDfield = get_field_index_from_name(sf, "LID")
+            landnamefield = get_field_index_from_name(sf, "Land name")
             sf.EditCellValue(LIDfield, x, LID)
             sf.EditCellValue(landnamefield, x, landname)
             sf.Save()
@@ -437,7 +437,7 @@ Partial Module modGISCore
         Dim x As Shapefile
         Dim shape_index As Object
         sf = Amap.Shapefile(LH)
-        hc_c = get_shape_index_from_name(sf, "Hab count")
+        hc_c = get_field_index_from_name(sf, "Hab count")
 
         i = 0
 
@@ -592,7 +592,7 @@ Partial Module modGISCore
 
         ' This index is also used to read layer LH2, so Hab count must be at the same position in
         ' both layers.
-        hab_count_field = get_shape_index_from_name(sfshapefileinter, "Hab count")
+        hab_count_field = get_field_index_from_name(sfshapefileinter, "Hab count")
 
         For i = 0 To sfshapefile1.NumShapes - 1 Step 1
             shp1 = sfshapefile1.Shape(i)

@@ -74,7 +74,7 @@ Partial Module modGISCore
 
         Call myShapefile.Open(sfile)
 
-        i = get_shape_index_from_name(myShapefile, "LID")
+        i = get_field_index_from_name(myShapefile, "LID")
         k = -1
         ' k starts at -1 so the first pass reads shape 0; the loop stops after shape NumShapes - 1
         ' or at the first match.

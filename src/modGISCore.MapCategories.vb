@@ -118,7 +118,7 @@ Partial Module modGISCore
 
             layer_sf = AxMap1.Shapefile(LH)
 
-            category_col = get_shape_index_from_name(layer_sf, fn)
+            category_col = get_field_index_from_name(layer_sf, fn)
 
             ToolStripProgressBar1.Maximum = (layer_sf.NumShapes - 1)
             ToolStripProgressBar1.Value = 0

@@ -323,7 +323,7 @@ Partial Module modGISCore
 
                         idx2 = idx2 + 1
 
-                        dbf_column_number = get_shape_index_from_name(sfil, re2.Fields("DBFName").Value)
+                        dbf_column_number = get_field_index_from_name(sfil, re2.Fields("DBFName").Value)
 
                         gd_name = re2.Fields("GD Name").Value
 
@@ -537,7 +537,7 @@ Partial Module modGISCore
 
                         idx2 = idx2 + 1
 
-                        dbf_column_number = get_shape_index_from_name(sfil, re2.Fields("DBFName").Value)
+                        dbf_column_number = get_field_index_from_name(sfil, re2.Fields("DBFName").Value)
 
                         gd_name = re2.Fields("GD Name").Value
 

@@ -98,7 +98,7 @@ skipme:
 
                 If is_in_range = True Then
                     'get LID INDEX
-                    lid_index = get_shape_index_from_name(sf, "LID")
+                    lid_index = get_field_index_from_name(sf, "LID")
                     lid_value = sf.CellValue(lid_index, shpcount)
                     ' Each in-range shape adds its LID's entry divided by 10000, e.g. 25000 gives
                     ' 2.5; the LID value must be a key of Land_Area_data_dictionary.
@@ -147,11 +147,11 @@ skipme:
         Loop Until field_index = sf.NumFields - 1
     End Function
 
-    Public Function get_shape_index_from_name(ByVal sf As MapWinGIS.Shapefile, ByVal fname As String)
+    Public Function get_field_index_from_name(ByVal sf As MapWinGIS.Shapefile, ByVal fname As String)
         Dim fieldcount
         ' Returns -1 when the table has no fields or no field has this name; otherwise the first
         ' matching column.
-        get_shape_index_from_name = -1
+        get_field_index_from_name = -1
         If sf.NumFields = 0 Then
             Exit Function
         End If
@@ -159,7 +159,7 @@ skipme:
         Do
             fieldcount = fieldcount + 1
             If sf.Table.Field(fieldcount).Name = fname Then
-                get_shape_index_from_name = fieldcount
+                get_field_index_from_name = fieldcount
                 Exit Function
             End If
         Loop Until fieldcount = sf.NumFields - 1

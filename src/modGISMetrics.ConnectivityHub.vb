@@ -322,7 +322,7 @@ end_loop2:
                 field1_value = ShapefileX1.CellValue(1, current_shape)
 
                 Dim HSI_field_index As Object
-                HSI_field_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                HSI_field_index = get_field_index_from_name(ShapefileX1, indicator_name_val)
 
                 ' The field is created when missing, and its index is looked up again below
                 ' because adding a field can change it.
@@ -330,7 +330,7 @@ end_loop2:
                     Add_Field_to_DBF(indicator_name_val, 2, current_layer, AxMap1)
                 End If
                 ShapefileX1.StartEditingTable()
-                shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                shapefield_index = get_field_index_from_name(ShapefileX1, indicator_name_val)
                 ShapefileX1.EditCellValue(shapefield_index, current_shape, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
                 save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)
@@ -401,12 +401,12 @@ loop2_end:
                 field1_value = ShapefileX1.CellValue(1, current_shape)
 
                 Dim HSI_field_index As Object
-                HSI_field_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                HSI_field_index = get_field_index_from_name(ShapefileX1, indicator_name_val)
                 If HSI_field_index = -1 Then
                     Add_Field_to_DBF(indicator_name_val, 2, current_layer, AxMap1)
                 End If
                 ShapefileX1.StartEditingTable()
-                shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                shapefield_index = get_field_index_from_name(ShapefileX1, indicator_name_val)
                 ShapefileX1.EditCellValue(shapefield_index, shape_index, SID1_HSI_val)
                 ShapefileX1.StopEditingTable()
                 save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)
@@ -421,10 +421,10 @@ loop2_end:
             Do
                 n2 += 1
                 shape_index = CInt(included_shapes.Items(n2).ToString)
-                shapefield_index = get_shape_index_from_name(ShapefileX1, "FGCNewtA")
+                shapefield_index = get_field_index_from_name(ShapefileX1, "FGCNewtA")
                 Dim value1 As Object = ShapefileX1.CellValue(shapefield_index, shape_index)
                 If value1 > 0 Then
-                    Dim shapefield_index5 As Object = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                    Dim shapefield_index5 As Object = get_field_index_from_name(ShapefileX1, indicator_name_val)
                     Dim HSIScore As Object = ShapefileX1.CellValue(shapefield_index5, shape_index)
                     If HSIScore > 0 Then
                         result = True
@@ -443,7 +443,7 @@ skip_next:
                     LID_val = pt_shpfil.CellValue(0, shape_index)
                     SID1_HSI_val = 0
                     ShapefileX1.StartEditingTable()
-                    shapefield_index = get_shape_index_from_name(ShapefileX1, indicator_name_val)
+                    shapefield_index = get_field_index_from_name(ShapefileX1, indicator_name_val)
                     ShapefileX1.EditCellValue(shapefield_index, shape_index, SID1_HSI_val)
                     ShapefileX1.StopEditingTable()
                     save_spatial_metric_impact_data(LID_val, IID, SID1_HSI_val)

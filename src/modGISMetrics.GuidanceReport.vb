@@ -379,7 +379,7 @@ Partial Module modGISMetrics
 
         Dim Indicator_Name = get_indicator_details(IID, 5)
         'get field index for Indicator_Name
-        field_index_for_Indicator = get_shape_index_from_name(sf_current, Indicator_Name)
+        field_index_for_Indicator = get_field_index_from_name(sf_current, Indicator_Name)
 
 
         'step 1: check which suitable (score = 2) Indicator_Name shapes the feature (1) overlaps (there could be more than one per indicator, especially if HSI doesn't start at 2 for all)

@@ -182,7 +182,7 @@ SkipRecord:
             End If
 
             'If we have enough hhabitats then calc the score for this layer
-            Ihab = get_shape_index_from_name(sf, c_Ind)
+            Ihab = get_field_index_from_name(sf, c_Ind)
             cell_HSI = sf.CellValue(Ihab, sindex)
 
             ' own_area ends up holding the land area in m2, not a count. Later it serves as
@@ -383,7 +383,7 @@ SkipRecord3:
                     Loop
                 End If
 
-                Ihab = get_shape_index_from_name(sf, c_Ind)
+                Ihab = get_field_index_from_name(sf, c_Ind)
                 cell_HSI = sf.CellValue(Ihab, sindex)
 
                 If cell_HSI >= conn_set_calc_HSI_threshold Then

@@ -240,7 +240,7 @@ Partial Module modGISMetrics
             linked_IID = fmrs.Fields("Linked IID").Value
             Dim ind = get_indicator_details(linked_IID, 5)
 
-            field_index = get_shape_index_from_name(sf, ind)
+            field_index = get_field_index_from_name(sf, ind)
 
             iarray(q) = field_index
             sarray(q) = ind
@@ -299,7 +299,7 @@ Partial Module modGISMetrics
 
             spatial_metric_name = get_indicator_details(linked_IID, 5)
 
-            b = get_shape_index_from_name(sf, spatial_metric_name)
+            b = get_field_index_from_name(sf, spatial_metric_name)
 
             ' Checking stops at the first missing field, and add_submetrics then handles all
             ' links, not only this one.
@@ -401,7 +401,7 @@ exit_and_false:
 
             spatial_metric_name = get_indicator_details(linked_IID, 5)
 
-            b = get_shape_index_from_name(sf, spatial_metric_name)
+            b = get_field_index_from_name(sf, spatial_metric_name)
 
             If b = -1 Then
                 'Add Field To DBF Routine

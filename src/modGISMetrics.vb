@@ -139,7 +139,7 @@ Partial Module modGISMetrics
 
                 ' i is the attribute field index of the linked indicator's habitat column;
                 ' CellValue takes the field first, then the shape.
-                i = get_shape_index_from_name(hsi_layer, habitat_field_name)
+                i = get_field_index_from_name(hsi_layer, habitat_field_name)
                 present2 = False
                 habs_found = 0
                 shape_index = -1

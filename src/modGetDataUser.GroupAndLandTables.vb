@@ -284,7 +284,7 @@ Partial Module modGetDataUser
         Dim index_of_feature = get_shape_index_by_LID(LID, sfile)
         Dim fieldname = "Land name"
         shapefile.StartEditingTable()
-        Dim indexOfField = get_shape_index_from_name(shapefile, fieldname)
+        Dim indexOfField = get_field_index_from_name(shapefile, fieldname)
         shapefile.EditCellValue(indexOfField, index_of_feature, newname)
         shapefile.StopEditingTable(True)
         shapefile.Close()

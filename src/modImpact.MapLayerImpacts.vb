@@ -339,7 +339,7 @@ next_v:
             ' write.
             shp.StartEditingTable()
             Dim fld As Object
-            fld = get_shape_index_from_name(shp, fname)
+            fld = get_field_index_from_name(shp, fname)
 
             shp.EditCellValue(fld, SI, 0)
 
@@ -417,7 +417,7 @@ nxt:
             shp.StartEditingTable()
             Dim fld As Object
 
-            fld = get_shape_index_from_name(shp, fname)
+            fld = get_field_index_from_name(shp, fname)
             ' The field index is looked up by name, and SI is the shape row for LID.
             shp.EditCellValue(fld, SI, imp_val)
             shp.StopEditingTable()

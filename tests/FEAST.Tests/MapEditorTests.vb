@@ -432,7 +432,7 @@ Public Class MapEditorTests
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
         Dim sf = f.AxMap1.get_Shapefile(current_layer)
-        Dim field = get_shape_index_from_name(sf, "Double")
+        Dim field = get_field_index_from_name(sf, "Double")
         Assert.Equal(1.6, CDbl(sf.CellValue(field, 0)), 6)
         Assert.Equal(1.2, CDbl(sf.CellValue(field, 1)), 6)
         Assert.Empty(unexpected)
@@ -557,12 +557,12 @@ Public Class MapEditorTests
         take_area(f, X0 + 100, Y0 + 100)
         take_area(f, X0 + 400, Y0 + 100)
         Dim sf = f.AxMap1.get_Shapefile(current_layer)
-        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 0, 0.8)
-        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 1, 0.6)
+        sf.EditCellValue(get_field_index_from_name(sf, "HabA"), 0, 0.8)
+        sf.EditCellValue(get_field_index_from_name(sf, "HabA"), 1, 0.6)
         ' The report's calculate link is followed; the results are not categorised on the map.
         replies.Enqueue("No")
         nav(f, "100.run")
-        Dim score = get_shape_index_from_name(sf, "SHedge")
+        Dim score = get_field_index_from_name(sf, "SHedge")
         ' Each feature has the other within reach: both score, on the layer and in the data file.
         Assert.True(CDbl(sf.CellValue(score, 0)) > 0)
         Assert.Equal(CDbl(sf.CellValue(score, 0)), CDbl(sf.CellValue(score, 1)))
@@ -609,13 +609,13 @@ Public Class MapEditorTests
         take_area(f, X0 + 100, Y0 + 100)
         take_area(f, X0 + 400, Y0 + 100)
         Dim sf = f.AxMap1.get_Shapefile(current_layer)
-        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 0, 0.8)
-        sf.EditCellValue(get_shape_index_from_name(sf, "HabA"), 1, 0.6)
+        sf.EditCellValue(get_field_index_from_name(sf, "HabA"), 0, 0.8)
+        sf.EditCellValue(get_field_index_from_name(sf, "HabA"), 1, 0.6)
         replies.Enqueue("No")
         nav(f, "100.run")
         ' The grassland is held to its own minimum area, none, not to the pond's: each feature's
         ' score is its own grassland, its area times its grassland score.
-        Dim score = get_shape_index_from_name(sf, "SHedge")
+        Dim score = get_field_index_from_name(sf, "SHedge")
         Assert.Equal(CDbl(table_value("Data", 1, "PID", -4)) * 0.8, CDbl(sf.CellValue(score, 0)), 2)
         Assert.Equal(CDbl(table_value("Data", 2, "PID", -4)) * 0.6, CDbl(sf.CellValue(score, 1)), 2)
         f.Close()
