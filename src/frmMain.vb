@@ -159,11 +159,10 @@ Partial Public Class frmMain
         If odloc.FileName <> "" Then
             zip_file = odloc.FileName
             lastpath_zip_open = System.IO.Path.GetDirectoryName(zip_file)
-            Dim zip_path As Object = zip_file
             SaveSetting(Application.ProductName, "Settings", "lastpath_zip_open", lastpath_zip_open)
 
             ' A False result ends the routine before the folder dialog is shown.
-            Dim IsProject_file As Object = find_project_file_in_zip(zip_path)
+            Dim IsProject_file As Object = find_project_file_in_zip(zip_file)
 
             If IsProject_file = False Then
                 Exit Sub
@@ -184,7 +183,7 @@ Partial Public Class frmMain
                 End If
             End With
 
-            extracted_project = project_unzip(zip_path, nPath)
+            extracted_project = project_unzip(zip_file, nPath)
 
             ' Nothing means no project was extracted, so there is nothing to offer to open.
             If Not IsNothing(extracted_project) Then
