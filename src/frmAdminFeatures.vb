@@ -178,9 +178,10 @@ Public Class frmAdminFeatures
 
     ''' <summary>
     ''' Only the tab that is showing is refreshed. Switching tabs calls this again through
-    ''' TabControl1_SelectedIndexChanged. A feature must be selected in ListBox1.
+    ''' TabControl1_SelectedIndexChanged. Nothing is shown until a feature is selected in ListBox1.
     ''' </summary>
     Private Sub feature_info_display()
+        If Me.ListBox1.SelectedItem Is Nothing Then Exit Sub
         Dim FID = CType(Me.ListBox1.SelectedItem, clsItemData).ItemData
 
         If Me.TabControl1.SelectedIndex = 0 Then
@@ -373,9 +374,10 @@ add:
     End Sub
 
     Private Sub ToolStripButton5_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton5.Click
-        ' Needs a selected item, because RemoveAt(-1) throws. The database is unchanged until
-        ' ToolStripButton3 saves.
+        ' Does nothing without a selected item. The database is unchanged until ToolStripButton3
+        ' saves.
         Dim sel_index = Me.ListBox2.SelectedIndex
+        If sel_index = -1 Then Exit Sub
         Me.ListBox2.Items.RemoveAt(sel_index)
     End Sub
 
@@ -477,6 +479,7 @@ add:
         Dim sel_index
         ' Removing the item changes the selection, and the flag stops that change from triggering
         ' a biblio lookup.
+        If Me.ListBox5.SelectedIndex = -1 Then Exit Sub
         skipflag = 1
         sel_index = Me.ListBox5.SelectedIndex
         Me.ListBox5.Items.RemoveAt(sel_index)

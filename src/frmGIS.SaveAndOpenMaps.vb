@@ -241,8 +241,9 @@ Partial Public Class frmGIS
                     temp = File.Exists(fn)
                     If temp = True Then
                         OpenShapeFile(fn, True, True, True)
-                        ' current_layer takes the Order value of the row marked current.
-                        If data.Fields("Current").Value = "Y" Then current_layer = number
+                        ' current_layer takes the handle of the layer just opened from the row
+                        ' marked current.
+                        If data.Fields("Current").Value = "Y" Then current_layer = AxMap1.LayerHandle(AxMap1.NumLayers - 1)
                     Else
                         ' A missing file is skipped and loading carries on with the remaining
                         ' orders.

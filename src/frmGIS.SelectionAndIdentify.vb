@@ -84,8 +84,12 @@ exiting:
             MsgBox("Please create or open a project to save categorisation settings.", MsgBoxStyle.Critical, "Cannot save categorisation settings")
             Exit Sub
         End If
-        'If the user has not saved the map data first, make them do it
-        If dbid = -1 Then save_map()
+        'If the user has not saved the map data first, make them do it, and key the settings to the
+        'layer's saved FileID
+        If dbid = -1 Then
+            save_map()
+            dbid = get_layer_dbid_from_filename(AxMap1.LayerFilename(current_layer))
+        End If
         Dim sf As Shapefile
         sf = AxMap1.Shapefile(current_layer)
         Dim datafilename As Object

@@ -140,7 +140,12 @@ Partial Public Class frmGIS
                                     value_diff = value - baseline_value
 
                                     'CALCULATE PERCENTAGE DIFFERENCE COMPARED TO BASELINE
-                                    If baseline_value < 0 Then
+                                    If baseline_value = 0 Then
+                                        ' No percentage change can be taken from a zero
+                                        ' baseline, so the unit is written as 0, as a missing
+                                        ' value is below.
+                                        value = Nothing
+                                    ElseIf baseline_value < 0 Then
                                         ' Example: value -8 against baseline -10 gives value_diff
                                         ' 2 and (2 / -10) * 100 = -20. Negating it gives 20, so a
                                         ' move towards zero still reads as a positive change, as
@@ -237,7 +242,12 @@ Partial Public Class frmGIS
                                     value_diff = value - baseline_value
 
                                     'CALCULATE PERCENTAGE DIFFERENCE COMPARED TO BASELINE
-                                    If baseline_value < 0 Then
+                                    If baseline_value = 0 Then
+                                        ' No percentage change can be taken from a zero
+                                        ' baseline, so the unit is written as 0, as a missing
+                                        ' value is below.
+                                        value = Nothing
+                                    ElseIf baseline_value < 0 Then
                                         value = 0 - ((value_diff / baseline_value) * 100)
                                     Else
                                         value = ((value_diff / baseline_value) * 100)

@@ -140,6 +140,10 @@ Partial Public Class frmGISBioMon
         WebBrowser1.Navigate(file2)
     End Sub
     Private Sub HTMLChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTMLChartToolStripMenuItem.Click
+        If CheckedListBox3.GetItemCheckState(1) = CheckState.Checked And ToolStripComboBox3.SelectedIndex = -1 Then
+            MsgBox("Please select a group to express the percentage by.", MsgBoxStyle.Critical, "Please select a taxanomic group")
+            Exit Sub
+        End If
         chart_generate()
     End Sub
 
@@ -238,8 +242,8 @@ Partial Public Class frmGISBioMon
                 Application.DoEvents()
                 ToolStripProgressBar1.Visible = True
                 chart_generate_data_number_observations_percent_of_group()
-                ' Needs a selection in ToolStripComboBox3. ToolStripButton13_Click checks for one
-                ' before calling.
+                ' Needs a selection in ToolStripComboBox3. ToolStripButton13_Click and the HTML
+                ' chart menu item check for one before calling.
                 title = "Number of observations as percent of " & ToolStripComboBox3.SelectedItem.ToString
                 subtitle = chart_subtitle()
 

@@ -747,6 +747,7 @@ Public Class frmProjectExp
             End Try
         ElseIf url_end = "lll" Then
             'FEAST project layer
+            e.Cancel = True
             Try
 
                 Cursor.Current = Cursors.WaitCursor
@@ -1273,6 +1274,7 @@ Public Class frmProjectExp
 
         CreateNewMDB_FEAST(sfile, 64, 2)
 
+        reset_project_tree()
         current_project = sfile
         load_project_tree()
         ToolStripStatusLabel1.Text = current_project

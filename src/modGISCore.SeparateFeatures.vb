@@ -55,7 +55,7 @@ Partial Module modGISCore
                     dgvnewshapes.Rows.Item(x).Cells(1).Value = 0
                     dgvnewshapes.Rows.Item(x).Cells(2).Value = "NEW"
                     For i As Integer = 0 To sf.NumFields - 1
-                        dgvnewshapes.Rows.Item(x).Cells(i).Value = sf.CellValue(i, s)
+                        dgvnewshapes.Rows.Item(x).Cells(i + 3).Value = sf.CellValue(i, s)
                         ' The same field index is used on both layers, so sf2 must have the source
                         ' fields in the same order.
                         sf2.EditCellValue(i, moveto, sf.CellValue(i, s)) 'VALUE

@@ -56,7 +56,7 @@ skipme:
             cat_get_max_and_min = return_value
     End Function
 
-    Public Function get_area_data_for_in_value_range_from_map_layer(ByVal dindex As Integer, ByVal vmin As Double, ByVal vmax As Double, ByVal cat_exclude As Integer, ByVal AxMap1 As AxMapWinGIS.AxMap)
+    Public Function get_area_data_for_in_value_range_from_map_layer(ByVal dindex As Integer, ByVal vmin As Object, ByVal vmax As Object, ByVal cat_exclude As Integer, ByVal AxMap1 As AxMapWinGIS.AxMap)
         Dim shpcount
         Dim sf As MapWinGIS.Shapefile, is_in_range
         Dim cat_value, lid_index, lid_value, area_sum

@@ -271,6 +271,12 @@ Partial Module modGISMetrics
                             If Not IsDBNull(max_guidance) Then
 
                                 If max_guidance <> "" Then
+                                    ' An Essential link is counted once, at the first guidance
+                                    ' printed for it.
+                                    If strings_essential_line = "Essential" Then
+                                        number_printed_guidance = number_printed_guidance + 1
+                                        strings_essential_line = ""
+                                    End If
                                     'write out depending on user option whether to display full text
                                     objFile.WriteLine("<br>")
                                     ' Sentence and clause breaks become HTML line breaks, and the
@@ -343,7 +349,7 @@ Partial Module modGISMetrics
 
         rs_SMU.Close()
 
-        ' The result is True when the number of Essential links equals number_printed_guidance.
+        ' The result is True when guidance was printed for every Essential link.
         If number_printed_guidance = strings_essential Then spatialHSI = True
 
         'close recordsets

@@ -225,10 +225,10 @@ Partial Module modGetDataCore
             val = PPDB_Earthworms_NOEC_data_dictionary.Item(PID)
         End If
         If fname = "Honey bees Contact LD50 μg/bee" Then
-            val = PPDB_Bees_Oral_LD50_data_dictionary.Item(PID)
+            val = PPDB_Bees_Contact_LD50_data_dictionary.Item(PID)
         End If
         If fname = "Honey bees oral LD50 μg/bee" Then
-            val = PPDB_Bees_Contact_LD50_data_dictionary.Item(PID)
+            val = PPDB_Bees_Oral_LD50_data_dictionary.Item(PID)
         End If
         If fname = "Beneficial insects (Parasitic wasp)" Then
             val = PPDB_Parasitic_wasps_LR50_data_dictionary.Item(PID)

@@ -328,14 +328,14 @@ Partial Module modHTML
         End If
 
         rst = db.OpenRecordset(sql)
+        ' The list box is cleared and then used to keep each PID once. It stays filled for the
+        ' caller after this sub returns.
+        lst.Items.Clear()
         If rst.EOF = False Then
 
             rst.MoveLast()
             rstRecordCount = rst.RecordCount
             rst.MoveFirst()
-            ' The list box is cleared only when rows exist and is then used to keep each PID once.
-            ' It stays filled for the caller after this sub returns.
-            lst.Items.Clear()
             i = 0
 
             Do
