@@ -210,7 +210,11 @@ Public Class frmAdminFeatures
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Dim result = add_feature(Me.ToolStripTextBox1.Text)
-        If result = True Then Call feature_list_listbox(Me.ListBox1, True)
+        ' The feature names are read again, so the new feature's report finds its name.
+        If result = True Then
+            Call load_Feature_Type_Name_data_dictionary()
+            Call feature_list_listbox(Me.ListBox1, True)
+        End If
     End Sub
 
     Private Function add_feature(ByVal fname) As Boolean

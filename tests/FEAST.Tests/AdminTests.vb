@@ -294,4 +294,44 @@ Public Class AdminTests
         Assert.Single(rows("P01 Parameters", "Parameter name", "Soil type"))
     End Sub
 
+    <Fact>
+    Public Sub Feature_screen_with_nothing_selected_changes_tabs_and_removes_nothing()
+        Dim fa = shown(Of frmAdminFeatures)()
+        ' No feature picked: the tabs show nothing, and the remove buttons with no indicator or
+        ' reference selected leave the lists as they are.
+        fa.TabControl1.SelectedIndex = 2
+        fa.ToolStripButton5.PerformClick()
+        fa.TabControl1.SelectedIndex = 3
+        fa.ToolStripButton8.PerformClick()
+        Assert.Empty(fa.ListBox2.Items)
+        Assert.Empty(fa.ListBox5.Items)
+    End Sub
+
+    <Fact>
+    Public Sub Feature_report_lists_no_parameters_for_an_indicator_without_any()
+        Dim fa = add_feature("Hedge")
+        add_indicator("Bee abundance")
+        add_indicator("Bird nesting")
+        add_parameter("Margin width")
+        fa.TabControl1.SelectedIndex = 2
+        fa.ToolStripButton7.PerformClick()
+        For Each indicator In {"Bee abundance", "Bird nesting"}
+            pick(fa.ListBox4.Items, indicator, Sub(i) fa.ListBox4.SelectedIndex = i)
+            fa.ToolStripButton4.PerformClick()
+        Next
+        fa.ToolStripButton3.PerformClick()
+        Dim FID = rows("F01 Features", "Feature name", "Hedge").Single()("FID")
+        Dim IID = rows("A01 Indicator List", "Indicator name", "Bee abundance").Single()("IID")
+        Dim PID = rows("P01 Parameters", "Parameter name", "Margin width").Single()("PID")
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        db.Execute("INSERT INTO [A02 Indicator-Parameters] ([IID], [FID], [PID]) VALUES (" & IID & ", " & FID & ", " & PID & ")")
+        db.Close()
+
+        fa.TabControl1.SelectedIndex = 1
+        Dim report = File.ReadAllText(LAD_path & "\feature_rep_" & FID & ".htm")
+        Dim bird = report.IndexOf("Parameters used for Bird nesting")
+        Assert.Contains("Margin width", report.Substring(0, bird))
+        Assert.DoesNotContain("Margin width", report.Substring(bird))
+    End Sub
+
 End Class

@@ -330,4 +330,25 @@ Public Class BioMonTests
         g.Close()
     End Sub
 
+    <Fact>
+    Public Sub HTML_chart_of_percent_of_group_with_no_group_chosen_asks_for_one()
+        Dim f = open_new_file()
+        import_pan_traps_and_pollinators(f)
+        f.Close()
+        HQ_flag = 1
+        Dim m As New frmGISBioMon
+        m.Show()
+        HQ_flag = 0
+        CType(ctl(m, "CheckedListBox3"), CheckedListBox).SetItemChecked(1, True)
+        ' The exception is caught inside, so that the dialog timer stops whatever happens.
+        Dim caption As String = "", thrown As Exception = Nothing
+        answering(Sub(dlg)
+                      caption = dlg.Text
+                      dlg.Close()
+                  End Sub, Sub() thrown = Record.Exception(Sub() CType(ctl(m, "HTMLChartToolStripMenuItem"), ToolStripMenuItem).PerformClick()))
+        Assert.Null(thrown)
+        Assert.Equal("Please select a taxanomic group", caption)
+        m.Close()
+    End Sub
+
 End Class

@@ -264,4 +264,29 @@ Public Class HomeTests
         Assert.Equal({"", dir & "/field.efa", ""}, {current_project, current_fmdb, current_BMDB})
     End Sub
 
+    <Fact>
+    Public Sub New_project_made_in_the_explorer_shows_none_of_the_open_project_files()
+        start_home()
+        answering(Sub() home.NewFEASTProjectToolStripMenuItem.PerformClick(), dir & "/farm.feast")
+        Dim explorer As New frmProjectExp
+        explorer.Show()
+        Dim feature_data = Function() explorer.TreeView1.Nodes.Find("D~0", True).Single().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text)
+        Assert.Equal({"farm"}, feature_data())
+        answering(Sub() explorer.NewFEASTProjectToolStripMenuItem.PerformClick(), dir & "/wood.feast")
+        Assert.Equal(dir & "/wood.feast", explorer.ToolStripStatusLabel1.Text)
+        Assert.Empty(feature_data())
+    End Sub
+
+    <Fact>
+    Public Sub Project_layer_link_of_the_explorer_report_opens_the_land_manager_in_place_of_the_page()
+        start_home()
+        answering(Sub() home.NewFEASTProjectToolStripMenuItem.PerformClick(), dir & "/farm.feast")
+        Dim explorer As New frmProjectExp
+        explorer.Show()
+        Dim e As New WebBrowserNavigatingEventArgs(New Uri("file:///farm.lll"), "")
+        answering(Sub() explorer.GetType().GetMethod("WebBrowser1_Navigating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(explorer, {explorer.WebBrowser1, e}), "close")
+        Assert.Equal("frmLandManager", seen.Last())
+        Assert.True(e.Cancel)
+    End Sub
+
 End Class

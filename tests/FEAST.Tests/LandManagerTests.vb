@@ -29,6 +29,8 @@ Public Class LandManagerTests
         For Each f In forms
             f.Dispose()
         Next
+        ' the global a test may switch on goes back to its declared value
+        US_UseMgCoeff = 0
         MyBase.Dispose()
     End Sub
 
@@ -327,6 +329,47 @@ Public Class LandManagerTests
         Assert.Equal(5.0, CDbl(impact_value(1)))
         answering(Sub(f) click(f, "Yes"), Sub() lm.RecalculateImpactsForAllFeaturesToolStripMenuItem.PerformClick())
         Assert.Equal(7.5, CDbl(impact_value(1)))
+    End Sub
+
+    <Fact>
+    Public Sub Honey_bee_impact_of_a_sprayed_field_takes_contact_and_oral_toxicity_from_their_own_columns()
+        ' an arable field (27) whose honey bee indicator (307) is 12 times factor 147 (1 minus the
+        ' pesticide's toxicity), with its crop and field activity; the crop flowers all year
+        Dim db = New DAO.DBEngine().OpenDatabase(efadb)
+        add_row(db, "F01 Features", "FID", 27, "Feature name", "Arable field")
+        add_row(db, "A01 Indicator List", "IID", 307, "Indicator name", "Honey bees", "Type", "M", "Category 01", "B", "Impact direction", "P", "Scaling", "Y", "Active", "Y", "Selected", "X")
+        add_row(db, "P01 Parameters", "PID", 146, "Parameter name", "Crop", "Order", 3)
+        add_row(db, "P01 Parameters", "PID", 206, "Parameter name", "Field activity", "Order", 4)
+        Dim CID = add_row(db, "P02 Parameter classes", "PID", 146, "Class name", "Oilseed rape")
+        add_row(db, "P07 Crop flowering", "CID", CID, "Jan", 1, "Feb", 1, "Mar", 1, "Apr", 1, "May", 1, "Jun", 1, "Jul", 1, "Aug", 1, "Sep", 1, "Oct", 1, "Nov", 1, "Dec", 1)
+        add_row(db, "A02 Indicator-Parameters", "IID", 307, "FID", 27, "PID", 146, "Mgt Coeff", 1)
+        add_row(db, "A02 Indicator-Parameters", "IID", 307, "FID", 27, "PID", 206, "Mgt Coeff", 1)
+        add_row(db, "I01 Feature-Impact", "FID", 27, "IID", 307)
+        add_row(db, "I02 Impact Equation Factors List", "FactorID", 147, "Factor name", "Pesticide toxicity", "Best case direction", 1, "Best or worst only", 0)
+        add_row(db, "I03 Impact Equations", "FID", 27, "IID", 307, "Equation", "12 * TOX")
+        add_row(db, "I04 Impact Equation Factors Allocated", "FID", 27, "IID", 307, "Factor type", 1, "Factor ID", 147, "Factor handle", "TOX", "Source", 2)
+        ' highly toxic by contact (0.5 μg/bee) and staying 90 days on the plant, of low oral
+        ' toxicity (500 μg/bee)
+        add_row(db, "P10 PPDB Data Full", "ID", 5, "Name", "Beetoxin", "Honey bees Contact LD50 μg/bee", 0.5, "Honey bees oral LD50 μg/bee", 500, "On Plant Matrix RL50", 90)
+        db.Close()
+        load_central_lookups()
+        ' the factor list, as the admin's impact screen reads it again when a factor is added
+        load_Impact_factor_attributes()
+        US_UseMgCoeff = 1
+        Dim lm = with_feature()
+        ' the field was sprayed with it in March
+        Dim fm = New DAO.DBEngine().OpenDatabase(current_fmdb)
+        add_row(fm, "Field activity list", "FAID", 1, "Activity name", "Spring spraying")
+        add_row(fm, "Field activity record", "FAID", 1, "Activity date", New Date(2024, 3, 15), "Substance ID", 5)
+        fm.Close()
+
+        row_of(lm.DGV_Single, -3).Cells(2).Value = "Arable field"
+        row_of(lm.DGV_Single, 146).Cells(2).Value = "Oilseed rape"
+        row_of(lm.DGV_Single, 206).Cells(2).Value = "Spring spraying"
+        lm.manual_save()
+
+        ' contact toxicity "High" for March and the three months it stays on the plant: 4 of 12
+        Assert.Equal(8.0, CDbl(impact_value(1)), 6)
     End Sub
 
     <Fact>
