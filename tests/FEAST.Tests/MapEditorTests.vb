@@ -477,6 +477,84 @@ Public Class MapEditorTests
         f.Close()
     End Sub
 
+    ''' <summary>A new map editor with a new project and map, and the fields layer opened in it.</summary>
+    Private Function open_in_project() As frmGIS
+        Dim polys = make_layers()
+        Dim f As New frmGIS
+        f.Show()
+        current_project = Path.Combine(folder, "farm.feast")
+        CreateNewMDB_FEAST(current_project, 64, 2)
+        current_user_map = create_new_map("Farm map")
+        run(f, "OpenShapeFile", polys, True, True, False)
+        Return f
+    End Function
+
+    ''' <summary>The current layer categorised by its grassland score (HabA) in two bands, the settings kept in the project.</summary>
+    Private Shared Sub categorise_by_habitat(f As frmGIS)
+        f.CatSettingsGrid.Rows(0).Cells("Value").Value = "HabA"
+        f.CatSettingsGrid.Rows(4).Cells("Value").Value = 2
+        click(f, "ToolStripButton18_Click")
+    End Sub
+
+    <Fact>
+    Public Sub Categories_saved_before_the_map_are_kept_with_the_layer_as_the_map_saves_it()
+        Dim f = open_in_project()
+        ' The map is not saved yet: saving the categories saves it first.
+        categorise_by_habitat(f)
+        ' The settings (field HabA, index 2, kept as -2) are on the row of the layer's saved FileID.
+        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(current_project)
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [M02 Map details] where [MapID] = " & current_user_map & " and [IID] = -2")
+        Assert.False(rs.EOF)
+        Assert.Equal(CInt(f.LayerGrid.Rows(0).Cells("DBID").Value), CInt(rs.Fields("FileID").Value))
+        rs.Close()
+        db.Close()
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Map_legend_charts_the_area_of_its_open_ended_bands()
+        Dim efa = make_data_file()
+        Dim f = open_in_project()
+        ' The data file is the project's; the map is saved and both fields' areas are taken.
+        add_file_to_FEAST_project(1, efa)
+        run(f, "save_map")
+        take_area(f, X0 + 100, Y0 + 100)
+        take_area(f, X0 + 400, Y0 + 100)
+        categorise_by_habitat(f)
+        click(f, "MapLegendToolStripMenuItem_Click")
+        Dim page = File.ReadAllText(LAD_path & "\map_properties_editor.htm")
+        ' The legend's open-ended bands, below and above 0.7, each hold one field of 15186 m².
+        Assert.Contains("<td>Less than 0.7</td>", page)
+        Assert.Contains("<td>Greater than 0.7</td>", page)
+        Assert.Contains("var yValues = [1.52, 1.52];", page)
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A_unit_compared_to_a_baseline_with_no_impact_for_it_is_written_as_no_change()
+        ' The grassland habitat score (IID 101) is the layer's field HabA. Neither the data file
+        ' nor its baseline, a copy of it, holds an impact for it yet.
+        central_row("A01 Indicator List", "IID", 101, "Indicator name", "Grassland habitat", "Type", "B", "Category 01", "B", "DBF name", "HabA", "Active", "Y")
+        load_IID_data_dictionaries()
+        Dim efa = make_data_file()
+        Dim baseline = Path.Combine(folder, "baseline.efa")
+        File.Copy(efa, baseline)
+        Dim f = open_in_project()
+        add_file_to_FEAST_project(1, efa)
+        add_file_to_FEAST_project(1, baseline)
+        set_data_file_status(get_layer_dbid_from_filename(baseline), 1, 2)
+        run(f, "save_map")
+        ' The layer shows the data compared to the baseline; the north field's area is taken.
+        f.MetSetGrid.Rows(0).Cells(1).Value = "Compared to baseline"
+        take_area(f, X0 + 100, Y0 + 100)
+        Dim sf = f.AxMap1.get_Shapefile(current_layer)
+        Assert.Equal(0.0, CDbl(sf.CellValue(get_field_index_from_name(sf, "HabA"), 0)))
+        Assert.Empty(unexpected)
+        f.Close()
+    End Sub
+
     ''' <summary>A layer in memory on a map (web mercator), holding squares given by their lower left corner and side.</summary>
     Private Shared Function squares_layer(map As AxMapWinGIS.AxMap, ParamArray corner_side() As Double) As Integer
         Dim LH As Integer = create_memory_layer_features(map, "squares", True)
