@@ -481,9 +481,9 @@ add:
 
     Private Sub ToolStripButton8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton8.Click
         Dim sel_index
+        If Me.ListBox5.SelectedIndex = -1 Then Exit Sub
         ' Removing the item changes the selection, and the flag stops that change from triggering
         ' a biblio lookup.
-        If Me.ListBox5.SelectedIndex = -1 Then Exit Sub
         skipflag = 1
         sel_index = Me.ListBox5.SelectedIndex
         Me.ListBox5.Items.RemoveAt(sel_index)

@@ -77,11 +77,14 @@ Public Class HomeTests
         Return all
     End Function
 
-    ' Follows a link of the home page (WebBrowser1), as a click on it in the page does.
-    Private Sub follow(ByVal link As String)
+    ' Follows a link of a screen's page (its WebBrowser1; the home page unless another screen is
+    ' given), as a click on it in the page does, and returns the navigation's arguments.
+    Private Function follow(ByVal link As String, Optional ByVal screen As Form = Nothing) As WebBrowserNavigatingEventArgs
+        If screen Is Nothing Then screen = home
         Dim e As New WebBrowserNavigatingEventArgs(New Uri("file:///" & link), "")
-        home.GetType().GetMethod("WebBrowser1_Navigating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(home, {home.WebBrowser1, e})
-    End Sub
+        screen.GetType().GetMethod("WebBrowser1_Navigating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(screen, {screen.Controls.Find("WebBrowser1", True).Single(), e})
+        Return e
+    End Function
 
     Private Function page(ByVal name As String) As String
         Return File.ReadAllText(Path.Combine(data_home, "FEAST", name))
@@ -283,8 +286,8 @@ Public Class HomeTests
         answering(Sub() home.NewFEASTProjectToolStripMenuItem.PerformClick(), dir & "/farm.feast")
         Dim explorer As New frmProjectExp
         explorer.Show()
-        Dim e As New WebBrowserNavigatingEventArgs(New Uri("file:///farm.lll"), "")
-        answering(Sub() explorer.GetType().GetMethod("WebBrowser1_Navigating", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(explorer, {explorer.WebBrowser1, e}), "close")
+        Dim e As WebBrowserNavigatingEventArgs = Nothing
+        answering(Sub() e = follow("farm.lll", explorer), "close")
         Assert.Equal("frmLandManager", seen.Last())
         Assert.True(e.Cancel)
     End Sub

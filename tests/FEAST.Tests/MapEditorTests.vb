@@ -441,14 +441,7 @@ Public Class MapEditorTests
 
     <Fact>
     Public Sub A_map_saved_as_a_new_map_after_a_layer_was_added_holds_all_its_layers()
-        Dim polys = make_layers()
-        Dim f As New frmGIS
-        f.Show()
-        Dim project As String = Path.Combine(folder, "farm.feast")
-        CreateNewMDB_FEAST(project, 64, 2)
-        current_project = project
-        current_user_map = create_new_map("Farm map")
-        run(f, "OpenShapeFile", polys, True, True, False)
+        Dim f = open_in_project()
         run(f, "save_map")
         ' The hedges are added to the saved map (not as a FEAST layer, as they are offered again
         ' whenever the layer list is rebuilt), and the map is saved under a new name.
@@ -467,7 +460,7 @@ Public Class MapEditorTests
         t.Start()
         click(f, "SaveMapAsToolStripMenuItem_Click")
         Assert.Equal("Map name: Second map", f.ToolStripLabel7.Text)
-        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(project)
+        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(current_project)
         Dim rs As DAO.Recordset = db.OpenRecordset("SELECT * from [M02 Map details] where [MapID] = " & current_user_map)
         rs.MoveLast()
         Assert.Equal(2, rs.RecordCount)
